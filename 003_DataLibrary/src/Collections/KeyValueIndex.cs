@@ -1,0 +1,9 @@
+namespace DataLibrary.Collections
+{
+    /// <summary>
+    /// Empty type with no members.
+    /// </summary>
+    class KeyValueIndex
+    {
+    }
+}

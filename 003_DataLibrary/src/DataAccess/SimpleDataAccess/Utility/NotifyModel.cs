@@ -1,0 +1,11 @@
+using System.CodeDom.Compiler;
+
+namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
+{
+    public class NotifyModel<TFirstType, TSecondType>
+    {
+        public NotifyModel()
+        {
+        }
+    }
+}

@@ -1,0 +1,61 @@
+using System;
+using System.Globalization;
+using DataLibrary.Utility;
+
+namespace DataLibrary.DataAccess.Utility
+{
+    /// <summary>
+    /// Utility class used for patching identifiers when using Oracle or a similar database that has a maximum identifier length.  This function
+    /// will rename an identifier as best possible without squashing important distinguishing characters.
+    /// </summary>
+    public class IdentifierPatcher
+    {
+        /// <summary>
+        /// This counter is shared by all callers, is not synchronized, and is never reset. It only
+        /// ensures that shortened names differ within the life of the process.
+        /// </summary>
+        private static int m_Counter = 1;
+
+        /// <summary>
+        /// Performs the hard work of making sure the passed in identifier
+        /// pointer fits the identifier length passed in.  The header
+        /// and footer in the identifier will be preserved.
+        /// </summary>
+        /// <param name="identifier">The identifier to examine and
+        /// if necessary patch.  The header and footer of the identifier is
+        /// preserved if patching is performed.</param>
+        /// <param name="skipPrefixLength">The number of characters to skip in front of the parameter to parse for the Patching algorithm.</param>
+        /// <param name="addcounter"></param>
+        /// <param name="fieldLenght">Maximum length of the identifier.</param>
+        /// <param name="firstPartLenght">The number of digits in front of identifier after patching.</param>
+        public static void PatchIdentifier(ref System.String identifier, int skipPrefixLength, bool addcounter, int fieldLenght, int firstPartLenght)
+        {
+            // This throws if the identifier is shorter than skipPrefixLength. The header is put
+            // back only when the identifier is shortened; otherwise it is dropped from the result.
+            string header = identifier.Substring(0, skipPrefixLength);
+            identifier = identifier.Substring(skipPrefixLength);
+
+            // Spaces become underscores before the length check, so the check and any cut use the
+            // replaced text.
+            identifier = identifier.Replace(" ", "_");
+
+            // check query for length -- make sure the user isn't going to run into Oracle's limits on
+            // identifier length. Additionally, make sure we don't squash important debugging information for the user.
+            if (identifier.Length > fieldLenght)
+            {
+                String counterString = "";
+                if (addcounter)
+                {
+                    counterString = m_Counter.ToString(CultureInfo.InvariantCulture);
+                    m_Counter++;
+                }
+                // -fieldLenght + fieldLenght cancel, so the tail starts at Length + counter length
+                // + skipPrefixLength. Any positive counter length or prefix makes that index
+                // exceed Length and Substring throws; with neither, the tail is empty. For
+                // example, 40 chars, firstPartLenght 10, no counter and no prefix give header plus
+                // the first 10 chars.
+                identifier = header + identifier.Substring(0, firstPartLenght) + identifier.Substring(identifier.Length - fieldLenght + fieldLenght + counterString.Length + skipPrefixLength) + counterString;
+            }
+        }
+    }
+}

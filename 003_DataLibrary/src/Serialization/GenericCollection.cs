@@ -1,0 +1,9 @@
+namespace DataLibrary.Serialization
+{
+    public class GenericCollection
+    {
+        public GenericCollection()
+        {        
+        }
+    }
+}

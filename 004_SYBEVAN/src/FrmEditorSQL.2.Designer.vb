@@ -1,0 +1,54 @@
+Partial Class FrmEditorSQL
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents AbrirToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator9 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuGrid As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents BtnMenuGridCopiar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnMenuGridCopiarTudo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnMenuGridSelecionar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnMenuGridExportar As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnRenomearTabela As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnExcluirTabela As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnAtualizarTabela As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EditarTabelaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ControleTabSQL As System.Windows.Forms.TabControl
+    Friend WithEvents BtnAbaSelecionada As System.Windows.Forms.ToolStripButton
+    Friend WithEvents PainelConexaoBanco As System.Windows.Forms.Panel
+    Private WithEvents cmMain As System.Windows.Forms.ContextMenuStrip
+    Private WithEvents cutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents copyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents pasteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents selectAllToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents toolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents undoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents redoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Private WithEvents toolStripMenuItem3 As System.Windows.Forms.ToolStripSeparator
+    Private WithEvents autoIndentSelectedTextToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportarEmSQLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnExcluirTodasAbas As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator12 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StatusStrip1 As System.Windows.Forms.StatusStrip
+    Friend WithEvents LblNoClicado As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents BtnQueryAbrir As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ilAutocomplete As System.Windows.Forms.ImageList
+    Friend WithEvents BtHighlightCurrentLine As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnIrPara As System.Windows.Forms.ToolStripButton
+    Friend WithEvents GotoButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents BookmarkPlusButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BookmarkMinusButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents TsFiles As System.Windows.Forms.ListBox
+    Friend WithEvents ToolStripSeparator13 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnGoogle As System.Windows.Forms.ToolStripButton
+    Friend WithEvents LblPrevilegio As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripMenuDetalhes As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents BtnParar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnLogCompleto As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnBancos As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents PainelPrincipal As System.Windows.Forms.Panel
+    Friend WithEvents LblAutenticacao As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents LblBancoConectado As System.Windows.Forms.ToolStripStatusLabel
+End Class

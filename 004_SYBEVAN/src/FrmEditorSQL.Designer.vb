@@ -1,0 +1,54 @@
+Partial Class FrmEditorSQL
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents DivisorTelasPrincipal As System.Windows.Forms.SplitContainer
+    Friend WithEvents ToolStrip2 As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtnQueryRecortar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnQueryCopiar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnQueryColar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnQueryNovo As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnQueryExecutar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnQueryGrid As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnQueryTexto As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SalvarDialogo As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents AbrirDialogo As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents MenuTabelas As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents SelectTop1000ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CriarScriptsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CREATETABLEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DROPTABLEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SELECTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents INSERTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UPDATEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DELETEToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents MenuArvore As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ExpandirToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContrairToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BackupToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TvTabelas As System.Windows.Forms.TreeView
+    Friend WithEvents miniToolStrip As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtnAbrirConexaoBanco As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStrip1 As System.Windows.Forms.ToolStrip
+    Friend WithEvents BtnDataBaseConfig As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents StatusStrip6 As System.Windows.Forms.StatusStrip
+    Friend WithEvents LblTipoConexaoConectada As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnQueryProcurar As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnQueryImprimir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents BtnQuerySubstituir As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BtnQuerySalvar As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents SalvarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SalvarComoToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents BackupToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TxtProcurarTabela As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,54 @@
+Partial Class FrmTelaInicial
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuTabs As ContextMenuStrip
+    Friend WithEvents PropriedadesToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator24 As ToolStripSeparator
+    Friend WithEvents FecharTabAtual As ToolStripMenuItem
+    Friend WithEvents FecharTodasTabs As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator16 As ToolStripSeparator
+    Friend WithEvents CapturarTelaAtivaToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents mnuReconectar As ToolStripMenuItem
+    Friend WithEvents MenuGrupos As ContextMenuStrip
+    Friend WithEvents NovoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator6 As ToolStripSeparator
+    Friend WithEvents EditarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExcluirToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lblGrupoSelecionado As Label
+    Friend WithEvents GrupoToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents ComputadoresToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ImpressorasToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents OutrosDispositivosToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents PicListaMenu As PictureBox
+    Friend WithEvents PicListaMenuBottom As PictureBox
+    Friend WithEvents PainelMenu1 As Panel
+    Friend WithEvents lblLocalizeGrupoSelecione As Label
+    Friend WithEvents lblListaComputadores As Label
+    Friend WithEvents RenomearToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lblAtalhos As Label
+    Friend WithEvents btnMenu As BorderlessFlatButton
+    Friend WithEvents btnAtualizarLista As BorderlessFlatButton
+    Friend WithEvents ToolStripSeparator8 As ToolStripSeparator
+    Friend WithEvents MoverParaOutroGrupoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MenuBarraStatus As ContextMenuStrip
+    Friend WithEvents OcultarBarraDeStatusToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmbProgramas As ComboBox
+    Friend WithEvents PainelPlugin As Panel
+    Friend WithEvents btnMenuPlugin As PictureBox
+    Friend WithEvents PainelComboPlugin As Panel
+    Friend WithEvents PictureBox5 As PictureBox
+    Friend WithEvents lblPlugin As LinkLabel
+    Friend WithEvents lblUsuario As Label
+    Friend WithEvents ToolStripSeparator9 As ToolStripSeparator
+    Friend WithEvents FecharTodasAsJanelasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents cmbTextoPesquisa As ComboBox
+    Friend WithEvents MenusPesquisaRapida As ContextMenuStrip
+    Friend WithEvents MenuBotaoMenu As ContextMenuStrip
+    Friend WithEvents MaximizarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MinimizarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator10 As ToolStripSeparator
+    Friend WithEvents SobreToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VerificarPorAtualizaçãoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripComboBox1 As ToolStripSeparator
+End Class

@@ -1,0 +1,50 @@
+Partial Class FrmTelaInicial
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ProgramaExternosToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CapturarImagensToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator11 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SairToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblWindows As Label
+    Friend WithEvents lblProcessador As Label
+    Friend WithEvents BtnNovaImpressora As BorderlessFlatButton
+    Friend WithEvents ToolStripSeparator12 As ToolStripSeparator
+    Friend WithEvents PreferênciasToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents Panel4 As Panel
+    Friend WithEvents PainelConexoes As Panel
+    Friend WithEvents ControleTab As TabControl
+    Friend WithEvents ToolStripSeparator13 As ToolStripSeparator
+    Friend WithEvents MaisDetalhesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ExcluirToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ImportarToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ExportarToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As ToolStripSeparator
+    Friend WithEvents MenuArvore As ContextMenuStrip
+    Friend WithEvents MenuDeMenus As ContextMenuStrip
+    Friend WithEvents btnGrupoNovo As ToolStripMenuItem
+    Friend WithEvents btnExpandir As ToolStripMenuItem
+    Friend WithEvents btnContrair As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As ToolStripSeparator
+    Friend WithEvents TimerNotification As Timer
+    Friend WithEvents LinkLabelRegistro As LinkLabel
+    Friend WithEvents RegistrarToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents lnkUsuarioConectado As LinkLabel
+    Friend WithEvents lblPermissaoGrupoCloud As Label
+    Friend WithEvents BtnPreferencias As BorderlessFlatButton
+    Friend WithEvents HistóricoDeAtualizaçõesToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents BtnNovoServidor As BorderlessFlatButton
+    Friend WithEvents BtnNovoGroup As BorderlessFlatButton
+    Friend WithEvents ToolStripSeparator17 As ToolStripSeparator
+    Friend WithEvents ManutencaoToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ManutencaoToolStripMenuItem2 As ToolStripMenuItem
+    Friend WithEvents ManutencaoToolStripMenuItem1 As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator18 As ToolStripSeparator
+    Friend WithEvents BtnManutencao As BorderlessFlatButton
+    Friend WithEvents ListaImagens24x24 As ImageList
+    Friend WithEvents ListaImagens16x16 As ImageList
+    Friend WithEvents ListaImagens64x64 As ImageList
+    Friend WithEvents TxtBuscaNode As TextBox
+    Friend WithEvents BotaoMenu1 As ToolStripMenuItem
+    Friend WithEvents btnNovoGrupo As ToolStripMenuItem
+    Friend WithEvents btnNovoComputador As ToolStripMenuItem
+End Class

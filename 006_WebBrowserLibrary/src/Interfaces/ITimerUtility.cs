@@ -1,0 +1,12 @@
+using System.Windows.Forms;
+
+namespace WebBrowserLibrary.Interfaces
+{
+    public interface ITimerUtility
+    {
+        /// <summary>
+        /// A Windows Forms Timer, so Tick is raised on the UI thread.
+        /// </summary>
+        Timer Timer { get; set; }
+    }
+}
