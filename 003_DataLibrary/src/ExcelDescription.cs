@@ -2,17 +2,6 @@ using System.Collections.Generic;
 
 namespace DataLibrary
 {
-    /// <summary>
-    /// Auto leaves alignment to the code that renders the column.
-    /// </summary>
-    public enum Align
-    {
-        Left,
-        Center,
-        Right,
-        Auto
-    }
-
     public class ExcelDescription
     {
         /// <summary>

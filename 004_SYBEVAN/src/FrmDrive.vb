@@ -59,7 +59,7 @@ Public Class FrmDrive
         Me.Cursor = Cursors.WaitCursor
         Me.UseWaitCursor = True
         OcultarExibirPainel(0)
-        ToolStrip1.Renderer = New ToolStripOverride
+        ToolStrip1.Renderer = New OverrideControls.ToolStripOverride
         ' The stored number is cast straight to View. The values written by the view buttons are
         ' 0, 1, 2 and 3, which must match LargeIcon, Details, SmallIcon and List. The default of 1
         ' opens in Details.

@@ -9,7 +9,7 @@ Partial Public Class FrmPrefrencias
 
     'Exigido pelo Windows Form Designer
 
-    Dim Encriptacao As New Cryptografia("CHAVE_DE_ENCRIPTACAO")
+    Dim Encriptacao As Cryptografia = bancodedados.Encriptacao
     Dim Linguagem As String = ""
     Dim SiglaIdioma As String = "PT-BR"
     Dim Caminho As String = Idiomas._IdiomaPadrao

@@ -52,7 +52,7 @@ Public Class FrmSybevanCloud
         End Try
     End Sub
     Private Sub FrmSybevanCloud_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ToolStrip1.Renderer = New ToolStripOverride()
+        ToolStrip1.Renderer = New OverrideControls.ToolStripOverride()
         If EhFavoritoCloud("sybevan") Then
             BtnFavoritos.Visible = True
         Else

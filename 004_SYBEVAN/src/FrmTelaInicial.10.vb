@@ -4,7 +4,6 @@ Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
     'Exigido pelo Windows Form Designer
-    Private components As System.ComponentModel.IContainer
 
     Private Sub MenuAbaConexaoTelnet_Click(sender As Object, e As EventArgs) Handles MenuAbaConexaoTelnet.Click
         Dim Configuracao As String = MenuAbaConexaoTelnet.Tag

@@ -4,16 +4,6 @@ Imports Microsoft.Win32
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    ''' <summary>
-    ''' Besides its name, this value is the substring length used to read the id after the last '#'
-    ''' in a node tag.
-    ''' </summary>
-    Public Const _SettingsSysMenuID As Integer = 1000
-    Dim proxy As RegistryKey
-    ''' <summary>
-    ''' Written back to the proxy key on exit, but only when non-empty.
-    ''' </summary>
-    Dim AutoConfigURL As String
 
     ''' <summary>
     ''' A left click rebuilds the properties panel from the device's database row. A right click

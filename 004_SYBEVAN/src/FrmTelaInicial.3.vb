@@ -12,10 +12,6 @@ Imports Tulpep.NotificationWindow
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    Private startPoint As Point
-    Private isInResizing As Boolean
-    Private pTabControlClickStartPosition As Point
-    Private iTabControlFlyOffPixelOffset As Integer
 
     'abrir conexao ao pressionar enter
     Private Sub AbrirConexaoSelecionada(ControleTreeView As TreeView)
@@ -255,11 +251,6 @@ Partial Public Class FrmTelaInicial
     End Sub
 
     ' botoes menus de conexoes
-    Friend WithEvents MenuAbaConexao As ContextMenuStrip
-    Friend WithEvents MenuAbaConexaoPropriedade As ToolStripMenuItem
-    Friend WithEvents MenuAbaConexaoReconectar As ToolStripMenuItem
-    Friend WithEvents MenuAbaConexaoFechar As ToolStripMenuItem
-    Friend WithEvents MenuAbaConexaoTelnet As ToolStripMenuItem
 
     Private Sub PropriedadesToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles PropriedadesToolStripMenuItem.Click
 
@@ -332,7 +323,6 @@ Partial Public Class FrmTelaInicial
             dispositivos.Findnode(TreeView1, conteudo, TreeView1.Nodes)
         End If
     End Sub
-    Private DragStartPosition As Point
     Private Sub ControleTab_MouseMove(sender As Object, e As MouseEventArgs) Handles ControleTab.MouseMove
         ResizeDir = ResizeDirection.None
 
@@ -372,8 +362,6 @@ Partial Public Class FrmTelaInicial
     End Sub
 
     'FECHAR GUIA AO CLICAR COM O BOTAO DO MEIO DO MOUSE
-    Private FecharGuiaBotaoMeio As Boolean
-    Dim m_MouseCoords
 
     Private Sub ControleTab_MouseDown(sender As Object, e As MouseEventArgs) Handles ControleTab.MouseDown
         On Error Resume Next
@@ -651,5 +639,80 @@ Partial Public Class FrmTelaInicial
         End If
 
     End Sub
+
+#Region "REDIMENSIONAR E MOVER"
+
+    ''' <summary>
+    ''' Setting the direction also sets the matching resize cursor, so the cursor always shows what
+    ''' a left press on the border will do (same as FrmCapturarTela).
+    ''' </summary>
+    Public Property ResizeDir() As ResizeDirection
+        Get
+            Return _resizeDir
+        End Get
+        Set(ByVal value As ResizeDirection)
+            _resizeDir = value
+            Select Case value
+                Case ResizeDirection.Left, ResizeDirection.Right
+                    Me.Cursor = Cursors.SizeWE
+                Case ResizeDirection.Top, ResizeDirection.Bottom
+                    Me.Cursor = Cursors.SizeNS
+                Case ResizeDirection.BottomLeft, ResizeDirection.TopRight
+                    Me.Cursor = Cursors.SizeNESW
+                Case ResizeDirection.BottomRight, ResizeDirection.TopLeft
+                    Me.Cursor = Cursors.SizeNWSE
+                Case Else
+                    Me.Cursor = Cursors.Default
+            End Select
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Capture must be released first, or the fake caption press is not treated as a drag.
+    ''' </summary>
+    Private Sub MoveForm()
+        ReleaseCapture()
+        SendMessage(Handle, WM_NCLBUTTONDOWN, HTCAPTION, 0)
+    End Sub
+
+    Private Sub ResizeForm(ByVal direction As ResizeDirection)
+        Dim dir As Integer = -1
+        Select Case direction
+            Case ResizeDirection.Left
+                dir = HTLEFT
+            Case ResizeDirection.TopLeft
+                dir = HTTOPLEFT
+            Case ResizeDirection.Top
+                dir = HTTOP
+            Case ResizeDirection.TopRight
+                dir = HTTOPRIGHT
+            Case ResizeDirection.Right
+                dir = HTRIGHT
+            Case ResizeDirection.BottomRight
+                dir = HTBOTTOMRIGHT
+            Case ResizeDirection.Bottom
+                dir = HTBOTTOM
+            Case ResizeDirection.BottomLeft
+                dir = HTBOTTOMLEFT
+        End Select
+
+        ' For None (-1), nothing is sent, so a plain click does not resize.
+        If dir <> -1 Then
+            ReleaseCapture()
+            SendMessage(Handle, WM_NCLBUTTONDOWN, dir, 0)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The tab page whose tab is under the mouse pointer, or Nothing.
+    ''' </summary>
+    Private Function HoverTab() As TabPage
+        Dim ponto As Point = ControleTab.PointToClient(Cursor.Position)
+        For i As Integer = 0 To ControleTab.TabPages.Count - 1
+            If ControleTab.GetTabRect(i).Contains(ponto) Then Return ControleTab.TabPages(i)
+        Next
+        Return Nothing
+    End Function
+#End Region
 
 End Class

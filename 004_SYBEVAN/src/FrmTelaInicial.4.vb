@@ -3,7 +3,6 @@ Option Compare Text
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents FavoritosToolStripMenuItem As ToolStripMenuItem
 
     Private Sub TreeView1_NodeMouseClick(sender As Object, e As TreeNodeMouseClickEventArgs) Handles TreeView1.NodeMouseClick
         Dim lGrupo As Boolean
@@ -32,7 +31,7 @@ Partial Public Class FrmTelaInicial
                                     ' This takes the text after the first "#" (InStr), not the
                                     ' last one as the menu handlers do. With no "#", InStr gives 0
                                     ' and the whole tag is kept.
-                                    selecao = Mid(selectedText, InStr(selectedText, "#", 1) + 1, Len(selectedText))
+                                    selecao = Mid(selectedText, InStr(selectedText, "#", CompareMethod.Text) + 1, Len(selectedText))
                                     ' Implicit conversion to Integer: a non-numeric remainder
                                     ' throws, the Catch below shows the error popup, and the
                                     ' favourite tick keeps its previous state.
@@ -63,13 +62,13 @@ Partial Public Class FrmTelaInicial
                     ' Takes the characters from position 6 up to the first "#". For "12345name#7",
                     ' InStr gives 10, the length is 4 and the result is "name". A "#" before
                     ' position 6 gives a negative length and Mid throws.
-                    Dim trechoPai As String = Mid(tagPai, 6, InStr(tagPai, "#", 1) - 6)
+                    Dim trechoPai As String = Mid(tagPai, 6, InStr(tagPai, "#", CompareMethod.Text) - 6)
 
                     'Daqui pra baixo é o que o node filho ira usar pra saber se ele ja esta carregados em Tabs
                     Dim idPai As Integer
                     ' Everything after the first "#" of the parent tag. It must convert to
                     ' Integer, or the Catch below runs.
-                    idPai = Mid(tagPai, InStr(tagPai, "#", 1) + 1, Len(tagPai)) 'ID do grupo pai
+                    idPai = Mid(tagPai, InStr(tagPai, "#", CompareMethod.Text) + 1, Len(tagPai)) 'ID do grupo pai
                     ' The tab name joins the child tag and the parent group id. Tag "SUB#3" under
                     ' parent id 7 gives "SUB#3#7", so the same child tag under two groups maps to
                     ' two different tabs.

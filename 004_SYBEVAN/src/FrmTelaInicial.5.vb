@@ -3,7 +3,6 @@ Option Compare Text
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    Friend WithEvents MenusFavoritos As System.Windows.Forms.ContextMenuStrip
 
     Public Sub ListaTodosDispositivos(Optional Texto As String = "")
 

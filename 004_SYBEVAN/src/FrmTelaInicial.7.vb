@@ -8,12 +8,6 @@ Imports System.Net.NetworkInformation
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    Private Const HTLEFT As Integer = 10
-    Friend WithEvents BtnPlugins As ToolStripDropDownButton
-    Friend WithEvents BtnAtalhosRapidos As ToolStripStatusLabel
-    Friend WithEvents MnuManutencao As ToolStripMenuItem
-    Friend WithEvents BtnMenuIdiomas As ToolStripDropDownButton
-    Friend WithEvents BtnPlayerMp3 As ToolStripStatusLabel
 
     Private Sub ControleTab_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles ControleTab.DragOver
         Dim dragToTab = HoverTab() ' Finds the tab page under the cursor
@@ -741,5 +735,45 @@ Partial Public Class FrmTelaInicial
     End Sub
 
 #End Region
+
+    ''' <summary>
+    ''' Exchanges the positions of two tab pages of ControleTab.
+    ''' </summary>
+    Private Sub SwapTabPages(ByVal tp1 As TabPage, ByVal tp2 As TabPage)
+        Dim Index1 As Integer = ControleTab.TabPages.IndexOf(tp1)
+        Dim Index2 As Integer = ControleTab.TabPages.IndexOf(tp2)
+        ControleTab.TabPages(Index1) = tp2
+        ControleTab.TabPages(Index2) = tp1
+    End Sub
+
+    ''' <summary>
+    ''' Closing a detached window puts its page back into ControleTab, with the panel that the
+    ''' detach hid shown again, and selects it.
+    ''' </summary>
+    Private Sub sub_form_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
+        Dim frm As Form = CType(sender, Form)
+        For Each sub_tc As TabControl In frm.Controls.OfType(Of TabControl).ToList
+            For Each pagina As TabPage In sub_tc.TabPages.Cast(Of TabPage).ToList
+                For Each o As Control In pagina.Controls
+                    If o.Name.ToLower.Contains("painel") Then
+                        o.Visible = True
+                        Exit For
+                    End If
+                Next
+                ControleTab.TabPages.Add(pagina)
+                ControleTab.SelectedTab = pagina
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the page of a detached window filling the window after a resize.
+    ''' </summary>
+    Private Sub new_form_Resize(ByVal sender As Object, ByVal e As EventArgs)
+        Dim frm As Form = CType(sender, Form)
+        For Each sub_tc As TabControl In frm.Controls.OfType(Of TabControl)
+            sub_tc.Region = New Region(New RectangleF(0, 0, frm.ClientSize.Width, frm.ClientSize.Height))
+        Next
+    End Sub
 
 End Class

@@ -3,17 +3,6 @@ Option Compare Text
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    Private txtTelnet As String
-    Friend WithEvents ExibirOcultarBarraDeStatusToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents Timer3 As Timer
-    Friend WithEvents BtnFavoritos As LinkLabel
-    Friend WithEvents BtnIdioma As PictureBox
-    Friend WithEvents MenuIdiomas As ContextMenuStrip
-    Friend WithEvents ListaBandeiras As ImageList
-    Friend WithEvents StatusStrip1 As StatusStrip
-    Friend WithEvents LblUsuarioConectado As ToolStripStatusLabel
-    Friend WithEvents MoverParaDireitaToolStripMenuItem As ToolStripMenuItem
-    Friend WithEvents TimerVerificaTabs As Timer
 
     ''' <summary>
     ''' Searches only the children of the node passed in, not the node itself, and walks the whole
@@ -638,6 +627,13 @@ Partial Public Class FrmTelaInicial
 
     Private Sub TSSDoacaoPayPal_Click(sender As Object, e As EventArgs) Handles TSSDoacaoPayPal.Click
         Funcoes.DoacaoPayPal()
+    End Sub
+
+    ''' <summary>
+    ''' Reloads the texts of the program from the language now in Idiomas._IdiomaPadrao.
+    ''' </summary>
+    Private Sub TraduzirIdioma()
+        Idiomas.Traduzir()
     End Sub
 
 End Class

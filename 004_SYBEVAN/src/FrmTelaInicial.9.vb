@@ -12,21 +12,7 @@ Imports SYBEVAN.controleAlertas
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form
 
-    Private lPlay As Boolean
-    Private lContinue As Boolean
 
-    Friend WithEvents WMP1 As AxWMPLib.AxWindowsMediaPlayer
-    Friend WithEvents ListBox1 As ListBox
-    Friend WithEvents MenuPlayList As ContextMenuStrip
-    Friend WithEvents BtnPlay As ToolStripMenuItem
-    Friend WithEvents BtnParar As ToolStripMenuItem
-    Friend WithEvents BtnAnterior As ToolStripMenuItem
-    Friend WithEvents BtnProximo As ToolStripMenuItem
-    Friend WithEvents BtnMp3Player As ToolStripMenuItem
-    Friend WithEvents BtnPlayMp3 As ToolStripMenuItem
-    Friend WithEvents BtnPararMp3 As ToolStripMenuItem
-    Friend WithEvents TimerMP3 As System.Windows.Forms.Timer
-    Friend WithEvents TimerMP3Duracao As System.Windows.Forms.Timer
 
     Private Sub WMP1_CurrentItemChange(sender As Object, e As AxWMPLib._WMPOCXEvents_CurrentItemChangeEvent) Handles WMP1.CurrentItemChange
         Try

@@ -396,4 +396,24 @@ Partial Class FrmTelaInicial
     Friend WithEvents MenuAbaConexaoTelnet As ToolStripMenuItem
     Friend WithEvents ToolStripSeparator23 As ToolStripSeparator
     Friend WithEvents MnuVersionamentoDados As ToolStripMenuItem
+
+    Enum ResizeDirection
+        ''' <summary>
+        ''' None comes first so it gets value 0, which is also the enum's default.
+        ''' </summary>
+        None
+        ''' <summary>
+        ''' The values follow declaration order, 0 to 8, so reordering or inserting members changes
+        ''' any stored or cast numeric value.
+        ''' </summary>
+        Left
+        TopLeft
+        Top
+        TopRight
+        Right
+        BottomRight
+        Bottom
+        BottomLeft
+    End Enum
+
 End Class

@@ -268,7 +268,7 @@ Module Funcoes
 
     Public Function GetUserName() As String
 
-        If TypeOf My.User.CurrentPrincipal Is Security.Principal.WindowsPrincipal Then
+        If TypeOf My.User.CurrentPrincipal Is System.Security.Principal.WindowsPrincipal Then
             Dim parts() As String = Split(My.User.Name, "\", , CompareMethod.Text)
             Dim username As String = parts(1)
             Return username

@@ -185,7 +185,7 @@ Public Class FrmComputadores
         HelpProvider1.HelpNamespace = Application.StartupPath & "\Ajuda.chm"
     End Sub
 
-    Dim Encriptacao As New Cryptografia("CHAVE_CRIPTOGRAFIA_AQUI")
+    Dim Encriptacao As Cryptografia = bancodedados.Encriptacao
     Dim Linguagem As String = ""
     Dim SiglaIdioma As String = bancodedados.VersaoIdioma
     Dim Caminho As String = Idiomas._IdiomaPadrao

@@ -9,7 +9,7 @@ Partial Public Class frmMegaUpload
     Private Sub FrmMegaUpload_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         '------ Seleciona o renderer pra deixa-lo color boy, AHAHAHAHHAHAHHAHHAHAHAHAHHAHHA -----'
-        ToolStrip1.Renderer = New ToolStripOverride   'Deixa os itens color boy
+        ToolStrip1.Renderer = New OverrideControls.ToolStripOverride   'Deixa os itens color boy
 
         LblTotalQuota.Text = LerArquivoXML(_IdiomaPadrao, "geral", "10012")
         LblUsedQuota.Text = LerArquivoXML(_IdiomaPadrao, "geral", "10013")

@@ -550,7 +550,8 @@ namespace ConfigurationAdapters
         {
             // Keys on the exclusion list, such as the prefix and separator settings themselves,
             // are not written to the generated command line.
-            var keys = BaseConfig.InstanceDictionary.Keys.Where(KeyIsToSearch).ToArray();
+            // The keys are copied first: the exclusion list stores its default on first use.
+            var keys = BaseConfig.InstanceDictionary.Keys.ToArray().Where(KeyIsToSearch).ToArray();
 
             // Starts with the entry assembly path. When there is no entry assembly, the calling
             // assembly found from the stack trace is used instead.

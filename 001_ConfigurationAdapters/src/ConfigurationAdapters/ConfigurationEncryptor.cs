@@ -40,6 +40,7 @@ namespace ConfigurationAdapters
 
                 if (config != null)
                 {
+                    SetValueGetter(config);
                     File.Delete(((IFileConfig)((ConfigurationWrapper)config).WrappedConfiguration).FileName);
                     ArgumentGetter.Instance.BaseConfig.Save();
                 }
@@ -51,8 +52,12 @@ namespace ConfigurationAdapters
         /// <inheritdoc />
         public void DecryptConfiguration()
         {
-            AppConfigFactory.Instance.SetInstance(new ConfigurationWrapper(ArgumentGetter.Instance.BaseConfig));
-            ArgumentGetter.Instance.BaseConfigType = typeof(ConfigurationWrapper);
+            if (ArgumentGetter.Instance.BaseConfigType != typeof(ConfigurationWrapper))
+            {
+                AppConfigFactory.Instance.SetInstance(new ConfigurationWrapper(ArgumentGetter.Instance.BaseConfig));
+                ArgumentGetter.Instance.BaseConfigType = typeof(ConfigurationWrapper);
+            }
+
             IConfigurationBaseEx config = ArgumentGetter.Instance.BaseConfig as IConfigurationBaseEx;
             SetValueGetter(config);
 
@@ -71,6 +76,7 @@ namespace ConfigurationAdapters
 
                     ArgumentGetter.Instance.BaseConfig[StringLookup.GetString16()] =
                         StringLookup.GetString18();
+                    config.ValueGetter = null;
                     File.Delete(((IFileConfig)((ConfigurationWrapper)config).WrappedConfiguration).FileName);
                     ArgumentGetter.Instance.BaseConfig.Save();
                 }

@@ -242,9 +242,9 @@ namespace ConfigurationAdapters
         /// <param name="value">The value.</param>
         public void SetInstance(Type type, IConfigurationBase value)
         {
-            if (((value == null) || (value.IsCaseSensitive)) && (INSTANCE[type] == null)) INSTANCE[type] = value;
+            if ((value == null) || (value.IsCaseSensitive && (INSTANCE[type] == null))) INSTANCE[type] = value;
 
-            if (((value == null) || (value.IsCaseSensitive == false)) && (sINSTANCE[type] == null))
+            if ((value == null) || ((value.IsCaseSensitive == false) && (sINSTANCE[type] == null)))
                 sINSTANCE[type] = value;
         }
 

@@ -132,15 +132,9 @@ namespace ConfigurationAdapters
         /// <inheritdoc />
         public bool Save(IConfigPersister persister = null, Stream writeStream = null)
         {
-            // The read transform is taken off for the duration of the save and then put back, so
-            // the save runs without ValueGetter applied.
-            var currentValueGetter = ValueGetter;
-
-            ValueGetter = null;
-            var result = WrappedConfiguration.Save(persister, writeStream);
-            ValueGetter = currentValueGetter;
-
-            return result;
+            // The persister writes the stored (transformed) values; the transforms stay on, so
+            // settings read during the save, such as the save location, read back as set.
+            return WrappedConfiguration.Save(persister, writeStream);
         }
 
         /// <inheritdoc />

@@ -77,7 +77,7 @@ namespace ConfigurationAdapters
 
         private string ExpandApplicationData(string aValue)
         {
-            if ((aValue != null) && aValue.ToUpper().Contains(StringLookup.GetString08()))
+            if ((aValue != null) && aValue.ToUpper().Contains(StringLookup.GetString09()))
                 aValue = StringReplacer.ReplaceCaseInsensitive(aValue, StringLookup.GetString09(),
                     Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData));
             return aValue;

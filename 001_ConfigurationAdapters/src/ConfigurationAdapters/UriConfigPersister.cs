@@ -34,7 +34,7 @@ namespace ConfigurationAdapters
 
             Uri uri = currentUri;
             UriConfig uriConfig = new UriConfig(_IsCaseSensitiveConfiguration) { CurrentUri = currentUri };
-            uriConfig.AddConfiguration(passingConfig, true);
+            uriConfig.AddConfiguration(passingConfig, false);
 
             Uri actualUri = CreateUri(ref uri);
             EnsureActualUri(uriConfig, actualUri);

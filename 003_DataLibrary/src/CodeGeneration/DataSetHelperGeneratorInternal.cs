@@ -6,7 +6,6 @@ using System.Data.Common;
 
 using DataLibrary.DataAccess;
 using DataLibrary.Reflection;
-using DataLibrary.Interfaces;
 using DataLibrary.Enumerations;
 using DataLibrary.DataAccess.DatabaseHelpers;
 using System.Runtime.Remoting.Messaging;
@@ -276,7 +275,7 @@ namespace DataLibrary.CodeGeneration
 
                         // The finished declaration goes through ProxyGenerator before it is
                         // returned, and its output is what callers receive.
-                        returnType = ProxyGenerator.DeObfuscate(newType);
+                        returnType = ProxyGenerator.DeObfuscate(newType, 0);
                     }
                 }
             }

@@ -2,7 +2,6 @@
 
 using System;
 using System.IO;
-using DataLibrary.Threading;
 using System.Collections.Specialized;
 using System.Threading;
 

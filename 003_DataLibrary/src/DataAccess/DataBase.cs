@@ -15,7 +15,7 @@ using DataLibrary.DataAccess.Providers;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.Utility.PropertyValues;
 using DataLibrary.DataAccess.Types;
-using DataLibrary.DataAccess.Types.DatabaseTypes;
+using static DataLibrary.DataAccess.Types.DatabaseTypes;
 using DataLibrary.DataAccess.Utility;
 
 
@@ -915,8 +915,8 @@ namespace DataLibrary.DataAccess
         /// Shortens or numbers an identifier using the active provider's length limits, for example
         /// 128 and 40 for SqlClient.
         /// </summary>
-        static public void PatchIdentifier(ref string value, int skipPrefixLenght,
-                bool addCounter)
+        static public void PatchIdentifier(ref string value, int skipPrefixLenght = 0,
+                bool addCounter = false)
         {
             IdentifierPatcher.PatchIdentifier(ref value, skipPrefixLenght, addCounter, DataBase.MaxFieldLenght, DataBase.FirstPartLenght);
         }

@@ -6,7 +6,6 @@ namespace DataLibrary.DataAccess
     using System.Data;
     using System.Data.Common;
     using System.Runtime.CompilerServices;
-    using DataLibrary.Configurations;
     using DataLibrary.Delegates;
     using DataLibrary.WebForms;
     using DataLibrary.DataAccess.Utility;

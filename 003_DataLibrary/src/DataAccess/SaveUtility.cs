@@ -12,7 +12,6 @@ namespace DataLibrary.DataAccess
     using DataLibrary.DataAccess.Internal;
     using DataLibrary.DataAccess.Utility;
     using System.Reflection.Emit;
-    using DataLibrary.Configurations;
 
     /// <summary>
     /// Saves changed rows through a built adapter; the conflict option and tracking flag are kept

@@ -4,7 +4,6 @@ using System.Data;
 using System.Data.Common;
 using CoreLibrary.Interfaces.Logging;
 using CoreLibrary.Logging;
-using DataLibrary.Configurations;
 using DataLibrary.DataAccess.Internal;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.HelperClasses;

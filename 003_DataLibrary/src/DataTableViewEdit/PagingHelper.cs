@@ -6,12 +6,11 @@ using DataLibrary.DataAccess;
 using DataLibrary.DataAccess.DataBaseSchema;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.Exceptions;
-using DataLibrary.Extensions;
 using DataLibrary.StatementBuilder;
 using DataLibrary.Utility;
 using DataLibrary.Visualization;
 using DataLibrary.WebForms;
-using DataLibrary.WebForms.PageValueType;
+using static DataLibrary.WebForms.PageValueType;
 
 namespace DataLibrary.DataTableViewEdit
 {
@@ -796,7 +795,7 @@ namespace DataLibrary.DataTableViewEdit
 
             // The MoveTo values are chosen as written: includeCurrent true gives Previous, false
             // gives ExcludeCurrentPrevious.
-            string select = TableUtil.GetCommandTextAndParameters(out parameters, includeCurrent ? MoveTo.Previous : MoveTo.ExcludeCurrentPrevious,
+            string select = TableUtil.GetCommandTextAndParameters(out parameters, includeCurrent ? MoveTo.PreviousIncludeCurrent : MoveTo.Previous,
                                                                   TableUtil.MakeFieldListNoNull(
                                                                       GeneratedFieldNames),
                                                                   FieldNames,
@@ -854,7 +853,7 @@ namespace DataLibrary.DataTableViewEdit
             string tmpSelect;
             ArrangeSelect(Where, out strSelectTemp, out tmpSelect, SqlSelectBase, TableName, primaryKeys);
 
-            string select = TableUtil.GetCommandTextAndParameters(out dbParameters, includeCurrent ? MoveTo.Next : MoveTo.ExcludeCurrentNext,
+            string select = TableUtil.GetCommandTextAndParameters(out dbParameters, includeCurrent ? MoveTo.NextIncludeCurrent : MoveTo.Next,
                                                                   TableUtil.MakeFieldListNoNull(
                                                                       GeneratedFieldNames),
                                                                   FieldNames, decodes, MinValues, MaxValues, RowsPerPage,
@@ -1023,7 +1022,7 @@ namespace DataLibrary.DataTableViewEdit
             {
                 // The where text is a format string: {0} is the cleaned table name and {1}… are
                 // the primary keys in order; unescaped braces in it make String.Format throw.
-                List<object> list = new List<object> { SqlUtility.NameCleaner.CleanTableName(TableName) };
+                List<object> list = new List<object> { DataAccess.SqlUtility.NameCleaner.CleanTableName(TableName) };
                 if (primaryKeys != null && primaryKeys.Length > 0)
                 {
                     list.AddRange(primaryKeys);

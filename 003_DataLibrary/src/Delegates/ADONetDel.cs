@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.Common;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
-using DataLibrary.EventArgs;
 using System.Collections.Generic;
 using System.Collections;
 

@@ -1,6 +1,7 @@
 using System;
 using System.Reflection;
 using System.Runtime.InteropServices;
+using System.Windows.Forms;
 using CoreLibrary.Interfaces.Logging;
 using CoreLibrary.Logging;
 using DataLibrary.Utility;

@@ -1,6 +1,5 @@
 using System;
 using System.Diagnostics;
-using DataLibrary.Dumper;
 using DataLibrary.HelperClasses;
 using DataLibrary.WebForms;
 
@@ -22,7 +21,7 @@ namespace DataLibrary.ObjectDumper
 
         internal static bool LogMessageInternal(ref string message, ref string source, object sourceObject)
         {
-            message += "\n\n" + DataLibrary.Dumper.ObjectDumper.DumpObject(sourceObject);
+            message += "\n\n" + DataLibrary.Logger.Dumper.DumpObject(sourceObject);
             if (Logger.UserInteractive)
             {
                 throw ExceptionThrower.CreateException(message);

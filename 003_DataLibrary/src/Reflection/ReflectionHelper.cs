@@ -75,7 +75,7 @@ namespace DataLibrary.Reflection
         /// <summary>
         /// paramType picks an indexer overload by its index parameter types.
         /// </summary>
-        public static PropertyInfo GetProperty(Type sourceObjectType, Type propertyType, string propertyName, Type[] paramType)
+        public static PropertyInfo GetProperty(Type sourceObjectType, Type propertyType, string propertyName, Type[] paramType = null)
         {
             return ReflectionHelperWorker.GetPropertyInternal(sourceObjectType, propertyType, propertyName, paramType);
         }

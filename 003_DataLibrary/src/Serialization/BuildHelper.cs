@@ -3,7 +3,6 @@ using DataLibrary.StatementBuilder;
 using DataLibrary.DataAccess;
 using DataLibrary.Visualization;
 using DataLibrary.DataAccess.Utility;
-using DataLibrary.Serialization.Attributes;
 using System.Security;
 
 namespace DataLibrary.Serialization

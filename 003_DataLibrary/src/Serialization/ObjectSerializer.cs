@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.Reflection;
 using DataLibrary.DataAccess.DDL;
-using DataLibrary.Model;
 using DataLibrary.StatementBuilder;
 using CoreLibrary;
 

@@ -5,9 +5,7 @@ using DataLibrary.DataAccess.Utility;
 using System.Data.Common;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.DataAccess.SimpleDataAccess;
-using DataLibrary.DataAccess.SimpleDataSet;
 using CoreLibrary;
-using DataLibrary.Merge;
 
 namespace DataLibrary.StatementBuilder
 {

@@ -7,8 +7,6 @@ using DataLibrary.DataAccess.Utility;
 
 namespace DataLibrary.Utility
 {
-	public delegate bool AskConfirmDelegate(string message);
-
 	public class FileSorter
 	{
 		/// <summary>

@@ -15,7 +15,7 @@ namespace DataLibrary.Utility
 		/// <summary>
 		/// Returns the highest index of the last dimension, or -1 when it is empty.
 		/// </summary>
-		public static int High(Array arrayToExemine)
+		public static int High(System.Array arrayToExemine)
 		{
 			return arrayToExemine.GetLength(arrayToExemine.Rank - 1) - 1;
 		}

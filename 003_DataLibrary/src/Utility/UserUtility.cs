@@ -80,7 +80,7 @@ namespace DataLibrary.Utility
                         AddRange(user, groups);
                 }
             }
-            catch (Exception exception) { Logger.LogMessage(exception.ToString()); }
+            catch (Exception exception) { ObjectDumper.Logger.LogMessage(exception.ToString()); }
             // assuming we're on Machine Context we add those user details
             try
             {
@@ -92,7 +92,7 @@ namespace DataLibrary.Utility
                     AddRange(user, groups);
                 }
             }
-            catch (Exception exception) { Logger.LogMessage(exception.ToString()); }
+            catch (Exception exception) { ObjectDumper.Logger.LogMessage(exception.ToString()); }
             return groups;
         }
 

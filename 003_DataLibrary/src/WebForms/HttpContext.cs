@@ -6,12 +6,6 @@ using DataLibrary.DataAccess.DataBaseSchema;
 
 namespace DataLibrary.WebForms
 {
-    /// <summary>
-    /// Delegates set by the host application so this library can reach ASP.NET objects without
-    /// referencing System.Web.
-    /// </summary>
-    public delegate object GetFromHttpContext();
-
     public class HttpContext
     {
         #region Factory

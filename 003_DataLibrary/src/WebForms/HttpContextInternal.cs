@@ -5,7 +5,6 @@ using System.Reflection;
 using System.Data;
 
 using DataLibrary.Collections;
-using DataLibrary.Misc;
 using DataLibrary.Wcf;
 using System.Configuration;
 using DataLibrary.DataAccess.Utility;
@@ -52,7 +51,7 @@ namespace DataLibrary.WebForms
                 }
             }
             if ((AssemblyWindowsExists && !AssemblyWebExists) ||
-                ConfigurationManager.AppSettings["UseWindowsFormsOnly"] != null)
+                System.Configuration.ConfigurationManager.AppSettings["UseWindowsFormsOnly"] != null)
             {
                 InitializeForWindowsForms();
                 return;

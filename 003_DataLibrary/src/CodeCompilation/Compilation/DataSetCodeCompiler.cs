@@ -11,7 +11,6 @@ using DataLibrary.WebForms;
 using DataLibrary.Collections;
 using DataLibrary.HelperClasses;
 using DataLibrary.Utility;
-using DataLibrary.Excel;
 using DataLibrary.CodeCompilation;
 using DataLibrary.CodeGeneration;
 using DataLibrary.Reflection;

@@ -54,7 +54,7 @@ namespace DataLibrary.DataAccess.Batch
                 return ";";
             }
         }
-        public static string GetPatchedIdentifier(string identifier, int skipPrefixLength, bool addcounter)
+        public static string GetPatchedIdentifier(string identifier, int skipPrefixLength = 0, bool addcounter = false)
         {
             string returnValue = identifier;
             DataBase.PatchIdentifier(ref returnValue, skipPrefixLength, addcounter);

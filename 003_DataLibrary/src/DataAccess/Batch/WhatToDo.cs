@@ -7,7 +7,6 @@ using System.Data.Common;
 
 using DataLibrary.DataAccess.Providers;
 using DataLibrary.Utility;
-using DataLibrary.DataAccess.Providers.ADO;
 #endregion
 
 namespace DataLibrary.DataAccess.Batch

@@ -7,22 +7,16 @@ using System.Data.OleDb;
 using System.Xml;
 using DataLibrary.DataAccess.DataBaseSchema;
 using System.Runtime.CompilerServices;
-using DataLibrary.DataAccess.QueryListeners;
 using DataLibrary.HelperClasses;
-using DataLibrary.DataAccess.Schema;
 using DataLibrary.DataAccess.Utility;
 using System.Data.Common;
 using DataLibrary.DataAccess.Internal;
 using DataLibrary.DataAccess.TableValues;
 using DataLibrary.DataAccess.ForeignKeys;
 using DataLibrary.DataAccess.SimpleDataAccess;
-using DataLibrary.ServiceModel;
-using DataLibrary.Type.Model;
 using DataLibrary.Utility.PropertyValues;
-using DataLibrary.Reflection.Utility;
 using DataLibrary.Collections;
 using DataLibrary.DataAccess;
-using DataLibrary.DataAccess.ValidationAttributes;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.WebForms;
 
@@ -414,7 +408,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                     // with the same result.
                     if (!(tabName.Item1 == "SqlStrings" | tabName.Item1 == "TabToolTip"|tabName.Item1== "TipiMacchina"))
                     {
-                        DataLibrary.DataAccess.SimpleDataAccess.Utility.SetUtility.SetData("DELETE FROM " + tabName.Item1);
+                        DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tabName.Item1);
                     }
                 }
             }
@@ -454,7 +448,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                     {
                         if (tabName.EndsWith("_BAK", StringComparison.Ordinal))
                         {
-                            DataLibrary.DataAccess.SimpleDataAccess.Utility.SetUtility.SetData("DROP TABLE " + tabName);
+                            DataLibrary.DataAccess.SetUtility.SetData("DROP TABLE " + tabName);
                             tables.RemoveAt(i);
                             // Stepping i and num back after RemoveAt makes the next element, now
                             // at index i, still get checked.
@@ -573,7 +567,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
             // Deletes in reverse of the RestoreOrder list, skipping _BAK tables.
             for (int i = tableNames.Count - 1; i >= 0; i += -1)
             {
-                DataLibrary.DataAccess.SimpleDataAccess.Utility.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
+                DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
             }
         }
 
@@ -628,7 +622,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                 {
                     for (int i = tableNames.Count - 1; i >= 0; i += -1)
                     {
-                        DataLibrary.DataAccess.SimpleDataAccess.Utility.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
+                        DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
                     }
                 }
             }

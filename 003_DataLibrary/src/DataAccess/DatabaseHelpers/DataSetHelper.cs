@@ -122,7 +122,7 @@ namespace DataLibrary.DataAccess.DatabaseHelpers
                         m_TableAdapters.Add(m_ContainedDataSet.Tables[i].TableName + "TableAdapter", res);
 
                         var ad =
-                            (DbDataAdapter)ReflectionExecuter.GetPropertyValue(res, "Adapter", typeof(DbDataAdapter));
+                            (DbDataAdapter)ReflectionExecuter.GetPropertyValue(res, "Adapter", typeof(DbDataAdapter), null, null, null);
 
                         m_DataAdapters.Add(m_ContainedDataSet.Tables[i].TableName, ad);
                     }

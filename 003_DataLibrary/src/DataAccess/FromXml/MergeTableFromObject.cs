@@ -8,7 +8,6 @@ using DataLibrary.DataAccess.FromXml.Events;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.DataAccess.SqlUtility;
 using DataLibrary.Delegates;
-using DataLibrary.EventArgs;
 using DataLibrary.HelperClasses;
 using DataLibrary.Utility;
 

@@ -11,7 +11,6 @@ using DataLibrary.DataAccess.FromXml.TableMappings;
 using DataLibrary.DataAccess.FromXml.Events;
 using DataLibrary.DataAccess.ToFromDatabase;
 using DataLibrary.DataAccess.DataBaseSchema;
-using DataLibrary.DataAccess.ConditionObject;
 using DataLibrary.DataAccess.TableValues;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.DataAccess.Types;
@@ -2076,7 +2075,7 @@ namespace DataLibrary.DataAccess.FromXml
             }
             else
             {
-                strSql = CreateStatementHelper.CreateSelectStatement(tableName, fieldNames2.ToArray(), primaryKeys);
+                strSql = CreateStatementHelper.CreateSelectStatement(tableName, fieldNames2.ToArray(), primaryKeys, null);
 
                 primaryKeysCount = primaryKeys.Length;
             }
@@ -2132,7 +2131,7 @@ namespace DataLibrary.DataAccess.FromXml
                     }
                 }
 
-                strSql = CreateStatementHelper.CreateSelectStatement(tableName, fieldNames2.ToArray(), onlyPrimaryKeyValues.ToArray());
+                strSql = CreateStatementHelper.CreateSelectStatement(tableName, fieldNames2.ToArray(), onlyPrimaryKeyValues.ToArray(), null);
             }
 
             DateTimeUtility.ArrangeDateTimeValue(primaryKeysValues);

@@ -4,7 +4,7 @@ using System.Linq;
 using System.Text;
 using System.Data.Common;
 using DataLibrary.DataAccess.DataBaseSchema;
-using DataLibrary.DataAccess.CommandBuilders.ValueToVarchar;
+using static DataLibrary.DataAccess.CommandBuilders.ValueToVarchar;
 
 
 namespace DataLibrary.DataAccess.GenSQL

@@ -6,7 +6,6 @@ using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.Delegates;
 using DataLibrary.Logger;
 using DataLibrary.StatementBuilder;
-using DataLibrary.EventArgs;
 using DataLibrary.DataAccess.Utility;
 
 namespace DataLibrary.DataAccess.MergeUtility

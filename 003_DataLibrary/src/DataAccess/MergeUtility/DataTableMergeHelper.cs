@@ -2,7 +2,6 @@ using System.Data;
 using System.Data.Common;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.Delegates;
-using DataLibrary.SystemUtility.Extensions;
 using DataLibrary.WebForms;
 
 namespace DataLibrary.DataAccess.MergeUtility

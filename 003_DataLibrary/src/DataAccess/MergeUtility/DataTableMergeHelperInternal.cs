@@ -71,14 +71,14 @@ namespace DataLibrary.DataAccess.MergeUtility
             try
             {
                 // The row counts as deleted only when at least one database row was affected.
-                isUpdated = Dml.SetUtility.SetData(deleteSql, System.Data.CommandType.Text, parameters) > 0;
+                isUpdated = SetUtility.SetDataWithDbParameters(deleteSql, System.Data.CommandType.Text, parameters) > 0;
             }
             finally
             {
                 // Because this sits in finally, the notification fires even when SetData throws or
                 // affects zero rows.
                 if (DataTableMergeHelper.DataRowUpdated != null)
-                    DataTableMergeHelper.DataRowUpdated(null, DataLibrary.EventArgs.DataRowEventArgs.Create (sourceDataRow));
+                    DataTableMergeHelper.DataRowUpdated(null, DataRowEventArgs.Create (sourceDataRow));
             }
             return isUpdated;
         }
@@ -221,7 +221,7 @@ namespace DataLibrary.DataAccess.MergeUtility
             bool isInserted;
             try
             {
-                isInserted = Dml.SetUtility.SetData(insertSql, System.Data.CommandType.Text, parameters) > 0;
+                isInserted = SetUtility.SetDataWithDbParameters(insertSql, System.Data.CommandType.Text, parameters) > 0;
             }
             finally 
             {
@@ -229,7 +229,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 // throws.
                 if (DataTableMergeHelper.DataRowInserted != null)
                 {
-                    DataTableMergeHelper.DataRowInserted(null, DataLibrary.EventArgs.DataRowEventArgs.Create(sourceDataRow));
+                    DataTableMergeHelper.DataRowInserted(null, DataRowEventArgs.Create(sourceDataRow));
                 }
             }
             return isInserted;
@@ -432,7 +432,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                         if (DataTableMergeHelper.UpdateFromDataRow(sourceRows[rowIndex], currentLikeSelect.Rows[0], targetTableName, sourceTableName, primaryKeys, columnsUsedInWhere, ref updateSql, processRowBeforeSave))
                         {
                             if (DataTableMergeHelper.DataRowUpdated != null)
-                                DataTableMergeHelper.DataRowUpdated(null, DataLibrary.EventArgs.DataRowEventArgs.Create(sourceRows[rowIndex]));
+                                DataTableMergeHelper.DataRowUpdated(null, DataRowEventArgs.Create(sourceRows[rowIndex]));
                             acceptedRows++;
                         }
                         else
@@ -451,7 +451,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 else if (DataTableMergeHelper.InsertFromDataRow(sourceRows[rowIndex], targetTableName, sourceTableName, ref insertSql, ignoreCounters, processRowBeforeSave, primaryKeys, otherFieldValues))
                 {
                     if (DataTableMergeHelper.DataRowInserted != null)
-                        DataTableMergeHelper.DataRowInserted(null, DataLibrary.EventArgs.DataRowEventArgs.Create(sourceRows[rowIndex]));
+                        DataTableMergeHelper.DataRowInserted(null, DataRowEventArgs.Create(sourceRows[rowIndex]));
                     acceptedRows++;
                 }
                 else
@@ -477,7 +477,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 if (DataTableMergeHelper.DeleteFromDataRow(sourceDataRows[i], targetTableName, sourceTableName, primaryKeys, ref deleteSql, processRowBeforeSave, primaryKeys))
                 {
                     if (DataTableMergeHelper.DataRowDeleted != null)
-                        DataTableMergeHelper.DataRowDeleted(null, DataLibrary.EventArgs.DataRowEventArgs.Create(sourceDataRows[i]));
+                        DataTableMergeHelper.DataRowDeleted(null, DataRowEventArgs.Create(sourceDataRows[i]));
                     acceptedRows++;
                 }
                 else
@@ -534,7 +534,7 @@ namespace DataLibrary.DataAccess.MergeUtility
             bool isUpdated;
             try
             {
-                isUpdated = Dml.SetUtility.SetData(updateSql, System.Data.CommandType.Text, parameters) > 0;
+                isUpdated = SetUtility.SetDataWithDbParameters(updateSql, System.Data.CommandType.Text, parameters) > 0;
             }
             finally 
             {
@@ -542,7 +542,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 // MergeFromDataTableInternal raises it again after a success, which means one
                 // update can produce two notifications.
                 if (DataTableMergeHelper.DataRowUpdated != null)
-                    DataTableMergeHelper.DataRowUpdated(null, DataLibrary.EventArgs.DataRowEventArgs.Create(rowWithNewValues));
+                    DataTableMergeHelper.DataRowUpdated(null, DataRowEventArgs.Create(rowWithNewValues));
             }
 
             return isUpdated;

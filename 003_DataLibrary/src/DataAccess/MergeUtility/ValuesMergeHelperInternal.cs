@@ -4,12 +4,10 @@ using System.Collections.Generic;
 using System.Data.Common;
 
 using DataLibrary;
-using DataLibrary.EventArgs;
 using DataLibrary.WebForms;
 using DataLibrary.Logger;
 using DataLibrary.Delegates;
 using DataLibrary.StatementBuilder;
-using DataLibrary.ReflectionUtility;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.DataAccess.TableValues;
 using DataLibrary.DataAccess.DataBaseSchema;
@@ -223,7 +221,7 @@ namespace DataLibrary.DataAccess.MergeUtility
 					foreach (var otherField in otherFieldValues)
 						if (otherField.Item1 == primaryKeys[index])
 						{
-							selectPrimaryKeyParameters[i] = ParameterUtility.GetParameter(primaryKeys[index], DbType.AnsiString, otherField.Item2);
+							selectPrimaryKeyParameters[i] = ParameterUtility.GetParameter<DbParameter>(primaryKeys[index], DbType.AnsiString, otherField.Item2);
 
 							finded = true;
 
@@ -246,12 +244,12 @@ namespace DataLibrary.DataAccess.MergeUtility
 							break;
 						}
 
-					selectPrimaryKeyParameters[i] = ParameterUtility.GetParameter(primaryKeys[index], DbType.AnsiString, row[primaryKeyIndex]);
+					selectPrimaryKeyParameters[i] = ParameterUtility.GetParameter<DbParameter>(primaryKeys[index], DbType.AnsiString, row[primaryKeyIndex].Item2);
 
 					index++;
 				}
 
-				string selectSql = "SELECT * FROM " + targetTableName + " WHERE " + WhereBuilder.MakePrimaryKeysWhere(primaryKeys, selectPrimaryKeyParameters);
+				string selectSql = "SELECT * FROM " + targetTableName + " WHERE " + WhereBuilder.MakePrimaryKeysWhere(primaryKeys, selectPrimaryKeyParameters, 0);
 
 				// processValuesBeforeSave may change the key parameters before the lookup runs, so
 				// the select uses the adjusted values.
@@ -448,7 +446,7 @@ namespace DataLibrary.DataAccess.MergeUtility
 			{
 				string selectSql = "SELECT * FROM " + targetTableName + " WHERE " + WhereBuilder.MakePrimaryKeysWhere(primaryKeys, null);
 
-				ParameterUtility.ArrangeParameters(null, columnNames, columnTypes);
+				ParameterUtility.ArrangeParameters<DbParameter>(null, columnNames, columnTypes);
 
 				WritableTuplet<string, object>[][] sourceRows = ValueUtility.GetValuesFromSelect(selectSql, true, null);
 

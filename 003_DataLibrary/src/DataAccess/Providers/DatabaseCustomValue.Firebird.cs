@@ -1,6 +1,7 @@
 using System;
 using System.Data;
 using System.Reflection;
+using FirebirdSql.Data.FirebirdClient;
 #if !SILVERLIGHT
 using System.Configuration;
 #endif

@@ -4,6 +4,7 @@ using System.Data;
 using System.Configuration;
 #endif
 using System.Reflection;
+using MySql.Data.MySqlClient;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.Delegates;
 using DataLibrary.WebForms;

@@ -1,5 +1,6 @@
 using System;
 using System.Reflection;
+using System.Data.OracleClient;
 using System.Data;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.Delegates;

@@ -4,8 +4,6 @@ using DataLibrary.DataAccess.SimpleDataAccess;
 using System.Reflection;
 using DataLibrary.WebForms;
 using DataLibrary.Utility;
-using DataLibrary.FileAccess;
-using DataLibrary.Management;
 using SCM = System.Configuration.ConfigurationManager;
 
 namespace DataLibrary.DataAccess.TableUtility

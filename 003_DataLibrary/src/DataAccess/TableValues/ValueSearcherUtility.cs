@@ -5,7 +5,6 @@ using System.Text;
 using System.Data.Common;
 using System.Security.Cryptography;
 
-using DataLibrary.DataAccess.Implementation;
 using DataLibrary.DataAccess.Utility;
 
 namespace DataLibrary.DataAccess.TableValues

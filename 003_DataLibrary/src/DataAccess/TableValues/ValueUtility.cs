@@ -2,7 +2,6 @@ using System.Linq;
 using System.Data.Common;
 using System.Security.Cryptography;
 
-using DataLibrary.DataAccess.Implementation;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.DataAccess.SimpleDataAccess;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;

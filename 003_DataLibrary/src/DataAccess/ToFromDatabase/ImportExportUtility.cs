@@ -11,7 +11,6 @@ using DataLibrary.DataAccess.FromXml.TableMappings;
 using DataLibrary.DataAccess.FromXml.Events;
 using DataLibrary.DataAccess.SqlUtility;
 using DataLibrary.DataAccess.Utility;
-using DataLibrary.DataAccess.Implementation;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 
 namespace DataLibrary.DataAccess.ToFromDatabase

@@ -11,6 +11,7 @@ using System.Text;
 using DataLibrary.DataAccess.DataBaseSchema;
 using DataLibrary.DataAccess.Internal;
 using DataLibrary.DataAccess.Types;
+using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.HelperClasses;
 using DataLibrary.Utility.Array;
 
@@ -354,7 +355,7 @@ namespace DataLibrary.DataAccess.Utility
       for (int i = 0; i < parameterValues.Length; i++)
       {
         // Every value is bound as AnsiString whatever its type.
-        parBug[i] = Utility.ParameterUtility.GetParameter<DbParameter>("Par" + i.ToString(), DbType.AnsiString, parameterValues[i]);
+        parBug[i] = ParameterUtility.GetParameter<DbParameter>("Par" + i.ToString(), DbType.AnsiString, parameterValues[i]);
         parameterValues[i] = parBug[i].ParameterName;
       }
 
@@ -438,7 +439,7 @@ namespace DataLibrary.DataAccess.Utility
     {
       parameters = new DbParameter[values.Length];
       for (int i = 0; i < values.Length; i++)
-        parameters[i] = Utility.ParameterUtility.GetParameter<DbParameter>(values[i].Item1, DbType.AnsiString, values[i].Item2);
+        parameters[i] = ParameterUtility.GetParameter<DbParameter>(values[i].Item1, DbType.AnsiString, values[i].Item2);
       returnValue = GetWhereInternal(parameters);
     }
 

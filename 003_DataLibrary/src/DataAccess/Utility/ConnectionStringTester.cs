@@ -12,7 +12,7 @@ namespace DataLibrary.DataAccess.Utility
     public static Exception TestConnect(string dataSource, string userName, string password)
     {
       string connectionStringToRead = DataBase.ConnectionStringToRead;
-      ConnectionStringSettings cn = ConfigurationManager.ConnectionStrings[connectionStringToRead];
+      ConnectionStringSettings cn = DataAccess.ConfigurationManager.ConnectionStrings[connectionStringToRead];
       string connectionString = cn.ConnectionString;
       string[] elements = connectionString.Split(';');
       for (int i = 0; i < elements.Length; i++)

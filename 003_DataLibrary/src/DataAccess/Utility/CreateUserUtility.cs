@@ -5,7 +5,6 @@ namespace DataLibrary.DataAccess.Utility
   using DataLibrary.DataAccess.Batch;
   using DataLibrary.DataAccess.SimpleDataAccess.Utility;
   using DataLibrary.DataAccess.ToFromDatabase;
-  using DataLibrary.ManagementInformation;
 
   public class CreateUserUtility
   {

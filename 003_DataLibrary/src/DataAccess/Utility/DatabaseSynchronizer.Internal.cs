@@ -7,7 +7,6 @@ using System.IO;
 using System.Linq;
 using System.Threading;
 using DataLibrary.DataAccess.DataBaseSchema;
-using DataLibrary.DataAccess.Join;
 using DataLibrary.DataAccess.MergeUtility;
 using DataLibrary.DataAccess.SimpleDataAccess;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;

@@ -47,7 +47,7 @@ namespace DataLibrary.DataAccess.Utility
             // still open. A cycle in the parent links never ends the recursion.
             while (dr.Read())
             {
-                ret += "<"+ nodeName + " " + tmpElementName + "=\"" + System.Security.SecurityElement.Escape(DataLibrary.DataAccess.Types.DbConvert.ToString(dr[elementName])) + "\" " + tmpAttrName + "=\"" + System.Security.SecurityElement.Escape(DataLibrary.DataAccess.Types.DbConvert.ToString(dr[idAttributeName])) + "\" >" + GetTreeAsXml(nodeName, tableName, elementName, idAttributeName, idParentName, dr[idAttributeName]) + " </"+ nodeName + ">";
+                ret += "<"+ nodeName + " " + tmpElementName + "=\"" + System.Security.SecurityElement.Escape(DbConvert.ToString(dr[elementName])) + "\" " + tmpAttrName + "=\"" + System.Security.SecurityElement.Escape(DbConvert.ToString(dr[idAttributeName])) + "\" >" + GetTreeAsXml(nodeName, tableName, elementName, idAttributeName, idParentName, dr[idAttributeName]) + " </"+ nodeName + ">";
             }
             dr.Close();
             return ret;

@@ -1,7 +1,6 @@
 using System;
 using DataLibrary.Collections;
 using DataLibrary.DataAccess;
-using DataLibrary.UtilityClasses.Data;
 
 namespace DataLibrary.Visualization.TableVisualization
 {

@@ -20,8 +20,8 @@ namespace ConfigurationLibrary.Configuration.Uri
         /// </summary>
         public static IUriConfig Instance
         {
-            // The instance is looked up by the concrete adapter type, not by the interface type.
-            get { return configFact.Instance.GetInstance(typeof(ConfigurationAdapters.UriConfig)) as ConfigurationAdapters.UriConfig; }
+            // The instance is looked up by the interface type, the key the adapter registers under.
+            get { return configFact.Instance.GetInstance(typeof(IUriConfig)) as IUriConfig; }
         }
     }
 }

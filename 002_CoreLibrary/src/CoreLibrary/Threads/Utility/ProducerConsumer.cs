@@ -50,7 +50,8 @@ namespace CoreLibrary.Threads.Utility
         while (!listNotEmpty)
           lock (_LockObject)
           {
-            Monitor.Wait(_LockObject);
+            if (!Queue_.Any())
+              Monitor.Wait(_LockObject);
             listNotEmpty = Queue_.Any();
           }
         toConsume = default(T);

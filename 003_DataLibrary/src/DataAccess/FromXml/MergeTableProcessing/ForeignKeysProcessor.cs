@@ -4,7 +4,6 @@ using System.Reflection;
 using System.Data;
 using DataLibrary.DataAccess.DataBaseSchema;
 using DataLibrary.DataAccess.FromXml.Utility;
-using DataLibrary.EventArgs;
 using DataLibrary.StringHelpers;
 using DataLibrary.DataAccess.Batch;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;

@@ -15,7 +15,6 @@ using DataLibrary.DataAccess.Utility;
 using DataLibrary.HelperClasses;
 using DataLibrary.Reflection;
 using DataLibrary.StringHelpers;
-using DataLibrary.Text;
 
 #endregion
 

@@ -2,7 +2,6 @@ using System;
 using System.Reflection;
 using System.Collections.Generic;
 using DataLibrary.DataAccess.FromXml.TableMappings;
-using DataLibrary.EventArgs;
 using DataLibrary.Delegates;
 using DataLibrary.StringHelpers;
 using DataLibrary.DataAccess.Attributes;
@@ -20,7 +19,7 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableUtility
     /// Maps object types to relational table and field names for merging. Naming state such as the
     /// duplicate suffix lives in the web session, so it differs per session.
     /// </summary>
-    public class MergeTableFromObjectUtility
+    public static class MergeTableFromObjectUtility
     {
         public static string DupSuffix
         {
@@ -124,11 +123,11 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableUtility
                 name = GetListTypeName(name);
             return name;
         }
-        public static string GetListTypeName(Type targetTableType)
+        public static string GetListTypeName(this Type targetTableType)
         {
             return GetListTypeName(targetTableType.Name);
         }
-        public static string GetListTypeName(string targetTableTypeName)
+        public static string GetListTypeName(this string targetTableTypeName)
         {
             string listTypeName = targetTableTypeName;
             // Non-array names are returned unchanged.
@@ -294,7 +293,7 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableUtility
                 throw ExceptionThrower.CreateException("Unable to fing Item by Foreign Keys");
             return null;
         }
-        internal static string RemoveDups(string fieldName)
+        internal static string RemoveDups(this string fieldName)
         {
             if (!DataBase.ConvertNamesToUpperCase)
             {

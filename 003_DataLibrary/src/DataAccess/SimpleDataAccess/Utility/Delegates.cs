@@ -3,7 +3,6 @@ using System.Data.Common;
 
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.DataAccess.ToFromDatabase;
-using DataLibrary.EventArgs;
 using System;
 
 namespace DataLibrary.DataAccess.SimpleDataAccess.Utility

@@ -1,0 +1,10 @@
+using CoreLibrary.Interfaces.Alerts;
+
+namespace CoreLibrary.Interfaces.Logging
+{
+  public interface IMessageBoxLogger
+  {
+    IMessageBox StaticMessageBox { get; set; }
+    int StaticMessageBoxTimeout { get; set; }
+  }
+}

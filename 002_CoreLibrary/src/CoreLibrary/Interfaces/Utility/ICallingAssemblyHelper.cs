@@ -1,0 +1,9 @@
+using System.Reflection;
+
+namespace CoreLibrary.Interfaces.Utility
+{
+  public interface ICallingAssemblyHelper
+  {
+    Assembly CallingAssemblyByStackTrace();
+  }
+}

@@ -1,0 +1,11 @@
+namespace CoreLibrary.Model.Enums
+{
+  public enum Level
+  {
+    Debug,
+    Info,
+    Warning,
+    Error,
+    Fatal
+  }
+}

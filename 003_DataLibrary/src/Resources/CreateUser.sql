@@ -1,0 +1,1 @@
+CREATE USER '{0}' IDENTIFIED BY '{1}';

@@ -1,0 +1,26 @@
+Imports System.ComponentModel
+
+''' <summary>
+''' Flat button without border and without the dotted focus rectangle, used for the toolbar and
+''' dialog buttons of the borderless forms.
+''' </summary>
+Public Class BorderlessFlatButton
+    Inherits Button
+
+    Public Sub New()
+        MyBase.New()
+        FlatStyle = FlatStyle.Flat
+        FlatAppearance.BorderSize = 0
+        SetStyle(ControlStyles.Selectable, False)
+    End Sub
+
+    ''' <summary>
+    ''' No focus rectangle is drawn, so the button keeps its flat look after a click.
+    ''' </summary>
+    Protected Overrides ReadOnly Property ShowFocusCues() As Boolean
+        Get
+            Return False
+        End Get
+    End Property
+
+End Class
