@@ -341,6 +341,18 @@ namespace Microsoft.Office.Interop.Excel
 
         IXLRange XL => Worksheet.Sheet.Range(Row1, Col1, Row2, Col2);
 
+        /// <summary>The style of the range; whole rows or whole columns are styled as rows or columns.</summary>
+        internal IXLStyle Style
+        {
+            get
+            {
+                var sheet = Worksheet.Sheet;
+                if (Col1 == 1 && Col2 == Worksheet.MaxColumns) return sheet.Rows(Row1, Row2).Style;
+                if (Row1 == 1 && Row2 == Worksheet.MaxRows) return sheet.Columns(Col1, Col2).Style;
+                return XL.Style;
+            }
+        }
+
         public int Row => Row1;
         public int Column => Col1;
 
@@ -413,7 +425,7 @@ namespace Microsoft.Office.Interop.Excel
             set
             {
                 _horizontalAlignment = value;
-                XL.Style.Alignment.Horizontal = ToHorizontal(Convert.ToInt32(value, CultureInfo.InvariantCulture));
+                Style.Alignment.Horizontal = ToHorizontal(Convert.ToInt32(value, CultureInfo.InvariantCulture));
             }
         }
 
@@ -449,6 +461,7 @@ namespace Microsoft.Office.Interop.Excel
 
         public void Select()
         {
+            Worksheet.Sheet.SelectedRanges.RemoveAll();
             XL.Select();
             Worksheet.Sheet.Cell(Row1, Col1).SetActive();
         }
@@ -462,7 +475,7 @@ namespace Microsoft.Office.Interop.Excel
 
         internal Font(Range range) { _range = range; }
 
-        IXLFont XL => _range.Worksheet.Sheet.Range(_range.Row1, _range.Col1, _range.Row2, _range.Col2).Style.Font;
+        IXLFont XL => _range.Style.Font;
         IXLFont First => _range.Worksheet.Sheet.Cell(_range.Row1, _range.Col1).Style.Font;
 
         public object Bold

@@ -368,6 +368,8 @@ namespace FastColoredTextBoxNS
 
         internal int TextLeft => gutter.Width + editor.GetPositionFromCharIndex(editor.GetFirstCharIndexFromLine(FirstVisibleLine)).X;
 
+        internal int GutterWidth => gutter.Width;
+
         internal int MeasuredCharWidth => Math.Max(1, TextRenderer.MeasureText("MMMMMMMMMM", editor.Font).Width / 10);
 
         internal void SelectPlaces(Place start, Place end)

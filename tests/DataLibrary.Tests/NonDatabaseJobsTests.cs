@@ -1,0 +1,359 @@
+using System;
+using System.CodeDom;
+using System.CodeDom.Compiler;
+using System.Collections.Generic;
+using System.Data;
+using System.Drawing;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Text;
+using DataLibrary.CodeCompilation;
+using CodeCompiler = DataLibrary.CodeCompilation.CodeCompiler;
+using DataLibrary.CodeGeneration;
+using DataLibrary.Crypt;
+using DataLibrary.DataAccess.FromXml.CodeGeneration;
+using DataLibrary.DataAccess.TableUtility;
+using DataLibrary.DataAccess.Utility;
+using DataLibrary.Enumerations;
+using DataLibrary.PasswordGenerator;
+using DataLibrary.Reflection;
+using DataLibrary.StringHelpers;
+using DataLibrary.Utility;
+using DataLibrary.Utility.Checksum;
+using DataLibrary.Utility.Win32;
+using DataLibrary.UtilityLibrary;
+using DataLibrary.Visualization;
+using Microsoft.CSharp;
+using Xunit;
+
+namespace DataLibrary.Tests
+{
+    public class NonDatabaseJobsTests : IDisposable
+    {
+        private readonly string m_Folder;
+
+        public NonDatabaseJobsTests()
+        {
+            m_Folder = Path.Combine(Path.GetTempPath(), "DataLibraryTests_" + Guid.NewGuid().ToString("N"));
+            Directory.CreateDirectory(m_Folder);
+        }
+
+        public void Dispose()
+        {
+            try { Directory.Delete(m_Folder, true); } catch (IOException) { }
+        }
+
+        public class Sample
+        {
+            private int m_Secret = 42;
+            public string Name { get; set; }
+            public int Twice(int value) { return value * 2; }
+        }
+
+        [Fact]
+        public void CodeCompilerCompilesSourceFileIntoWorkingAssembly()
+        {
+            string source = Path.Combine(m_Folder, "Adder.cs");
+            File.WriteAllText(source, "namespace Generated { public class Adder { public static int Add(int a, int b) { return a + b; } } }");
+            CodeCompiler.ProviderType = CodeGenerationProviderType.CSharp;
+            string output = Path.Combine(m_Folder, "Adder.dll");
+
+            CompilerResults results = CodeCompiler.CompileCode(CodeCompiler.Provider, source, output);
+
+            Assert.False(results.Errors.HasErrors, string.Join("\n", results.Errors.Cast<CompilerError>().Select(e => e.ToString())));
+            Type adder = Assembly.LoadFrom(output).GetType("Generated.Adder");
+            Assert.Equal(5, adder.GetMethod("Add").Invoke(null, new object[] { 2, 3 }));
+        }
+
+        [Fact]
+        public void ClassGeneratorTurnsXsdIntoClasses()
+        {
+            const string xsd = @"<xs:schema xmlns:xs='http://www.w3.org/2001/XMLSchema'>
+  <xs:element name='Person'><xs:complexType><xs:sequence>
+    <xs:element name='FirstName' type='xs:string'/><xs:element name='Age' type='xs:int'/>
+  </xs:sequence></xs:complexType></xs:element></xs:schema>";
+            CodeCompileUnit unit;
+
+            string code = ClassGenerator.ImportSchemasAsClasses(new CSharpCodeProvider(), new List<string> { xsd }, out unit);
+
+            Assert.Contains("class Person", code);
+            Assert.Contains("FirstName", code);
+            Assert.Contains("int Age", code);
+        }
+
+        [Fact]
+        public void CodeDomHelpersTranslateLanguageTypeNames()
+        {
+            CodeTypeConverter.ProviderType = CodeGenerationProviderType.CSharp;
+            Assert.Equal("System.Int32", UtilityGenerator.TypeReference("int").BaseType);
+            Assert.Equal(typeof(string), CodeTypeConverter.TypeNameToNetType("string"));
+            CodeTypeConverter.ProviderType = CodeGenerationProviderType.VisualBasic;
+            try
+            {
+                Assert.Equal("System.DateTime", CodeTypeConverter.TypeNameToNetTypeName("Date"));
+            }
+            finally
+            {
+                CodeTypeConverter.ProviderType = CodeGenerationProviderType.CSharp;
+            }
+        }
+
+        [Fact]
+        public void ReflectionHelpersReachMembers()
+        {
+            Sample sample = (Sample)ReflectionExecuter.CreateObject(typeof(Sample));
+
+            Assert.Equal(14, ReflectionExecuter.ExecuteMethod(sample, "Twice", typeof(int), 7));
+            Assert.Equal(42, ReflectionExecuter.GetFieldValue(sample, "m_Secret", typeof(int)));
+            Assert.Equal("Name", ReflectionHelper.GetProperty(typeof(Sample), typeof(string), "Name").Name);
+            Assert.Contains(ReflectionLister.ListAllMethods(typeof(Sample), true, false, false, false), m => m.Contains("Twice"));
+            Assert.Equal(typeof(Sample), TypeGetter.GetType(typeof(Sample).FullName));
+        }
+
+        [Fact]
+        public void ProxyGeneratorWrapsType()
+        {
+            CodeCompileUnit unit = ProxyGenerator.GenerateCode(typeof(Sample), "Proxies", true, true, false, false, false);
+
+            string code = CodeCompiler.GenerateCodeAsString(new CSharpCodeProvider(), unit, true);
+            Assert.Contains("namespace Proxies", code);
+            Assert.Contains("Twice", code);
+        }
+
+        [Fact]
+        public void CryptoEncryptsAndDecryptsFiles()
+        {
+            string plain = Path.Combine(m_Folder, "plain.txt");
+            string encrypted = Path.Combine(m_Folder, "plain.enc");
+            string decrypted = Path.Combine(m_Folder, "plain.dec");
+            File.WriteAllText(plain, "secret content of the file");
+            using (Crypto crypto = new Crypto())
+            {
+                crypto.EncryptFile(plain, encrypted, "password");
+                crypto.DecryptFile(encrypted, decrypted, "password");
+
+                Assert.NotEqual(File.ReadAllBytes(plain), File.ReadAllBytes(encrypted));
+                Assert.Equal("secret content of the file", File.ReadAllText(decrypted));
+                Assert.Equal(crypto.HashFileToBase64String(plain), crypto.HashFileToBase64String(decrypted));
+                Assert.Equal("text", crypto.DecryptStringFromBase64String(crypto.EncryptStringToBase64String("text", "pw"), "pw"));
+            }
+        }
+
+        [Fact]
+        public void AesAndEncryptorStringsRoundTrip()
+        {
+            string aes = AesCrypto.EncryptStringAES("hello world", "shared");
+            Assert.NotEqual("hello world", aes);
+            Assert.Equal("hello world", AesCrypto.DecryptStringAES(aes, "shared"));
+
+            string des = DataLibrary.ObjectDumper.Encryptor.Encrypt("dumped text");
+            Assert.NotEqual("dumped text", des);
+            Assert.Equal("dumped text", DataLibrary.ObjectDumper.Encryptor.Decrypt(des));
+        }
+
+        [Fact]
+        public void PasswordGeneratorMakesPasswordsThatVerify()
+        {
+            string password = PasswordCreator.Generate(12, true, true, true, false);
+
+            Assert.Equal(12, password.Length);
+            Assert.True(PasswordCreator.Verify(12, true, true, true, false, password));
+            Assert.False(PasswordCreator.Verify(12, true, true, true, false, "abc"));
+            Assert.Equal(PasswordEncoder.EncodePassword(password), PasswordEncoder.EncodePassword(password));
+            Assert.NotEqual(PasswordEncoder.EncodePassword(password), PasswordEncoder.EncodePassword(password + "x"));
+        }
+
+        [Fact]
+        public void ChecksumsAndMd5ListVerification()
+        {
+            Assert.Equal("900150983cd24fb0d6963f7d28e17f72", HashCalculator.GetMd5Sum("abc").ToLower());
+            Assert.Equal(Crc16.Compute(Encoding.ASCII.GetBytes("123456789")), Crc16.Compute("123456789"));
+            Assert.NotEqual(Crc16.Compute("123456789"), Crc16.Compute("123456788"));
+
+            string good = Path.Combine(m_Folder, "good.txt");
+            string bad = Path.Combine(m_Folder, "bad.txt");
+            File.WriteAllText(good, "good");
+            File.WriteAllText(bad, "bad");
+            Assert.True(Md5Verifier.CompareFileWithStringByHash(good, "good"));
+            string list = Path.Combine(m_Folder, "list.md5");
+            File.WriteAllText(list, Md5Verifier.EvaluateHash(good) + "  good.txt\n" + new string('0', 32) + "  bad.txt\n" + new string('1', 32) + "  missing.txt\n");
+            string currentDirectory = Environment.CurrentDirectory;
+            int ok = -1, corrupt = -1, missing = -1;
+            Md5Verifier verifier = new Md5Verifier(list, Encoding.ASCII);
+            verifier.VerifyProgress += (file, status, verified, success, c, m, total) => { ok = success; corrupt = c; missing = m; };
+            try
+            {
+                verifier.DoVerify();
+            }
+            finally
+            {
+                Environment.CurrentDirectory = currentDirectory;
+            }
+            Assert.Equal(1, ok);
+            Assert.Equal(1, corrupt);
+            Assert.Equal(1, missing);
+        }
+
+        [Fact]
+        public void DataTableExportsToCsv()
+        {
+            DataTable table = new DataTable();
+            table.Columns.Add("Id", typeof(int));
+            table.Columns.Add("Name");
+            table.Rows.Add(1, "Ann");
+            table.Rows.Add(2, "Bob");
+
+            Assert.Equal("Id,Name\n1,Ann\n2,Bob\n", DataTableExporter.ExportDataTableToCsv(table));
+        }
+
+        [Fact]
+        public void FlipperTransposesDataSet()
+        {
+            DataSet dataSet = new DataSet();
+            DataTable table = dataSet.Tables.Add("T");
+            table.Columns.Add("Id", typeof(int));
+            table.Columns.Add("Name");
+            table.Rows.Add(1, "Ann");
+            table.Rows.Add(2, "Bob");
+
+            DataTable flipped = FlipperUtility.FlipDataSet(dataSet).Tables[0];
+
+            Assert.Equal(2, flipped.Rows.Count);
+            Assert.Equal(3, flipped.Columns.Count);
+            Assert.Equal("Name", flipped.Rows[1][0]);
+            Assert.Equal("Bob", flipped.Rows[1][2]);
+        }
+
+        [Fact]
+        public void TypeMappingAndConversion()
+        {
+            Assert.Equal(typeof(int), DbTypeMapper.Find(DbType.Int32).Type);
+            Assert.Equal(SqlDbType.NVarChar, DbTypeMapper.Find(DbType.String).SqlDbType);
+            Assert.Equal(12, DbConvert.ToInt32("12"));
+            Assert.Equal(0, DbConvert.ToInt32(DBNull.Value));
+        }
+
+        [Fact]
+        public void AssociatedFieldGeneratesJoin()
+        {
+            AssociatedField field = AssociatedField.Create("CustId", "Customers", "Name", "Id");
+
+            Assert.Equal("Orders LEFT JOIN Customers ON Orders.CustId = Customers.Id AND Customers.Active = 1",
+                field.GenerateJoin("Orders", "CustId", "Customers.Active = 1"));
+        }
+
+        [Fact]
+        public void StringHelpersWork()
+        {
+            Assert.Equal("<p>x</p>", HtmlHelper.ExtractBodyFromSource("<html><body class='a'><p>x</p></body></html>"));
+            Assert.Equal("int a = 1;\n", RegExReplacer.RemoveCsComment("int a = 1; // one\n"));
+            Assert.Equal("Customer Order", StringHelper.DivideCamelCase("CustomerOrder"));
+            Assert.Equal("CustomerOrder", NameSuggester.SuggestName("customer order", -1));
+            Assert.Matches(new Wildcard("data*.t?t"), "data2024.txt");
+            Assert.DoesNotMatch(new Wildcard("data*.t?t"), "other.txt");
+        }
+
+        [Fact]
+        public void CommandLineHelpersParseArguments()
+        {
+            string value;
+            string[] rest = CommandLineHelper.ExtractNamedParameterFromProgramArguments(new[] { "/out:file.txt", "-v" }, "OUT", out value);
+            Assert.Equal("file.txt", value);
+            Assert.Equal(new[] { "-v" }, rest);
+
+            ParameterHelper verbose = new ParameterHelper("v", "verbose");
+            ParameterHelper quiet = new ParameterHelper("q", "quiet");
+            CommandLineHelper.ExtractParametersFromArguments(rest, verbose, quiet);
+            Assert.True(verbose.Found);
+            Assert.False(quiet.Found);
+
+            using (ArgParser parser = new ArgParser(new[] { "/name:value", "/flag" }))
+            {
+                Assert.True(parser.Exists("name"));
+                Assert.Equal("value", parser["name"].Value);
+                Assert.False(parser.Exists("missing"));
+            }
+        }
+
+        [Fact]
+        public void FileUtilitiesDeleteAndSort()
+        {
+            string root = Path.Combine(m_Folder, "root");
+            Directory.CreateDirectory(Path.Combine(root, "empty", "inner"));
+            Directory.CreateDirectory(Path.Combine(root, "full"));
+            File.WriteAllText(Path.Combine(root, "full", "a.txt"), "a");
+
+            FileSorter.DeleteEmptyDirectories(root);
+            Assert.False(Directory.Exists(Path.Combine(root, "empty")));
+            Assert.True(File.Exists(Path.Combine(root, "full", "a.txt")));
+
+            DirectoryDeleter.RecursiveDelete(root);
+            Assert.False(Directory.Exists(root));
+        }
+
+        [Fact]
+        public void BitmapHelperSavesTransparentImage()
+        {
+            string file = Path.Combine(m_Folder, "image.png");
+            using (Bitmap bitmap = new Bitmap(4, 4))
+            {
+                bitmap.SetPixel(0, 0, Color.Red);
+                BitmapHelper.MakeTransparentAndSaveToDisk(bitmap, Color.Red, file);
+            }
+            using (Bitmap loaded = (Bitmap)BitmapHelper.SafeImageFromFile(file))
+            {
+                Assert.Equal(0, loaded.GetPixel(0, 0).A);
+                Assert.Equal(4, loaded.Width);
+            }
+            File.Delete(file);
+        }
+
+        [Fact]
+        public void ParallelUtilityRunsActionOnEveryItem()
+        {
+            int sum = 0;
+            new ParallelUtility<int>().ForEach(Enumerable.Range(1, 10), i => System.Threading.Interlocked.Add(ref sum, i));
+
+            Assert.Equal(55, sum);
+        }
+
+        [Fact]
+        public void TemporaryAssemblyLoaderLoadsAndDeletesFile()
+        {
+            string copy = Path.Combine(m_Folder, "copy.dll");
+            File.Copy(typeof(Sample).Assembly.Location, copy);
+
+            Assembly loaded = TemporaryAssemblyLoader.LoadTemporaryAssembly(copy, true);
+
+            Assert.NotNull(loaded.GetType(typeof(Sample).FullName));
+            Assert.False(File.Exists(copy));
+        }
+
+        [Fact]
+        public void InstallationSearcherFindsUninstallEntryInRegistry()
+        {
+            const string uninstall = @"SOFTWARE\Microsoft\Windows\CurrentVersion\Uninstall";
+            string keyName = "DataLibraryTest" + Guid.NewGuid().ToString("N");
+            using (Microsoft.Win32.RegistryKey key = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(uninstall + @"\" + keyName))
+            {
+                key.SetValue("DisplayName", "DataLibrary Test Product " + keyName);
+                key.SetValue("InstallSource", "/opt/source");
+            }
+            try
+            {
+                string installSource;
+                Microsoft.Win32.RegistryKey found = InstallationSearcher.SearchInstallation(
+                    new[] { DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, bool, string>.Create(keyName, true, null) },
+                    "DisplayName", out installSource);
+
+                Assert.NotNull(found);
+                Assert.EndsWith(keyName, found.Name);
+            }
+            finally
+            {
+                Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(uninstall + @"\" + keyName);
+            }
+        }
+    }
+}
