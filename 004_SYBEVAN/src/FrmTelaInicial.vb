@@ -72,15 +72,8 @@ Partial Class FrmTelaInicial
     Private isInResizing As Boolean
     Private resizeborderThickness As Integer
 
-#If Not CONFIG = "Debug" Then
     ' Variaveis para identificar se esta ou não usando proxy para conexão com internet
     Private proxy As Microsoft.Win32.RegistryKey
-#End If
-
-    ''' <summary>
-    ''' Declared outside the #If, so it exists in Debug builds too, where the proxy registry key
-    ''' field does not.
-    ''' </summary>
     Private AutoConfigURL As String 'Verifica se possui URL de configuração automatica do proxy
     ' Fim das variaveis do proxy
 

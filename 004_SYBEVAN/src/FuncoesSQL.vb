@@ -9,6 +9,9 @@ Imports Npgsql
 
 Module FuncoesSQL
 
+    ' True until the SQL editor runs its first statement.
+    Public PRIMEIRA_EXECUCAO As Boolean = True
+
     ''' <summary>
     ''' Maps a type code given as text, such as "3", to its name, such as "Integer ". The trailing
     ''' space is kept. Both columns of each row are searched, so passing a name with its trailing

@@ -11,7 +11,7 @@ Partial Public Class frmMegaUpload
 
 
             If TextoPesquisado1 <> "" Then
-                My.Computer.Audio.Play(My.Resources.Rename, AudioPlayMode.Background)
+                My.Computer.Audio.Play(My.Resources.RenameSom, AudioPlayMode.Background)
                 Dim InputTextnovoarquivo As String = InputBox("Digite o novo nome:", "Renomear", TextoPesquisado1)
 
                 If InputTextnovoarquivo <> "" Then
@@ -55,7 +55,7 @@ Partial Public Class frmMegaUpload
             NoPai = nodes.Single(Function(n) n.Id = lblPastaAtual.Tag)
 
             'para selecionar os arquivos a serem transferidos
-            For Each arquivo In OpenFileDialog1.FileNames
+            For Each arquivo As String In OpenFileDialog1.FileNames
                 Processando(Me, lblAguarde, "Processando " & arquivo & "... ", False)
                 Dim uploadedFile As INode = client.UploadFile(arquivo, NoPai)
                 Processando(Me, lblAguarde, "", True)

@@ -24,7 +24,7 @@ namespace Google.Apis.Drive.v3
         internal const string FolderMimeType = "application/vnd.google-apps.folder";
         const int DefaultPageSize = 100, MaxPageSize = 1000;
         static readonly object Gate = new object();
-        static readonly Random Ids = new Random();
+        static readonly Random IdRandom = new Random();
 
         internal DriveStore(string root)
         {
@@ -128,8 +128,8 @@ namespace Google.Apis.Drive.v3
         static string NewId()
         {
             const string chars = "0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz-_";
-            lock (Ids)
-                return "1" + new string(Enumerable.Range(0, 32).Select(_ => chars[Ids.Next(chars.Length)]).ToArray());
+            lock (IdRandom)
+                return "1" + new string(Enumerable.Range(0, 32).Select(_ => chars[IdRandom.Next(chars.Length)]).ToArray());
         }
 
         static GoogleApiException Error(HttpStatusCode status, string message) =>
@@ -263,21 +263,19 @@ namespace Google.Apis.Drive.v3
             if (!string.IsNullOrEmpty(pageToken) && !int.TryParse(pageToken, NumberStyles.None, CultureInfo.InvariantCulture, out offset))
                 throw Error(HttpStatusCode.BadRequest, "Invalid page token.");
 
-            ISet<string> fileFields;
-            bool withToken;
-            if (fields == null)
-            {
-                fileFields = FileFields(null);
-                withToken = true;
-            }
-            else
+            ISet<string> fileFields = FileFields(null);
+            bool withToken = true, withFiles = true, withKind = true;
+            if (fields != null)
             {
                 var parts = SplitFields(fields);
-                withToken = parts.Any(p => p == "*" || p == "nextPageToken");
-                var files = parts.FirstOrDefault(p => p == "*" || FieldName(p) == "files");
-                if (files == null) fileFields = new HashSet<string>();
-                else if (files == "*" || files == "files") fileFields = null;
-                else fileFields = FileFields(files.Substring(files.IndexOf('(') + 1).TrimEnd(')'));
+                bool all = parts.Contains("*");
+                withToken = all || parts.Contains("nextPageToken");
+                withKind = all || parts.Contains("kind");
+                var files = parts.FirstOrDefault(p => FieldName(p) == "files");
+                withFiles = all || files != null;
+                fileFields = all || files == "files" ? null
+                    : files == null ? new HashSet<string>()
+                    : FileFields(files.Substring(files.IndexOf('(') + 1).TrimEnd().TrimEnd(')'));
             }
 
             return Run(false, state =>
@@ -286,8 +284,8 @@ namespace Google.Apis.Drive.v3
                 var found = state.Files.Where(r => r.Id != state.Account.RootId && match(new DriveQuery.Item(r, IsTrashed(state, r))));
                 var ordered = Order(found, orderBy).ToList();
                 var page = ordered.Skip(offset).Take(size).Select(r => ToFile(state, r, fileFields)).ToList();
-                var list = new FileList { Files = fields == null || fileFields != null || fields.Contains("files") || fields.Contains("*") ? page : null };
-                if (fields == null || fields.Contains("kind") || fields.Contains("*")) list.Kind = "drive#fileList";
+                var list = new FileList { Files = withFiles ? page : null };
+                if (withKind) list.Kind = "drive#fileList";
                 if (withToken && offset + size < ordered.Count)
                     list.NextPageToken = (offset + size).ToString(CultureInfo.InvariantCulture);
                 return list;

@@ -116,14 +116,9 @@ namespace System.Data.OleDb
         {
             if (connection == null)
                 throw new InvalidOperationException("ExecuteReader: Connection property has not been initialized.");
-            string sql = commandText;
-            if (CommandType == CommandType.TableDirect)
-                sql = "SELECT * FROM " + JetSql.Quote(commandText);
-            else if (CommandType == CommandType.StoredProcedure)
-                sql = "EXEC " + commandText;
             int count;
             var command = connection.Inner.CreateCommand();
-            command.CommandText = JetSql.Translate(sql, out count);
+            command.CommandText = JetSql.Translate(commandText, out count);
             command.CommandTimeout = CommandTimeout;
             var active = transaction ?? connection.Transaction;
             if (active != null && active.Inner != null)

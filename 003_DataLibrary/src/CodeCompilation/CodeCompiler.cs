@@ -169,7 +169,7 @@ namespace DataLibrary.CodeCompilation
             {
                 int i = retVal.ToString().LastIndexOf("//------------------------------------------------------------------------------");
                 if (i >= 0)
-                    retVal.Remove(0, i + ("//------------------------------------------------------------------------------").Length + 4);
+                    retVal.Remove(0, i + ("//------------------------------------------------------------------------------").Length + 2 * Environment.NewLine.Length);
             }
             return retVal.ToString();
         }

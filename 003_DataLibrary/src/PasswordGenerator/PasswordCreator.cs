@@ -25,7 +25,27 @@ namespace DataLibrary.PasswordGenerator
 
         private static bool VerifyPwd(int length, bool reqUpper, bool reqLower, bool reqNumeric, bool reqSpecial, string password)
         {
-            return true;
+            // Long enough, and holding a character of every required kind.
+            return password != null && password.Length >= length &&
+                   (!reqUpper || ContainsCharacterOf(new UpperCharacterProfile(), password)) &&
+                   (!reqLower || ContainsCharacterOf(new LowerCharacterProfile(), password)) &&
+                   (!reqNumeric || ContainsCharacterOf(new NumericCharacterProfile(), password)) &&
+                   (!reqSpecial || ContainsCharacterOf(new SpecialCharacterProfile(), password));
+        }
+
+        private static bool ContainsCharacterOf(CharacterProfile profile, string password)
+        {
+            foreach (char character in password)
+            {
+                foreach (ASCIIRange range in profile.CharacterRange)
+                {
+                    if (character >= range.Start && character <= range.End)
+                    {
+                        return true;
+                    }
+                }
+            }
+            return false;
         }
 
         #endregion

@@ -1510,6 +1510,12 @@ Namespace My.Resources
             End Get
         End Property
         
+        Friend ReadOnly Property RenameSom() As System.IO.UnmanagedMemoryStream
+            Get
+                Return ResourceManager.GetStream("RenameSom", resourceCulture)
+            End Get
+        End Property
+        
         Friend ReadOnly Property ptbr() As String
             Get
                 Return ResourceManager.GetString("ptbr", resourceCulture)
