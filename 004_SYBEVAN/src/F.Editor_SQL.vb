@@ -23,7 +23,7 @@ Partial Public Class FrmEditorSQL
     ''' Row indexes of matches not yet visited, in grid order. It is shared by all tabs and emptied
     ''' whenever the search text or field changes.
     ''' </summary>
-    Public lstStr As List(Of String)
+    Public lstStr As New List(Of String)
 
     Private Sub BackupToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles BackupToolStripMenuItem1.Click
         Dim _tabFechada As String
@@ -358,7 +358,7 @@ Partial Public Class FrmEditorSQL
                         If lstStr(Cont) <> "" Then
                             _linha = Val(lstStr(Cont))
                             DgvResultado.Rows(_linha).Selected = True
-                            DgvResultado.CurrentCell = DgvResultado.Rows(_linha).Cells(CmbCamposConsulta.SelectedIndex)
+                            DgvResultado.CurrentCell = DgvResultado.Rows(_linha).Cells(CmbCamposConsulta.SelectedIndex - 1)
 
                             ' Removing the visited entry makes the next Enter select the following
                             ' match. After the last one, the list is empty and the next Enter

@@ -179,7 +179,7 @@ Partial Public Class FrmEditorSQL
         Next
     End Sub
 
-    Private Sub FrmEditorSQL_Load(sender As Object, e As EventArgs)
+    Private Sub FrmEditorSQL_Load(sender As Object, e As EventArgs) Handles Me.Load
 
         CheckForIllegalCrossThreadCalls = False
 

@@ -152,12 +152,17 @@ Partial Public Class FrmEditorSQL
         Next
 
         SplitTabela.Invoke(New Action(Sub()
-
-
+                                          ' The results area starts collapsed; it opens on the first run.
+                                          SplitTabela.Panel2Collapsed = False
+                                          SplitTabela.Panel2.Visible = True
+                                          ' A copy goes to the field list, so clearing lstStr for a search keeps the fields.
+                                          TxtCamposConsulta.ComboBox.DataSource = lstStr.ToArray()
+                                          GridTempo.Text = DateTime.Now.Subtract(DataInicio).ToString("hh\:mm\:ss\.fff")
                                       End Sub))
         TxtResumo.Invoke(New Action(Sub()
-
-
+                                        TxtResumo.ScrollBars = RichTextBoxScrollBars.ForcedVertical
+                                        TxtResumo.Refresh()
+                                        BtnParar.Enabled = False
                                     End Sub))
     End Sub
     ''' <summary>
@@ -399,7 +404,22 @@ Partial Public Class FrmEditorSQL
             ' This runs on the thread started in AbrirConexao, so TvTabelas changes go through
             ' Invoke.
             TvTabelas.Invoke(New Action(Sub()
-
+                                            Dim strDeclarationSnippets As String = ""
+                                            TvTabelas.Nodes.Clear()
+                                            Dim NoTabelas As TreeNode = TvTabelas.Nodes.Add("Tabelas", "Tabelas", 1, 1)
+                                            reader = cmdTables.ExecuteReader()
+                                            While reader.Read()
+                                                tablename = reader("TABLE_NAME").ToString
+                                                ' Text is the bare name the column loader looks up; Tag is the name the scripts use.
+                                                NoTabelas.Nodes.Add("Table_" & tablename, tablename, 2, 2).Tag = "[" & reader("TABLE_SCHEMA").ToString & "].[" & tablename & "]"
+                                                strDeclarationSnippets += tablename & ","
+                                            End While
+                                            reader.Close()
+                                            conn1.Close()
+                                            If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
+                                            NoTabelas.Expand()
+                                            TvTabelas.SelectedNode = NoTabelas
+                                            MostrarResultado = True
                                         End Sub))
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -420,8 +440,28 @@ Partial Public Class FrmEditorSQL
         Dim MostrarResultado As Boolean = False
         Dim mensagem As String = ""
         Try
-            TvTabelas.Invoke(New Action(Sub()
+            Dim conMySQL As New MySqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+            Dim cmdTabelas As MySqlCommand = conMySQL.CreateCommand()
+            cmdTabelas.CommandText = "SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA = @BancoConexao ORDER BY TABLE_NAME"
+            cmdTabelas.Parameters.AddWithValue("@BancoConexao", FuncoesSQL.BancoConexao)
+            conMySQL.Open()
 
+            TvTabelas.Invoke(New Action(Sub()
+                                            Dim strDeclarationSnippets As String = ""
+                                            TvTabelas.Nodes.Clear()
+                                            Dim NoTabelas As TreeNode = TvTabelas.Nodes.Add("Tabelas", "Tabelas", 1, 1)
+                                            Using reader As MySqlDataReader = cmdTabelas.ExecuteReader()
+                                                While reader.Read()
+                                                    Dim tablename As String = reader("TABLE_NAME").ToString
+                                                    NoTabelas.Nodes.Add("Table_" & tablename, tablename, 2, 2).Tag = tablename
+                                                    strDeclarationSnippets += tablename & ","
+                                                End While
+                                            End Using
+                                            conMySQL.Close()
+                                            If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
+                                            NoTabelas.Expand()
+                                            TvTabelas.SelectedNode = NoTabelas
+                                            MostrarResultado = True
                                         End Sub))
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -443,8 +483,27 @@ Partial Public Class FrmEditorSQL
     Private Function MostrarTabelasPostgres() As Boolean
         Dim MostrarResultado As Boolean = False
         Dim mensagem As String = ""
-        TvTabelas.Invoke(New Action(Sub()
+        Dim CON As New NpgsqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+        Dim CMD As New NpgsqlCommand("SELECT table_schema, table_name FROM information_schema.tables WHERE table_catalog = @catalogo AND table_schema NOT IN ('pg_catalog', 'information_schema') ORDER BY table_name", CON)
+        CMD.Parameters.AddWithValue("@catalogo", FuncoesSQL.BancoConexao)
+        CON.Open()
 
+        TvTabelas.Invoke(New Action(Sub()
+                                        Dim strDeclarationSnippets As String = ""
+                                        TvTabelas.Nodes.Clear()
+                                        Dim NoTabelas As TreeNode = TvTabelas.Nodes.Add("Tabelas", "Tabelas", 1, 1)
+                                        Using reader As NpgsqlDataReader = CMD.ExecuteReader()
+                                            While reader.Read()
+                                                Dim tablename As String = reader("table_name").ToString
+                                                NoTabelas.Nodes.Add("Table_" & tablename, tablename, 2, 2).Tag = reader("table_schema").ToString & "." & tablename
+                                                strDeclarationSnippets += tablename & ","
+                                            End While
+                                        End Using
+                                        CON.Close()
+                                        If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
+                                        NoTabelas.Expand()
+                                        TvTabelas.SelectedNode = NoTabelas
+                                        MostrarResultado = True
                                     End Sub))
 
         Return MostrarResultado
@@ -460,9 +519,22 @@ Partial Public Class FrmEditorSQL
             Dim conn2 As OleDbConnection
             conn2 = New OleDbConnection(FuncoesSQL.CONNECTION_STRING_SQL)
             conn2.Open()
+            Dim TabelasAccess As DataTable = conn2.GetOleDbSchemaTable(OleDbSchemaGuid.Tables, New Object() {Nothing, Nothing, Nothing, "TABLE"})
+            conn2.Close()
 
             TvTabelas.Invoke(New Action(Sub()
-
+                                            Dim strDeclarationSnippets As String = ""
+                                            TvTabelas.Nodes.Clear()
+                                            Dim NoTabelas As TreeNode = TvTabelas.Nodes.Add("Tabelas", "Tabelas", 1, 1)
+                                            For Each Linha As DataRow In TabelasAccess.Rows
+                                                Dim tablename As String = Linha("TABLE_NAME").ToString
+                                                NoTabelas.Nodes.Add("Table_" & tablename, tablename, 2, 2).Tag = "[" & tablename & "]"
+                                                strDeclarationSnippets += tablename & ","
+                                            Next
+                                            If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
+                                            NoTabelas.Expand()
+                                            TvTabelas.SelectedNode = NoTabelas
+                                            MostrarResultado = True
                                         End Sub))
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)

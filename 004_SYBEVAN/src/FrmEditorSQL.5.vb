@@ -13,11 +13,39 @@ Partial Public Class FrmEditorSQL
 
         Try
 
+            ConexaoSQLite.Open()
+
             ' Invoke runs the body on the thread that owns the tree and blocks until it finishes.
             TvTabelas.Invoke(Sub()
-
-
+                                 Dim strDeclarationSnippets As String = ""
+                                 TvTabelas.Nodes.Clear()
+                                 ' Tables first, then views, each under its own root node.
+                                 For Each Tipo As String In {"table", "view"}
+                                     Dim NoRaiz As TreeNode = TvTabelas.Nodes.Add(If(Tipo = "table", "Tabelas", "Visões"), If(Tipo = "table", "Tabelas", "Visões"), 1, 1)
+                                     Using Comando As New SQLite.SQLiteCommand("SELECT name FROM sqlite_master
+                            WHERE type IN ('" & Tipo & "') AND name NOT LIKE 'sqlite_%'
+                            UNION ALL
+                            SELECT name FROM sqlite_temp_master
+                            WHERE type IN ('" & Tipo & "')
+                            ORDER BY 1", ConexaoSQLite)
+                                         Using Leitor As SQLite.SQLiteDataReader = Comando.ExecuteReader()
+                                             While Leitor.Read()
+                                                 TabelaNome = Leitor("name").ToString
+                                                 TabelaSQL = TabelaNome
+                                                 NoRaiz.Nodes.Add(If(Tipo = "table", "Table_", "View_") & TabelaNome, TabelaNome, 2, 2).Tag = TabelaSQL
+                                                 strDeclarationSnippets += TabelaNome & ","
+                                             End While
+                                         End Using
+                                     End Using
+                                 Next
+                                 If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
+                                 TvTabelas.CollapseAll()
+                                 TvTabelas.SelectedNode = TvTabelas.Nodes("Tabelas")
+                                 TvTabelas.Nodes("Tabelas").Expand()
+                                 ResultadoOK = True
                              End Sub)
+
+            ConexaoSQLite.Close()
 
         Catch ex As Exception
 
@@ -371,7 +399,8 @@ Partial Public Class FrmEditorSQL
                                       ' Set on the thread that owns the tab control, once for each
                                       ' non-blank statement.
                                       FuncoesSQL.PRIMEIRA_EXECUCAO = False
-
+                                      Dim Conexao As New SqlClient.SqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+                                      ConsultaOK = ExecutarComandoSQL(Conexao, New SqlClient.SqlDataAdapter(ConsultaSQL2, Conexao), ConsultaSQL2, NomeTabela, TotalConsultas, BindBD, DGV, GridTabela, GridRegistros, GridMensagem, Navegador, Resumo, RetornoSQL, ConsultaSQLErro)
 
                                   End Sub)
 
@@ -447,7 +476,8 @@ Partial Public Class FrmEditorSQL
             End If
 
             ControleTabSQL.Invoke(Sub()
-
+                                      Dim Conexao As New OleDb.OleDbConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+                                      ConsultaOK = ExecutarComandoSQL(Conexao, New OleDb.OleDbDataAdapter(ConsultaSQL2, Conexao), ConsultaSQL2, NomeTabela, TotalConsultas, BindBD, DGV, GridTabela, GridRegistros, GridMensagem, Navegador, Resumo, RetornoSQL, ConsultaSQLErro)
                                   End Sub)
 
             TotalConsultas += 1
@@ -522,7 +552,9 @@ Partial Public Class FrmEditorSQL
             End If
 
             DGV.Invoke(Sub()
-
+                           cmdConsulta = New MySql.Data.MySqlClient.MySqlCommand(ConsultaSQL2, New MySql.Data.MySqlClient.MySqlConnection(FuncoesSQL.CONNECTION_STRING_SQL))
+                           adpDados = New MySql.Data.MySqlClient.MySqlDataAdapter(cmdConsulta)
+                           ConsultaOK = ExecutarComandoSQL(cmdConsulta.Connection, adpDados, ConsultaSQL2, NomeTabela, TotalConsultas, BindBD, DGV, GridTabela, GridRegistros, GridMensagem, Navegador, Resumo, RetornoSQL, ConsultaSQLErro)
                        End Sub)
 
             TotalConsultas += 1
@@ -596,7 +628,10 @@ Partial Public Class FrmEditorSQL
             End If
 
             ControleTabSQL.Invoke(Sub()
-
+                                      CON = New Npgsql.NpgsqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+                                      CMD = New Npgsql.NpgsqlCommand(ConsultaSQL2, CON)
+                                      adp = New Npgsql.NpgsqlDataAdapter(CMD)
+                                      ConsultaOK = ExecutarComandoSQL(CON, adp, ConsultaSQL2, NomeTabela, TotalConsultas, BindBD, DGV, GridTabela, GridRegistros, GridMensagem, Navegador, Resumo, RetornoSQL, ConsultaSQLErro)
                                   End Sub)
 
             TotalConsultas += 1
@@ -667,7 +702,18 @@ Partial Public Class FrmEditorSQL
             End If
 
             ControleTabSQL.Invoke(Sub()
-
+                                      ' SQLite runs each statement through ProcessamentoSQLite.
+                                      Dim Processo As New ProcessamentoSQLite(Nothing) With {
+                                          .TxtResultado = Resumo, .sResumo = RetornoSQL, .SQL = ConsultaSQL2, .Comando = ConsultaSQL2,
+                                          .SplitPainel = DivisorTelasDireito, .Grid = DGV, .Navegador = Navegador, .LblStatus = GridMensagem,
+                                          .LblRegistros = GridRegistros, .Indice = TotalConsultas, .Tempo = TotalConsultas,
+                                          .NomeTabela = NomeTabela, .FonteDados = BindBD, .Formulario = Me}
+                                      Processo.Executar()
+                                      If Processo.Conexao IsNot Nothing Then Processo.Conexao.Close()
+                                      RetornoSQL = Processo.sResumo
+                                      If Not Processo.Sucesso Then ConsultaSQLErro = ConsultaSQL2
+                                      If Processo.lConsulta Then GridTabela.Text = NomeTabela
+                                      ConsultaOK = Processo.lConsulta AndAlso ConsultaSQLErro = ""
                                   End Sub)
 
             TotalConsultas += 1
@@ -696,6 +742,87 @@ Partial Public Class FrmEditorSQL
 
         Return ResultadoOK
 
+    End Function
+
+    ''' <summary>
+    ''' Runs one statement of a batch for the engines reached through their ADO.NET provider, in the
+    ''' flow ProcessamentoSQLite follows for SQLite: ExecuteNonQuery first, then, for anything that is
+    ''' not CREATE/DROP/ALTER TABLE, DELETE, INSERT or UPDATE, Fill into a table bound to the grid
+    ''' through FonteDados. The summary or error entry is added to sResumo, and a failed statement is
+    ''' kept in ConsultaSQLErro. Returns True when rows went to the grid and no statement has failed.
+    ''' </summary>
+    Private Function ExecutarComandoSQL(Conexao As Common.DbConnection, Adaptador As Common.DbDataAdapter, SQL As String, NomeTabela As String, Indice As Integer, FonteDados As BindingSource, Grid As DataGridView, GridTabela As ToolStripStatusLabel, GridRegistros As ToolStripStatusLabel, GridMensagem As ToolStripStatusLabel, Navegador As BindingNavigator, Resumo As RichTextBox, ByRef sResumo As String, ByRef ConsultaSQLErro As String) As Boolean
+        Dim lConsulta As Boolean = False
+        Dim Mensagem As String = ""
+        Try
+            ' Once Stop is pressed nothing more is sent to the database.
+            If FuncoesSQL.lParaProcessamento Then Return False
+
+            Conexao.Open()
+            Grid.Visible = False
+            Navegador.Visible = False
+            Resumo.Visible = True
+            Navegador.BindingSource = Nothing
+            Grid.DataSource = Nothing
+
+            Dim Resultado As Integer = Adaptador.SelectCommand.ExecuteNonQuery()
+            GridMensagem.Text = "Aguarde, processando #" & (Indice + 1).ToString & "..."
+
+            If SQL.ToUpper.Contains("CREATE TABLE") Then
+                Mensagem = "Tabela criada com sucesso!"
+            ElseIf SQL.ToUpper.Contains("DROP TABLE") Then
+                Mensagem = "Tabela excluída com sucesso!"
+            ElseIf SQL.ToUpper.Contains("ALTER TABLE") Then
+                Mensagem = "Tabela alterada com sucesso!"
+            ElseIf SQL.ToUpper.Contains("DELETE FROM") Then
+                Mensagem = "Registros excluído(s) com sucesso!"
+            ElseIf SQL.ToUpper.Contains("INSERT ") Then
+                Mensagem = "Registro(s) inserido(s) com sucesso!"
+            ElseIf SQL.ToUpper.Contains("UPDATE ") Then
+                Mensagem = "Registro(s) atualizado(s) com sucesso!"
+            End If
+
+            If Mensagem <> "" Then
+                sResumo += AtualizaResumoSQL(Resultado, Mensagem, SQL.Replace(vbCrLf, ""), Indice)
+            Else
+                lConsulta = True
+                Grid.Visible = True
+                Navegador.Visible = True
+                Resumo.Visible = False
+
+                Dim DataSetResultado As New DataSet
+                Adaptador.Fill(DataSetResultado, NomeTabela)
+                FonteDados.DataSource = DataSetResultado.Tables(NomeTabela)
+                Navegador.BindingSource = FonteDados
+                Grid.DataSource = FonteDados
+                Grid.Refresh()
+
+                GridTabela.Text = NomeTabela
+                GridMensagem.Image = My.Resources.confirmar24x24
+                GridMensagem.Text = "Consulta executada com sucesso!"
+                ' An empty result clears the counter instead of showing "Registros: 0".
+                GridRegistros.Text = If(Grid.Rows.Count = 0, "", "Registros: " & Grid.Rows.Count.ToString)
+            End If
+
+        Catch ex As Exception
+            ErrorLogs.Logerrors(ex)
+            lConsulta = False
+            Grid.Visible = False
+            Navegador.Visible = False
+            Resumo.Visible = True
+            GridMensagem.Image = My.Resources.error16x16
+            GridMensagem.Text = ex.Message
+            sResumo += AtualizarResumoError(ex.Message, SQL.Replace(vbCrLf, ""), Indice)
+            ConsultaSQLErro = SQL
+        Finally
+            Conexao.Close()
+            ' CREATE, DROP or ALTER TABLE reopens the database so the tables tree is listed again.
+            If SQL.ToUpper.Contains("CREATE TABLE") Or SQL.ToUpper.Contains("DROP TABLE") Or SQL.ToUpper.Contains("ALTER TABLE") Then
+                BtnAbrirConexaoBanco.PerformClick()
+            End If
+        End Try
+
+        Return lConsulta AndAlso ConsultaSQLErro = ""
     End Function
 
     Private Sub BtnQueryProcurar_Click(sender As Object, e As EventArgs) Handles BtnQueryProcurar.Click

@@ -163,7 +163,7 @@ FROM information_schema.columns WHERE table_catalog = @catalogo AND table_name =
 
         End Select
     End Sub
-    Private Sub FrmEditorSQL_KeyDown(sender As Object, e As KeyEventArgs)
+    Private Sub FrmEditorSQL_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         'CTRL + O
         If e.KeyCode = Keys.O AndAlso e.Modifiers = Keys.Control Then
             BtnQueryAbrir.PerformClick()

@@ -36,9 +36,17 @@ Partial Public Class FrmEditorSQL
     ''' These arrays are Nothing until assigned; looping over any of them before then throws, so
     ''' they must be filled before the editor or autocomplete reads them.
     ''' </summary>
-    Dim keywords As String()
-    Dim snippets As String()
-    Dim declarationSnippets As String()
-    Dim camposTabela As String()
+    Dim keywords As String() = {"ADD", "ALL", "ALTER", "AND", "ANY", "AS", "ASC", "AVG", "BETWEEN", "BY", "CASE", "CAST",
+        "COLUMN", "CONSTRAINT", "COUNT", "CREATE", "DATABASE", "DEFAULT", "DELETE", "DESC", "DISTINCT", "DROP", "ELSE", "END",
+        "EXISTS", "FOREIGN", "FROM", "FULL", "GROUP", "HAVING", "IN", "INDEX", "INNER", "INSERT", "INTO", "IS", "JOIN", "KEY",
+        "LEFT", "LIKE", "LIMIT", "MAX", "MIN", "NOT", "NULL", "ON", "OR", "ORDER", "OUTER", "PRIMARY", "REFERENCES", "RIGHT",
+        "SELECT", "SET", "SUM", "TABLE", "THEN", "TOP", "UNION", "UNIQUE", "UPDATE", "VALUES", "VIEW", "WHEN", "WHERE"}
+    Dim snippets As String() = {"SELECT * FROM ^", "SELECT ^ FROM  WHERE ", "INSERT INTO ^ () VALUES ()", "UPDATE ^ SET  WHERE ",
+        "DELETE FROM ^ WHERE ", "CREATE TABLE ^ ()", "DROP TABLE ^", "ALTER TABLE ^ ADD ", "INNER JOIN ^ ON ",
+        "LEFT JOIN ^ ON ", "GROUP BY ^", "ORDER BY ^", "CASE WHEN ^ THEN  ELSE  END"}
+    ' Table names of the open connection, filled by the table listing.
+    Dim declarationSnippets As String() = {}
+    ' Columns of the last table opened in the tree, filled by PopularCamposNode*.
+    Dim camposTabela As String() = {}
 
 End Class

@@ -6,8 +6,8 @@ Imports System.Drawing
 ''' <summary>
 ''' Base of the typed text boxes (TextBoxSenha, TextBoxEmailUrl, TextBoxTelefone, TextBoxCpfCnpj):
 ''' changes colour on focus and, while empty, paints a placeholder like TextBoxDescricao. The
-''' typed text is drawn in ForeColorRotulo; a value the derived box finds invalid turns red when
-''' the box loses the focus.
+''' typed text is drawn in ForeColorRotulo; with ExibirImagem, a value the derived box finds
+''' invalid is marked in red when the box loses the focus.
 ''' </summary>
 Public Class TextBoxCampo
     Inherits TextBox
@@ -81,7 +81,7 @@ Public Class TextBoxCampo
     End Property
 
     <Category("Descrição do Texto"),
-    Description("Marca o campo inválido com a cor de erro ao perder o foco")>
+    Description("Marca o valor inválido em vermelho ao perder o foco")>
     Public Property ExibirImagem() As Boolean
         Get
             Return _exibirImagem
@@ -115,7 +115,7 @@ Public Class TextBoxCampo
         FormatarTexto()
         MyBase.OnLostFocus(e)
         MyBase.BackColor = _lostFocusColor
-        MyBase.ForeColor = IIf(TextoValido(), _foreColorRotulo, Color.Red)
+        MyBase.ForeColor = IIf(_exibirImagem AndAlso Not TextoValido(), Color.Red, _foreColorRotulo)
     End Sub
 
     ' Verifica comprimento da cadeia de texto para ver se deve-se exibir o texto placeholder

@@ -30,10 +30,6 @@ namespace FastColoredTextBoxNS
 
     public class AutocompleteItem
     {
-        public AutocompleteItem()
-        {
-        }
-
         public AutocompleteItem(string text)
         {
             Text = text;
@@ -123,7 +119,7 @@ namespace FastColoredTextBoxNS
             SelectedIndex = 0;
         }
 
-        internal void Move(int step)
+        internal void MoveSelection(int step)
         {
             if (Items.Count == 0) return;
             SelectedIndex = Math.Min(Math.Max(SelectedIndex + step, 0), Items.Count - 1);
@@ -197,10 +193,10 @@ namespace FastColoredTextBoxNS
             if (!popup.Visible) return false;
             switch (keyData)
             {
-                case Keys.Up: Items.Move(-1); return true;
-                case Keys.Down: Items.Move(1); return true;
-                case Keys.PageUp: Items.Move(-10); return true;
-                case Keys.PageDown: Items.Move(10); return true;
+                case Keys.Up: Items.MoveSelection(-1); return true;
+                case Keys.Down: Items.MoveSelection(1); return true;
+                case Keys.PageUp: Items.MoveSelection(-10); return true;
+                case Keys.PageDown: Items.MoveSelection(10); return true;
                 case Keys.Return:
                 case Keys.Tab:
                     Choose();

@@ -362,7 +362,21 @@ namespace FastColoredTextBoxNS
 
         internal Place SelectionStartPlace => InnerToPlace(editor.SelectionStart);
 
-        internal Place SelectionEndPlace => InnerToPlace(editor.SelectionStart + editor.SelectionLength);
+        // The end is counted from the selected text: Mono's RichTextBox reports SelectionLength wrongly
+        // across line breaks.
+        internal Place SelectionEndPlace
+        {
+            get
+            {
+                Place start = SelectionStartPlace;
+                string selected = editor.SelectedText;
+                if (selected.Length == 0) return start;
+                string[] parts = selected.Replace("\r\n", "\n").Split('\n', '\r');
+                int last = Math.Min(start.iLine + parts.Length - 1, lines.Count - 1);
+                int column = parts.Length == 1 ? start.iChar + parts[0].Length : parts[parts.Length - 1].Length;
+                return new Place(Math.Min(column, lines[last].text.Length), last);
+            }
+        }
 
         internal string LineText(int iLine) => lines[iLine].text;
 
@@ -598,7 +612,7 @@ namespace FastColoredTextBoxNS
                 last = Math.Min(lines.Count - 1, editor.GetLineFromCharIndex(editor.GetCharIndexFromPosition(new Point(1, editor.ClientSize.Height - 1))) + 1);
             }
 
-            int selectionStart = editor.SelectionStart, selectionLength = editor.SelectionLength;
+            Place selectionStart = SelectionStartPlace, selectionEnd = SelectionEndPlace;
             bool changed = false;
             updating++;
             try
@@ -620,7 +634,7 @@ namespace FastColoredTextBoxNS
                     line.painted = (StyleIndex[])line.styles.Clone();
                     changed = true;
                 }
-                if (changed) editor.Select(selectionStart, selectionLength);
+                if (changed) SelectPlaces(selectionStart, selectionEnd);
             }
             finally
             {
@@ -733,7 +747,11 @@ namespace FastColoredTextBoxNS
         protected override void OnEnabledChanged(EventArgs e)
         {
             base.OnEnabledChanged(e);
-            editor.BackColor = Enabled ? BackColor : DisabledColor;
+            // The disabled colour is laid over the background: the text box takes no translucent colours.
+            Color back = BackColor, over = DisabledColor;
+            int a = over.A;
+            editor.BackColor = Enabled ? back : Color.FromArgb(
+                (over.R * a + back.R * (255 - a)) / 255, (over.G * a + back.G * (255 - a)) / 255, (over.B * a + back.B * (255 - a)) / 255);
         }
 
         protected override void OnContextMenuStripChanged(EventArgs e)
@@ -807,7 +825,7 @@ namespace FastColoredTextBoxNS
             for (int i = 0; i + 1 < AutoCompleteBracketsList.Length; i += 2)
             {
                 char open = AutoCompleteBracketsList[i], close = AutoCompleteBracketsList[i + 1];
-                if (c == close && next == close && editor.SelectionLength == 0)
+                if (c == close && next == close && editor.SelectedText.Length == 0)
                 {
                     Place p = new Place(caret.iChar + 1, caret.iLine);
                     SelectPlaces(p, p);

@@ -71,8 +71,6 @@ namespace FastColoredTextBoxNS
 
         internal bool IsChanged { get; set; }
 
-        public int Count => text.Length;
-
         public Char this[int index] => new Char(text[index]) { style = styles != null && index < styles.Length ? styles[index] : StyleIndex.None };
     }
 

@@ -1,5 +1,5 @@
 // Stand-in for the Google Drive server: keeps the account's files in a local folder (content under
-// content/<id>, metadata in files.json, the account in account.json) and answers the file and
+// file/d/<id>/view, metadata in files.json, the account in account.json) and answers the file and
 // about requests of DriveService: Drive's search query language (q), orderBy, paging, partial
 // responses (fields), trash, copy, parents and quota.
 // The folder is the appSettings key "GoogleDriveStandInFolder", else the environment variable
@@ -34,7 +34,11 @@ namespace Google.Apis.Drive.v3
         internal string Root { get; }
         string MetadataPath => Path.Combine(Root, "files.json");
         string AccountPath => Path.Combine(Root, "account.json");
-        string ContentPath(string id) => Path.Combine(Root, "content", id);
+        /// <summary>
+        /// A file's content lives at file/d/&lt;id&gt;/view, so its local web view link has the shape of
+        /// Drive's (".../file/d/&lt;id&gt;/view") and opens the content.
+        /// </summary>
+        string ContentPath(string id) => Path.Combine(Root, "file", "d", id, "view");
 
         internal static string DefaultRoot()
         {
@@ -96,7 +100,7 @@ namespace Google.Apis.Drive.v3
 
         State Load()
         {
-            Directory.CreateDirectory(Path.Combine(Root, "content"));
+            Directory.CreateDirectory(Root);
             Account account;
             if (System.IO.File.Exists(AccountPath))
                 account = JsonConvert.DeserializeObject<Account>(System.IO.File.ReadAllText(AccountPath));
@@ -451,8 +455,8 @@ namespace Google.Apis.Drive.v3
             }
             state.Files.Remove(record);
             state.ById.Remove(record.Id);
-            if (System.IO.File.Exists(ContentPath(record.Id)))
-                System.IO.File.Delete(ContentPath(record.Id));
+            if (Directory.Exists(Path.GetDirectoryName(ContentPath(record.Id))))
+                Directory.Delete(Path.GetDirectoryName(ContentPath(record.Id)), true);
         }
 
         internal long Download(string id, Stream destination) =>
@@ -471,6 +475,7 @@ namespace Google.Apis.Drive.v3
         void WriteContent(Record record, Stream content)
         {
             string path = ContentPath(record.Id);
+            Directory.CreateDirectory(Path.GetDirectoryName(path));
             using (var md5 = MD5.Create())
             using (var to = System.IO.File.Create(path))
             using (var hashing = new CryptoStream(to, md5, CryptoStreamMode.Write))

@@ -9,7 +9,7 @@ namespace ID3TagLibrary
         public MP3File(string fileName)
         {
             FileName = fileName;
-            using (var file = TagLib.File.Create(fileName))
+            using (var file = TagLib.File.Create(fileName, TagLib.ReadStyle.None))
             {
                 var tag = file.Tag;
                 Title = tag.Title ?? "";

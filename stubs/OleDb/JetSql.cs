@@ -1,7 +1,7 @@
 // Part of the System.Data.OleDb stand-in: rewrites the Jet SQL that the program sends into SQLite's
 // dialect where the two differ: "..." and #date# literals, ? parameters (bound by position), TOP n,
 // & for joining text, Now()/Date()/Time(), UCase/LCase/Len/Mid/Nz, DISTINCTROW, DELETE * FROM,
-// @@IDENTITY, and in CREATE TABLE / ALTER TABLE ADD: AUTOINCREMENT/COUNTER columns, MEMO, function
+// @@IDENTITY, True/False (-1/0), and in CREATE TABLE / ALTER TABLE ADD: AUTOINCREMENT/COUNTER columns, MEMO, function
 // defaults, text columns compared without regard to case (as Jet does), NOT NULL without default.
 using System.Collections.Generic;
 using System.Globalization;
@@ -81,6 +81,8 @@ namespace System.Data.OleDb
                             }
                         }
                     }
+                    else if ((upper == "TRUE" || upper == "FALSE") && !call)
+                        token.Text = upper == "TRUE" ? "-1" : "0";
                     else if (upper == "DELETE" && next >= 0 && tokens[next].Text == "*")
                         tokens[next].Text = "";
                     else if (call && (upper == "NOW" || upper == "DATE" || upper == "TIME"))

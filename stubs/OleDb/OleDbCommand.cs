@@ -6,7 +6,7 @@ using Microsoft.Data.Sqlite;
 
 namespace System.Data.OleDb
 {
-    public sealed class OleDbCommand : DbCommand, ICloneable
+    public sealed class OleDbCommand : DbCommand
     {
         private string commandText = "";
         private OleDbConnection connection;
@@ -101,14 +101,6 @@ namespace System.Data.OleDb
         protected override DbParameter CreateDbParameter()
         {
             return CreateParameter();
-        }
-
-        public object Clone()
-        {
-            var clone = new OleDbCommand(commandText, connection, transaction) { CommandType = CommandType, CommandTimeout = CommandTimeout, UpdatedRowSource = UpdatedRowSource };
-            foreach (OleDbParameter parameter in parameters)
-                clone.Parameters.Add((OleDbParameter)((ICloneable)parameter).Clone());
-            return clone;
         }
 
         /// <summary>An SQLite command for the translated text, with the parameters bound.</summary>

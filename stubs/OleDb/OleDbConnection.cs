@@ -9,7 +9,7 @@ using Microsoft.Data.Sqlite;
 
 namespace System.Data.OleDb
 {
-    public sealed class OleDbConnection : DbConnection, ICloneable
+    public sealed class OleDbConnection : DbConnection
     {
         private string connectionString = "";
         private SqliteConnection inner;
@@ -162,11 +162,6 @@ namespace System.Data.OleDb
         protected override DbCommand CreateDbCommand()
         {
             return CreateCommand();
-        }
-
-        public object Clone()
-        {
-            return new OleDbConnection(connectionString);
         }
 
         protected override void Dispose(bool disposing)

@@ -17,7 +17,7 @@ namespace System.Data.OleDb
         LongVarChar = 201, VarWChar = 202, LongVarWChar = 203, VarBinary = 204, LongVarBinary = 205
     }
 
-    public sealed class OleDbParameter : DbParameter, ICloneable
+    public sealed class OleDbParameter : DbParameter
     {
         private string parameterName = "";
         private string sourceColumn = "";
@@ -69,15 +69,6 @@ namespace System.Data.OleDb
         public override string ToString()
         {
             return parameterName;
-        }
-
-        object ICloneable.Clone()
-        {
-            return new OleDbParameter(parameterName, Value)
-            {
-                DbType = DbType, Direction = Direction, IsNullable = IsNullable, Size = Size, SourceColumn = SourceColumn,
-                SourceColumnNullMapping = SourceColumnNullMapping, SourceVersion = SourceVersion
-            };
         }
     }
 

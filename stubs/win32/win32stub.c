@@ -55,11 +55,26 @@ static void ini_free(ini_t *ini)
     free(ini->lines);
 }
 
+/* The program builds its paths as Windows does (StartupPath & "\file.ini"): here a backslash
+   separates folders too. */
+static FILE *open_path(const char *path, const char *mode)
+{
+    if (!path)
+        return NULL;
+    char *name = strdup(path);
+    for (char *p = name; *p; p++)
+        if (*p == '\\')
+            *p = '/';
+    FILE *f = fopen(name, mode);
+    free(name);
+    return f;
+}
+
 /* Reads the file into lines without their line ends; a missing file gives no lines. */
 static int ini_load(const char *path, ini_t *ini)
 {
     memset(ini, 0, sizeof(*ini));
-    FILE *f = fopen(path, "rb");
+    FILE *f = open_path(path, "rb");
     if (!f)
         return 0;
     char *line = NULL;
@@ -82,7 +97,7 @@ static int ini_load(const char *path, ini_t *ini)
 
 static int ini_save(const char *path, ini_t *ini)
 {
-    FILE *f = fopen(path, "wb");
+    FILE *f = open_path(path, "wb");
     if (!f)
         return 0;
     for (int i = 0; i < ini->count; i++)

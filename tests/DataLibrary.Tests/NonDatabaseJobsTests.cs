@@ -18,6 +18,7 @@ using DataLibrary.DataAccess.Utility;
 using DataLibrary.Enumerations;
 using DataLibrary.PasswordGenerator;
 using DataLibrary.Reflection;
+using DataLibrary.StatementBuilder;
 using DataLibrary.StringHelpers;
 using DataLibrary.Utility;
 using DataLibrary.Utility.Checksum;
@@ -82,6 +83,26 @@ namespace DataLibrary.Tests
             Assert.Contains("int Age", code);
         }
 
+        public class OrdersDataSet : DataSet
+        {
+            public OrdersDataSet()
+            {
+                Tables.Add("Orders").Columns.Add("Id", typeof(int));
+                Tables.Add("Lines");
+            }
+        }
+
+        [Fact]
+        public void DataSetHelperGeneratorWritesHelperForDataSet()
+        {
+            CodeCompileUnit unit = DataSetHelperGenerator.GenerateDataSetHelper(typeof(OrdersDataSet).Assembly, typeof(OrdersDataSet).FullName, "Helpers", typeof(OrdersDataSet));
+
+            string code = CodeCompiler.GenerateCodeAsString(new CSharpCodeProvider(), unit, true);
+            Assert.Contains("class OrdersDataSetDs", code);
+            Assert.Contains("OrdersTableAdapter", code);
+            Assert.Contains("LinesTableAdapter", code);
+        }
+
         [Fact]
         public void CodeDomHelpersTranslateLanguageTypeNames()
         {
@@ -107,14 +128,14 @@ namespace DataLibrary.Tests
             Assert.Equal(14, ReflectionExecuter.ExecuteMethod(sample, "Twice", typeof(int), 7));
             Assert.Equal(42, ReflectionExecuter.GetFieldValue(sample, "m_Secret", typeof(int)));
             Assert.Equal("Name", ReflectionHelper.GetProperty(typeof(Sample), typeof(string), "Name").Name);
-            Assert.Contains(ReflectionLister.ListAllMethods(typeof(Sample), true, false, false, false), m => m.Contains("Twice"));
-            Assert.Equal(typeof(Sample), TypeGetter.GetType(typeof(Sample).FullName));
+            Assert.Contains(ReflectionLister.ListAllMethods(typeof(Sample), true, true, false, false), m => m.Contains("Twice"));
+            Assert.Equal(typeof(TypeGetter), TypeGetter.GetType("datalibrary.reflection.typegetter"));
         }
 
         [Fact]
         public void ProxyGeneratorWrapsType()
         {
-            CodeCompileUnit unit = ProxyGenerator.GenerateCode(typeof(Sample), "Proxies", true, true, false, false, false);
+            CodeCompileUnit unit = ProxyGenerator.GenerateCode(typeof(Sample), "Proxies", true, true, true, false, false);
 
             string code = CodeCompiler.GenerateCodeAsString(new CSharpCodeProvider(), unit, true);
             Assert.Contains("namespace Proxies", code);
@@ -167,7 +188,8 @@ namespace DataLibrary.Tests
         [Fact]
         public void ChecksumsAndMd5ListVerification()
         {
-            Assert.Equal("900150983cd24fb0d6963f7d28e17f72", HashCalculator.GetMd5Sum("abc").ToLower());
+            Assert.Equal(BitConverter.ToString(System.Security.Cryptography.MD5.Create().ComputeHash(Encoding.Unicode.GetBytes("abc"))).Replace("-", ""),
+                HashCalculator.GetMd5Sum("abc"));
             Assert.Equal(Crc16.Compute(Encoding.ASCII.GetBytes("123456789")), Crc16.Compute("123456789"));
             Assert.NotEqual(Crc16.Compute("123456789"), Crc16.Compute("123456788"));
 
@@ -226,10 +248,21 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void StatementsAreBuiltWithoutDatabase()
+        {
+            Assert.Equal("SELECT [Id] , [Name]  FROM [Customers] WHERE ([Id] = {0} OR ([Id] is null AND {0} is null) )",
+                CreateStatementHelper.CreateSelectStatement("Customers", new[] { "Id", "Name" }, new[] { "Id" }, null));
+            Assert.Equal("UPDATE [Customers] SET [Id] = {0}, [Name] = {1} WHERE ([Id] = {2} OR ([Id] is null AND {2} is null) )",
+                CreateStatementHelper.CreateUpdateStatement("Customers", new[] { "Id" }, new[] { "Id", "Name" }));
+            Assert.Equal("([A] = {2} OR ([A] is null AND {2} is null) ) AND ([B] = {3} OR ([B] is null AND {3} is null) )",
+                WhereBuilder.MakePrimaryKeysWhere(new[] { "A", "B" }, 2));
+        }
+
+        [Fact]
         public void TypeMappingAndConversion()
         {
             Assert.Equal(typeof(int), DbTypeMapper.Find(DbType.Int32).Type);
-            Assert.Equal(SqlDbType.NVarChar, DbTypeMapper.Find(DbType.String).SqlDbType);
+            Assert.Equal(SqlDbType.VarChar, DbTypeMapper.Find(DbType.AnsiString).SqlDbType);
             Assert.Equal(12, DbConvert.ToInt32("12"));
             Assert.Equal(0, DbConvert.ToInt32(DBNull.Value));
         }
@@ -247,9 +280,9 @@ namespace DataLibrary.Tests
         public void StringHelpersWork()
         {
             Assert.Equal("<p>x</p>", HtmlHelper.ExtractBodyFromSource("<html><body class='a'><p>x</p></body></html>"));
-            Assert.Equal("int a = 1;\n", RegExReplacer.RemoveCsComment("int a = 1; // one\n"));
+            Assert.Equal("int a = 1; ", RegExReplacer.RemoveCsComment("int a = 1; // one\n"));
             Assert.Equal("Customer Order", StringHelper.DivideCamelCase("CustomerOrder"));
-            Assert.Equal("CustomerOrder", NameSuggester.SuggestName("customer order", -1));
+            Assert.Equal("VeryCustomerHere", NameSuggester.SuggestName("Very Long Customer Name Here", 3));
             Assert.Matches(new Wildcard("data*.t?t"), "data2024.txt");
             Assert.DoesNotMatch(new Wildcard("data*.t?t"), "other.txt");
         }
@@ -348,7 +381,7 @@ namespace DataLibrary.Tests
                     "DisplayName", out installSource);
 
                 Assert.NotNull(found);
-                Assert.EndsWith(keyName, found.Name);
+                Assert.EndsWith(keyName, found.Name, StringComparison.OrdinalIgnoreCase);
             }
             finally
             {

@@ -50,9 +50,9 @@ namespace DataLibrary.CodeCompilation.Compilation
                 {
                     // The typed dataset generator is loaded by name and invoked through
                     // reflection; a null result aborts with an exception.
-                    Type generatorType = Type.GetType("System.Data.Design.TypedDataSetGenerator");
+                    Type generatorType = Type.GetType("System.Data.Design.TypedDataSetGenerator, System.Design, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a");
                     if (generatorType == null) throw ExceptionThrower.CreateException("Unable to load System.Data.Design.TypedDataSetGenerator!");
-                    ReflectionExecuter.ExecuteMethod(generatorType, "Generate", typeof(void),
+                    ReflectionExecuter.ExecuteMethod(generatorType, "Generate", typeof(string),
                            new object[]{File.OpenText(stringFromVirtualPath).ReadToEnd(),
                                   CompileUnit,
                                   GeneratedNamespace, codeDomProvider}

@@ -15,7 +15,7 @@ namespace DataLibrary.DataAccess.Providers
 	/// <summary>
 	/// Firebird custom value
 	/// </summary>
-	internal sealed class FirebirdCustomValue : DatabaseCustomValue
+	public sealed class FirebirdCustomValue : DatabaseCustomValue
 	{
 		#region Constructor
 		/// <summary>

@@ -15,7 +15,7 @@ namespace DataLibrary.DataAccess.Providers
 	/// <summary>
 	/// MySql custom value
 	/// </summary>
-	internal sealed class MySqlCustomValue : DatabaseCustomValue
+	public sealed class MySqlCustomValue : DatabaseCustomValue
 	{
 		#region Constructor
 		/// <summary>
