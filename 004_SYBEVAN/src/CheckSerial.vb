@@ -11,7 +11,7 @@ Imports Microsoft.Win32
 Public Class CheckSerial
 
     Dim rnd As New Random
-    Dim Proxy As RegistryKey = Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+    Dim Proxy As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings")
     Dim AutoConfigURL As String = ""
 
     Function CriarSerial(valor As String) As String

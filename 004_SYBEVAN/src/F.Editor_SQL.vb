@@ -211,11 +211,11 @@ Partial Public Class FrmEditorSQL
                 Dim _tabFechada As String
                 Dim TxtQuery As FastColoredTextBoxNS.FastColoredTextBox
 
-                _tabFechada = CStr(BtnFecharAbaAtiva.Tag)
                 BtnFecharAbaAtiva.ToolTipText = "Excluir " + ControleTabSQL.TabPages(ControleTabSQL.SelectedIndex).Text
                 ' The close button's Tag carries the selected tab's suffix. Every handler in this
                 ' form appends it to control names to reach that tab's editor, grid and navigator.
                 BtnFecharAbaAtiva.Tag = ControleTabSQL.TabPages(ControleTabSQL.SelectedIndex).Tag
+                _tabFechada = CStr(BtnFecharAbaAtiva.Tag)
 
                 TxtQuery = RecursiveFindControl(ControleTabSQL, "TxtQuery" + _tabFechada)
 

@@ -9,9 +9,10 @@ Public Class FrmEditorIdiomaXml
     Dim storedx As Integer
     Dim storedy As Integer
     ''' <summary>
-    ''' Trailing backslash so file names can be appended directly.
+    ''' Trailing separator so file names can be appended directly (Path.Combine, so that the flag
+    ''' images also load where "\" is no separator, as under Mono).
     ''' </summary>
-    Dim PastaLocalIdiomas = Application.StartupPath & "\idiomas\"
+    Dim PastaLocalIdiomas = Path.Combine(Application.StartupPath, "idiomas") & Path.DirectorySeparatorChar
     Dim m As String = "1"
 
     ''' <summary>
@@ -201,6 +202,7 @@ Public Class FrmEditorIdiomaXml
                 Me.ListView1.Enabled = False
                 Me.DataGridView1.Enabled = False
                 BarraProgresso1.Value = 0
+                BarraProgresso1.Maximum = DataGridView1.Rows.Count
                 Me.BarraProgresso1.Visible = True
                 Me.lblSalvando.Visible = True
                 Dim Config As New XmlWriterSettings()
@@ -313,6 +315,7 @@ Public Class FrmEditorIdiomaXml
             Me.DataGridView1.Enabled = False
             If Exportar.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 BarraProgresso1.Value = 0
+                BarraProgresso1.Maximum = DataGridView1.Rows.Count
                 Me.BarraProgresso1.Visible = True
                 Me.lblSalvando.Visible = True
                 Dim FrmNovo As New FrmEditorIdiomaXmlNovo

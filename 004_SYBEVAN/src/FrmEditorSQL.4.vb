@@ -56,6 +56,9 @@ Partial Public Class FrmEditorSQL
         Dim BarraStatus As StatusStrip = FuncoesSQL.RecursiveFindControl(ControleTabSQL, statusAba)
         Dim DataInicio As DateTime
         Dim sqlQuery As String
+        ' The controls of the tab are read and set on the form's thread (on Mono a control changed
+        ' from another thread can corrupt the drawing state).
+        SplitTabela.Invoke(New Action(Sub()
         ' Both sides are lowered before comparing, so a mixed-case name such as "LbLGridRegistros"
         ' still matches.
         For Each item As Object In BarraStatus.Items
@@ -115,6 +118,7 @@ Partial Public Class FrmEditorSQL
         Else
             TxtResumo.Visible = False
         End If
+                                      End Sub))
         ' For "" and "ORACLE" nothing runs and continuarProcessamento stays False.
         Select Case FuncoesSQL.TIPO_BANCO_SELECIONADO
             Case ""
@@ -158,11 +162,11 @@ Partial Public Class FrmEditorSQL
                                           ' A copy goes to the field list, so clearing lstStr for a search keeps the fields.
                                           TxtCamposConsulta.ComboBox.DataSource = lstStr.ToArray()
                                           GridTempo.Text = DateTime.Now.Subtract(DataInicio).ToString("hh\:mm\:ss\.fff")
+                                          BtnParar.Enabled = False
                                       End Sub))
         TxtResumo.Invoke(New Action(Sub()
                                         TxtResumo.ScrollBars = RichTextBoxScrollBars.ForcedVertical
                                         TxtResumo.Refresh()
-                                        BtnParar.Enabled = False
                                     End Sub))
     End Sub
     ''' <summary>
@@ -428,9 +432,12 @@ Partial Public Class FrmEditorSQL
                                                       "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message,
                             "erro64x64")
         Finally
-            ' Runs on success and on failure, ending the "Carregando..." set by AbrirConexao.
+            ' Runs on success and on failure, ending the "Carregando..." set by AbrirConexao. The
+            ' label belongs to the form's thread, so the change goes through Invoke.
+            If StatusStrip1.IsHandleCreated Then StatusStrip1.Invoke(New Action(Sub()
             LblNoClicado.Image = My.Resources.novatabela16x16
             LblNoClicado.Text = ""
+                                                                                End Sub))
         End Try
 
         Return MostrarResultado
@@ -470,8 +477,10 @@ Partial Public Class FrmEditorSQL
                                                       "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message,
                             "erro64x64")
         Finally
+            If StatusStrip1.IsHandleCreated Then StatusStrip1.Invoke(New Action(Sub()
             LblNoClicado.Image = My.Resources.novatabela16x16
             LblNoClicado.Text = ""
+                                                                                End Sub))
         End Try
 
         Return MostrarResultado
@@ -543,8 +552,10 @@ Partial Public Class FrmEditorSQL
                                                       "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message,
                             "erro64x64")
         Finally
+            If StatusStrip1.IsHandleCreated Then StatusStrip1.Invoke(New Action(Sub()
             LblNoClicado.Image = My.Resources.novatabela16x16
             LblNoClicado.Text = ""
+                                                                                End Sub))
         End Try
 
         Return MostrarResultado

@@ -56,9 +56,12 @@ Partial Public Class FrmEditorSQL
 
         Finally
 
-            ' Runs whether loading succeeded or failed, so the status label is cleared either way.
+            ' Runs whether loading succeeded or failed, so the status label is cleared either way,
+            ' on the form's thread.
+            If StatusStrip1.IsHandleCreated Then StatusStrip1.Invoke(Sub()
             LblNoClicado.Image = My.Resources.novatabela16x16
             LblNoClicado.Text = ""
+                                                                     End Sub)
         End Try
 
         Return ResultadoOK
@@ -379,7 +382,7 @@ Partial Public Class FrmEditorSQL
         ' 2;" the pieces are "SELECT 1", " ", "SELECT 2" and "", and only the two non-blank ones
         ' are counted.
         ListaParametrosSQL = ConsultaSQL.Split(";")
-        Resumo.Text = ""
+        ControleTabSQL.Invoke(New Action(Sub() Resumo.Text = ""))
         TotalConsultas = 0
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
@@ -414,6 +417,9 @@ Partial Public Class FrmEditorSQL
 
         Next
 
+        ' The summary and status belong to the form's thread (the tab control has a window; a hidden
+        ' summary box may not).
+        ControleTabSQL.Invoke(New Action(Sub()
         Resumo.Text = RetornoSQL
 
         ' Coloring runs after the text is set because assigning Text to a RichTextBox discards its
@@ -435,6 +441,7 @@ Partial Public Class FrmEditorSQL
             ResultadoOK = True
 
         End If
+                                 End Sub))
 
         Return ResultadoOK
 
@@ -462,7 +469,7 @@ Partial Public Class FrmEditorSQL
         ' skipped.
         ListaParametrosSQL = ConsultaSQL.Split(";")
 
-        Resumo.Text = ""
+        ControleTabSQL.Invoke(New Action(Sub() Resumo.Text = ""))
         TotalConsultas = 0
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
@@ -487,6 +494,9 @@ Partial Public Class FrmEditorSQL
         Next
 
         ' The summary box is hidden when ConsultaOK is True and shown otherwise.
+        ' The summary and status belong to the form's thread (the tab control has a window; a hidden
+        ' summary box may not).
+        ControleTabSQL.Invoke(New Action(Sub()
         Resumo.Visible = Not ConsultaOK
         Resumo.Text = RetornoSQL
 
@@ -506,6 +516,7 @@ Partial Public Class FrmEditorSQL
             ResultadoOK = True
 
         End If
+                                 End Sub))
 
         Return ResultadoOK
 
@@ -538,7 +549,7 @@ Partial Public Class FrmEditorSQL
         ' skipped.
         ListaParametrosSQL = ConsultaSQL.Split(";")
 
-        Resumo.Text = ""
+        ControleTabSQL.Invoke(New Action(Sub() Resumo.Text = ""))
         TotalConsultas = 0
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
@@ -551,7 +562,7 @@ Partial Public Class FrmEditorSQL
 
             End If
 
-            DGV.Invoke(Sub()
+            ControleTabSQL.Invoke(Sub()
                            cmdConsulta = New MySql.Data.MySqlClient.MySqlCommand(ConsultaSQL2, New MySql.Data.MySqlClient.MySqlConnection(FuncoesSQL.CONNECTION_STRING_SQL))
                            adpDados = New MySql.Data.MySqlClient.MySqlDataAdapter(cmdConsulta)
                            ConsultaOK = ExecutarComandoSQL(cmdConsulta.Connection, adpDados, ConsultaSQL2, NomeTabela, TotalConsultas, BindBD, DGV, GridTabela, GridRegistros, GridMensagem, Navegador, Resumo, RetornoSQL, ConsultaSQLErro)
@@ -562,6 +573,9 @@ Partial Public Class FrmEditorSQL
 
         Next
 
+        ' The summary and status belong to the form's thread (the tab control has a window; a hidden
+        ' summary box may not).
+        ControleTabSQL.Invoke(New Action(Sub()
         Resumo.Visible = Not ConsultaOK
         Resumo.Text = RetornoSQL
 
@@ -580,6 +594,7 @@ Partial Public Class FrmEditorSQL
             ResultadoOK = True
 
         End If
+                                 End Sub))
 
         Return ResultadoOK
 
@@ -614,7 +629,7 @@ Partial Public Class FrmEditorSQL
         ' skipped.
         ListaParametrosSQL = ConsultaSQL.Split(";")
 
-        Resumo.Text = ""
+        ControleTabSQL.Invoke(New Action(Sub() Resumo.Text = ""))
         TotalConsultas = 0
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
@@ -639,6 +654,9 @@ Partial Public Class FrmEditorSQL
 
         Next
 
+        ' The summary and status belong to the form's thread (the tab control has a window; a hidden
+        ' summary box may not).
+        ControleTabSQL.Invoke(New Action(Sub()
         Resumo.Visible = Not ConsultaOK
         Resumo.Text = RetornoSQL
 
@@ -657,6 +675,7 @@ Partial Public Class FrmEditorSQL
             ResultadoOK = True
 
         End If
+                                 End Sub))
 
         Return ResultadoOK
 
@@ -688,7 +707,7 @@ Partial Public Class FrmEditorSQL
         ' skipped.
         ListaParametrosSQL = ConsultaSQL.Split(";")
 
-        Resumo.Text = ""
+        ControleTabSQL.Invoke(New Action(Sub() Resumo.Text = ""))
         TotalConsultas = 0
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
@@ -721,6 +740,9 @@ Partial Public Class FrmEditorSQL
 
         Next
 
+        ' The summary and status belong to the form's thread (the tab control has a window; a hidden
+        ' summary box may not).
+        ControleTabSQL.Invoke(New Action(Sub()
         Resumo.Visible = Not ConsultaOK
         Resumo.Text = RetornoSQL
 
@@ -739,6 +761,7 @@ Partial Public Class FrmEditorSQL
             ResultadoOK = True
 
         End If
+                                 End Sub))
 
         Return ResultadoOK
 

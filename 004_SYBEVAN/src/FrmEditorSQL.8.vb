@@ -314,9 +314,10 @@ FROM information_schema.columns WHERE table_catalog = @catalogo AND table_name =
                     Exit Sub
                 End If
 
-                ' Database= is empty so the listing connects to the server without a specific
-                ' database. PortaSelecionada supplies the port.
-                FuncoesSQL.CONNECTION_STRING_SQLSERVER = "Server=" & ServidorSelecionado.Trim() & ";" & "Port=" & PortaSelecionada & ";" & "Database=;" & "User Id=" & bancodedados.Encriptacao.DecryptData(FuncoesSQL.UsuarioSelecionado.Trim()) & ";" & "Password=" & bancodedados.Encriptacao.DecryptData(FuncoesSQL.SenhaSelecionada.Trim()) & ";"
+                ' PostgreSQL always connects to a database (an empty Database= means one named
+                ' after the user), so the listing connects to the server's postgres database.
+                ' PortaSelecionada supplies the port.
+                FuncoesSQL.CONNECTION_STRING_SQLSERVER = "Server=" & ServidorSelecionado.Trim() & ";" & "Port=" & PortaSelecionada & ";" & "Database=postgres;" & "User Id=" & bancodedados.Encriptacao.DecryptData(FuncoesSQL.UsuarioSelecionado.Trim()) & ";" & "Password=" & bancodedados.Encriptacao.DecryptData(FuncoesSQL.SenhaSelecionada.Trim()) & ";"
 
                 Dim listItemBancos = FuncoesSQL.GetDatabaseNamesPostgres(FuncoesSQL.CONNECTION_STRING_SQLSERVER)
 

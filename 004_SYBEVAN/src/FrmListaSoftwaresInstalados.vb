@@ -35,7 +35,7 @@ Public Class FrmListaSoftwaresInstalados
 
     ''' <summary>
     ''' Reads each subkey under the machine-wide Uninstall key. A value the subkey lacks is left as
-    ''' Nothing.
+    ''' Nothing. A registry without that key (Mono's, with nothing installed) gives an empty list.
     ''' </summary>
     Public Function GetInstalledApps() As List(Of AppInfo)
 
@@ -43,7 +43,7 @@ Public Class FrmListaSoftwaresInstalados
 
         Dim appList As New List(Of AppInfo)
 
-        For Each subKeyName As String In Registry.LocalMachine.OpenSubKey(regpath).GetSubKeyNames()
+        For Each subKeyName As String In If(Registry.LocalMachine.OpenSubKey(regpath)?.GetSubKeyNames(), {})
 
             appList.Add(New AppInfo() With {
                         .Name = Registry.LocalMachine.OpenSubKey(regpath & subKeyName & "\").GetValue("DisplayName"),

@@ -18,7 +18,7 @@ Public Class FrmLogin
         End If
     End Sub
     Private Sub FrmLogin_Load(sender As Object, e As EventArgs) Handles Me.Load
-        modINI.WriteIni(ArquivoINI, "Login", "Automatico", False)
+        modINI.WriteIni(ArquivoINI, "Login", "Automatico", ReadIni(ArquivoINI, "Login", "Automatico", False))
         Me.Hide()
         Me.WindowState = FormWindowState.Minimized
 
@@ -34,7 +34,7 @@ Public Class FrmLogin
         Next
         If ArquivoParaAbrir <> "" Then
             If ArquivoParaAbrir = "/admin" Then
-                If ResetSenhaAdmin(ArquivoParaAbrir) Then
+                If ResetSenhaAdmin(Encriptacao.EncryptData("admin")) Then
                     TelaMensagem(Me, "|Load|" & _Sucesso, _Sucesso, False, True, "Ok", My.Resources.confirmar64x64, 314, 133, "finalizar")
                 Else
                     TelaMensagem(Me, "|Load|" & _OcorreuErro, _OcorreuErro, False, True, "Ok", My.Resources.erro64x64, 314, 133, "finalizar")
@@ -61,7 +61,7 @@ Public Class FrmLogin
             AdministradorLogado = True
             IdUsuarioLogado = 1
             FrmTelaInicial.Show()
-            Me.Close()
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         Else
             Me.WindowState = FormWindowState.Normal
             Me.Show()
@@ -80,7 +80,7 @@ Public Class FrmLogin
                 Me.WindowState = FormWindowState.Minimized
                 Me.Hide()
                 FrmTelaInicial.Show()
-                Me.Close()
+                Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
             End If
         End If
     End Sub

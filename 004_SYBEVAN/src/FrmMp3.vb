@@ -442,7 +442,7 @@ Public Class FrmMp3
     End Sub
     ''' <summary>
     ''' After the removal, the current playlist file is deleted if no rows remain, otherwise it is
-    ''' rewritten through SalvarPlaylist.
+    ''' rewritten as a .wpl play list (CriarPlaylist), the format AbrirPlaylist reads back.
     ''' </summary>
     Private Sub ExcluirMusica()
         If MsgBox(TraduzirXML.LerArquivoXML(_IdiomaPadrao, "tocador", "10018"), MsgBoxStyle.Question + vbYesNo, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10007")) = vbYes Then
@@ -455,7 +455,7 @@ Public Class FrmMp3
                         LblNomePlaylist.Text = ""
                         File.Delete(ArquivoPlaylist)
                     Else
-                        SalvarPlaylist(ArquivoPlaylist)
+                        CriarPlaylist.CriarArquivoPlaylist(ArquivoPlaylist, ListView1)
                     End If
                 End If
             Catch ex As Exception

@@ -33,7 +33,7 @@ Public Class FrmSelecionaFlags
 
     Private Sub FrmSelecionaFlags_Load(sender As Object, e As EventArgs) Handles Me.Load
 
-        Dim imageFolder = Application.StartupPath & "\idiomas\"
+        Dim imageFolder = Path.Combine(Application.StartupPath, "idiomas")
 
         Dim files As String() = Directory.GetFiles(imageFolder, "*.png")
 

@@ -214,6 +214,25 @@ Partial Public Class FrmTelaInicial
             PainelConexaoRapida.Width = i
         Next
     End Sub
+    Private Sub FrmTelaInicial_Load(sender As Object, e As EventArgs) Handles Me.Load
+        dispositivos.ValidarLicencaCloud()
+        LblUsuarioConectado.Text = bancodedados.UsuarioLogado
+        AtualizarListagem("")
+        ListarPlugins()
+        ' A .sql file given on the command line (FrmLogin) opens in the SQL editor.
+        If bancodedados.ArquivoAssociado IsNot Nothing Then dispositivos.AbrirConexaoGrupoEditorSQL("editorsql", ControleTab, bancodedados.ArquivoAssociado)
+        Try
+            Idiomas.InsereBandeiras(Idiomas._IdiomaPadrao, ListaBandeiras)
+            PopularIdiomasMenu(Idiomas._IdiomaPadrao, ListaBandeiras)
+            PopularIdiomasMenux(Idiomas._IdiomaPadrao, MenuIdiomas, ListaBandeiras)
+            AjustarIdioma(Idiomas._IdiomaPadrao)
+            lblWindows.Text = Funcoes.DadosWindows()
+            Licensas.GerenciarLicenca()
+            lblProcessador.Text = Funcoes.DadosProcessador()
+        Catch ex As Exception
+            ErrorLogs.Logerrors(ex)
+        End Try
+    End Sub
     Private Sub FrmTelaInicial_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         ' Both flags start off, so if reading the settings fails, closing falls through to the
         ' confirmation dialog.

@@ -1,4 +1,23 @@
 Option Compare Text
+Imports System.Media
+Imports System.Windows
+Imports System.Drawing
+Imports BetterFolderBrowser
+Imports System.Data.SQLite
+Imports MetroFramework.Extensions
+Imports System.Web
+Imports System.Net.Mime.MediaTypeNames
+Imports System.Windows.Forms
+Imports System.Windows.Forms.AxHost
+Imports System.Windows.Forms.VisualStyles.VisualStyleElement
+Imports AxWMPLib
+Imports Google.Apis.Drive.v3.FilesResource
+Imports Google.Apis.Drive.v3
+Imports System.Data.SqlTypes
+Imports System.Security.Permissions
+Imports System.Windows.Forms.ComponentModel.Com2Interop
+Imports System.Security.Cryptography
+Imports System.DirectoryServices
 
 Partial Public Class FrmTelaInicial
     Inherits System.Windows.Forms.Form

@@ -405,6 +405,9 @@ Partial Public Class FrmTelaInicial
             Dim myRs As OleDb.OleDbDataReader = myAccessCommand.ExecuteReader
             Dim myMenuItem As ToolStripMenuItem
             BtnPlugins.DropDownItems.Clear()
+            ' The combo of the main window lists the same programs; entry 0 opens the manager.
+            cmbProgramas.Items.Clear()
+            cmbProgramas.Items.Add(New ComboTagLista(btnViewExterno.Text, "", Nothing))
             Do While myRs.Read()
                 Dim mId As String = myRs.Item("id").ToString
                 Dim mTitulo As String = myRs.Item("titulo").ToString
@@ -418,6 +421,7 @@ Partial Public Class FrmTelaInicial
                       }
                     BtnPlugins.DropDownItems.Add(myMenuItem)
                     AddHandler myMenuItem.Click, AddressOf Me.ExecutaMenuPluginClick
+                    cmbProgramas.Items.Add(New ComboTagLista(mTitulo, mId, Nothing))
                 End If
             Loop
             myRs.Close()

@@ -301,6 +301,14 @@ Partial Class FrmTelaInicial
     Friend WithEvents BotaoMenu1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnNovoGrupo As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnNovoComputador As System.Windows.Forms.ToolStripMenuItem
+#Region "INICIALIZACAO"
+
+    ''' <summary>
+    ''' Being Friend, these fields can be reached from anywhere in the assembly, not just this form,
+    ''' so renaming or removing one can break code in other files. Being WithEvents, any "Handles"
+    ''' clause in this partial class binds through the field. Assigning a new control to a field
+    ''' moves those handlers to it, and assigning Nothing detaches them.
+    ''' </summary>
     Friend WithEvents btnNovoImpressora As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents btnNovoOutros As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
@@ -326,6 +334,9 @@ Partial Class FrmTelaInicial
     Friend WithEvents BtnNovoWebDisk As SYBEVAN.BorderlessFlatButton
     Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ReiniciarToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+#End Region
+
     Friend WithEvents Timer3 As System.Windows.Forms.Timer
     Friend WithEvents DicasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator19 As System.Windows.Forms.ToolStripSeparator
@@ -352,6 +363,10 @@ Partial Class FrmTelaInicial
     Friend WithEvents LblBancoEmUso As System.Windows.Forms.ToolStripStatusLabel
     Friend WithEvents TSSDoacao As System.Windows.Forms.ToolStripDropDownButton
     Friend WithEvents TSSDoacaoPagueSeguro As System.Windows.Forms.ToolStripMenuItem
+    ''' <summary>
+    ''' Every field here is WithEvents, so Handles clauses bind to whatever object the field holds;
+    ''' assigning a new control to a field moves those bindings to it.
+    ''' </summary>
     Friend WithEvents TSSDoacaoPayPal As System.Windows.Forms.ToolStripMenuItem
     ''' <summary>
     ''' An ActiveX host: creating it needs an STA thread and Windows Media Player registered on the

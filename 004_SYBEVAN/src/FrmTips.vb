@@ -4,7 +4,7 @@ Imports System.Net
 
 Public Class FrmTips
     Private TotalDicas As Integer = 0
-    Private Endereco As String = "https://tips.example/softwares/downloads/sybevan/ajuda/"
+    Private Endereco As String = LinkSite & "/softwares/downloads/sybevan/ajuda/"
     Private nTotal As Integer = 0
     Private nAtual As Integer = 0
 
@@ -30,7 +30,7 @@ Public Class FrmTips
             Exit Sub
         End If
         ' If the list cannot be reached, the form closes from Load and is never shown.
-        If Not Funcoes.PingOnline(url, 0) Then
+        If Not Funcoes.PingOnline(New Uri(url).Host, 0) Then
             Me.Close()
             Exit Sub
         End If

@@ -59,10 +59,11 @@ Partial Module bancodedados
                 ' search consider every row. A real id excludes the row being edited, so a user
                 ' keeping their own name or email is not treated as a duplicate.
                 cSQL = "Select * FROM usuarios WHERE (usuario = ? or email = ?) and id <> " & ID
-                ' The lookup compares encrypted values. A match can only be found if EncryptData
-                ' returns the same output for the same input on every call.
-                AdicionarParametro(oCmd, Encriptacao.EncryptData(usuario))
-                AdicionarParametro(oCmd, Encriptacao.EncryptData(email))
+                ' FrmUsuario passes usuario and email already encrypted, so they are compared as
+                ' given. A match can only be found if EncryptData returns the same output for the
+                ' same input on every call.
+                AdicionarParametro(oCmd, usuario)
+                AdicionarParametro(oCmd, email)
             End If
 
             oCmd.CommandText = cSQL
@@ -174,7 +175,7 @@ Partial Module bancodedados
 
                 Return True
 
-            ElseIf Acao.ToLower = "bloquear" And Not encontrou Then
+            ElseIf Acao.ToLower = "bloquear" Then
                 strSQL = "UPDATE usuarios SET "
                 strSQL = strSQL & " Bloqueado  = ? WHERE id =" & ID
 
@@ -257,10 +258,11 @@ Partial Module bancodedados
             If encontrou Then
                 strSQL = "UPDATE usuarios SET "
 
-                strSQL = strSQL & " senha  ='admin' "
+                strSQL = strSQL & " senha  = ? "
                 strSQL = strSQL & " WHERE usuario = ? "
 
                 ComandoConexao.CommandText = strSQL
+                AdicionarParametro(ComandoConexao, Encriptacao.EncryptData("admin"))
                 AdicionarParametro(ComandoConexao, usuario)
                 ComandoConexao.ExecuteNonQuery()
                 mensagemRetorno = _RegistroAlteradoSucesso

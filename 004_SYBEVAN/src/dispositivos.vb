@@ -1134,7 +1134,7 @@ Module dispositivos
                 With drive
                     .UseShellExecute = True
                     .Arguments = cEndereco
-                    .FileName = "RemoteShareGUI.exe"
+                    .FileName = Path.Combine(Application.StartupPath, "RemoteShareGUI.exe")
                     .WindowStyle = ProcessWindowStyle.Normal
                     ' The runas verb asks Windows for elevation and needs UseShellExecute True. A
                     ' refused elevation raises an exception, which the Catch logs.
@@ -2019,9 +2019,6 @@ Module dispositivos
                         While RDP.Created = False
                             Application.DoEvents()
                         End While
-                        If Not RDP Is Nothing Then
-                            RDP.Dispose()
-                        End If
                         RDP.BeginInit()
                         RDP.Name = "rdp" & ctipo.ToLower.Trim & "_" & cCodigo
                         RDP.TabIndex = 0
@@ -2547,9 +2544,6 @@ Module dispositivos
                     While RDP.Created = False
                         Application.DoEvents()
                     End While
-                    If Not RDP Is Nothing Then
-                        RDP.Dispose()
-                    End If
                     RDP.BeginInit()
                     RDP.Name = "rdp" & ctipo.ToLower.Trim & "_" & cCodigo
                     RDP.TabIndex = 0

@@ -285,8 +285,9 @@ namespace RemoteShare
             if (!string.Equals(ListView1.SelectedItems[0].Text, "", StringComparison.Ordinal))
                 this.RemoveShare(ListView1.SelectedItems[0].Text, ComputerName);
             // The list is reloaded after a removal attempt, including one that failed and showed
-            // an error.
+            // an error; the selection is gone with it.
             this.ShowShares(ComputerName);
+            Button3.Enabled = false;
         }
 
         private void ListView1_DoubleClick(object sender, EventArgs e)
@@ -332,8 +333,9 @@ namespace RemoteShare
 
         private void ListView1_Click(object sender, EventArgs e)
         {
-            // Remove is enabled only by a click on a row with non-empty text. LostFocus disables
-            // it again, so it cannot stay enabled for a stale selection.
+            // Remove is enabled only by a click on a row with non-empty text. LostFocus (unless
+            // towards Remove) and a removal disable it again, so it cannot stay enabled for a
+            // stale selection.
             if (ListView1.Items.Count > 0)
             {
                 if (!string.Equals(ListView1.SelectedItems[0].Text, "", StringComparison.Ordinal))
@@ -347,7 +349,10 @@ namespace RemoteShare
 
         private void ListView1_LostFocus(object sender, EventArgs e)
         {
-            Button3.Enabled = false;
+            // A click on Remove takes the focus from the list before the click arrives, so Remove
+            // stays enabled while the pointer is on it.
+            if (!Button3.ClientRectangle.Contains(Button3.PointToClient(MousePosition)))
+                Button3.Enabled = false;
         }
 
         private void TextBox1_KeyUp(object sender, KeyEventArgs e)

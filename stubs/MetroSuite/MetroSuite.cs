@@ -54,7 +54,6 @@ namespace MetroSuite
             set { boxMinimize = value; btnMinimize.Visible = value; }
         }
 
-        // The form's size to restore to; 0 keeps the form's own size.
         public int FormHeight { get; set; }
 
         public int FormWidth { get; set; }

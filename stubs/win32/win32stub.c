@@ -461,3 +461,8 @@ EXPORT int32_t WNetRestoreConnectionW(int32_t hwnd, const char *drive) { return 
 /* ------------------------------------------------------------------ shell32 */
 
 EXPORT void SHChangeNotify(int32_t event, int32_t flags, int32_t item1, int32_t item2) { }
+
+
+/* ------------------------------------------------------------------ wininet */
+
+EXPORT int32_t InternetSetOption(void *h, int32_t option, void *buf, int32_t len) { return 1; }

@@ -1,31 +1,66 @@
 using System;
+using System.Collections.Generic;
+using System.Configuration;
 using System.Data;
 using System.Data.Common;
 using System.IO;
+using System.Linq;
 using DataLibrary.DataAccess;
+using DataLibrary.DataAccess.Batch;
+using DataLibrary.DataAccess.CommandBuilders;
+using DataLibrary.DataAccess.DatabaseHelpers;
+using DataLibrary.DataAccess.DataBaseSchema;
+using DataLibrary.DataAccess.DDL;
+using DataLibrary.DataAccess.GenSQL;
+using DataLibrary.DataAccess.MergeUtility;
 using DataLibrary.DataAccess.Providers;
+using DataLibrary.DataAccess.SimpleDataAccess;
+using DataLibrary.DataAccess.SimpleDataAccess.Utility;
+using DataLibrary.DataAccess.TableValues;
+using DataLibrary.DataAccess.Types;
+using DataLibrary.DataAccess.Utility;
+using DataLibrary.DataUtility;
+using DataLibrary.Security;
+using DataLibrary.StatementBuilder;
 using Xunit;
 
 namespace DataLibrary.Tests
 {
     /// <summary>
-    /// Database jobs against MariaDB through the library's own MySql provider path. The server is
-    /// DATALIBRARY_TEST_SERVER (default 127.0.0.1), database datalibrary_test, user/password
-    /// datalibrary/datalibrary.
+    /// Database jobs against MariaDB through the library's own MySql provider path (and PostgreSQL
+    /// through DbProviderFactories where a job is provider-neutral). Connection strings come from
+    /// DATALIBRARY_MYSQL_CS / DATALIBRARY_PG_CS, else server DATALIBRARY_TEST_SERVER (default
+    /// 127.0.0.1), database datalibrary_test, user/password datalibrary/datalibrary.
     /// </summary>
     public class DatabaseFixture
     {
+        public static readonly string Server = Environment.GetEnvironmentVariable("DATALIBRARY_TEST_SERVER") ?? "127.0.0.1";
+
+        public static readonly string MySqlConnectionString = Environment.GetEnvironmentVariable("DATALIBRARY_MYSQL_CS") ??
+            "Server=" + Server + ";Database=datalibrary_test;Uid=datalibrary;Pwd=datalibrary;SslMode=None;AllowPublicKeyRetrieval=true";
+
+        public static readonly string PgConnectionString = Environment.GetEnvironmentVariable("DATALIBRARY_PG_CS") ??
+            "Host=" + Server + ";Database=datalibrary_test;Username=datalibrary;Password=datalibrary";
+
         public DatabaseFixture()
         {
-            string server = Environment.GetEnvironmentVariable("DATALIBRARY_TEST_SERVER") ?? "127.0.0.1";
-            ConnectionString = "Server=" + server + ";Database=datalibrary_test;Uid=datalibrary;Pwd=datalibrary;SslMode=None;AllowPublicKeyRetrieval=true";
+            // The library caches table schemas and adapter commands in these files; tables here are
+            // made afresh by each test, so a cache from an earlier run must not be read.
+            foreach (string cache in new[] { "DbSchema.config", "DbDataAdapters.config" })
+            {
+                File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, cache));
+            }
             if (!DataBase.AddedProviders.ContainsKey("MySql.Data.MySqlClient"))
             {
-                MySqlCustomValue.AddProvider(typeof(MySql.Data.MySqlClient.MySqlConnection).Assembly, ConnectionString);
+                MySqlCustomValue.AddProvider(typeof(MySql.Data.MySqlClient.MySqlConnection).Assembly, MySqlConnectionString);
             }
         }
 
-        public string ConnectionString { get; private set; }
+        /// <summary>Points the library at MariaDB again (a test may have switched to PostgreSQL).</summary>
+        public static void UseMySql()
+        {
+            DataBase.ConnectionString = new ConnectionStringSettings("ConnectionString", MySqlConnectionString, "MySql.Data.MySqlClient");
+        }
     }
 
     [CollectionDefinition("Database")]
@@ -36,29 +71,493 @@ namespace DataLibrary.Tests
     [Collection("Database")]
     public class DatabaseJobsTests
     {
-        private readonly DatabaseFixture m_Fixture;
-
         public DatabaseJobsTests(DatabaseFixture fixture)
         {
-            m_Fixture = fixture;
+            DatabaseFixture.UseMySql();
+        }
+
+        private static void CreateTable(string name, string columns)
+        {
+            SetUtility.SetData("DROP TABLE IF EXISTS " + name);
+            SetUtility.SetData("CREATE TABLE " + name + " (" + columns + ")");
         }
 
         [Fact]
-        public void Explore()
+        public void Settings_ProviderAndConnectionStringComeFromTheAddedProvider()
         {
-            var sw = new StringWriter();
+            Assert.Equal("MySql.Data.MySqlClient", DataBase.ProviderName);
+            Assert.Equal("`", DataBase.EndDelimiter);
+            Assert.Equal(32, DataBase.MaxFieldLenght);
+            Assert.Contains("MySqlClientFactory", DataBase.Factory.GetType().Name);
+            Assert.NotEqual("", DataBase.DataLibraryKey);
+        }
+
+        [Fact]
+        public void NonQueryScalarReaderDataSetAndDataTable()
+        {
+            CreateTable("dl_customers", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(50) NULL");
             try
             {
-                sw.WriteLine(DataBase.ProviderName);
-                SetUtility.SetData("DROP TABLE IF EXISTS Customers");
-                SetUtility.SetData("CREATE TABLE Customers (Id INT NOT NULL PRIMARY KEY, Name VARCHAR(50) NULL)");
-                sw.WriteLine(SetUtility.SetData("INSERT INTO Customers (Id, Name) VALUES (?1, ?2)", 1, "Ann"));
-                sw.WriteLine(ScalarUtility.GetScalar<object>("SELECT Name FROM Customers WHERE Id = ?1", 1));
-                var t = DataTableUtility.GetDataTableFromSelect("SELECT * FROM Customers");
-                sw.WriteLine(t.Rows.Count + " " + t.Rows[0]["Name"]);
+                Assert.Equal(1, SetUtility.SetData("INSERT INTO dl_customers (Id, Name) VALUES ({0}, {1})", 1, "Ann"));
+                Assert.Equal(1, SetUtility.SetData("INSERT INTO dl_customers (Id, Name) VALUES ({0}, {1})", 2, "Bob"));
+                Assert.Equal("Bob", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_customers WHERE Id = {0}", 2));
+                Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_customers"));
+
+                using (DbDataReader reader = DataReaderUtility.GetDataReader("SELECT Name FROM dl_customers ORDER BY Id"))
+                {
+                    Assert.True(reader.Read());
+                    Assert.Equal("Ann", reader.GetString(0));
+                }
+                DataBase.CloseAllOpenedDataReaders();
+
+                DataSet set = DataSetUtility.GetDataSet("SELECT * FROM dl_customers WHERE Id > {0}", 1);
+                Assert.Equal("Bob", set.Tables[0].Rows[0]["Name"]);
+
+                DataTable table = DataTableUtility.GetDataTableFromSelect("SELECT * FROM dl_customers ORDER BY Id");
+                Assert.Equal(2, table.Rows.Count);
+                Assert.Equal("Ann", table.Rows[0]["Name"]);
             }
-            catch (Exception e) { sw.WriteLine(e); }
-            File.WriteAllText("/tmp/explore.txt", sw.ToString());
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_customers");
+            }
+        }
+
+        [Fact]
+        public void SaveDataTable_InsertsUpdatesAndDeletes()
+        {
+            CreateTable("dl_save", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(50) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_save (Id, Name) VALUES (1, 'Ann'), (2, 'Bob')");
+                DataTable table = DataTableUtility.GetDataTableFromSelect("SELECT * FROM dl_save ORDER BY Id");
+                table.TableName = "dl_save";
+                table.Rows[0]["Name"] = "Anna";
+                table.Rows[1].Delete();
+                table.Rows.Add(3, "Cid");
+
+                SaveUtility.SaveDataTable(table);
+
+                Assert.Equal("Anna", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_save WHERE Id = 1"));
+                Assert.Equal("Cid", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_save WHERE Id = 3"));
+                Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_save"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_save");
+            }
+        }
+
+        [Fact]
+        public void AlterColumnSize_WidensTheColumn()
+        {
+            CreateTable("dl_alter", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(5) NULL");
+            try
+            {
+                SetUtility.AlterColumnSize("dl_alter", "Name", typeof(string), 40);
+                Assert.Equal(40, Convert.ToInt32(ScalarUtility.GetScalar<object>("SELECT CHARACTER_MAXIMUM_LENGTH FROM information_schema.COLUMNS WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = 'dl_alter' AND COLUMN_NAME = 'Name'")));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_alter");
+            }
+        }
+        [Fact]
+        public void SchemaMetadata_ReadsColumnsKeysAndExistence()
+        {
+            CreateTable("dl_schema", "Id INT NOT NULL AUTO_INCREMENT PRIMARY KEY, Code VARCHAR(12) NOT NULL, Note VARCHAR(30) NULL");
+            try
+            {
+                SchemaUtility.RemoveSchemaFromCache("dl_schema");
+                string[] names, keys, uniques;
+                Type[] types;
+                int[] sizes;
+                bool[] nulls, autos;
+                SchemaUtility.GetSchema("dl_schema", out names, out types, out keys, out sizes, out uniques, out nulls, out autos);
+                Assert.Equal(new[] { "Id", "Code", "Note" }, names);
+                Assert.Equal(typeof(string), types[1]);
+                Assert.Equal(new[] { "Id" }, keys);
+                Assert.Equal(12, sizes[1]);
+                Assert.Equal(new[] { false, false, true }, nulls);
+                Assert.Equal(new[] { true, false, false }, autos);
+                Assert.True(SchemaUtility.CheckTableExistance("dl_schema"));
+                Assert.True(SchemaUtility.CheckPrimaryKeyExistance("dl_schema"));
+                Assert.Equal(new[] { "Id" }, SchemaUtility.Metadata["dl_schema"].PrimaryKeys);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_schema");
+            }
+        }
+
+        [Fact]
+        public void Ddl_BuildsAndExecutesCreateTableAndKeys()
+        {
+            SetUtility.SetData("DROP TABLE IF EXISTS dl_ddlchild");
+            SetUtility.SetData("DROP TABLE IF EXISTS dl_ddlparent");
+            var tables = new List<string> { "dl_ddlparent", "dl_ddlchild" };
+            try
+            {
+                ExecuteUtility.ExecuteCreateTable(tables, DdlUtility.BuildCreateStatement("dl_ddlparent", new[]
+                {
+                    new TableField { FieldName = "Code", FieldType = DatabaseTypes.StringType, StringSize = 10 },
+                    new TableField { FieldName = "Name", FieldType = DatabaseTypes.StringType, StringSize = 20, AllowNull = true },
+                }));
+                ExecuteUtility.ExecuteCreateTable(tables, DdlUtility.BuildCreateStatement("dl_ddlchild", new[]
+                {
+                    new TableField { FieldName = "Code", FieldType = DatabaseTypes.StringType, StringSize = 10 },
+                    new TableField { FieldName = "ParentCode", FieldType = DatabaseTypes.StringType, StringSize = 10 },
+                }));
+                ExecuteUtility.ExecuteCreatePrimaryKey(tables, DdlUtility.BuildPrimaryKey("dl_ddlparent", "Code"));
+                ExecuteUtility.ExecuteCreatePrimaryKey(tables, DdlUtility.BuildPrimaryKey("dl_ddlchild", "Code"));
+                ExecuteUtility.ExecuteCreateForeignKey(tables, DdlUtility.BuildForeignKey("dl_ddlchild", "ParentCode", "dl_ddlparent", "Code"));
+
+                SetUtility.SetData("INSERT INTO dl_ddlparent (Code, Name) VALUES ('p', NULL)");
+                SetUtility.SetData("INSERT INTO dl_ddlchild (Code, ParentCode) VALUES ('c', 'p')");
+                Assert.ThrowsAny<Exception>(() => SetUtility.SetData("INSERT INTO dl_ddlchild (Code, ParentCode) VALUES ('d', 'none')"));
+                Assert.ThrowsAny<Exception>(() => SetUtility.SetData("INSERT INTO dl_ddlparent (Code, Name) VALUES ('p', 'dup')"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE IF EXISTS dl_ddlchild");
+                SetUtility.SetData("DROP TABLE IF EXISTS dl_ddlparent");
+            }
+        }
+
+        [Fact]
+        public void Transaction_RollbackUndoesAndCommitKeeps()
+        {
+            CreateTable("dl_tran", "Id INT NOT NULL PRIMARY KEY");
+            try
+            {
+                TransactionUtility.BeginTran();
+                SetUtility.SetData("INSERT INTO dl_tran (Id) VALUES (1)");
+                TransactionUtility.RollbackTran();
+                TransactionUtility.BeginTran();
+                SetUtility.SetData("INSERT INTO dl_tran (Id) VALUES (2)");
+                TransactionUtility.CommitTran();
+                Assert.Equal(2, Convert.ToInt32(ScalarUtility.GetScalar<object>("SELECT MAX(Id) FROM dl_tran")));
+                Assert.Equal(1L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_tran"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_tran");
+            }
+        }
+
+        [Fact]
+        public void NextValuesAndValueLookups()
+        {
+            CreateTable("dl_values", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_values (Id, Name) VALUES (1, 'a'), (2, 'b'), (4, 'b')");
+                Assert.Equal(3, NextValueUtility.GetNextNumericValueNoHope("dl_values", "Id"));
+                SetUtility.SetData("INSERT INTO dl_values (Id, Name) VALUES (3, 'c')");
+                Assert.Equal(5, Convert.ToInt32(NextValueUtility.GetNextValue("dl_values", "Id")));
+                Assert.Equal("b", ValueUtility.GetValueFromTable("Name", "dl_values", "Id = 2"));
+                var found = ValueSearcherUtility.FindFieldValuesByOtherValues(new[] { "Id" }, "dl_values", new Dictionary<string, object> { { "Name", "b" } });
+                Assert.Equal(new[] { 2, 4 }, found.Select(r => Convert.ToInt32(r[0])).OrderBy(i => i).ToArray());
+                Assert.Equal(4, Convert.ToInt32(ValueSearcherUtility.GetMaxValue("dl_values", "Id", typeof(int))));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_values");
+            }
+        }
+
+        [Fact]
+        public void CsvExport_WritesQueryResult()
+        {
+            CreateTable("dl_csv", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_csv (Id, Name) VALUES (1, 'Ann'), (2, 'Bob')");
+                var writer = new StringWriter();
+                CsvExporter.DoExportToStream(writer, "SELECT Id, Name FROM dl_csv WHERE Id >= {0} ORDER BY Id", 1);
+                string[] lines = writer.ToString().Split(new[] { '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
+                Assert.Equal(3, lines.Length);
+                Assert.Contains("Name", lines[0]);
+                Assert.Contains("Bob", lines[2]);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_csv");
+            }
+        }
+
+        [Fact]
+        public void Merges_FromDataTableValuesAndReader()
+        {
+            CreateTable("dl_merge", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            CreateTable("dl_mergesrc", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_merge (Id, Name) VALUES (1, 'old')");
+                var source = new DataTable("dl_merge");
+                source.Columns.Add("Id", typeof(int));
+                source.Columns.Add("Name", typeof(string));
+                source.Rows.Add(1, "new");
+                source.Rows.Add(2, "added");
+                DataTableMergeHelper.MergeFromDataTable(source, "dl_merge", "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
+                Assert.Equal("new", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
+                Assert.Equal("added", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
+
+                var values = new[] { new[] { WritableTuplet<string, object>.Create("Id", (object)3), WritableTuplet<string, object>.Create("Name", (object)"fromValues") } };
+                ValuesMergeHelper.MergeFromValues(new[] { typeof(int), typeof(string) }, values, "dl_merge", new WritableTuplet<string, object>[0][], "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
+                Assert.Equal("fromValues", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 3"));
+
+                SetUtility.SetData("INSERT INTO dl_mergesrc (Id, Name) VALUES (2, 'fromReader'), (4, 'four')");
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Id, Name FROM dl_mergesrc", CommandType.Text))
+                {
+                    DataReaderMergeHelper.MergeFromDataReader(reader, "dl_merge", "dl_mergesrc", null, new[] { "Id" });
+                }
+                Assert.Equal("fromReader", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
+                Assert.Equal(4L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_merge"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_merge");
+                SetUtility.SetData("DROP TABLE dl_mergesrc");
+            }
+        }
+        [Fact]
+        public void SaveDataSet_ThroughTheConflictResolver()
+        {
+            CreateTable("dl_resolve", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_resolve (Id, Name) VALUES (1, 'Ann')");
+                DataSet set = DataSetUtility.GetDataSet("SELECT Id, Name FROM dl_resolve");
+                set.Tables[0].TableName = "dl_resolve";
+                set.Tables[0].Rows[0]["Name"] = "Anna";
+                set.Tables[0].Rows.Add(2, "Bob");
+
+                Assert.Equal(2, SaveUtility.SaveDataSet(set, "dl_resolve", true));
+                Assert.Equal("Anna", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_resolve WHERE Id = 1"));
+                Assert.Equal("Bob", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_resolve WHERE Id = 2"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_resolve");
+            }
+        }
+
+        [Fact]
+        public void DbSchema_BacksUpTablesAndSavesDatabaseAsXml()
+        {
+            CreateTable("dl_backup", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            string file = Path.Combine(Path.GetTempPath(), "dl_db_" + Guid.NewGuid().ToString("N") + ".xml");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_backup (Id, Name) VALUES (1, 'Ann')");
+                DbSchema.BackupTables();
+                Assert.Equal("Ann", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_backup_BAK WHERE Id = 1"));
+
+                DbSchema.SaveDbAsXml(file);
+                Assert.False(SchemaUtility.CheckTableExistance("dl_backup_BAK"));
+                var saved = new DataSet();
+                saved.ReadXml(file, XmlReadMode.ReadSchema);
+                Assert.Equal("Ann", saved.Tables["dl_backup"].Rows[0]["Name"]);
+            }
+            finally
+            {
+                File.Delete(file);
+                SetUtility.SetData("DROP TABLE IF EXISTS dl_backup_BAK");
+                SetUtility.SetData("DROP TABLE dl_backup");
+            }
+        }
+
+        [Fact]
+        public void InsertScriptsAndDumps()
+        {
+            CreateTable("dl_dump", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_dump (Id, Name) VALUES (1, 'O''Brien'), (2, NULL)");
+                // Only SqlClient and Oracle come with a value formatter; a caller registers one for
+                // another provider (the SqlClient one writes plain literals MariaDB takes too).
+                ValueToVarchar.ValueHelper["MySql.Data.MySqlClient"] = new SqlClientValueToVarchar();
+                string inserts;
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT * FROM dl_dump ORDER BY Id", CommandType.Text))
+                {
+                    inserts = SqlInsertGenerator.MakeInsertsFromDataReader(reader, "dl_dump");
+                }
+                SetUtility.SetData("DELETE FROM dl_dump");
+                BatchDataBaseUtility.ExecuteScriptStepByStep(WhatToDo.DoSetData, "", "", inserts, "\nGO\n", "", new WritableTuplet<string, string, bool>[0]);
+                Assert.Equal("O'Brien", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_dump WHERE Id = 1"));
+                Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_dump"));
+
+                string dump = DatabaseDumper.DumpTable(DataTableUtility.GetDataTableFromSelect("SELECT * FROM dl_dump ORDER BY Id"));
+                Assert.Contains("O'Brien", dump);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_dump");
+            }
+        }
+
+        [Fact]
+        public void ScriptFile_RunsStepByStepAndReturnsItsQuery()
+        {
+            string file = Path.Combine(Path.GetTempPath(), "dl_script_" + Guid.NewGuid().ToString("N") + ".sql");
+            File.WriteAllText(file, "DROP TABLE IF EXISTS dl_script;\nCREATE TABLE dl_script (Id INT NOT NULL PRIMARY KEY);\nINSERT INTO dl_script (Id) VALUES (7);\n");
+            try
+            {
+                BatchDataBaseUtility.ExecuteScriptFileStepByStep(WhatToDo.DoSetData, file, "", "");
+                File.WriteAllText(file, "SELECT Id FROM dl_script WHERE Id = {0};\n");
+                DataTable table = BatchDataBaseUtility.GetDataTableFromScriptFile(file, "", "", new WritableTuplet<string, string, bool>[0], 7);
+                Assert.Equal(7, Convert.ToInt32(table.Rows[0][0]));
+            }
+            finally
+            {
+                File.Delete(file);
+                SetUtility.SetData("DROP TABLE IF EXISTS dl_script");
+            }
+        }
+
+        [Fact]
+        public void ConnectionStrings_BuildPatchAndPersist()
+        {
+            var builder = new MySql.Data.MySqlClient.MySqlConnectionStringBuilder(DatabaseFixture.MySqlConnectionString);
+            ConnectionStringPatcher.PatchConnectionString = value => value + "SslMode=None;";
+            try
+            {
+                ConnectionStringInitializer.InitializeConnectionString(builder.UserID, builder.Password, builder.Server, builder.Database, false, "MySql.Data.MySqlClient");
+                Assert.Equal(builder.Database, ScalarUtility.GetScalar<string>("SELECT DATABASE()"));
+                Assert.EndsWith("SslMode=None;", DataBase.PatchConnectionStringValue(DataBase.ConnectionString.ConnectionString));
+
+                ConnectionStringPersister.ConnectionString = DataBase.ConnectionString;
+                string dataSource, catalog, user, password;
+                ConnectionStringPersister.GetPartsFromConectionString(ConnectionStringPersister.ConnectionString, out dataSource, out catalog, out user, out password);
+                Assert.Equal(new[] { builder.Server, builder.Database, builder.UserID, builder.Password }, new[] { dataSource, catalog, user, password });
+            }
+            finally
+            {
+                ConnectionStringPatcher.PatchConnectionString = null;
+            }
+        }
+
+        [Fact]
+        public void CommandLogging_DescribesTheCommand()
+        {
+            DbCommand command = DataBase.Factory.CreateCommand();
+            command.CommandText = "SELECT 1 FROM dual WHERE 1 = ?p";
+            DbParameter parameter = command.CreateParameter();
+            parameter.ParameterName = "?p";
+            parameter.Value = 1;
+            command.Parameters.Add(parameter);
+            Assert.Contains("SELECT 1 FROM dual WHERE 1 = 1", CommandDescriber.GetCommandDescriptionReplacingParametersWithValues(command));
+
+            var factory = new LoggerProviderFactory<MySql.Data.MySqlClient.MySqlClientFactory>();
+            using (DbConnection connection = factory.CreateConnection())
+            {
+                connection.ConnectionString = DatabaseFixture.MySqlConnectionString;
+                connection.Open();
+                DbCommand logged = factory.CreateCommand();
+                Assert.IsType<LoggerDbCommand>(logged);
+                logged.Connection = connection;
+                logged.CommandText = "SELECT 40 + 2";
+                Assert.Equal(42L, Convert.ToInt64(logged.ExecuteScalar()));
+            }
+        }
+        [Fact]
+        public void ProviderNeutralJobs_RunOnPostgreSqlThroughDbProviderFactories()
+        {
+            DataBase.ConnectionString = new ConnectionStringSettings("ConnectionString", DatabaseFixture.PgConnectionString, "Npgsql");
+            try
+            {
+                Assert.Contains("Npgsql", DataBase.Factory.GetType().FullName);
+                SetUtility.SetData("DROP TABLE IF EXISTS dl_pg");
+                SetUtility.SetData("CREATE TABLE dl_pg (Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL)");
+                TransactionUtility.BeginTran();
+                SetUtility.SetData("INSERT INTO dl_pg (Id, Name) VALUES (9, 'gone')");
+                TransactionUtility.RollbackTran();
+                Assert.Equal(2, SetUtility.SetData("INSERT INTO dl_pg (Id, Name) VALUES (1, 'Ann'), (2, 'Bob')"));
+
+                Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_pg"));
+                Assert.Equal("Bob", DataTableUtility.GetDataTableFromSelect("SELECT Name FROM dl_pg ORDER BY Id").Rows[1][0]);
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Name FROM dl_pg ORDER BY Id", CommandType.Text))
+                {
+                    Assert.True(reader.Read());
+                    Assert.Equal("Ann", reader.GetString(0));
+                }
+                var writer = new StringWriter();
+                CsvExporter.DoExportToStream(writer, "SELECT Id, Name FROM dl_pg ORDER BY Id", new object[0]);
+                Assert.Contains("Bob", writer.ToString());
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE IF EXISTS dl_pg");
+                DatabaseFixture.UseMySql();
+            }
+        }
+        [Fact]
+        public void DataObjects_NavigateEditAndQueryTables()
+        {
+            CreateTable("dl_nav", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_nav (Id, Name) VALUES (1, 'Ann'), (2, 'Bob')");
+                var module = new DataModule();
+                module.Tables.Add(new Table("dl_nav", false, DefaultPosition.First, WritableTuplet<string, object>.Create("Id", (object)3)));
+                module.Queries.Add(new Query("SELECT Id, Name FROM dl_nav WHERE Id > {0}", "Id"));
+
+                Table table = module.Tables["dl_nav"];
+                Assert.Equal(2, table.Count);
+                Assert.Equal("Ann", table["Name"]);
+                table.MoveNext();
+                Assert.Equal("Bob", table["Name"]);
+                table["Name"] = "Bobby";
+                table.Append();
+                table["Name"] = "Cid";
+                table.SaveData();
+                Assert.Equal("Bobby", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_nav WHERE Id = 2"));
+                Assert.Equal("Cid", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_nav WHERE Id = 3"));
+
+                DataTable rows = module.Queries[0].GetDataWithParameters(1);
+                Assert.Equal(2, rows.Rows.Count);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_nav");
+            }
+        }
+        [Fact]
+        public void Security_AuthenticatesAndReadsRolesFromTables()
+        {
+            string[] tables = { "UHS_UserHasRole", "Rls_Roles", "Apl_Applications", "Usr_Users" };
+            foreach (string table in tables)
+            {
+                SetUtility.SetData("DROP TABLE IF EXISTS " + table);
+            }
+            try
+            {
+                SetUtility.SetData("CREATE TABLE Usr_Users (Usr_Name VARCHAR(20) NOT NULL PRIMARY KEY, Usr_Password VARCHAR(20) NOT NULL)");
+                SetUtility.SetData("CREATE TABLE Rls_Roles (Rls_Id INT NOT NULL PRIMARY KEY, Rls_Name VARCHAR(20) NOT NULL)");
+                SetUtility.SetData("CREATE TABLE Apl_Applications (Apl_Id INT NOT NULL PRIMARY KEY, Apl_Name VARCHAR(20) NOT NULL)");
+                SetUtility.SetData("CREATE TABLE UHS_UserHasRole (Usr_Name VARCHAR(20) NOT NULL, Rls_Id INT NOT NULL, Apl_Id INT NOT NULL)");
+                SetUtility.SetData("INSERT INTO Usr_Users VALUES ('ann', 'secret'), ('bob', 'pw')");
+                SetUtility.SetData("INSERT INTO Rls_Roles VALUES (1, 'Admin')");
+                SetUtility.SetData("INSERT INTO Apl_Applications VALUES (1, 'App')");
+                SetUtility.SetData("INSERT INTO UHS_UserHasRole VALUES ('ann', 1, 1)");
+
+                Assert.True(Authenticator.DoAuthenticate("ann", "secret"));
+                Assert.False(Authenticator.DoAuthenticate("ann", "wrong"));
+
+                // MariaDB keeps these tables in the test database itself, not in a "Security" schema.
+                PermissionHelper.SecuritySchemaName = "";
+                Assert.True(PermissionHelper.IsUserInRole("ann", "Admin", "App"));
+                Assert.False(PermissionHelper.IsUserInRole("bob", "Admin", "App"));
+            }
+            finally
+            {
+                PermissionHelper.SecuritySchemaName = null;
+                foreach (string table in tables)
+                {
+                    SetUtility.SetData("DROP TABLE IF EXISTS " + table);
+                }
+            }
         }
     }
 }

@@ -140,6 +140,12 @@ namespace DataLibrary.Tests
             string code = CodeCompiler.GenerateCodeAsString(new CSharpCodeProvider(), unit, true);
             Assert.Contains("namespace Proxies", code);
             Assert.Contains("Twice", code);
+            string output = Path.Combine(m_Folder, "Proxies.dll");
+            unit.ReferencedAssemblies.Clear(); // the unit names the wrapped assembly by display name; the paths are given below
+            CompilerResults results = CodeCompiler.CompileCode(new[] { typeof(Sample).Assembly.Location, typeof(ProxyGenerator).Assembly.Location, "System.dll" },
+                new CSharpCodeProvider(), new[] { unit }, output);
+            Assert.False(results.Errors.HasErrors, string.Join("\n", results.Errors.Cast<CompilerError>().Select(e => e.ToString())) + "\n" + code);
+            Assert.NotNull(Assembly.LoadFrom(output).GetType("Proxies.SampleInheritedWrapper"));
         }
 
         [Fact]

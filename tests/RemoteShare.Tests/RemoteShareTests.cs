@@ -128,9 +128,15 @@ namespace RemoteShare.Tests
                 CreateShare(form, "Docs", @"C:\Docs", "");
                 CreateShare(form, "O'Brien", @"C:\Users\OBrien", "");
                 var list = Find<ListView>(form, "ListView1");
+                var remove = Find<Button>(form, "Button3");
+                list.Focus();
                 list.Items.Cast<ListViewItem>().Single(i => i.Text == "O'Brien").Selected = true;
                 typeof(Control).GetMethod("OnClick", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(list, new object[] { EventArgs.Empty });
-                Find<Button>(form, "Button3").PerformClick();
+                // A click on Remove: the pointer is on it, the focus moves to it, then it clicks.
+                Cursor.Position = remove.PointToScreen(new System.Drawing.Point(remove.Width / 2, remove.Height / 2));
+                remove.Focus();
+                Application.DoEvents();
+                remove.PerformClick();
                 Assert.Empty(messages);
                 Assert.Equal(new[] { "Docs" }, Names(form));
             }

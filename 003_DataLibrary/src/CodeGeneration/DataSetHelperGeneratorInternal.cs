@@ -159,11 +159,11 @@ namespace DataLibrary.CodeGeneration
                         {
                             CodeMethodInvokeExpression TableAdapter = new CodeMethodInvokeExpression(
                                 new CodeMethodReferenceExpression(
-                                    new CodeTypeReferenceExpression("DataLibrary.TypeGetter"), "GetType"),
+                                    new CodeTypeReferenceExpression("DataLibrary.Reflection.TypeGetter"), "GetType"),
                                 new CodePrimitiveExpression(tmpDataSet.Tables[i].TableName + "TableAdapter"));
 
                             TableAdapter = new CodeMethodInvokeExpression(
-                            new CodeTypeReferenceExpression("DataLibrary.ReflectionExecuter"),
+                            new CodeTypeReferenceExpression("DataLibrary.Reflection.ReflectionExecuter"),
                             "CreateObject", TableAdapter);
                             ctor1.Statements.Add(new CodeAssignStatement(
                                new CodeVariableReferenceExpression("ConstructorTmp"),

@@ -273,7 +273,11 @@ namespace DataLibrary.DataAccess
         public static T GetParameter<T>(string prefix, string columnName, DbType parameterType, object parameterValue) where T: System.Data.Common.DbParameter
         {
             T local = (T) DataBase.Factory.CreateParameter();
-            local.ParameterName = ParameterNamesUtility.CreateParameterName(prefix, columnName);
+            // For a registered provider the first argument of CreateParameterName is its parameter
+            // prefix, so the name prefix goes in front of the column name instead.
+            local.ParameterName = DataBase.AddedProviders.ContainsKey(DataBase.ProviderName)
+                ? ParameterNamesUtility.CreateParameterName(prefix + columnName)
+                : ParameterNamesUtility.CreateParameterName(prefix, columnName);
             local.DbType = parameterType;
             local.SourceColumn = columnName;
             if (parameterValue == null)

@@ -108,15 +108,20 @@ namespace DataLibrary.DataAccess
     public static string AlterColumnSize(string tableName, string columnName, Type fieldType, int maxLength)
     {
       string sql;
-      // Oracle needs "MODIFY (col type(n))". Other providers get "ALTER COLUMN col type(n)". For
-      // example, a string column with maxLength 50 on Oracle gives "ALTER TABLE T MODIFY (C
-      // <type>(50))".
+      // Oracle needs "MODIFY (col type(n))", MySql "MODIFY col type(n)". Other providers get
+      // "ALTER COLUMN col type(n)". For example, a string column with maxLength 50 on Oracle gives
+      // "ALTER TABLE T MODIFY (C <type>(50))".
       if (DataBase.ProviderName.Contains("OracleClient"))
       {
         bool throwIfNotDecodable;
         // If the type is not mapped, the null-conditional call yields an empty type name and the
         // statement is still sent.
         sql = "ALTER TABLE " + tableName + " MODIFY (" + columnName + " " + DataLibrary.DataAccess.Types.DatabaseTypes.DotNetToDbType(fieldType, out throwIfNotDecodable)?.ToString() + "(" + maxLength.ToString() + "))";
+      }
+      else if (DataBase.ProviderName == "MySql.Data.MySqlClient")
+      {
+        bool throwIfNotDecodable;
+        sql = "ALTER TABLE " + tableName + " MODIFY " + columnName + " " + DataLibrary.DataAccess.Types.DatabaseTypes.DotNetToDbType(fieldType, out throwIfNotDecodable)?.ToString() + "(" + maxLength.ToString() + ")";
       }
       else
       {

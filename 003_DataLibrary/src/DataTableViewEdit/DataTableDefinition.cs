@@ -26,9 +26,12 @@ namespace DataLibrary.DataTableViewEdit
 
         public DataTableDefinition(Type dataTableRowType, string orderBy, string where, DbParameter[] whereParameters)
         {
-            // The constructor arguments are never used here. The table name comes from the static
-            // field on this runtime type, not from dataTableRowType.
+            // The table name comes from the static field on this runtime type, not from
+            // dataTableRowType.
             PagingHelper.TableName = TableName;
+            PagingHelper.OrderBy = orderBy;
+            PagingHelper.Where = where;
+            PagingHelper.WhereParameters = whereParameters;
             PagingHelper.MoveCurrentPrepared += m_PagingHelper_MoveCurrentPrepared;
         }
         public DataTableDefinition(Type rigaTabella, string where, DbParameter[] whereParameters)

@@ -220,7 +220,7 @@ namespace DataLibrary.DataTableViewEdit
 
         #region Method
 
-        internal PagingHelper Create()
+        internal static PagingHelper Create()
         {
             return new PagingHelper();
         }

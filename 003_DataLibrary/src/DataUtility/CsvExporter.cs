@@ -207,6 +207,7 @@ namespace DataLibrary.DataUtility
                 }
                 outputFileStream.WriteLine();
             }
+            dataReader.Close();
             outputFileStream.Close();
         }
     }

@@ -55,8 +55,8 @@ namespace DataLibrary.Reflection
         public static CodeExpression GetTypeExpression(string typeName)
         {
             // The generated code resolves the type at run time by name through
-            // DataLibrary.TypeGetter.GetType, so it needs no compile-time reference to the type.
-            return new CodeMethodInvokeExpression(new CodeTypeReferenceExpression("DataLibrary.TypeGetter"), "GetType", new CodePrimitiveExpression(typeName));
+            // DataLibrary.Reflection.TypeGetter.GetType, so it needs no compile-time reference to the type.
+            return new CodeMethodInvokeExpression(new CodeTypeReferenceExpression("DataLibrary.Reflection.TypeGetter"), "GetType", new CodePrimitiveExpression(typeName));
         }
 
         public static MemberAttributes RefactorAccess(bool isStatic, bool isFamily, bool isFamilyAndAssembly, bool isFamilyOrAssembly, bool isPrivate)

@@ -678,7 +678,7 @@ namespace DataLibrary.Reflection
                 }
 
                 CodeExpression[] codeExpressions = new CodeExpression[4];
-                CodeTypeReferenceExpression codeTypeReferenceExpression = new CodeTypeReferenceExpression("DataLibrary.ReflectionExecuter");
+                CodeTypeReferenceExpression codeTypeReferenceExpression = new CodeTypeReferenceExpression("DataLibrary.Reflection.ReflectionExecuter");
                 // The executor finds the type by the declaring type's FullName string, not by a
                 // Type reference, so no compile-time access to the type is needed.
                 codeExpressions[0] = new CodePrimitiveExpression(constructorInfo.DeclaringType.FullName);
@@ -772,7 +772,7 @@ namespace DataLibrary.Reflection
 
                 //Sets method's body
                 CodeTypeReferenceExpression codeTypeReferenceExpressionForExecuter =
-                        new CodeTypeReferenceExpression("DataLibrary.ReflectionExecuter");
+                        new CodeTypeReferenceExpression("DataLibrary.Reflection.ReflectionExecuter");
 
                 CodeMethodInvokeExpression codeMethodInvokeForGet;
                 CodeMethodInvokeExpression codeMethodInvokeForSet;
@@ -782,7 +782,7 @@ namespace DataLibrary.Reflection
                 {
                     codeMethodInvokeForGet =
                        new CodeMethodInvokeExpression(codeTypeReferenceExpressionForExecuter,
-                        "GetPrivateFieldValue",
+                        "GetFieldValue",
                         new CodeVariableReferenceExpression(ProxyGeneratorInternal.m_MaskedMember),
                         new CodePrimitiveExpression(name),
                         ProxyGenerator.GetTypeExpression(fieldInfo.FieldType.FullName)
@@ -790,7 +790,7 @@ namespace DataLibrary.Reflection
 
                     codeMethodInvokeForSet =
                        new CodeMethodInvokeExpression(codeTypeReferenceExpressionForExecuter,
-                        "SetPrivateFieldValue",
+                        "SetFieldValue",
                         new CodeVariableReferenceExpression(ProxyGeneratorInternal.m_MaskedMember),
                         new CodePrimitiveExpression(name),
                         ProxyGenerator.GetTypeExpression(fieldInfo.FieldType.FullName),
@@ -801,7 +801,7 @@ namespace DataLibrary.Reflection
                 {
                     codeMethodInvokeForGet =
                        new CodeMethodInvokeExpression(codeTypeReferenceExpressionForExecuter,
-                        "GetPrivateFieldValueStatic",
+                        "GetFieldValue",
                         ProxyGenerator.GetTypeExpression(type.FullName),
                         new CodePrimitiveExpression(name),
                         ProxyGenerator.GetTypeExpression(fieldInfo.FieldType.FullName)
@@ -809,7 +809,7 @@ namespace DataLibrary.Reflection
 
                     codeMethodInvokeForSet =
                        new CodeMethodInvokeExpression(codeTypeReferenceExpressionForExecuter,
-                        "SetPrivateFieldValueStatic",
+                        "SetFieldValue",
                         ProxyGenerator.GetTypeExpression(type.FullName),
                         new CodePrimitiveExpression(name),
                         ProxyGenerator.GetTypeExpression(fieldInfo.FieldType.FullName),
@@ -874,7 +874,7 @@ namespace DataLibrary.Reflection
 
                 //Sets method's body
                 CodeExpression[] codeExpressions = new CodeExpression[6];
-                CodeTypeReferenceExpression codeTypeReferenceExpression = new CodeTypeReferenceExpression("DataLibrary.ReflectionExecuter");
+                CodeTypeReferenceExpression codeTypeReferenceExpression = new CodeTypeReferenceExpression("DataLibrary.Reflection.ReflectionExecuter");
                 string methodName;
                 if (methodInfo.IsStatic)
                 {
@@ -1080,7 +1080,7 @@ namespace DataLibrary.Reflection
                 // The type is resolved at run time from the declared type name string. For a
                 // parameter of a type that isn't public this is "System.Object", not the original
                 // type.
-                CodeMethodInvokeExpression methodInvokeExpression = new CodeMethodInvokeExpression(new CodeTypeReferenceExpression("DataLibrary.TypeGetter"), "GetType",
+                CodeMethodInvokeExpression methodInvokeExpression = new CodeMethodInvokeExpression(new CodeTypeReferenceExpression("DataLibrary.Reflection.TypeGetter"), "GetType",
                                                                                                    new CodePrimitiveExpression(codeMemberMethodParameters[i].Type.BaseType));
                 codeMemberMethodStatements.Add(new CodeAssignStatement(assignTypes, methodInvokeExpression));
                 codeMemberMethodStatements.Add(new CodeAssignStatement(assignParams,
@@ -1151,7 +1151,7 @@ namespace DataLibrary.Reflection
                 result.HasSet = hasSet;
 
                 //Sets method's body
-                CodeTypeReferenceExpression codeTypeReferenceExpressionForExecuter = new CodeTypeReferenceExpression("DataLibrary.ReflectionExecuter");
+                CodeTypeReferenceExpression codeTypeReferenceExpressionForExecuter = new CodeTypeReferenceExpression("DataLibrary.Reflection.ReflectionExecuter");
 
 
                 if (hasGet)
@@ -1166,7 +1166,7 @@ namespace DataLibrary.Reflection
                         if (getMethodInfo.IsStatic)
                         {
                             codeExpressions[0] = ProxyGenerator.GetTypeExpression(type.FullName);
-                            methodName = "GetPropertyValueStatic";
+                            methodName = "GetPropertyValue";
                         }
                         else
                         {
@@ -1207,7 +1207,7 @@ namespace DataLibrary.Reflection
                         if (setMethodInfo.IsStatic)
                         {
                             codeExpressions[0] = ProxyGenerator.GetTypeExpression(type.FullName);
-                            methodName = "SetPropertyValueStatic";
+                            methodName = "SetPropertyValue";
                         }
                         else
                         {

@@ -123,6 +123,14 @@ namespace DataLibrary.Reflection
         }
 
 
+        /// <summary>
+        /// Calls a static method; generated proxies use it for the static members they wrap.
+        /// </summary>
+        public static object ExecuteMethodStatic(Type sourceObjectType, string memberName, Type returnType, Type[] paramtypes, System.Reflection.ParameterModifier[] parameterModifiers, params object[] paramList)
+        {
+            return ExecuteMethod(sourceObjectType, null, memberName, returnType, paramtypes, parameterModifiers, paramList);
+        }
+
         public static object ExecuteMethod(Type sourceObjectType, string memberName, Type returnType, params object[] paramList)
         {
             return ExecuteMethod(sourceObjectType, null, memberName, returnType, paramList);

@@ -59,16 +59,12 @@ namespace DataLibrary.StatementBuilder
       return ExtractDefaultColumnNamesAsDuet(rowContainingNames.Table);
     }
 
-    /// <summary>
-    /// Assigning Item1 on an array element requires WritableTuplet to be a struct; a class element
-    /// would be null here.
-    /// </summary>
     public static WritableTuplet<string, object>[] ExtractDefaultColumnNamesAsDuet(DataTable tableContainingNames)
     {
       var returnVal = new WritableTuplet<string, object>[tableContainingNames.Columns.Count];
       for (int i = 0; i < tableContainingNames.Columns.Count; i++)
       {
-        returnVal[i].Item1 = tableContainingNames.Columns[i].ColumnName;
+        returnVal[i] = WritableTuplet<string, object>.Create(tableContainingNames.Columns[i].ColumnName, null);
       }
       return ExtractDefaultColumnNames(returnVal);
     }

@@ -231,7 +231,7 @@ namespace DataLibrary.StatementBuilder
             WritableTuplet<string, object>[] sourceDataRowColumnNames = new WritableTuplet<string, object>[sourceDataRow.Table.Columns.Count];
             for (int i = 0; i < sourceDataRow.Table.Columns.Count; i++)
             {
-                sourceDataRowColumnNames[i].Item1 = sourceDataRow.Table.Columns[i].ColumnName;
+                sourceDataRowColumnNames[i] = WritableTuplet<string, object>.Create(sourceDataRow.Table.Columns[i].ColumnName, sourceDataRow[i]);
             }
             return CreateInsertStatement(tableName, ref columnNames, otherFieldValues, sourceDataRowColumnNames, ignoreCounters);
         }

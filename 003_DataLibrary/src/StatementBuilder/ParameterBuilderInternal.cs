@@ -240,12 +240,11 @@ namespace DataLibrary.StatementBuilder
 
         internal static DbParameter[] MakeInsertParametersInternal(bool ignoreCounters, DataRow sourceDataRow, WritableTuplet<string, object>[] otherFieldValues)
         {
-            // Filled in place by index, so every column of the row becomes a pair.
+            // Filled by index, so every column of the row becomes a pair.
             var columnValues = new WritableTuplet<string, object>[sourceDataRow.Table.Columns.Count];
             for (int i = 0, loopTo = sourceDataRow.Table.Columns.Count - 1; i <= loopTo; i++)
             {
-                columnValues[i].Item1 = sourceDataRow.Table.Columns[i].ColumnName;
-                columnValues[i].Item2 = sourceDataRow[i];
+                columnValues[i] = WritableTuplet<string, object>.Create(sourceDataRow.Table.Columns[i].ColumnName, sourceDataRow[i]);
             }
 
             return MakeInsertParametersInternal(ignoreCounters, columnValues, otherFieldValues);

@@ -10,3 +10,13 @@ namespace WebBrowserLibrary.Interfaces
         Timer Timer { get; set; }
     }
 }
+
+namespace WebBrowserLibrary.Interfaces
+{
+    /// <summary>
+    /// A timer whose action receives a value of type T.
+    /// </summary>
+    public interface ITimerUtility<T> : ITimerUtility
+    {
+    }
+}

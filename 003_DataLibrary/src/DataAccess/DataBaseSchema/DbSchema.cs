@@ -85,7 +85,8 @@ namespace DataLibrary.DataAccess.DataBaseSchema
 
         public static DataTable GetRelations()
         {
-            return InternalDataBaseUtility.DatabaseSchema("ForeignKeys");
+            // MySql names this schema collection "Foreign Keys".
+            return InternalDataBaseUtility.DatabaseSchema(DataBase.ProviderName == "MySql.Data.MySqlClient" ? "Foreign Keys" : "ForeignKeys");
         }
 
         #endregion

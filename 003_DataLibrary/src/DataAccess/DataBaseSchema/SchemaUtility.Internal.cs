@@ -243,9 +243,9 @@ namespace DataLibrary.DataAccess.DataBaseSchema
             
             string stringToSearch=_propertyValueUtility.GetStringToSearch();
             
-            // True when the table name is not in the cached-name list, which forces a database
-            // read.
-            bool repopulate = ArraySerializer.KeyValueNotContainsName(ref stringToSearch, tableName);
+            // True when the table name is not in the cached-name list, or its arrays were cleared
+            // (Clear, RemoveSchemaFromCache), which forces a database read.
+            bool repopulate = ArraySerializer.KeyValueNotContainsName(ref stringToSearch, tableName) || WebForms.HttpContextInternal.Application[tableName + "-FieldNames"] == null;
 
             if(!repopulate)
             {

@@ -886,7 +886,7 @@ namespace DataLibrary.DataAccess.FromXml
 
                     // The target column must exist in the target mapping, or the constraint cannot
                     // be built.
-                    if (tablesMappings[targetTableTypeName].FindIndexByFieldName(targetFieldName) >= 0)
+                    if (tablesMappings[targetTableTypeName].FindIndexByFieldName(targetFieldName, false) >= 0)
                     {
                         targetFieldNameFound = targetFieldName;
                     }
@@ -1742,7 +1742,7 @@ namespace DataLibrary.DataAccess.FromXml
                     return;
                 }
             }
-            else if (tablesMappings[sourceTypeName].FindIndexByPropertyName(fieldName) >= 0)
+            else if (tablesMappings[sourceTypeName].FindIndexByPropertyName(fieldName, false) >= 0)
             {
                 fieldName = tablesMappings[sourceTypeName].FindFieldNameByPropertyName(fieldName);
             }

@@ -724,7 +724,6 @@ namespace DataLibrary.DataAccess.Internal
                     DbConnection tempConnection = t.Item1;
                     if (databaseConnection != tempConnection)
                     {
-                        SynchronizationUtility.MonitorExit(databaseConnection);
                         continue;
                     }
                     try
@@ -740,7 +739,6 @@ namespace DataLibrary.DataAccess.Internal
                     }
                     catch (Exception)
                     {
-                        SynchronizationUtility.MonitorExit(databaseConnection);
                         throw;
                     }
                 }

@@ -302,9 +302,8 @@ namespace DataLibrary.DataAccess.MergeUtility
 
                 string countString = "SELECT COUNT(*) FROM " + tableName + " WHERE " + WhereBuilder.MakePrimaryKeysWhere(primaryKeys, primaryKeysAsParameters, 0);
                 ParameterUtility.ArrangeParameters<DbParameter>(primaryKeysAsParameters, columnNames, columnTypes);
-                // The scalar is cast straight to int, which holds when the provider returns
-                // COUNT(*) as an int.
-                if ((int)ScalarUtility.GetScalar<object>(countString, CommandType.Text, primaryKeysAsParameters) > 0)
+                // Converted, not unboxed: providers return COUNT(*) as int or long.
+                if (DbConvert.ToInt32(ScalarUtility.GetScalar<object>(countString, CommandType.Text, primaryKeysAsParameters)) > 0)
                 {
                     if (UpdateFromDataReaderInternal(sourceDataReader, tableName, sourceTableName, primaryKeys, ref updateSql, processRowBeforeSave))
                     {

@@ -411,7 +411,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 string sqlWhere = "SELECT * FROM " + targetTableName + " WHERE " + DataLibrary.DataAccess.Utility.WhereBuilder.MakePrimaryKeysWhere(primaryKeys, toSearchRowParameters, 0);
                 ParameterUtility.ArrangeParameters(toSearchRowParameters, columnNamesInTable, columnTypesInTable);
                 if (processRowBeforeSave != null) processRowBeforeSave.Invoke(sourceRows[rowIndex], toSearchRowParameters, sourceTableName, primaryKeys);
-                var currentLikeSelect = DataTableUtility.GetDataTableFromSelect(sqlWhere, true, toSearchRowParameters);
+                var currentLikeSelect = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(sqlWhere, true, toSearchRowParameters);
                 if (currentLikeSelect.Rows.Count > 0)
                 {
                     bool updateIt = false;
@@ -578,7 +578,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 // first result.
                 string sqlWhere = "SELECT * FROM " + targetTableName + " WHERE " + DataLibrary.DataAccess.Utility.WhereBuilder.MakePrimaryKeysWhere(primaryKeys, (System.Data.Common.DbParameter[])null, 0);
                 ParameterUtility.ArrangeParameters<System.Data.Common.DbParameter>(null, columnNamesInTable, columnTypesInTable);
-                var currentLikeSelect = DataTableUtility.GetDataTableFromSelect(sqlWhere, true, null);
+                var currentLikeSelect = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(sqlWhere, true, null);
                 if (currentLikeSelect.Rows.Count > 0)//if the record in the target table exists we need to update it based on primary keys in the production table
                 {
                     if (DataTableMergeHelper.UpdateFromDataRow(sourceDataTable.Rows[i], currentLikeSelect.Rows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql))

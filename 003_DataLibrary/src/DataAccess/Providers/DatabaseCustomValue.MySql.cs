@@ -34,7 +34,7 @@ namespace DataLibrary.DataAccess.Providers
 
 				if (cfg != null)
 				{
-					cfg.Tables[0].Rows.Add(m_ProviderNameSpace, ".Net Framework Data Provider for MySql", m_ProviderNameSpace, m_ProviderNameSpace + ".MySqlClientFactory, " + m_ProviderNameSpace);
+					cfg.Tables[0].Rows.Add(m_ProviderNameSpace, ".Net Framework Data Provider for MySql", m_ProviderNameSpace, m_ProviderNameSpace + ".MySqlClientFactory, " + assembly.FullName);
 				}
 #endif
 			}
@@ -95,7 +95,7 @@ namespace DataLibrary.DataAccess.Providers
 										cust.GetToDate,
 										32,
 									  8,
-									  false
+									  true
 									);
 			#endregion
 		}

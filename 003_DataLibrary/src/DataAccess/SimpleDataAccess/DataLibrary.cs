@@ -188,6 +188,8 @@ namespace DataLibrary.DataAccess.SimpleDataAccess {
             DataTable table = Data;
             DataRow row = table.NewRow();
             table.Rows.Add(row);
+            // The new row becomes the current one, so the field setters fill it.
+            Position = table.Rows.IndexOf(row);
         }
         /// <summary>
         /// Every row event from the table is routed to the matching On method; attaching the same

@@ -224,7 +224,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess
             }
             else
             {
-                DataTableWithPositioning dataTable = DataTableUtility.GetDataTableFromSelect(m_QuerySql, Filtered, null);
+                DataTableWithPositioning dataTable = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(m_QuerySql, Filtered, null);
                 dataTable.TableName = TableName;
                 AttachTableEvants(dataTable);
                 // Connects helper deletes to this query's SaveData, so deleting a row saves
@@ -243,7 +243,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess
                 m_LastParameterValues[ctr] = parameters[ctr].Value;
             }
 
-            DataTableWithPositioning dataTable = DataTableUtility.GetDataTableFromSelect(
+            DataTableWithPositioning dataTable = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(
                 EnsureCorrectSqlQueryParameterNamesWithDbParameters(m_QuerySql, parameters),
                 Filtered, parameters);
 
@@ -263,7 +263,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess
 
             DbParameter[] parameters = EnsureParameters(parameterValues);
 
-            DataTableWithPositioning dataTable = DataTableUtility.GetDataTableFromSelect(
+            DataTableWithPositioning dataTable = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(
                 EnsureCorrectSqlQueryParameterNamesWithDbParameters(m_QuerySql, parameters),
                 Filtered, parameters);
 

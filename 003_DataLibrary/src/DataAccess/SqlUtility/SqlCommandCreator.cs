@@ -629,7 +629,7 @@ namespace DataLibrary.DataAccess.SqlUtility
                 BatchDataBaseUtility.ExecuteScriptStepByStep(whatToDo, DataBase.BeginDelimiter,
                     DataBase.EndDelimiter, mainScript,
                     BatchDataBaseUtility.LongSeparatorString,
-                    BatchDataBaseUtility.ShortSeparatorString, null, toDelete.ToArray(), keyValues.ToArray());
+                    BatchDataBaseUtility.ShortSeparatorString, toDelete.ToArray(), keyValues.ToArray());
             }
             catch (Exception ex)
             {

@@ -77,6 +77,7 @@ namespace DataLibrary.DataAccess.TableValues
             retValue.Add(values);
 
          }
+         reader.Close();
 
 
          return retValue;

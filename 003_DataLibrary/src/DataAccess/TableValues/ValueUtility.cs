@@ -33,7 +33,7 @@ namespace DataLibrary.DataAccess.TableValues
       private static WritableTuplet<string, object>[][] GetValuesFromSelectInternal(string sqlSelect, bool filtered, DbParameter[] parameters)
       {
 
-         DataTableWithPositioning table = DataTableUtility.GetDataTableFromSelect(sqlSelect, filtered, parameters);
+         DataTableWithPositioning table = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(sqlSelect, filtered, parameters);
          WritableTuplet<string, object>[][] tmp;
          if(table == null)
          {

@@ -31,7 +31,7 @@ namespace DataLibrary.DataAccess.Utility
         public static void PatchIdentifier(ref System.String identifier, int skipPrefixLength, bool addcounter, int fieldLenght, int firstPartLenght)
         {
             // This throws if the identifier is shorter than skipPrefixLength. The header is put
-            // back only when the identifier is shortened; otherwise it is dropped from the result.
+            // back in front of the result.
             string header = identifier.Substring(0, skipPrefixLength);
             identifier = identifier.Substring(skipPrefixLength);
 
@@ -49,12 +49,15 @@ namespace DataLibrary.DataAccess.Utility
                     counterString = m_Counter.ToString(CultureInfo.InvariantCulture);
                     m_Counter++;
                 }
-                // -fieldLenght + fieldLenght cancel, so the tail starts at Length + counter length
-                // + skipPrefixLength. Any positive counter length or prefix makes that index
-                // exceed Length and Substring throws; with neither, the tail is empty. For
-                // example, 40 chars, firstPartLenght 10, no counter and no prefix give header plus
-                // the first 10 chars.
-                identifier = header + identifier.Substring(0, firstPartLenght) + identifier.Substring(identifier.Length - fieldLenght + fieldLenght + counterString.Length + skipPrefixLength) + counterString;
+                // Keeps the first firstPartLenght chars and as much of the tail as fits, so header,
+                // head, tail and counter together are fieldLenght long. For example, 40 chars,
+                // fieldLenght 32, firstPartLenght 8, no counter and no prefix give the first 8
+                // and the last 24 chars.
+                identifier = header + identifier.Substring(0, firstPartLenght) + identifier.Substring(identifier.Length - fieldLenght + firstPartLenght + counterString.Length + skipPrefixLength) + counterString;
+            }
+            else
+            {
+                identifier = header + identifier;
             }
         }
     }

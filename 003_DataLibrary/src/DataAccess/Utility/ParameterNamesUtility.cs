@@ -37,7 +37,9 @@ namespace DataLibrary.DataAccess.Utility
         public static string GetParameterName(string prefix, string sourceColumn, bool useDbPrefix)
         {
             string prefixToAdd = null;
-            if (useDbPrefix)
+            // A registered provider gets its prefix in the name, as SqlClient always gets "@"
+            // from CreateParameterName.
+            if (useDbPrefix || DataBase.AddedProviders.ContainsKey(DataBase.ProviderName))
             {
                 prefixToAdd = GetParameterPrefix();
             }

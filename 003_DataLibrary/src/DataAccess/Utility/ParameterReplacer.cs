@@ -16,6 +16,13 @@ namespace DataLibrary.DataAccess.Utility
                 return null;
             }
 
+            // Callers holding a DbParameter[] reach the params object[] overloads by array
+            // covariance; those values already are the parameters, named in the command text.
+            if (parameterValues is T[] parameters)
+            {
+                return parameters;
+            }
+
             return ParameterNamesUtility.GetParameterPrefix() == "" ? ReplaceAnonymousParameters<T>(ref commandText, parameterValues) : ReplaceNamedParameters<T>(ref commandText, parameterValues);
         }
 

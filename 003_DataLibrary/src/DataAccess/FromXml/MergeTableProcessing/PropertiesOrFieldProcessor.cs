@@ -177,7 +177,7 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
             }
             // Reuses an existing column of the source table that has the same name. Otherwise the
             // column takes the target key's name.
-            if (tablesMappings[sourceTypeName].FindIndexByFieldName(sourceTableKeyFieldNameToCheck) >= 0)
+            if (tablesMappings[sourceTypeName].FindIndexByFieldName(sourceTableKeyFieldNameToCheck, false) >= 0)
             {
                 sourceTableField = sourceTableKeyFieldNameToCheck;
             }
@@ -199,7 +199,7 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
             fieldName = MergeTableFromObjectUtility.GetFieldNameRemovingCollision(tablesMappings[sourceTypeName].PropertyTableFields, fieldName);
 
             // Adds the foreign-key definition only once per source column.
-            if (tablesMappings[sourceTypeName].FindIndexByFieldName(sourceTableField) < 0)
+            if (tablesMappings[sourceTypeName].FindIndexByFieldName(sourceTableField, false) < 0)
             {
                 MergeTableFromObjectInternal.AddForeignKeyDefinition(tablesMappings, WritableTuplet<string, string, Type, string, Type>.Create(propertyName ?? tablesMappings[eventualReturnCustomType.Name].PrimaryKeyPropertyName, fieldName, eventualReturnCustomType, targetTableField, null), tablesMappings[sourceTypeName]);
             }
@@ -237,7 +237,7 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
             }
 
             int index;
-            if ((index = tablesMappings[sourceTypeName].FindIndexByFieldName(eventualFieldName)) < 0)
+            if ((index = tablesMappings[sourceTypeName].FindIndexByFieldName(eventualFieldName, false)) < 0)
             {
                 string fieldNameWithSelectedAttributes;
                 int fieldNameSizeBasedOnAttribute;

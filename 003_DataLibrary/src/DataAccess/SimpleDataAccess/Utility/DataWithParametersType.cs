@@ -132,7 +132,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
                 return (DataTableWithPositioning)obj;
             }
 
-            obj = m_DataObject.GetData(parameters);
+            obj = m_DataObject.GetDataWithDbParameters(parameters);
             // The key s produced by the lookup above is used to store the freshly loaded result,
             // so the next identical call hits the cache.
             m_DataObject.PutReturnValueInCache(s, obj);
@@ -162,7 +162,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
             }
 
             DbParameter[] parameters = m_DataObject.EnsureParameters(parameterValues);
-            obj = m_DataObject.GetData(parameters);
+            obj = m_DataObject.GetDataWithDbParameters(parameters);
             m_DataObject.PutReturnValueInCache(s, obj);
 
             if (haveToCache)

@@ -1,0 +1,54 @@
+using System.Data.Common;
+using System.IO;
+using System.Linq;
+using DataLibrary.DataAccess.SimpleDataAccess.Utility;
+using DataLibrary.DataUtility;
+using DataLibrary.StatementBuilder;
+using Xunit;
+
+namespace DataLibrary.Tests
+{
+    /// <summary>
+    /// Jobs that need the MySql provider registered (parameters come from its factory) or a query
+    /// to read: statement and parameter building, and the Excel 2003 XML export.
+    /// </summary>
+    [Collection("Database")]
+    public class StatementAndExportTests
+    {
+        public StatementAndExportTests(DatabaseFixture fixture)
+        {
+            DatabaseFixture.UseMySql();
+        }
+
+        [Fact]
+        public void MergeCommandBuilderMakesStatementsAndParameters()
+        {
+            WritableTuplet<string, object>[] values = { WritableTuplet<string, object>.Create("Id", 1), WritableTuplet<string, object>.Create("Name", "Ann") };
+            DbParameter[] parameters;
+
+            Assert.Equal("INSERT INTO `dl_stmt`(`Id`, `Name`) values ({0}, {1})",
+                MergeCommandBuilder.MakeInsertStatementFromValues(ref values, null, "dl_stmt", false, out parameters));
+            Assert.Equal(new object[] { 1, "Ann" }, parameters.Select(p => p.Value).ToArray());
+            Assert.Equal(new[] { "Id", "Name" }, parameters.Select(p => p.SourceColumn).ToArray());
+
+            Assert.Equal("DELETE FROM `dl_stmt` WHERE (`Id` = {0} OR (`Id` is null AND {0} is null) )",
+                MergeCommandBuilder.MakeDeleteStatementFromValues(values, "dl_stmt", "dl_stmt", new[] { "Id" }, out parameters));
+            Assert.Equal(1, parameters.Single().Value);
+        }
+
+        [Fact]
+        public void ExcelExporterWritesSpreadsheetXmlFromQuery()
+        {
+            StringWriter writer = new StringWriter();
+
+            ExcelExporter.DoExportToStream("Sheet", writer, "SELECT 1 AS A, 'x' AS B");
+
+            string workbook = writer.ToString();
+            Assert.Contains("<Style ss:ID=\"s24\">", workbook);
+            Assert.Contains("<Worksheet ss:Name=\"Sheet\">", workbook);
+            Assert.Contains("<Cell ss:StyleID=\"s24\"><Data ss:Type=\"String\">B</Data></Cell>", workbook);
+            Assert.Contains("<Cell><Data ss:Type=\"String\">x</Data></Cell>", workbook);
+            Assert.EndsWith("</Table></Worksheet></Workbook>", workbook.TrimEnd());
+        }
+    }
+}

@@ -1,0 +1,361 @@
+Imports System.IO
+Imports System.Reflection
+Imports SYBEVAN
+
+''' <summary>
+''' The start and the program's own data (sybevan.ini and the banco.sybevan database), each job
+''' through the program's screens and routines (under Xvfb). Every test works on its own data
+''' files in a new temporary folder. The tests share the program's module state, so they run one
+''' after another in one collection.
+''' </summary>
+<Collection("TelasDispositivos")>
+Public Class DadosTests
+
+    Private Shared ReadOnly Raiz As String = Path.Combine(Path.GetTempPath(), "sybevan-dados-" & Process.GetCurrentProcess().Id)
+
+    ''' <summary>Points the program at new, not yet existing data files in their own folder.</summary>
+    Private Shared Function NovosArquivos() As String
+        Dim Pasta As String = Path.Combine(Raiz, Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Pasta)
+        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
+        bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
+        bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
+        Return Pasta
+    End Function
+
+    ''' <summary>New data files with the schema and seed rows made by the program's CheckBancoDados.</summary>
+    Private Shared Sub NovoBanco()
+        NovosArquivos()
+        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+        bancodedados.ConsultarConfiguracoes()
+    End Sub
+
+    ''' <summary>Reads one number from the database file (SQLite underneath the OleDb stand-in).</summary>
+    Private Shared Function Contar(Sql As String, ParamArray Valores() As Object) As Long
+        Using Conexao As New System.Data.SQLite.SQLiteConnection("Data Source=" & bancodedados.cBancoDados)
+            Conexao.Open()
+            Using Comando = Conexao.CreateCommand()
+                Comando.CommandText = Sql
+                For Each Valor In Valores
+                    Comando.Parameters.AddWithValue(Nothing, Valor)
+                Next
+                Return Convert.ToInt64(Comando.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    Private Shared Function Cripto(Texto As String) As String
+        Return bancodedados.Encriptacao.EncryptData(Texto)
+    End Function
+
+    ''' <summary>Pumps the message queue until the condition holds or the time is up.</summary>
+    Private Shared Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 10) As Boolean
+        Dim Fim = DateTime.Now.AddSeconds(Segundos)
+        While Not Condicao() AndAlso DateTime.Now < Fim
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return Condicao()
+    End Function
+
+    ''' <summary>
+    ''' Runs the action; while it runs, every modal FrmFinalizar message is answered with the
+    ''' given result and each modal window of type T is handed once to Tratar. Returns the
+    ''' messages shown.
+    ''' </summary>
+    Private Shared Function Responder(Acao As Action, Optional Resposta As DialogResult = DialogResult.OK, Optional Tratar As Action(Of Form) = Nothing, Optional Tipo As Type = Nothing) As List(Of String)
+        Dim Mensagens As New List(Of String)
+        Dim Tratados As New HashSet(Of Form)
+        Using Relogio As New Timer With {.Interval = 50}
+            AddHandler Relogio.Tick, Sub()
+                                         For Each Janela As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                             If Not Janela.Visible OrElse Not Janela.Modal Then Continue For
+                                             If TypeOf Janela Is FrmFinalizar Then
+                                                 Mensagens.Add(CType(Janela, FrmFinalizar).lblMensagem.Text)
+                                                 Janela.DialogResult = Resposta
+                                             ElseIf Tratar IsNot Nothing AndAlso Janela.GetType() Is Tipo AndAlso Tratados.Add(Janela) Then
+                                                 ' Posted, so the timer keeps answering the messages Tratar opens.
+                                                 Dim Alvo As Form = Janela
+                                                 Alvo.BeginInvoke(New MethodInvoker(Sub()
+                                                                                        Tratar(Alvo)
+                                                                                        ' A window the action left open is closed, so the test goes on.
+                                                                                        If Not Alvo.IsDisposed AndAlso Alvo.Visible AndAlso Alvo.DialogResult = DialogResult.None Then Alvo.DialogResult = DialogResult.Abort
+                                                                                    End Sub))
+                                             End If
+                                         Next
+                                     End Sub
+            Relogio.Start()
+            Acao()
+        End Using
+        Return Mensagens
+    End Function
+
+    ''' <summary>Calls a form's private event handler as its control would.</summary>
+    Private Shared Sub Clicar(Formulario As Object, Nome As String)
+        Formulario.GetType().GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Formulario, New Object() {Formulario, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Shows the window modally, handing it to Acao once it is up; returns its result.</summary>
+    Private Shared Function Dialogo(Of T As Form)(Janela As T, Acao As Action(Of T)) As DialogResult
+        Dim Resultado As DialogResult
+        Responder(Sub() Resultado = Janela.ShowDialog(), Tratar:=Sub(f) Acao(CType(f, T)), Tipo:=GetType(T))
+        Return Resultado
+    End Function
+
+    ''' <summary>Finds the tree node with this text, at any level.</summary>
+    Private Shared Function No(Nos As TreeNodeCollection, Texto As String) As TreeNode
+        For Each N As TreeNode In Nos
+            If N.Text = Texto Then Return N
+            Dim Filho = No(N.Nodes, Texto)
+            If Filho IsNot Nothing Then Return Filho
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The main window with the tree of a new database.</summary>
+    Private Shared Function TelaComBancoNovo() As FrmTelaInicial
+        NovoBanco()
+        Tela.Show()
+        Tela.AtualizarListagem("")
+        Return Tela
+    End Function
+
+    Private Shared ReadOnly Property Tela As FrmTelaInicial
+        Get
+            Return SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        End Get
+    End Property
+
+    ''' <summary>Job 1: the start creates its files, a second start reuses them, /admin resets the admin password.</summary>
+    <Fact>
+    Public Sub InicioCriaArquivosEReaproveitaNaSegundaVez()
+        NovosArquivos()
+        Dim Login As New FrmLogin()
+        Login.Show()
+        Assert.True(Esperar(Function() Login.IsDisposed AndAlso Tela.Visible))
+        Assert.True(File.Exists(Licensas.ArquivoINI))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("admin"), Cripto("admin")))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM configuracoes WHERE id = 1"))
+        Assert.Equal(6L, Contar("SELECT COUNT(*) FROM nuvem WHERE id BETWEEN 1 AND 6"))
+        Assert.Equal(2L, Contar("SELECT COUNT(*) FROM grupos WHERE tipo IN ('clouddriveapp', 'editorsql')"))
+        ' The main window's tree shows the seeded groups.
+        Assert.True(Tela.TreeView1.Nodes.Count >= 2)
+
+        Assert.True(bancodedados.SalvarUsuario(Cripto("ana"), Cripto("x"), "Ana", Cripto("ana@x"), "", "", "N", "N", "novo"))
+        Assert.True(bancodedados.SalvarUsuario(Cripto("admin"), Cripto("outra"), "Administrador", "", "", "", "N", "N", "alterar", 1))
+        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+        Assert.Equal(2L, Contar("SELECT COUNT(*) FROM usuarios"))
+        Assert.Equal(2L, Contar("SELECT COUNT(*) FROM grupos WHERE tipo IN ('clouddriveapp', 'editorsql')"))
+
+        Assert.True(bancodedados.ResetSenhaAdmin(Cripto("admin")))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("admin"), Cripto("admin")))
+    End Sub
+
+    ''' <summary>Job 2: the login screen lets the right password in and refuses a wrong one and a blocked user.</summary>
+    <Fact>
+    Public Sub LoginAceitaSenhaCertaERecusaErradaEBloqueado()
+        NovoBanco()
+        Assert.True(bancodedados.SalvarConfiguracoesCampos("conectar", "1"))
+        Assert.True(bancodedados.SalvarUsuario(Cripto("bia"), Cripto("123"), "Bia", Cripto("bia@x"), "", "", "N", "S", "novo"))
+        Tela.Hide()
+        Dim Login As New FrmLogin()
+        Login.Show()
+        Assert.True(Login.Visible)
+        Assert.False(Tela.Visible)
+
+        Login.txtUsuario.Text = "admin" : Login.txtSenha.Text = "errada"
+        Dim Recusas = Responder(Sub() Clicar(Login, "BtnConfirmar_Click"))
+        Login.txtUsuario.Text = "bia" : Login.txtSenha.Text = "123"
+        Recusas.AddRange(Responder(Sub() Clicar(Login, "BtnConfirmar_Click")))
+        Assert.Equal(2, Recusas.Count)
+        Assert.Contains(Idiomas._AcessoNegado, Recusas(0))
+        Assert.Contains(Idiomas._Bloqueado, Recusas(1))
+        Assert.False(Tela.Visible)
+
+        Login.txtUsuario.Text = "admin" : Login.txtSenha.Text = "admin"
+        Assert.Empty(Responder(Sub() Clicar(Login, "BtnConfirmar_Click")))
+        Assert.True(Tela.Visible)
+        Assert.True(bancodedados.AdministradorLogado)
+        Login.Dispose()
+    End Sub
+
+    ''' <summary>Job 3: a user is created, edited, blocked and deleted; a repeated user name is refused.</summary>
+    <Fact>
+    Public Sub UsuarioCriadoEditadoBloqueadoExcluidoENomeRepetidoRecusado()
+        NovoBanco()
+        Dim Preencher = Sub(f As FrmUsuario, Usuario As String, Nome As String)
+                            f.txtUsuario.Text = Usuario : f.txtSenha.Text = "s1" : f.txtNome.Text = Nome
+                            f.txtEmail.Text = Usuario & "@x" : f.txtPergunta.Text = "Qual é a sua fruta favorita?" : f.txtResposta.Text = "uva"
+                            Clicar(f, "BtnSalvar_Click")
+                        End Sub
+        Dim Novo = Function(Usuario As String, Nome As String) Dialogo(New FrmUsuario With {.Tag = Nothing}, Sub(f)
+                                                                                                             f.lblAcao.Text = "novo" : f.lblCodigo.Text = "0"
+                                                                                                             Preencher(f, Usuario, Nome)
+                                                                                                         End Sub)
+        Novo("carla", "Carla")
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ? AND nome = 'Carla'", Cripto("carla"), Cripto("s1")))
+        Dim Id As Integer = Contar("SELECT id FROM usuarios WHERE usuario = ?", Cripto("carla"))
+
+        Assert.Equal(DialogResult.Cancel, Novo("carla", "Outra Carla"))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ?", Cripto("carla")))
+
+        Dialogo(New FrmUsuario(), Sub(f)
+                                      f.lblAcao.Text = "alterar" : f.lblCodigo.Text = Id
+                                      Clicar(f, "Timer1_Tick")
+                                      Assert.Equal("carla", f.txtUsuario.Text)
+                                      Preencher(f, "carla", "Carla Souza")
+                                  End Sub)
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE id = ? AND nome = 'Carla Souza'", Id))
+
+        Assert.True(bancodedados.SalvarUsuario("", "", "", "", "", "", "", "S", "bloquear", Id))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE id = ? AND Bloqueado = 'S'", Id))
+        Assert.True(bancodedados.SalvarUsuario("", "", "", "", "", "", "", "", "excluir", Id))
+        Assert.Equal(0L, Contar("SELECT COUNT(*) FROM usuarios WHERE id = ?", Id))
+    End Sub
+
+    ''' <summary>Job 4: groups are added, edited and deleted (with their devices) from the main window's tree.</summary>
+    <Fact>
+    Public Sub GrupoIncluidoEditadoEExcluidoPelaArvore()
+        Dim T = TelaComBancoNovo()
+        Responder(Sub() Clicar(T, "GrupoToolStripMenuItem2_Click"), Tratar:=Sub(f)
+                                                                            CType(f, FrmGrupos).txtGrupo.Text = "Rede"
+                                                                            Clicar(f, "BtnSalvar_Click")
+                                                                        End Sub, Tipo:=GetType(FrmGrupos))
+        Dim Id As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Rede' AND D_E_L_E_T_ = 'N'")
+        Assert.True(Id > 0)
+        Assert.NotNull(No(T.TreeView1.Nodes, "Rede"))
+        Assert.True(bancodedados.SalvarEquipamentos(Id, "Computadores", "", "10.0.0.5", "3389", "PC1", "sala"))
+
+        T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, "Rede")
+        Responder(Sub() Clicar(T, "EditarToolStripMenuItem_Click"), Tratar:=Sub(f)
+                                                                             Clicar(f, "Timer1_Tick")
+                                                                             CType(f, FrmGrupos).txtGrupo.Text = "Redes"
+                                                                             Clicar(f, "BtnSalvar_Click")
+                                                                         End Sub, Tipo:=GetType(FrmGrupos))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM grupos WHERE id = ? AND titulo = 'Redes'", Id))
+        Assert.NotNull(No(T.TreeView1.Nodes, "Redes"))
+
+        T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, "Redes")
+        Responder(Sub() Clicar(T, "ExcluirToolStripMenuItem_Click"), Tratar:=Sub(f)
+                                                                              Clicar(f, "Timer1_Tick")
+                                                                              Clicar(f, "BtnExcluir_Click")
+                                                                          End Sub, Tipo:=GetType(FrmGrupos))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM grupos WHERE id = ? AND D_E_L_E_T_ = 'S'", Id))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE grupo = ? AND D_E_L_E_T_ = 'S'", Id))
+        Assert.Null(No(T.TreeView1.Nodes, "Redes"))
+    End Sub
+
+    ''' <summary>Job 5: a printer is created, edited and deleted (soft); an invalid address is refused; the wizard's CSV import and domain list stay behind the registration check.</summary>
+    <Fact>
+    Public Sub ImpressoraCriadaEditadaExcluidaEEnderecoInvalidoRecusado()
+        Dim T = TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarGrupos(T, "Rede", "novo"))
+        T.AtualizarListagem("")
+        Dim Grupo As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Rede'")
+        T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, "Rede")
+        Dim Recusado As Boolean = False
+        Responder(Sub() Clicar(T, "ImpressorasToolStripMenuItem1_Click"), Tratar:=Sub(Janela)
+                                                                                      Dim f = CType(Janela, FrmImpressoras)
+                                                                                      f.txtNome.Text = "HP"
+                                                                                      f.txtEndereco.Text = "300.1.1.1"
+                                                                                      Clicar(f, "TxtEndereco_Validated")
+                                                                                      Recusado = Not f.btnSalvar.Enabled AndAlso f.lblErro.Text.Contains(Idiomas._EnderecoInvalido)
+                                                                                      f.txtEndereco.Text = "10.0.0.9"
+                                                                                      Clicar(f, "BtnSalvar_Click")
+                                                                                  End Sub, Tipo:=GetType(FrmImpressoras))
+        Assert.True(Recusado)
+        Dim Id As Integer = Contar("SELECT id FROM equipamentos WHERE grupo = ? AND endereco = '10.0.0.9' AND titulo = 'HP' AND tipo = 'Impressoras' AND D_E_L_E_T_ = 'N'", Grupo)
+        Assert.True(Id > 0)
+
+        Dim Editar = Function(Acao As String, Botao As String) Dialogo(New FrmImpressoras(), Sub(f)
+                                                                                             f.lblAcao.Text = Acao : f.lblCodigo.Text = Id
+                                                                                             Clicar(f, "Timer1_Tick")
+                                                                                             If Acao = "alterar" Then f.txtNome.Text = "HP Sala"
+                                                                                             Clicar(f, Botao)
+                                                                                         End Sub)
+        Assert.Equal(DialogResult.OK, Editar("alterar", "BtnSalvar_Click"))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND titulo = 'HP Sala' AND grupo = ?", Id, Grupo))
+        Assert.Equal(DialogResult.OK, Editar("excluir", "BtnExcluir_Click_1"))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND D_E_L_E_T_ = 'S'", Id))
+
+        Using Wizard As New FrmWizard()
+            Wizard.Show()
+            Assert.False(Wizard.rbConexao2.Enabled)
+            Assert.False(Wizard.rbConexao3.Enabled)
+        End Using
+    End Sub
+
+    ''' <summary>Job 6: favourites and the quick search list the device's group; the access history lists and clears.</summary>
+    <Fact>
+    Public Sub FavoritosPesquisaRapidaEHistorico()
+        Dim T = TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarGrupos(T, "Servidores", "novo"))
+        Dim Grupo As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Servidores'")
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "Computadores", "", "10.0.0.7", "3389", "Banco", "cpd"))
+        Dim Id As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'Banco'")
+
+        Assert.True(bancodedados.SalvarFavoritos(CStr(Id), Grupo, 0))
+        Assert.True(bancodedados.EhFavorito(Id))
+        T.ListaTodosDispositivos("serv")
+        Assert.Contains(T.MenusFavoritos.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Servidores")
+        Assert.Contains(T.MenusPesquisaRapida.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Servidores")
+        T.ListaTodosDispositivos("zzz")
+        Assert.DoesNotContain(T.MenusPesquisaRapida.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Servidores")
+
+        bancodedados.ReceberDadosAcessos(Id, "Conectando")
+        Dim Itens As Integer = -1
+        Dim Limpo As Integer = -1
+        Dialogo(New FrmHistorico(), Sub(f)
+                                        Itens = f.ListView1.Items.Count
+                                        Responder(Sub() Clicar(f, "LimparToolStripMenuItem_Click"))
+                                        Limpo = f.ListView1.Items.Count
+                                        f.Close()
+                                    End Sub)
+        Assert.Equal(1, Itens)
+        Assert.Equal(0, Limpo)
+        Assert.Equal(0L, Contar("SELECT COUNT(*) FROM logacessos"))
+    End Sub
+
+    ''' <summary>Job 7: an external program is created, run from the main window's menu and combo, edited and deleted.</summary>
+    <Fact>
+    Public Sub ProgramaExternoCriadoExecutadoEditadoEExcluido()
+        Dim T = TelaComBancoNovo()
+        Dim Pasta = Path.GetDirectoryName(bancodedados.cBancoDados)
+        Dim Script = Path.Combine(Pasta, "marca.sh")
+        File.WriteAllText(Script, "#!/bin/sh" & vbLf & "echo ok > ""$1""" & vbLf)
+        Process.Start("chmod", "+x " & Script).WaitForExit()
+        Dim Marca = Path.Combine(Pasta, "marca.txt")
+
+        Responder(Sub() Clicar(T, "BtnViewExterno_Click"), Tratar:=Sub(Janela)
+                                                                       Dim f = CType(Janela, FrmExternos)
+                                                                       f.txtTitulo.Text = "Marcador" : f.txtPrograma.Text = Script : f.txtParametros.Text = Marca
+                                                                       Clicar(f, "BtnSalvar_Click")
+                                                                       f.Close()
+                                                                   End Sub, Tipo:=GetType(FrmExternos))
+        Dim Id As Integer = Contar("SELECT id FROM programas WHERE titulo = 'Marcador'")
+        Assert.True(Id > 0)
+        Assert.Equal(1, T.BtnPlugins.DropDownItems.Count)
+        Assert.Equal(2, T.cmbProgramas.Items.Count)
+
+        T.BtnPlugins.DropDownItems(0).PerformClick()
+        Assert.True(Esperar(Function() File.Exists(Marca)))
+        File.Delete(Marca)
+        T.cmbProgramas.SelectedIndex = 1
+        Clicar(T, "CmbProgramas_SelectionChangeCommitted")
+        Assert.True(Esperar(Function() File.Exists(Marca)))
+
+        Dim Editar = Sub(Acao As String)
+                         Dialogo(New FrmExternos(), Sub(f)
+                                                        f.lblAcao.Text = Acao : f.lblCodigo.Text = Id
+                                                        f.txtTitulo.Text = "Marcador 2" : f.txtPrograma.Text = Script
+                                                        Clicar(f, If(Acao = "alterar", "BtnSalvar_Click", "BtnExcluir_Click"))
+                                                        f.Close()
+                                                    End Sub)
+                     End Sub
+        Editar("alterar")
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM programas WHERE id = ? AND titulo = 'Marcador 2'", Id))
+        Editar("excluir")
+        Assert.Equal(0L, Contar("SELECT COUNT(*) FROM programas"))
+    End Sub
+
+End Class

@@ -1,0 +1,234 @@
+Imports System.IO
+Imports System.Reflection
+Imports SYBEVAN
+
+''' <summary>
+''' Preferences, language, maintenance grid, import/export, compacting and closing: one test a job,
+''' each through the program's own code on its own temporary copy of the data (under Xvfb).
+''' </summary>
+<Collection("Preferencias")>
+Public Class PreferenciasTests
+    Implements IDisposable
+
+
+    Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-pref-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>Answers for the modal windows the program opens (default OK), and their titles.</summary>
+    Private ReadOnly Respostas As New Queue(Of DialogResult)
+    Private ReadOnly Titulos As New List(Of String)
+    Private ReadOnly Vistas As New HashSet(Of Form)
+    Private ReadOnly Relogio As New Timer With {.Interval = 50}
+
+    ''' <summary>
+    ''' A fresh database, INI files and language files in a temporary folder; the language files
+    ''' shipped beside the program are also put where the program looks for them (its start folder).
+    ''' </summary>
+    Public Sub New()
+        Dim Enviados As String = Path.Combine(Path.GetDirectoryName(GetType(PreferenciasTests).Assembly.Location), "idiomas")
+        For Each Destino In {Path.Combine(Pasta, "idiomas"), Path.Combine(Application.StartupPath, "idiomas")}
+            Directory.CreateDirectory(Destino)
+            For Each Arquivo In Directory.GetFiles(Enviados)
+                File.Copy(Arquivo, Path.Combine(Destino, Path.GetFileName(Arquivo)), True)
+            Next
+        Next
+        SYBEVAN.Idiomas._IdiomaPadrao = Path.Combine(Pasta, "idiomas", "portugues-brasil.xml")
+        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
+        bancodedados.ArquivoBancoDadosRemoto = Path.Combine(Pasta, "remoto.ini")
+        bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
+        bancodedados.cBancoDadosNovo = Path.Combine(Pasta, "novo_banco.sybevan")
+        bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
+        bancodedados.CONNECTION_STRING_NOVO = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDadosNovo & ";Jet OLEDB:Engine Type=5"
+        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+        bancodedados.ConsultarConfiguracoes()
+        AddHandler Relogio.Tick, AddressOf Responder
+        Relogio.Start()
+    End Sub
+
+    Private Sub Responder(sender As Object, e As EventArgs)
+        For Each Janela In Application.OpenForms.Cast(Of Form).ToList()
+            If Janela.Visible AndAlso Janela.Modal AndAlso Vistas.Add(Janela) Then
+                Titulos.Add(Janela.Text)
+                Janela.DialogResult = If(Respostas.Count > 0, Respostas.Dequeue(), DialogResult.OK)
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Relogio.Dispose()
+    End Sub
+
+    ''' <summary>Calls a form's private event handler as its control would.</summary>
+    Private Shared Sub Clicar(Formulario As Object, Nome As String)
+        Formulario.GetType().GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Formulario, New Object() {Formulario, EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Configuracao(Campo As String) As String
+        Using Conexao As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
+            Conexao.Open()
+            Using Comando As New OleDb.OleDbCommand("SELECT " & Campo & " FROM configuracoes WHERE ID = 1", Conexao)
+                Return Convert.ToString(Comando.ExecuteScalar())
+            End Using
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub PreferenciasCarregamSalvamECopiam()
+        bancodedados.SalvarConfiguracoesCampos("Historico", "1")
+        bancodedados.SalvarConfiguracoesCampos("ProgramaTelnet", "/usr/bin/telnet")
+        Using Preferencias As New FrmPrefrencias()
+            Preferencias.Show()
+            Assert.True(Preferencias.chkHistorico.Checked)
+            Assert.Equal("/usr/bin/telnet", Preferencias.txtTelnet.Text)
+            ' The online copy sits behind the cloud licence, which stays closed.
+            Assert.False(Preferencias.chkCopiaOnline.Enabled)
+            Assert.Equal("Portugues Brasil", Preferencias.cbmIdioma.Text)
+
+            ' Backup: gzip copy and readme in the chosen folder.
+            Dim Copias As String = Path.Combine(Pasta, "copias") & Path.DirectorySeparatorChar
+            Directory.CreateDirectory(Copias)
+            Preferencias.txtDestinoCopia.Text = Copias
+            Clicar(Preferencias, "btnCopiaSeguranca_Click")
+            Dim Zip = Directory.GetFiles(Copias, "bkp_sybevan_*.sybevan.zip").Single()
+            Using Gz As New IO.Compression.GZipStream(File.OpenRead(Zip), IO.Compression.CompressionMode.Decompress), Copia As New MemoryStream()
+                Gz.CopyTo(Copia)
+                Assert.Equal(File.ReadAllBytes(bancodedados.cBancoDados), Copia.ToArray())
+            End Using
+            Assert.Single(Directory.GetFiles(Copias, "leiame_sybevan_*.txt"))
+
+            ' Save: every setting back to configuracoes, the remote path to remoto.ini and the
+            ' .sql association to Mono's registry. "Exit now?" is answered No.
+            Preferencias.chkHistorico.Checked = False
+            Preferencias.chkMinimizar.Checked = True
+            Preferencias.RbMai.Checked = True
+            Preferencias.ChkAssociar.Checked = True
+            Preferencias.txtBancoDados.Text = Path.Combine(Pasta, "remoto", "banco.sybevan")
+            Respostas.Enqueue(DialogResult.OK)
+            Respostas.Enqueue(DialogResult.Cancel)
+            Clicar(Preferencias, "BtnSalvar_Click")
+        End Using
+        Assert.Equal("0", Configuracao("Historico"))
+        Assert.Equal("1", Configuracao("Minimizar"))
+        Assert.Equal("1", Configuracao("FormatoLetra"))
+        Assert.Equal("PT-BR", Configuracao("SiglaIdioma"))
+        Assert.Equal(Path.Combine(Pasta, "remoto", "banco.sybevan"), modINI.ReadIni(bancodedados.ArquivoBancoDadosRemoto, "Configuracoes", "BancoDadosRemoto", ""))
+        Assert.Equal("True", modINI.ReadIni(Licensas.ArquivoINI, "SQL", "AssociarSQL", ""))
+        Using Chave = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(".sql")
+            Assert.Equal("SYBEVANSql", Chave.GetValue(""))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TrocaDeIdiomaTraduzOsFormularios()
+        Using Finalizar As New FrmFinalizar()
+            Finalizar.lblAcao.Text = "sair"
+            Finalizar.Show()
+            Assert.Equal("&Sim", Finalizar.btnSim.Text)
+        End Using
+        Dim Ingles As String = Path.Combine(Pasta, "idiomas", "english.xml")
+        Dim Tela = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        Tela.ExecutaMenuIdiomaClick(New ToolStripMenuItem With {.Text = "English", .Tag = Ingles}, EventArgs.Empty)
+        Assert.Equal(Ingles, SYBEVAN.Idiomas._IdiomaPadrao)
+        Assert.Equal("EN", Configuracao("SiglaIdioma"))
+        Using Finalizar As New FrmFinalizar()
+            Finalizar.lblAcao.Text = "sair"
+            Finalizar.Show()
+            Assert.Equal("&Yes", Finalizar.btnSim.Text)
+            Assert.Equal("Do you want to close the application?", Finalizar.lblMensagem.Text)
+        End Using
+        Using Preferencias As New FrmPrefrencias()
+            Preferencias.Show()
+            Assert.Equal("English", Preferencias.cbmIdioma.Text)
+            Assert.Equal("Exit the program without asking", Preferencias.chkSair.Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ManutencaoListaEImprime()
+        Dim Grupo As Integer
+        Assert.True(bancodedados.SalvarGrupos(New Form(), "Servidores", "novo"))
+        Using Conexao As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
+            Conexao.Open()
+            Grupo = CInt(New OleDb.OleDbCommand("SELECT id FROM grupos WHERE titulo = 'Servidores'", Conexao).ExecuteScalar())
+        End Using
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "127.0.0.1", "3389", "Local"))
+        Using Manutencao As New FrmManutencaoConexoes()
+            Manutencao.Show()
+            Dim Item = Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Servidores")
+            Item.Selected = True
+            Item.Focused = True
+            Clicar(Manutencao, "ListView1_MouseDoubleClick")
+            Assert.Equal("Local", Manutencao.ListView1.Items.Cast(Of ListViewItem).Single().Text)
+            Clicar(Manutencao, "BtnPrevisualizar_Click")
+            Assert.True(Manutencao.PainelImpressora.Visible)
+            Dim Impressora = CType(GetType(FrmManutencaoConexoes).GetField("_listViewPrinter1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Manutencao), BrightIdeasSoftware.ListViewPrinter)
+            Assert.Equal("SYBEVAN - " & Manutencao.LblNomeGrupo.Text, Impressora.Header)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ExportaEImportaGrupos()
+        Assert.True(bancodedados.SalvarGrupos(New Form(), "Impressoras do andar", "novo"))
+        Dim Destino As String = Path.Combine(Pasta, "exportar") & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Destino)
+        Using Exportar As New FrmExportar()
+            Exportar.Show()
+            Exportar.txtDestinoExportar.Text = Destino
+            Exportar.ckListaTabelas.SetItemChecked(Exportar.ckListaTabelas.Items.IndexOf("grupos"), True)
+            For Each Tipo In {"csv", "xml", "html", "excel"}
+                Exportar.ExportarDados(Tipo)
+            Next
+            ' "Web" stays behind the licence check: nothing is exported.
+            File.Delete(Destino & "grupos.xml")
+            Exportar.RbWeb.Checked = True
+            Clicar(Exportar, "BtnExportar_Click")
+            Assert.False(File.Exists(Destino & "grupos.xml"))
+        End Using
+        Assert.Contains("Impressoras do andar", File.ReadAllText(Destino & "grupos.csv"))
+        Assert.Contains("Impressoras do andar", File.ReadAllText(Destino & "grupos.html"))
+        Assert.True(File.Exists(Destino & "grupos.xlsx"))
+
+        ' A second database takes the groups back from each file.
+        For Each Arquivo In {"grupos.csv", "grupos.xlsx"}
+            Using Outro As New PreferenciasTests()
+            Using Importar As New FrmImportar()
+                Importar.rbGrupos.Checked = True
+                If Arquivo.EndsWith(".csv") Then Importar.rbCSV.Checked = True Else Importar.rbExcel.Checked = True
+                Importar.Show()
+                Importar.txtOrigem.Text = Destino & Arquivo
+                Clicar(Importar, "BtnValidar_Click")
+                Assert.True(Importar.btnImportar.Enabled)
+                Clicar(Importar, "BtnImportar_Click")
+            End Using
+                Assert.True(bancodedados.ExisteNomeGrupo("Impressoras do andar", 0, 0, "novo"))
+            End Using
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub CompactarMantemOsDados()
+        Assert.True(bancodedados.SalvarGrupos(New Form(), "Antes de compactar", "novo"))
+        bancodedados.CompactarBanco(0)
+        Assert.False(File.Exists(bancodedados.cBancoDadosNovo))
+        Assert.True(bancodedados.ExisteNomeGrupo("Antes de compactar", 0, 0, "novo"))
+    End Sub
+
+    <Fact>
+    Public Sub FecharMinimizaOuPerguntaEGuardaAJanela()
+        ' The confirmation's "don't ask again" box saves Finalizar.
+        Using Finalizar As New FrmFinalizar()
+            Finalizar.lblAcao.Text = "sair"
+            Finalizar.Show()
+            Finalizar.chkMostrar.Checked = True
+            Clicar(Finalizar, "BtnOk_Click")
+        End Using
+        Assert.Equal("1", Configuracao("Finalizar"))
+
+        ' With "minimize on close" on, closing keeps the window and minimizes it.
+        bancodedados.SalvarConfiguracoesCampos("Minimizar", "1")
+        Dim Tela = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        Dim Fechando As New FormClosingEventArgs(CloseReason.UserClosing, False)
+        Tela.GetType().GetMethod("FrmTelaInicial_FormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tela, New Object() {Tela, Fechando})
+        Assert.True(Fechando.Cancel)
+        Assert.Equal(FormWindowState.Minimized, Tela.WindowState)
+    End Sub
+
+End Class

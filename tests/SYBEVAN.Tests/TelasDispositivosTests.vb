@@ -1,0 +1,515 @@
+Imports System.Drawing
+Imports System.IO
+Imports System.Net
+Imports System.Net.Sockets
+Imports System.Reflection
+Imports SYBEVAN
+
+''' <summary>
+''' Device connections, media and the smaller screens of the main window, each through the
+''' program's own code (under Xvfb). The tests share the program's module state, so they run one
+''' after another in one collection.
+''' </summary>
+<Collection("TelasDispositivos")>
+Public Class TelasDispositivosTests
+
+    Private Shared ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-telas-" & Process.GetCurrentProcess().Id)
+
+    ''' <summary>A fresh program database in a temporary folder, made by the program's own code.</summary>
+    Private Shared Sub NovoBanco()
+        Directory.CreateDirectory(Pasta)
+        Dim Arquivo As String = Path.Combine(Pasta, Guid.NewGuid().ToString("N") & ".sybevan")
+        bancodedados.cBancoDados = Arquivo
+        bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & Arquivo & ";Jet OLEDB:Engine Type=5"
+        bancodedados.CheckBancoDados(Arquivo)
+    End Sub
+
+    ''' <summary>Adds one equipamentos row with id 7 through the program's own save.</summary>
+    Private Shared Function NovoEquipamento(Tipo As String, Endereco As String, Optional PortaRdp As String = "", Optional Telnet As String = "0", Optional PortaTelnet As String = "", Optional LinhaTelnet As String = "") As Integer
+        Assert.True(bancodedados.SalvarEquipamentos(1, Tipo, "", Endereco, PortaRdp, "Teste " & Tipo, "sala", "casa", "admin", "", altura:=600, largura:=800, portatelnet:=PortaTelnet, linhatelnet:=LinhaTelnet, telnet:=Telnet, ID:=7))
+        Return 7
+    End Function
+
+    ''' <summary>
+    ''' Runs the action and answers every modal window it opens (FrmFinalizar, MsgBox) with the given result;
+    ''' returns the messages (or window titles) shown.
+    ''' </summary>
+    Private Shared Function Responder(Acao As Action, Optional Resposta As DialogResult = DialogResult.OK) As List(Of String)
+        Dim Mensagens As New List(Of String)
+        Using Relogio As New Timer With {.Interval = 50}
+            AddHandler Relogio.Tick, Sub()
+                                         For Each Janela In Application.OpenForms.Cast(Of Form).ToList()
+                                             If Janela.Visible AndAlso Janela.Modal Then
+                                                 Mensagens.Add(If(TypeOf Janela Is FrmFinalizar, CType(Janela, FrmFinalizar).lblMensagem.Text, Janela.Text))
+                                                 ' A file dialog is confirmed with its own button, which takes the proposed name.
+                                                 Dim Confirmar = Todos(Janela).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open")
+                                                 If Resposta = DialogResult.OK AndAlso Confirmar IsNot Nothing Then Confirmar.PerformClick() Else Janela.DialogResult = Resposta
+                                             End If
+                                         Next
+                                     End Sub
+            Relogio.Start()
+            Acao()
+        End Using
+        Return Mensagens
+    End Function
+
+    Private Shared Function Todos(Pai As Control) As IEnumerable(Of Control)
+        Return Pai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Todos(c)))
+    End Function
+
+    ''' <summary>Calls one of the module's private click handlers as a button with this Tag would.</summary>
+    Private Shared Sub Clicar(Modulo As Type, Nome As String, Tag As String)
+        Modulo.GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {New Button With {.Tag = Tag}, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>Pumps the message queue until the condition holds or the time is up.</summary>
+    Private Shared Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 10) As Boolean
+        Dim Fim = DateTime.Now.AddSeconds(Segundos)
+        While Not Condicao() AndAlso DateTime.Now < Fim
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return Condicao()
+    End Function
+
+    Private Shared ReadOnly Property Tela As FrmTelaInicial
+        Get
+            Return SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        End Get
+    End Property
+
+    <Fact>
+    Public Sub ConectarComputadorAbreAbaRemoteDesktop()
+        NovoBanco()
+        Dim Servidor As New TcpListener(IPAddress.Loopback, 0)
+        Servidor.Start()
+        Try
+            Dim Porta = CType(Servidor.LocalEndpoint, IPEndPoint).Port
+            Dim Id = NovoEquipamento("computadores", "127.0.0.1", Porta.ToString)
+            dispositivos.ConectarDispositivo(Id.ToString, "computadores#" & Id)
+            Dim Aba = Tela.ControleTab.TabPages.Cast(Of TabPage).Single(Function(t) CStr(t.Tag) = "computadores#" & Id)
+            Dim Rdp = Aba.Controls.OfType(Of AxMSTSCLib.AxMsRdpClient9NotSafeForScripting).Single()
+            Assert.False(Rdp.IsDisposed)
+            Assert.Equal("127.0.0.1", Rdp.Server)
+            Assert.Equal("admin", Rdp.UserName)
+            Assert.True(Esperar(Function() Rdp.Connected = 1))
+            ' Log off from the tab's button: the session ends and its tab goes.
+            Dim Mensagens = Responder(Sub() Clicar(GetType(dispositivos), "BtnLogoffClick", "10118COMPUTADORES#" & Id))
+            Assert.Single(Mensagens)
+            Assert.Equal(0, CInt(Rdp.Connected))
+            Assert.DoesNotContain(Aba, Tela.ControleTab.TabPages.Cast(Of TabPage))
+        Finally
+            Servidor.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ConectarImpressoraPingaEAbrePaginaOuAvisa()
+        NovoBanco()
+        Dim Id = NovoEquipamento("impressoras", "127.0.0.1")
+        Assert.Empty(Responder(Sub() dispositivos.ConectarDispositivo(Id.ToString, "impressoras#" & Id)))
+        Dim Aba = Tela.ControleTab.TabPages.Cast(Of TabPage).Single(Function(t) CStr(t.Tag) = "impressoras#" & Id)
+        Assert.Single(Aba.Controls.OfType(Of WebBrowser))
+        Tela.ControleTab.TabPages.Remove(Aba)
+
+        ' An address that does not answer gets the message and no tab.
+        NovoBanco()
+        Id = NovoEquipamento("impressoras", "203.0.113.5")
+        Dim Mensagens = Responder(Sub() dispositivos.ConectarDispositivo(Id.ToString, "impressoras#" & Id))
+        Assert.Contains("203.0.113.5", Assert.Single(Mensagens))
+        Assert.DoesNotContain(Tela.ControleTab.TabPages.Cast(Of TabPage), Function(t) CStr(t.Tag) = "impressoras#" & Id)
+    End Sub
+
+    ''' <summary>Writes an executable script that records its arguments in Saida.</summary>
+    Private Shared Function Programa(Nome As String, Saida As String) As String
+        Dim Pasta2 = Path.Combine(Pasta, Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Pasta2)
+        Dim Arquivo = Path.Combine(Pasta2, Nome)
+        File.WriteAllText(Arquivo, "#!/bin/sh" & vbLf & "printf '%s' ""$*"" > '" & Saida & "'" & vbLf)
+        Process.Start("chmod", "+x """ & Arquivo & """").WaitForExit()
+        Return Arquivo
+    End Function
+
+    <Fact>
+    Public Sub TelnetDiscoWebRdpEMapeamentosUsamOEnderecoDoDispositivo()
+        NovoBanco()
+        Dim SaidaTelnet = Path.Combine(Pasta, "telnet.txt")
+        bancodedados.ProgramaTelnet = Programa("putty.exe", SaidaTelnet)
+        Dim Id = NovoEquipamento("computadores", "sw01", Telnet:="1", PortaTelnet:="2323")
+        Clicar(GetType(dispositivos), "BtnTelnetClick", "99999COMPUTADORES#" & Id)
+        Assert.True(Esperar(Function() File.Exists(SaidaTelnet)))
+        Assert.Equal("-telnet sw01:2323", File.ReadAllText(SaidaTelnet))
+
+        ' The web disk starts explorer (here the one in the current folder) on the host's admin$ share.
+        Dim SaidaExplorer = Path.Combine(Pasta, "explorer.txt")
+        Dim Explorer = Programa("explorer.exe", SaidaExplorer)
+        ' CheckBancoDados does not create the webdisk table yet (reported); the program's own CREATE makes it.
+        If Not bancodedados.DoesTableExist("webdisk", bancodedados.CONNECTION_STRING) Then bancodedados.CriarTabelaWebDisk()
+        Assert.True(bancodedados.SalvarWebdisk(New Form, "Arquivos", "admin", "segredo", "files01", "", "smb", 445, 1, "novo"))
+        Dim Anterior = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
+        Try
+            dispositivos.ConectarDispositivo("1", "webdisk#1")
+        Finally
+            Environment.CurrentDirectory = Anterior
+        End Try
+        Assert.True(Esperar(Function() File.Exists(SaidaExplorer)))
+        ' Mono splits the command line as a shell does, so the backslashes of \\files01\admin$\Temp are lost here.
+        Assert.Equal("\files01admin$Temp", File.ReadAllText(SaidaExplorer))
+
+        ' Save as .rdp: the file dialog is answered with the proposed name (in the current folder).
+        Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
+        Try
+            Assert.Single(Responder(Sub() Clicar(GetType(dispositivos), "BtnRemoteDesktopClick", "10004COMPUTADORES#" & Id)).Where(Function(m) m = Idiomas._Sucesso))
+        Finally
+            Environment.CurrentDirectory = Anterior
+        End Try
+        Dim Rdp = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(Explorer), "Conexao#" & Id & ".rdp"))
+        Assert.Contains("full address:s:sw01", Rdp)
+        Assert.Contains("username:s:admin", Rdp)
+
+        ' Mapeamentos starts RemoteShareGUI.exe from the program's folder (here a script in the
+        ' test host's folder) with the device's address.
+        Dim SaidaMapeamentos = Path.Combine(Pasta, "mapeamentos.txt")
+        Dim Mapeamentos = Path.Combine(Application.StartupPath, "RemoteShareGUI.exe")
+        Assert.False(File.Exists(Mapeamentos))
+        File.Copy(Programa("RemoteShareGUI.exe", SaidaMapeamentos), Mapeamentos)
+        Process.Start("chmod", "+x """ & Mapeamentos & """").WaitForExit()
+        Try
+            Clicar(GetType(dispositivos), "BtnMapeamentosClick", "10011COMPUTADORES#" & Id)
+            Assert.True(Esperar(Function() File.Exists(SaidaMapeamentos)))
+            Assert.Equal("sw01", File.ReadAllText(SaidaMapeamentos))
+        Finally
+            File.Delete(Mapeamentos)
+        End Try
+    End Sub
+
+    ''' <summary>A short silent MP3 with an ID3v2.3 tag holding title, artist and album.</summary>
+    Private Shared Function NovoMp3(Nome As String, Titulo As String, Artista As String, Album As String) As String
+        Dim Quadros As New List(Of Byte)
+        For Each Campo In {("TIT2", Titulo), ("TPE1", Artista), ("TALB", Album)}
+            Dim Texto = System.Text.Encoding.ASCII.GetBytes(Campo.Item2)
+            Quadros.AddRange(System.Text.Encoding.ASCII.GetBytes(Campo.Item1))
+            Quadros.AddRange(BitConverter.GetBytes(Net.IPAddress.HostToNetworkOrder(Texto.Length + 1)))
+            Quadros.AddRange({0, 0, 0})
+            Quadros.AddRange(Texto)
+        Next
+        Dim Arquivo As New List(Of Byte)(System.Text.Encoding.ASCII.GetBytes("ID3"))
+        Arquivo.AddRange({3, 0, 0, 0, 0, CByte(Quadros.Count >> 7), CByte(Quadros.Count And 127)})
+        Arquivo.AddRange(Quadros)
+        ' 40 MPEG-1 layer III frames of 417 bytes (128 kbit/s, 44.1 kHz): about one second.
+        For i = 1 To 40
+            Arquivo.AddRange({&HFF, &HFB, &H90, &H64})
+            Arquivo.AddRange(New Byte(412) {})
+        Next
+        Dim Caminho = Path.Combine(Pasta, Nome)
+        File.WriteAllBytes(Caminho, Arquivo.ToArray())
+        Return Caminho
+    End Function
+
+    ''' <summary>Calls a private method of a form.</summary>
+    Private Shared Sub Chamar(Formulario As Object, Nome As String, ParamArray Argumentos() As Object)
+        Formulario.GetType().GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Formulario, Argumentos)
+    End Sub
+
+    <Fact>
+    Public Sub TocadorMp3AbreTocaSalvaERemove()
+        NovoBanco()
+        Directory.CreateDirectory(Pasta)
+        FuncoesMP3.ArquivoIniMp3 = Path.Combine(Pasta, "mp3.ini")
+        FuncoesMP3.ArquivoPlaylist = ""
+        Dim Musica1 = NovoMp3("um.mp3", "Primeira", "banda azul", "disco")
+        Dim Musica2 = NovoMp3("dois.mp3", "Segunda", "banda azul", "disco")
+        Dim Lista = Path.Combine(Pasta, "lista.wpl")
+        Using Tocador As New FrmMp3
+            Tocador.Show()
+            ' Files are opened as the recent-files menu does.
+            Chamar(Tocador, "RecentFileMenuItems_Click", New ToolStripMenuItem(Musica1), EventArgs.Empty)
+            Chamar(Tocador, "RecentFileMenuItems_Click", New ToolStripMenuItem(Musica2), EventArgs.Empty)
+            Assert.Equal({"Primeira", "Banda Azul", "Disco"}, Tocador.ListView1.Items(0).SubItems.Cast(Of ListViewItem.ListViewSubItem).Take(3).Select(Function(c) c.Text))
+            Assert.Equal(Musica2, SYBEVAN.My.MySettings.Default.RecentMP3(0))
+
+            Tocador.BtnLoop.PerformClick()
+            Assert.True(CBool(modINI.ReadIni(FuncoesMP3.ArquivoIniMp3, "Configuração", "Repetir", "False")))
+            Tocador.BtnPlay.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, Tocador.Wmp1.playState)
+            Assert.True(Tocador.Wmp1.settings.getMode("Loop"))
+            Tocador.BtnPlay.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPaused, Tocador.Wmp1.playState)
+            Tocador.BtnPlay.PerformClick()
+            Tocador.BtnParar.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsStopped, Tocador.Wmp1.playState)
+
+            ' Save the list as the save button does, then remove the first song.
+            CriarPlaylist.CriarArquivoPlaylist(Lista, Tocador.ListView1)
+            Tocador.ListView1.Items.Clear()
+            Chamar(Tocador, "RecentFileMenuItems_Click", New ToolStripMenuItem(Lista), EventArgs.Empty)
+            Assert.Equal(2, Tocador.ListView1.Items.Count)
+            Tocador.ListView1.Items(0).Selected = True
+            Responder(Sub() Chamar(Tocador, "ExcluirMusica"), DialogResult.Yes)
+            Assert.Equal(1, Tocador.ListView1.Items.Count)
+        End Using
+        ' The next session reopens the stored play list without the removed song.
+        Using Tocador As New FrmMp3
+            Tocador.Show()
+            Assert.Equal({"Segunda"}, Tocador.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+        End Using
+        ' The main window's mini control keeps repeat in mp3.ini and applies it to the main player.
+        Using Mini As New FrmMiniControle
+            Mini.Show()
+            Dim Repetir = FuncoesMP3.lLoop
+            Chamar(Mini, "BtnLoop_Click", Mini, EventArgs.Empty)
+            Assert.Equal(Not Repetir, Tela.WMP1.settings.getMode("Loop"))
+            Assert.Equal(Not Repetir, CBool(modINI.ReadIni(FuncoesMP3.ArquivoIniMp3, "Configuração", "Repetir", "")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CapturaDeTelaSalvaAAreaComoImagem()
+        NovoBanco()
+        Dim Destino = Path.Combine(Pasta, "capturas") & "/"
+        Directory.CreateDirectory(Destino)
+        bancodedados.SalvarConfiguracoesCampos("PastaImagens", Destino, 0, 1)
+        Dim Area = SYBEVAN.My.MyProject.Forms.FrmAreaTela
+        Dim Captura As New FrmCapturarTela
+        Captura.Show()
+        Chamar(Captura, "BtnSelecionar_Click", Captura, EventArgs.Empty)
+        Area.Bounds = New Rectangle(20, 30, 120, 80)
+        Application.DoEvents()
+        Chamar(Captura, "BtnCapturar_Click", Captura, EventArgs.Empty)
+        Assert.Equal(New Size(120, 80), Captura.PictureBox1.Image.Size)
+        ' The save dialog is answered with its proposed name: the folder of the settings.
+        Dim Janelas = Responder(Sub() Chamar(Captura, "BtnSalvar_Click", Captura, EventArgs.Empty))
+        Dim Imagem = Assert.Single(Directory.GetFiles(Destino, "*.png"))
+        Using Salva = Image.FromFile(Imagem)
+            Assert.Equal(New Size(120, 80), Salva.Size)
+        End Using
+        Captura.Close()
+    End Sub
+
+    ''' <summary>The language files of the source tree (004_SYBEVAN/src/idiomas).</summary>
+    Private Shared Function IdiomasDoPrograma() As String
+        Dim Dir = New DirectoryInfo(Path.GetDirectoryName(GetType(TelasDispositivosTests).Assembly.Location))
+        While Not Directory.Exists(Path.Combine(Dir.FullName, "004_SYBEVAN", "src", "idiomas"))
+            Dir = Dir.Parent
+        End While
+        Return Path.Combine(Dir.FullName, "004_SYBEVAN", "src", "idiomas")
+    End Function
+
+    <Fact>
+    Public Sub EditorDeIdiomasCriaEditaCopiaEscolheBandeiraEExclui()
+        NovoBanco()
+        ' The editor and the flag picker work on the idiomas folder beside the program (here the
+        ' test host's folder); the test fills it with the program's files and takes them away after.
+        Dim PastaIdiomas = Path.Combine(Application.StartupPath, "idiomas")
+        Dim Existia = Directory.Exists(PastaIdiomas)
+        Directory.CreateDirectory(PastaIdiomas)
+        Dim Antes = Directory.GetFiles(PastaIdiomas)
+        For Each Arquivo In Directory.GetFiles(IdiomasDoPrograma())
+            If Not File.Exists(Path.Combine(PastaIdiomas, Path.GetFileName(Arquivo))) Then File.Copy(Arquivo, Path.Combine(PastaIdiomas, Path.GetFileName(Arquivo)))
+        Next
+        ' The editor writes a tag with an empty text back as a group; the shipped files' empty
+        ' "nameprogram" entry would unbalance english.xml (reported to the owner of the data files).
+        Dim ArquivoIngles = Path.Combine(PastaIdiomas, "english.xml")
+        File.WriteAllText(ArquivoIngles, File.ReadAllText(ArquivoIngles).Replace("<control name=""nameprogram"" text="""" />", ""))
+        Try
+            Using Editor As New FrmEditorIdiomaXml
+                Editor.Show()
+                Dim Ingles = Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English")
+                ' New: a copy of the base language under the "new" name.
+                Responder(Sub() Chamar(Editor, "BtnNovo_Click", Editor, EventArgs.Empty))
+                Dim Novo = Path.Combine(PastaIdiomas, Idiomas._Novo & ".xml")
+                Assert.True(File.Exists(Novo))
+                Assert.Contains(Novo, Editor.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+
+                ' Edit: change one text of english.xml and save it.
+                Ingles = Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English")
+                Ingles.Focused = True
+                Chamar(Editor, "ListView1_Click", Editor, EventArgs.Empty)
+                Dim Linha = Editor.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Origem").Value) = "10038")
+                Linha.Cells("Traducao").Value = "Notes"
+                Responder(Sub() Chamar(Editor, "BtnSalvar_Click", Editor, EventArgs.Empty))
+                Assert.Equal("Notes", TraduzirXML.LerArquivoXML(ArquivoIngles, "computadores", "10038"))
+                Assert.Equal("English", TraduzirXML.LerArquivoXML(ArquivoIngles, "idioma", "title"))
+
+                ' Copy: saved under the proposed name, with the header of FrmEditorIdiomaXmlNovo.
+                Dim Total = Editor.ListView1.Items.Count
+                Responder(Sub() Chamar(Editor, "BtnSalvarCopiando_Click", Editor, EventArgs.Empty))
+                Assert.Equal(Total + 1, Editor.ListView1.Items.Count)
+
+                ' Flag: the picker lists the flag images and returns the chosen one.
+                Using Bandeiras As New FrmSelecionaFlags
+                    Bandeiras.Show()
+                    Assert.Contains("US", Bandeiras.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                    Bandeiras.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "US").Focused = True
+                    Bandeiras.btnConfirmar.PerformClick()
+                    Assert.Equal("US", Bandeiras.lblFlag.Text)
+                End Using
+
+                ' Delete the new file.
+                Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = Novo).Focused = True
+                Responder(Sub() Chamar(Editor, "BtnExcluir_Click", Editor, EventArgs.Empty))
+                Assert.False(File.Exists(Novo))
+            End Using
+        Finally
+            For Each Arquivo In Directory.GetFiles(PastaIdiomas).Except(Antes)
+                File.Delete(Arquivo)
+            Next
+            If Not Existia Then Directory.Delete(PastaIdiomas)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AparenciaDaArvoreSalvaERelidaDeListaDispositivos()
+        NovoBanco()
+        ' The form writes listadispositivos.xml in the current folder.
+        Dim Anterior = Environment.CurrentDirectory
+        Environment.CurrentDirectory = Directory.CreateDirectory(Path.Combine(Pasta, Guid.NewGuid().ToString("N"))).FullName
+        Try
+            Using Propriedades As New FrmPropriedadeTreeView
+                Propriedades.Show()
+                Assert.True(File.Exists("treeview_ti_bkp.xml"))
+                ' What the property grid does to the main window's tree, then Confirm.
+                Tela.TreeView1.ForeColor = Color.DarkRed
+                Tela.TreeView1.ShowLines = False
+                Propriedades.PropertyGrid1.Refresh()
+                Chamar(Propriedades, "BntConfirmar_Click", Propriedades, EventArgs.Empty)
+            End Using
+            Assert.True(File.Exists("listadispositivos.xml"))
+            Using Arvore As New TreeView
+                Funcoes.AlterarTreeViewXML(Arvore)
+                Assert.Equal(Color.DarkRed.ToArgb(), Arvore.ForeColor.ToArgb())
+                Assert.False(Arvore.ShowLines)
+                Assert.Equal(Tela.TreeView1.Font.Name, Arvore.Font.Name)
+            End Using
+        Finally
+            Environment.CurrentDirectory = Anterior
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Starts the web service stand-in (stubs/WebService, built with the solution) on a free port
+    ''' with the given data folder and points the program's LinkSite at it.
+    ''' </summary>
+    Private Shared Function IniciarServicoWeb(Dados As String) As Process
+        Dim Raiz = New DirectoryInfo(IdiomasDoPrograma()).Parent.Parent.Parent.FullName
+        Dim Livre As New TcpListener(IPAddress.Loopback, 0)
+        Livre.Start()
+        Dim Porta = CType(Livre.LocalEndpoint, IPEndPoint).Port
+        Livre.Stop()
+        Dim Servico = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(Raiz, "stubs", "WebService", "bin", "Debug", "net48", "SybevanWebService.exe") & """ --port " & Porta & " --data """ & Dados & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Servico.StandardOutput.ReadLine()
+        bancodedados.LinkSite = "http://127.0.0.1:" & Porta
+        Return Servico
+    End Function
+
+    <Fact>
+    Public Sub SobreDicasAtualizacaoConexoesConsoleESoftwares()
+        NovoBanco()
+        Dim Dados = Path.Combine(Pasta, "web")
+        Directory.CreateDirectory(Path.Combine(Dados, "downloads", "sybevan", "ajuda"))
+        File.WriteAllText(Path.Combine(Dados, "downloads", "sybevan", "versao_sybevan_c.inf"), "99.1.0.0")
+        File.WriteAllText(Path.Combine(Dados, "downloads", "sybevan", "ajuda", "dica1.html"), "<p>um</p>")
+        File.WriteAllText(Path.Combine(Dados, "downloads", "sybevan", "ajuda", "dica2.html"), "<p>dois</p>")
+        Dim Servico = IniciarServicoWeb(Dados)
+        ' The About box reads its texts beside the program (here the test host's folder).
+        Dim PastaTextos = Path.Combine(Application.StartupPath, "PT-BR")
+        Dim CriouTextos = Not Directory.Exists(PastaTextos)
+        Dim ArquivoDicas = Path.Combine(Application.StartupPath, "dicas.xml")
+        Dim CriouDicas = Not File.Exists(ArquivoDicas)
+        Try
+            ' Tips: the list comes from the web service and is kept in dicas.xml.
+            Using Dicas As New FrmTips
+                Dicas.Show()
+                Assert.Equal(2, Dicas.ListBox1.Items.Count)
+                Assert.EndsWith("/softwares/downloads/sybevan/ajuda/dica1.html", CStr(Dicas.ListBox1.Items(0)))
+                Assert.Contains("dica2.html", File.ReadAllText(ArquivoDicas))
+                Chamar(Dicas, "BtnDireita_Click", Dicas, EventArgs.Empty)
+                Assert.Equal(1, Dicas.ListBox1.SelectedIndex)
+            End Using
+
+            ' Check for updates: the server's version is shown against the program's.
+            Dim Mensagens = Responder(Sub() Chamar(Tela, "VerificarPorAtualizacoes"), DialogResult.Cancel)
+            Assert.Contains("99.1.0.0", Assert.Single(Mensagens))
+
+            ' About and update history.
+            Directory.CreateDirectory(PastaTextos)
+            For Each Nome In {"sobre.rtf", "politica.rtf"}
+                If Not File.Exists(Path.Combine(PastaTextos, Nome)) Then File.WriteAllText(Path.Combine(PastaTextos, Nome), "{\rtf1 " & Nome & "}")
+            Next
+            Using Sobre As New FrmSobre
+                Sobre.Show()
+                Assert.Contains(Application.ProductVersion, Sobre.lblVersaoPrograma.Text)
+                Assert.Contains("sobre.rtf", Sobre.txtDescricao.Text)
+            End Using
+            Using Historico As New FrmHistoricoUpdate
+                Historico.Show()
+                Assert.StartsWith("SYBEVAN ", Historico.txtHistorico.Text)
+            End Using
+
+            ' Open connections and the close-tabs list over two tabs of the main window.
+            Tela.ControleTab.TabPages.Clear()
+            Tela.ControleTab.TabPages.Add(New TabPage("Servidor A") With {.Tag = "computadores#1"})
+            Tela.ControleTab.TabPages.Add(New TabPage("Impressora B") With {.Tag = "impressoras#2"})
+            Using Abertas As New FrmConexoesAbertas
+                Abertas.Show()
+                Assert.Equal({"Servidor A", "Impressora B"}, Abertas.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+                Abertas.ListView1.Items(1).Selected = True
+                Chamar(Abertas, "ListView1_Click", Abertas, EventArgs.Empty)
+                Assert.Equal("Impressora B", Tela.ControleTab.SelectedTab.Text)
+            End Using
+            Using Lista As New FrmListaConexoes
+                Lista.Show()
+                Lista.ListView1.Items.Add(New ListViewItem("Servidor A") With {.Tag = "computadores#1"}).Selected = True
+                Responder(Sub() Chamar(Lista, "BtnExcluir_Click", Lista, EventArgs.Empty))
+                Assert.Equal({"Impressora B"}, Tela.ControleTab.TabPages.Cast(Of TabPage).Select(Function(t) t.Text))
+            End Using
+            Tela.ControleTab.TabPages.Clear()
+
+            ' Console: a command typed and run with Enter.
+            Using Console As New FrmConsole
+                Console.Show()
+                Console.txtComando.Text = "echo ola"
+                Chamar(Console, "TxtComando_KeyDown", Console.txtComando, New KeyEventArgs(Keys.Enter))
+                Assert.Contains("echo ola" & vbCrLf & "ola" & vbCrLf, Console.txtSaida.Text)
+            End Using
+
+            ' Installed software, from the registry (Mono's).
+            Using Softwares As New FrmListaSoftwaresInstalados
+                Softwares.Show()
+                Assert.Equal(Softwares.GetInstalledApps().Where(Function(a) a.UnInstallPath IsNot Nothing AndAlso a.Name <> "").Count(), Softwares.ListView1.Items.Count)
+            End Using
+        Finally
+            Servico.Kill()
+            If CriouTextos AndAlso Directory.Exists(PastaTextos) Then Directory.Delete(PastaTextos, True)
+            If CriouDicas Then File.Delete(ArquivoDicas)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RegistroConfereOsDadosEOServidorRecusaAChave()
+        NovoBanco()
+        Dim Servico = IniciarServicoWeb(Path.Combine(Pasta, "web-registro"))
+        Try
+            Using Registro As New FrmRegistrar
+                Registro.Show()
+                Registro.txtNome.Text = "Maria"
+                Registro.txtEmail.Text = ""
+                Registro.rbUsoGratuito.Checked = True
+                Registro.txtChave.Text = "AB12-CD34-56EF-78GH-IJKL-90MN"
+                ' Without an e-mail the code stops before any check.
+                Assert.False(CBool(GetType(FrmRegistrar).GetMethod("Validar", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Registro, Nothing)))
+                Assert.False(Registro.lblAvisoLicenca.Text.Contains("Chave"))
+                ' A key in the right form goes to the server, which refuses it.
+                Registro.txtEmail.Text = "maria@example.com"
+                Assert.False(CBool(GetType(FrmRegistrar).GetMethod("Validar", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Registro, Nothing)))
+                Assert.Equal("Chave não autorizada ou inválida para uso!", Registro.lblAvisoLicenca.Text)
+                Chamar(Registro, "BtnConfirme_Click", Registro, EventArgs.Empty)
+                Assert.Equal(DialogResult.None, Registro.DialogResult)
+            End Using
+        Finally
+            Servico.Kill()
+        End Try
+    End Sub
+
+End Class
