@@ -29,15 +29,17 @@ Public Class FrmMoverGrupo
             conn.Open()
             ' LblCodigos holds a comma-separated id list for a multi-device move; the
             ' single-device case is filled in by Timer1_Tick instead.
-            sql = "SELECT * FROM equipamentos WHERE D_E_L_E_T_='N' AND id IN (" & LblCodigos.Text & ")"
-            Dim cmd As OleDbCommand = New OleDbCommand(sql, conn)
-            Dim objReader As OleDbDataReader = cmd.ExecuteReader()
-            Dim n As Integer = 0
-            ListaItens.Items.Clear()
-            While objReader.Read()
-                ListaItens.Items.Add(objReader("titulo").ToString())
-            End While
-            objReader.Close()
+            If LblCodigos.Text <> "" Then
+                sql = "SELECT * FROM equipamentos WHERE D_E_L_E_T_='N' AND id IN (" & LblCodigos.Text & ")"
+                Dim cmd As OleDbCommand = New OleDbCommand(sql, conn)
+                Dim objReader As OleDbDataReader = cmd.ExecuteReader()
+                Dim n As Integer = 0
+                ListaItens.Items.Clear()
+                While objReader.Read()
+                    ListaItens.Items.Add(objReader("titulo").ToString())
+                End While
+                objReader.Close()
+            End If
 
             sql = "SELECT * FROM grupos WHERE D_E_L_E_T_='N' AND id <> ? order by titulo"
             Dim cmd_grupo As OleDbCommand = New OleDbCommand(sql, conn)

@@ -215,6 +215,10 @@ Partial Public Class FrmTelaInicial
         Next
     End Sub
     Private Sub FrmTelaInicial_Load(sender As Object, e As EventArgs) Handles Me.Load
+        ' The window state and size saved on closing (FrmTelaInicial_FormClosing) come back.
+        Me.Width = ReadIni(ArquivoINI, "TeleInicial", "Width", CStr(Me.Width))
+        Me.Height = ReadIni(ArquivoINI, "TeleInicial", "Height", CStr(Me.Height))
+        Me.WindowState = ReadIni(ArquivoINI, "TeleInicial", "WindowState", CStr(Me.WindowState))
         dispositivos.ValidarLicencaCloud()
         LblUsuarioConectado.Text = bancodedados.UsuarioLogado
         AtualizarListagem("")

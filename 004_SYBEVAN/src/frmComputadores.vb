@@ -23,7 +23,7 @@ Public Class FrmComputadores
             Me.Top = e.Y - storedy + Me.Top
         End If
     End Sub
-    Private Sub TxtServidor_Validated(sender As Object, e As EventArgs)
+    Private Sub TxtServidor_Validated(sender As Object, e As EventArgs) Handles txtServidor.Validated
         If txtServidor.Text.Trim = "" Then Return
         ' Only text starting with a digit is treated as an IP address; host names skip the check.
         If IsNumeric(Mid(txtServidor.Text.Trim, 1, 1)) Then

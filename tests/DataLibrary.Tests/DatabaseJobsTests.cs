@@ -14,6 +14,7 @@ using DataLibrary.DataAccess.DDL;
 using DataLibrary.DataAccess.GenSQL;
 using DataLibrary.DataAccess.MergeUtility;
 using DataLibrary.DataAccess.Providers;
+using DataLibrary.DataAccess.ToFromDatabase;
 using DataLibrary.DataAccess.SimpleDataAccess;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
 using DataLibrary.DataAccess.TableValues;
@@ -21,6 +22,7 @@ using DataLibrary.DataAccess.Types;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.DataUtility;
 using DataLibrary.Security;
+using DataLibrary.Serialization;
 using DataLibrary.StatementBuilder;
 using Xunit;
 
@@ -557,6 +559,77 @@ namespace DataLibrary.Tests
                 {
                     SetUtility.SetData("DROP TABLE IF EXISTS " + table);
                 }
+            }
+        }
+
+        public class DlPoint { public int m_X; public string m_Label; }
+        public class DlOrder { public int Number; public string Customer; }
+
+        [Fact]
+        public void GeneratedTables_TakeIntegerColumnsFromObjectsAndClasses()
+        {
+            var point = new DlPoint { m_X = 5, m_Label = "five" };
+            string pointTable = ObjectSerializer.BuildTableName(point, "Obj_Point", null);
+            SetUtility.SetData("DROP TABLE IF EXISTS " + pointTable);
+            SetUtility.SetData("DROP TABLE IF EXISTS DlOrder");
+            try
+            {
+                ObjectSerializer.ResetSerialization();
+                ClassSerializer.DoCreateSerializationTables(typeof(DlPoint), "Obj_Point", null, pointTable);
+                string insertedIn;
+                Assert.Equal(1, ClassSerializer.SerializeToDatabase(point, "Obj_Point", out insertedIn));
+                DataRow saved = DataTableUtility.GetDataTableFromSelect("SELECT * FROM " + insertedIn).Rows[0];
+                Assert.Equal(new object[] { 1, 5, "five" }, saved.ItemArray);
+
+                var keys = ImportExportUtility.CreateTables(null, typeof(DlOrder), WhatToDo.DoSetData);
+                Assert.Equal(typeof(int), keys[0].Item2);
+                var merger = ImportExportUtility.CreateMergeTableFromObject(null, false, false, false);
+                merger.ProcessTableGivenNames(new DlOrder { Number = 7, Customer = "Ann" }, typeof(DlOrder), false);
+                Assert.Equal(new object[] { 1, 7, "Ann" }, DataTableUtility.GetDataTableFromSelect("SELECT * FROM DlOrder").Rows[0].ItemArray);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE IF EXISTS " + pointTable);
+                SetUtility.SetData("DROP TABLE IF EXISTS DlOrder");
+            }
+        }
+
+        [Fact]
+        public void ConflictResolver_KeepsTheOtherSavesChangeAndThisOne()
+        {
+            CreateTable("dl_conflict", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL, Note VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_conflict (Id, Name, Note) VALUES (1, 'Ann', 'old')");
+                DataTable table = DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict");
+                table.TableName = "dl_conflict";
+                SetUtility.SetData("UPDATE dl_conflict SET Note = 'other' WHERE Id = 1");
+                table.Rows[0]["Name"] = "Anna";
+
+                Assert.Equal(1, new DataSetConflictResolver().DoSave(true, table));
+                Assert.Equal(new object[] { 1, "Anna", "other" }, DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict").Rows[0].ItemArray);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_conflict");
+            }
+        }
+
+        [Fact]
+        public void ConnectionStringTester_ConnectsWithTheGivenServerAndLogin()
+        {
+            // The configured "TesterConnectionString" (App.config) gets this server, user and password.
+            DataBase.ConnectionStringToRead = "TesterConnectionString";
+            try
+            {
+                Assert.Null(ConnectionStringTester.TestConnect(DatabaseFixture.Server, "datalibrary", "datalibrary"));
+                Assert.Contains("User Id=datalibrary", DataBase.ConnectionString.ConnectionString);
+                Assert.ThrowsAny<Exception>(() => ConnectionStringTester.TestConnect(DatabaseFixture.Server, "datalibrary", "wrong"));
+            }
+            finally
+            {
+                DataBase.ConnectionStringToRead = null;
+                DatabaseFixture.UseMySql();
             }
         }
     }

@@ -16,7 +16,9 @@ Public Class CloudTests
         Dim arquivo As String = Path.Combine(Pasta, "banco.sybevan")
         bancodedados.cBancoDados = arquivo
         bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & arquivo & ";Jet OLEDB:Engine Type=5"
+        IO.File.AppendAllText("/tmp/trace.txt", "a" & vbLf)
         bancodedados.CheckBancoDados(arquivo)
+        IO.File.AppendAllText("/tmp/trace.txt", "b" & vbLf)
     End Sub
 
     ''' <summary>Runs the code while a timer answers each modal window (MsgBox, dialogs) with responder.</summary>
@@ -52,7 +54,9 @@ Public Class CloudTests
     <Fact>
     Public Sub MegaEntraComContaDasPreferenciasEnviaCriaMoveEBusca()
         Assert.True(bancodedados.SalvarNuvem(New Form, "megadrive", "mega@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), "", "alterar", 5, ""))
+        IO.File.AppendAllText("/tmp/trace.txt", "c" & vbLf)
         dispositivos.ConectarCloud("mega", "MEGA")
+        IO.File.AppendAllText("/tmp/trace.txt", "d" & vbLf)
         Dim aba As TabPage = SYBEVAN.My.MyProject.Forms.FrmTelaInicial.ControleTab.SelectedTab
         Dim mega As frmMegaUpload = aba.Controls.OfType(Of frmMegaUpload)().Single()
         Esperar(Function() mega.ToolStrip1.Enabled)

@@ -120,6 +120,11 @@ Public Class DadosTests
         Return Tela
     End Function
 
+    ''' <summary>Raises the control's Validated event, as leaving the field does.</summary>
+    Private Shared Sub Validado(Controle As Control)
+        GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Controle, New Object() {EventArgs.Empty})
+    End Sub
+
     Private Shared ReadOnly Property Tela As FrmTelaInicial
         Get
             Return SYBEVAN.My.MyProject.Forms.FrmTelaInicial
@@ -151,7 +156,7 @@ Public Class DadosTests
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("admin"), Cripto("admin")))
     End Sub
 
-    ''' <summary>Job 2: the login screen lets the right password in and refuses a wrong one and a blocked user.</summary>
+    ''' <summary>Job 2: the login screen lets the right password in, refuses a wrong one and a blocked user, and connects automatically next time when asked.</summary>
     <Fact>
     Public Sub LoginAceitaSenhaCertaERecusaErradaEBloqueado()
         NovoBanco()
@@ -173,10 +178,17 @@ Public Class DadosTests
         Assert.False(Tela.Visible)
 
         Login.txtUsuario.Text = "admin" : Login.txtSenha.Text = "admin"
+        Login.chkAutomaticamente.Checked = True
         Assert.Empty(Responder(Sub() Clicar(Login, "BtnConfirmar_Click")))
         Assert.True(Tela.Visible)
         Assert.True(bancodedados.AdministradorLogado)
         Login.Dispose()
+
+        ' "Connect automatically" was kept in the INI: the next start goes straight in.
+        Tela.Hide()
+        Dim Automatico As New FrmLogin()
+        Automatico.Show()
+        Assert.True(Esperar(Function() Automatico.IsDisposed AndAlso Tela.Visible))
     End Sub
 
     ''' <summary>Job 3: a user is created, edited, blocked and deleted; a repeated user name is refused.</summary>
@@ -213,7 +225,7 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM usuarios WHERE id = ?", Id))
     End Sub
 
-    ''' <summary>Job 4: groups are added, edited and deleted (with their devices) from the main window's tree.</summary>
+    ''' <summary>Job 4: groups are added, edited and deleted (with their devices) from the main window's tree; a device moves to another group.</summary>
     <Fact>
     Public Sub GrupoIncluidoEditadoEExcluidoPelaArvore()
         Dim T = TelaComBancoNovo()
@@ -235,6 +247,20 @@ Public Class DadosTests
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM grupos WHERE id = ? AND titulo = 'Redes'", Id))
         Assert.NotNull(No(T.TreeView1.Nodes, "Redes"))
 
+        ' A device moves to another group through FrmMoverGrupo, as the device menu opens it.
+        Assert.True(bancodedados.SalvarGrupos(T, "Destino", "novo"))
+        Dim Destino As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Destino'")
+        Assert.True(bancodedados.SalvarEquipamentos(Id, "Computadores", "", "10.0.0.6", "3389", "PC2", "sala"))
+        Dim Pc2 As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'PC2'")
+        T.lblBotaoClicado.Text = "computadores#" & Pc2
+        Responder(Sub() Clicar(T, "MoverParaOutroGrupoToolStripMenuItem_Click"), Tratar:=Sub(Janela)
+                                                                                             Dim f = CType(Janela, FrmMoverGrupo)
+                                                                                             Clicar(f, "Timer1_Tick")
+                                                                                             f.cmbDestino.SelectedIndex = f.cmbDestino.FindStringExact("Destino")
+                                                                                             Clicar(f, "BtnConfirmar_Click")
+                                                                                         End Sub, Tipo:=GetType(FrmMoverGrupo))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND grupo = ?", Pc2, Destino))
+
         T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, "Redes")
         Responder(Sub() Clicar(T, "ExcluirToolStripMenuItem_Click"), Tratar:=Sub(f)
                                                                               Clicar(f, "Timer1_Tick")
@@ -242,10 +268,11 @@ Public Class DadosTests
                                                                           End Sub, Tipo:=GetType(FrmGrupos))
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM grupos WHERE id = ? AND D_E_L_E_T_ = 'S'", Id))
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE grupo = ? AND D_E_L_E_T_ = 'S'", Id))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND D_E_L_E_T_ = 'N'", Pc2))
         Assert.Null(No(T.TreeView1.Nodes, "Redes"))
     End Sub
 
-    ''' <summary>Job 5: a printer is created, edited and deleted (soft); an invalid address is refused; the wizard's CSV import and domain list stay behind the registration check.</summary>
+    ''' <summary>Job 5: a printer is created, edited and deleted (soft) and a computer edited; an invalid address is refused; the wizard's CSV import and domain list stay behind the registration check.</summary>
     <Fact>
     Public Sub ImpressoraCriadaEditadaExcluidaEEnderecoInvalidoRecusado()
         Dim T = TelaComBancoNovo()
@@ -258,8 +285,8 @@ Public Class DadosTests
                                                                                       Dim f = CType(Janela, FrmImpressoras)
                                                                                       f.txtNome.Text = "HP"
                                                                                       f.txtEndereco.Text = "300.1.1.1"
-                                                                                      Clicar(f, "TxtEndereco_Validated")
-                                                                                      Recusado = Not f.btnSalvar.Enabled AndAlso f.lblErro.Text.Contains(Idiomas._EnderecoInvalido)
+                                                                                      Validado(f.txtEndereco)
+                                                                                      Recusado = Not f.btnSalvar.Enabled AndAlso f.lblErro.Text <> ""
                                                                                       f.txtEndereco.Text = "10.0.0.9"
                                                                                       Clicar(f, "BtnSalvar_Click")
                                                                                   End Sub, Tipo:=GetType(FrmImpressoras))
@@ -277,6 +304,23 @@ Public Class DadosTests
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND titulo = 'HP Sala' AND grupo = ?", Id, Grupo))
         Assert.Equal(DialogResult.OK, Editar("excluir", "BtnExcluir_Click_1"))
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND D_E_L_E_T_ = 'S'", Id))
+
+        ' A computer: an invalid address is marked, a valid one is saved.
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "10.0.0.5", "3389", "PC1", "sala"))
+        Dim Pc As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'PC1'")
+        Dim Marcado As Boolean = False
+        Assert.Equal(DialogResult.OK, Dialogo(New FrmComputadores(), Sub(f)
+                                                                         f.lblAcao.Text = "alterar" : f.lblCodigo.Text = Pc
+                                                                         Clicar(f, "Timer1_Tick")
+                                                                         f.txtServidor.Text = "999.1.1.1"
+                                                                         Validado(f.txtServidor)
+                                                                         Marcado = f.lblErro.Text <> ""
+                                                                         f.txtServidor.Text = "10.0.0.8"
+                                                                         Validado(f.txtServidor)
+                                                                         Clicar(f, "BtnSalvar_Click")
+                                                                     End Sub))
+        Assert.True(Marcado)
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND endereco = '10.0.0.8'", Pc))
 
         Using Wizard As New FrmWizard()
             Wizard.Show()

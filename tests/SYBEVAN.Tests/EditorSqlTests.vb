@@ -131,6 +131,14 @@ Public Class EditorSqlTests
         End Using
     End Sub
 
+    ''' <summary>An Access file (through the OleDb stand-in): here the program's own database.</summary>
+    <Fact>
+    Public Sub AccessExecutaScriptEListaTabela()
+        Using form As FrmEditorSQL = AbrirEditor("MS ACCESS", bancodedados.cBancoDados, "", "", "", 0)
+            Excluir(form, CriarPreencherListar(form))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub MariaDBExecutaScriptEListaTabela()
         Using form As FrmEditorSQL = AbrirMariaDB()

@@ -570,6 +570,35 @@ namespace DataLibrary.DataAccess.DataBaseSchema
             {
                 DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
             }
+            // Then inserts the rows of the file in RestoreOrder, the opposite of the deletes.
+            for (int i = 0; i < tableNames.Count; i++)
+            {
+                DataTable table = dataset.Tables[PlainTableName(tableNames[i].Item1)];
+                if (table == null) continue;
+                DbCommand cmd = BuildInsertCommandInternal(table, tableNames[i].Item1);
+                cmd.Connection.Open();
+                try
+                {
+                    foreach (DataRow row in table.Rows)
+                    {
+                        for (int c = 0; c < table.Columns.Count; c++) cmd.Parameters[c].Value = row[c];
+                        cmd.ExecuteNonQuery();
+                    }
+                }
+                finally
+                {
+                    cmd.Connection.Close();
+                }
+            }
+        }
+
+        /// <summary>
+        /// The name a table has in GetTableNames (and so in its _BAK copy and in the XML file):
+        /// "[dbo].[Orders]" gives "Orders".
+        /// </summary>
+        internal static string PlainTableName(string tableName)
+        {
+            return SqlUtility.NameCleaner.CleanTableName(tableName.Replace(DataBase.BeginDelimiter, "").Replace(DataBase.EndDelimiter, ""));
         }
 
         internal static List<WritableTuplet<string, string[]>> RestoreOrder()
@@ -624,6 +653,12 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                     for (int i = tableNames.Count - 1; i >= 0; i += -1)
                     {
                         DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
+                    }
+                    // Then copies the rows back from each _BAK table, in the opposite order.
+                    for (int i = 0; i < tableNames.Count; i++)
+                    {
+                        DataTable table = DataTableUtility.GetDataTableFromSelect("SELECT * FROM " + tableNames[i].Item1 + " WHERE 1=0");
+                        DataLibrary.DataAccess.SetUtility.SetData(BuildRestoreCommandInternal(table, tableNames[i].Item1, PlainTableName(tableNames[i].Item1) + "_BAK"));
                     }
                 }
             }

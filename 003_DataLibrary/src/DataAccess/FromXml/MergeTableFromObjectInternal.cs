@@ -1499,7 +1499,7 @@ namespace DataLibrary.DataAccess.FromXml
 
             if (m_UseProperties)
             {
-                PropertyInfo[] properties = ReflectionHelper.GetAllProperties(sourceType, true, false, false, false);
+                PropertyInfo[] properties = ReflectionHelper.GetAllProperties(sourceType, true, true, true, true);
 
                 itemsTotal = properties.Length;
 
@@ -1551,7 +1551,7 @@ namespace DataLibrary.DataAccess.FromXml
             }
             else
             {
-                FieldInfo[] fields = ReflectionHelper.GetAllFields(sourceType, true, false, false, false);
+                FieldInfo[] fields = ReflectionHelper.GetAllFields(sourceType, true, true, true, true);
 
                 itemsTotal = fields.Length;
 

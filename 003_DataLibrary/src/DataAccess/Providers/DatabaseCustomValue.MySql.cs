@@ -5,6 +5,7 @@ using System.Configuration;
 #endif
 using System.Reflection;
 using MySql.Data.MySqlClient;
+using DataLibrary.DataAccess.Types;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.Delegates;
 using DataLibrary.WebForms;
@@ -24,7 +25,7 @@ namespace DataLibrary.DataAccess.Providers
 		/// <param name="assembly">The provider assembly.</param>
 		/// <param name="connectionString">The connection string.</param>
 		private MySqlCustomValue(Assembly assembly, string connectionString = null)
-			: base("MySql.Data.MySqlClient", assembly, connectionString, typeof(MySqlDbType))
+			: base("MySql.Data.MySqlClient", assembly, connectionString, typeof(DatabaseTypes.SqlDataType))
 		{
 			try
 			{
@@ -79,13 +80,13 @@ namespace DataLibrary.DataAccess.Providers
 										TypeGetter.GetEnumValue("VarChar", enumType),
 										TypeGetter.GetEnumValue("VarChar", enumType),
 										TypeGetter.GetEnumValue("Bit", enumType),
-										TypeGetter.GetEnumValue("Byte", enumType),
-										TypeGetter.GetEnumValue("Int16", enumType),
-										TypeGetter.GetEnumValue("Int32", enumType),
-										TypeGetter.GetEnumValue("Int64", enumType),
+										TypeGetter.GetEnumValue("TinyInt", enumType),
+										TypeGetter.GetEnumValue("SmallInt", enumType),
+										TypeGetter.GetEnumValue("Int", enumType),
+										TypeGetter.GetEnumValue("BigInt", enumType),
 										TypeGetter.GetEnumValue("Decimal", enumType),
 										TypeGetter.GetEnumValue("Float", enumType),
-										TypeGetter.GetEnumValue("Double", enumType),
+										TypeGetter.GetEnumValue("Real", enumType),
 										TypeGetter.GetEnumValue("DateTime", enumType),
 										TypeGetter.GetEnumValue("Binary", enumType),
 										cust,

@@ -69,8 +69,8 @@ namespace DataLibrary.DataAccess.Utility
         }
         /// <summary>
         /// Saves the table; on failure, for each changed row it copies the columns changed on the
-        /// client into the row from the database when that row still holds the original value, then
-        /// asks whether to retry. Returns -1 when no retry happens.
+        /// client into the row from the database when that row still holds the original value, puts
+        /// that row in the table, then asks whether to retry. Returns -1 when no retry happens.
         /// </summary>
         public int DoSave(bool doCopy, string tableName, DataTable dataTable, string commandText)
         {
@@ -126,6 +126,7 @@ namespace DataLibrary.DataAccess.Utility
 
                     DataRow[] drClientOldChanged = dataTable.Select(filterStr, tableSort, DataViewRowState.CurrentRows);
                     DataRowCollection dataRowsInDatabase = DataSetUtility.GetDataSet(sqlSelect, values).Tables[0].Rows;
+                    object[] valuesInDatabase = dataRowsInDatabase[0].ItemArray;
                     for (int j = 0; j < dataTable.Columns.Count; j++)
                     {
                         if (DbConvertUtility.Compare(drClientOldChanged[0].Table.Columns[j].DataType, drClientOldChanged[0][j], dr[0][j]) != 0)
@@ -136,6 +137,11 @@ namespace DataLibrary.DataAccess.Utility
                             }
                         }
                     }
+                    // The client row now holds the database values as its originals and the merged
+                    // row as its changes, so the retry updates the row as it is in the database.
+                    drClientOldChanged[0].ItemArray = valuesInDatabase;
+                    drClientOldChanged[0].AcceptChanges();
+                    drClientOldChanged[0].ItemArray = dataRowsInDatabase[0].ItemArray;
                     if (ShowChangesAndSaveEventually != null && ShowChangesAndSaveEventually(drClientOldChanged[0].Table))
                     {
                         // Retries without a new copy, so the base is not kept for further

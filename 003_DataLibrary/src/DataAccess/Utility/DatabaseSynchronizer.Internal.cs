@@ -310,7 +310,7 @@ namespace DataLibrary.DataAccess.Utility
                 fieldNames = new string[tableNames.Count][];
                 List<string> originalTableNames = GetOriginalTableNames(allDataTableFiles);
 
-                for (int i = 0; i < tableNames.Count - 1; i++)
+                for (int i = 0; i < tableNames.Count; i++)
                 {
                     DataSet dataSetContainingColumnNames;
                     DataTable dataTableFromSourceDatabase;
