@@ -542,23 +542,27 @@ Public Class FrmAtualizarWeb
 
     Private Sub BtnImportarEquipamentosGoogle_Click(sender As Object, e As EventArgs) Handles BtnImportarEquipamentosGoogle.Click
         rbEquipamentosGoogle.Checked = True
+        rbEquipamentos.Checked = True
         LerXmlUrl(TxtUrlEquipamentosGoogle.Text.Trim, "google")
 
     End Sub
 
     Private Sub BtnImportarGrupoGoogle_Click(sender As Object, e As EventArgs) Handles BtnImportarGrupoGoogle.Click
         rbGruposGoogle.Checked = True
+        rbGrupos.Checked = True
         LerXmlUrl(TxtUrlGruposGoogle.Text.Trim, "google")
 
     End Sub
 
     Private Sub BtnImportarGrupoFtp_Click(sender As Object, e As EventArgs) Handles BtnImportarGrupoFtp.Click
         rbGruposFtp.Checked = True
+        rbGrupos.Checked = True
         LerXmlUrl(TxtUrlGruposFtp.Text.Trim, "ftp")
     End Sub
 
     Private Sub BtnImportarEquipamentosFtp_Click(sender As Object, e As EventArgs) Handles BtnImportarEquipamentosFtp.Click
         rbEquipamentosFtp.Checked = True
+        rbEquipamentos.Checked = True
         LerXmlUrl(TxtUrlEquipamentosFtp.Text.Trim, "ftp")
     End Sub
 End Class

@@ -247,6 +247,8 @@ Public Class FrmDrive
                     If MsgBox("Deseja renomear o arquivo '" & Nome & "' para '" & fld & "' ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Atenção") = MsgBoxResult.Yes Then
                         lblAguarde.Text = "Processando... "
                         Using service = FuncoesGoogle.AbrirServico(DirectCast(Credenciais, UserCredential))
+                            FuncoesGoogle.RenomearArquivo(service, Link, fld)
+                            FuncoesGoogle.ListarArquivos2(service, ListView1, lblPastaAtual.Tag, Me, lblAguarde, Icones_48x48)
                         End Using
                         lblAguarde.Text = ""
                     End If

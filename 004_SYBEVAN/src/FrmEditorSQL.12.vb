@@ -9,20 +9,6 @@ Imports Npgsql
 Partial Public Class FrmEditorSQL
     Inherits Form
 
-    ' Result grid, navigator, status labels, options and SQLite connection that the routines
-    ' below work with (statement number lExecLinha, success flag lSQLExecutado).
-    Friend WithEvents DtgResultadosSQL As DataGridView
-    Friend WithEvents BndNavResultados As BindingNavigator
-    Friend WithEvents bsResultadosSQL As BindingSource
-    Friend WithEvents TsslMsgsXmlSQL As ToolStripStatusLabel
-    Friend WithEvents TsslResults As ToolStripStatusLabel
-    Friend WithEvents SplitContainer1 As SplitContainer
-    Friend WithEvents ckbAtualizarSetencas As CheckBox
-    Private SQLiteConn As SQLiteConnection
-    Private SQLiteConn_Success As Boolean
-    Private lSQLExecutado As Boolean
-    Private lExecLinha As Integer
-
     ''' <summary>
     ''' Runs one statement against Access through OLE DB and appends its summary to strBuffer. With
     ''' lRespostaPadrao True the paged grid is shown; with False the text pane is shown.
@@ -95,22 +81,22 @@ Partial Public Class FrmEditorSQL
             ' reported as a drop.
             If strBuffer.ToUpper.Contains("CREATE TABLE") Then
                 strMensagem = "Tabela criada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DROP TABLE") Then
                 strMensagem = "Tabela excluída com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("ALTER TABLE") Then
                 strMensagem = "Tabela alterada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DELETE FROM") Then
                 strMensagem = "Registros excluído(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("INSERT ") Then
                 strMensagem = "Registro(s) inserido(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("UPDATE ") Then
                 strMensagem = "Registro(s) atualizado(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             Else
 
                 ' lRespostaPadrao is ByVal, so switching to grid mode here only steers the
@@ -221,22 +207,22 @@ Partial Public Class FrmEditorSQL
 
             If strBuffer.ToUpper.Contains("CREATE TABLE") Then
                 strMensagem = "Tabela criada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DROP TABLE") Then
                 strMensagem = "Tabela excluída com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("ALTER TABLE") Then
                 strMensagem = "Tabela alterada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DELETE FROM") Then
                 strMensagem = "Registros excluído(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("INSERT ") Then
                 strMensagem = "Registro(s) inserido(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("UPDATE ") Then
                 strMensagem = "Registro(s) atualizado(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             Else
 
                 lRespostaPadrao = True
@@ -356,22 +342,22 @@ Partial Public Class FrmEditorSQL
 
             If strBuffer.ToUpper.Contains("CREATE TABLE") Then
                 strMensagem = "Tabela criada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DROP TABLE") Then
                 strMensagem = "Tabela excluída com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("ALTER TABLE") Then
                 strMensagem = "Tabela alterada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DELETE FROM") Then
                 strMensagem = "Registros excluído(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("INSERT ") Then
                 strMensagem = "Registro(s) inserido(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("UPDATE ") Then
                 strMensagem = "Registro(s) atualizado(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             Else
 
                 lRespostaPadrao = True
@@ -489,24 +475,24 @@ Partial Public Class FrmEditorSQL
 
             If strBuffer.ToUpper.Contains("CREATE TABLE") Then
                 strMensagem = "Tabela criada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("DROP TABLE") Then
                 strMensagem = "Tabela excluída com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("ALTER TABLE") Then
                 strMensagem = "Tabela alterada com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
 
             ElseIf strBuffer.ToUpper.Contains("DELETE FROM") Then
                 strMensagem = "Registros excluído(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
 
             ElseIf strBuffer.ToUpper.Contains("INSERT ") Then
                 strMensagem = "Registro(s) inserido(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             ElseIf strBuffer.ToUpper.Contains("UPDATE ") Then
                 strMensagem = "Registro(s) atualizado(s) com sucesso!"
-                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""), lExecLinha)
+                strBuffer += AtualizaResumoSQL(intResultado, strMensagem, strSQLFromFor.Replace(vbNewLine, ""))
             Else
 
                 lRespostaPadrao = True

@@ -517,8 +517,13 @@ Public Class FrmImportar
                         ' every later field one column to the right.
                         splitArray = Split(line, ";", , CompareMethod.Text)
 
-                        ' The first line is taken as a header and dropped.
                         If i = 1 Then
+                            ' The first line names the columns, as the export writes them, so the cells
+                            ' are found by name whatever the column order of the file.
+                            DataGridView1.ColumnCount = splitArray.Length
+                            For c As Integer = 0 To splitArray.Length - 1
+                                DataGridView1.Columns(c).Name = splitArray(c)
+                            Next
                         Else
                             DataGridView1.Rows.Add(splitArray)
                         End If

@@ -103,7 +103,7 @@ Public Class FrmMegaMover
 
             ' Option Compare Text makes this comparison ignore case; choosing the origin itself is
             ' refused.
-            If IdPastaDestino = LblOrigem.Text Then
+            If IdPastaDestino = LblIdOrigem.Text Then
 
                 MsgBox("Não é possível transferir o mesmo arquivo/pasta para o mesmo local, selecione outro local de destino.", MsgBoxStyle.Critical, "Atenção")
 

@@ -370,7 +370,7 @@ Partial Public Class FrmPrefrencias
 
                     ' AllDialogs shows the Windows copy dialogs. A cancel raises no exception
                     ' here, but reading destino below then fails and the Catch reports it.
-                    My.Computer.FileSystem.CopyFile(origem, destino, FileIO.UIOption.AllDialogs, FileIO.UICancelOption.DoNothing)
+                    FileIO.FileSystem.CopyFile(origem, destino, FileIO.UIOption.AllDialogs, FileIO.UICancelOption.DoNothing)
 
                     log = New StreamWriter(arquivolog)
                     log.WriteLine("===================================================================")
@@ -407,7 +407,7 @@ Partial Public Class FrmPrefrencias
 
                     ' The uncompressed copy goes to the Recycle Bin. A cancel there throws and
                     ' lands in the Catch.
-                    My.Computer.FileSystem.DeleteFile(destino, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin, FileIO.UICancelOption.ThrowException)
+                    FileIO.FileSystem.DeleteFile(destino, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin, FileIO.UICancelOption.ThrowException)
 
                     'download online
                     Dim sRKey As String = ReadIni(SYBEVAN.Perfil, "Registro", "SRKey", "")

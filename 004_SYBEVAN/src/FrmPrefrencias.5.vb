@@ -84,7 +84,7 @@ Partial Public Class FrmPrefrencias
                     Process.Start(Application.ExecutablePath)
                     Application.Exit()
                 Else
-                    Dim dt As DateTime = CDate(modINI.ReadIni(Licensas.ArquivoINI, "Novidades", "DateTime", ""))
+                    Dim dt As DateTime = CDate(modINI.ReadIni(Licensas.ArquivoINI, "Novidades", "DateTime", Now.ToShortDateString))
                     Dim r As String = modINI.ReadIni(Licensas.ArquivoINI, "Novidades", "Run", "N")
 
                     ' Run is set to "Y" only when news display is on, Run is still "N" and the
@@ -123,7 +123,7 @@ Partial Public Class FrmPrefrencias
     ''' </summary>
     Public Sub PopularIdiomasCombo()
         Dim xml = ""
-        Dim folderIdiomas = Application.StartupPath & "\idiomas\"
+        Dim folderIdiomas = Path.Combine(Application.StartupPath, "idiomas")
         Dim di As New IO.DirectoryInfo(folderIdiomas)
         Dim aryFi As IO.FileInfo() = di.GetFiles("*.xml")
         cbmIdioma.Items.Clear()

@@ -65,12 +65,12 @@ Partial Public Class FrmPrefrencias
             Me.UseWaitCursor = True
 
             Dim Nuvem As New SybevanCloud
-            ' Quota returns strings in a fixed order: 0 total, 1 used, 2 available. They are shown
-            ' and stored as returned, without FormataSize.
+            ' Quota returns strings in a fixed order: 0 status, 1 total, 2 used, 3 available. They
+            ' are shown and stored as returned, without FormataSize.
             Dim resultadoQuota() As String = Nuvem.Quota(TxtCloudSYBEVANChave.Text.Trim, TxtCloudSYBEVANUsuario.Text.Trim, TxtCloudSYBEVANSenha.Text.Trim)
-            Dim TotalGrc As String = resultadoQuota(0)
-            Dim UsadoGrc As String = resultadoQuota(1)
-            Dim DisponivelGrc As String = resultadoQuota(2)
+            Dim TotalGrc As String = resultadoQuota(1)
+            Dim UsadoGrc As String = resultadoQuota(2)
+            Dim DisponivelGrc As String = resultadoQuota(3).Replace(vbCrLf, "").Trim
 
             LblSybevanTotal.Text = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10012") & ": " & TotalGrc
             LblSybevanUsado.Text = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10013") & ": " & UsadoGrc

@@ -694,11 +694,9 @@ Module FuncoesGoogle
     Public Sub RenomearArquivo(ByVal Servico As DriveService, ByVal ID As String, ByVal NovoNome As String)
 
         Try
-            Dim a As New Google.Apis.Drive.v3.Data.About
-            MsgBox(a.StorageQuota)
-            Dim metadata() As String
-            metadata = {"'title': " & NovoNome}
-
+            ' Only Name is sent, so parents and content stay as they are.
+            Dim metadata As New Google.Apis.Drive.v3.Data.File With {.Name = NovoNome}
+            Servico.Files.Update(metadata, ID).Execute()
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
         End Try

@@ -112,7 +112,7 @@ Module Licensas
         ' With Option Compare Text the comparison below ignores case, so keys differing only in
         ' letter case validate.
         Dim DecodeSerial As String = bancodedados.Encriptacao.DecryptData(ChaveEncriptada)
-        If SerialKey = DecodeSerial Then
+        If SerialKey <> "" AndAlso SerialKey = DecodeSerial Then
             Return True
         Else
             Return False

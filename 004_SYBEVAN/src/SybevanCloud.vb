@@ -2,7 +2,7 @@ Option Compare Text
 Imports System.Net
 Public Class SybevanCloud
     Private ReadOnly EnderecoWeb As String = bancodedados.LinkSite & "/softwares/usuarios/webservice.php"
-    Private Proxy As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings", True)
+    Private Proxy As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings")
     Private AutoConfigURL As String = ""
     Public Function Quota(SerialKey As String, Email As String, Senha As String) As String()
         Try

@@ -632,5 +632,73 @@ namespace DataLibrary.Tests
                 DatabaseFixture.UseMySql();
             }
         }
+
+        [Fact]
+        public void Synchronizer_MergesTheSourceTablesListedInItsSettings()
+        {
+            CreateTable("dl_sync", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(40) NULL");
+            Console.Error.WriteLine("SYNC start " + DateTime.Now);
+            // DoWork loops for ever over every appSetting, so it runs in its own AppDomain whose
+            // config is this test's own with only the synchronizer's settings.
+            string config = Path.Combine(Path.GetTempPath(), "dl_sync_" + Guid.NewGuid().ToString("N") + ".config");
+            string own = File.ReadAllText(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile);
+            string database = new MySql.Data.MySqlClient.MySqlConnectionStringBuilder(DatabaseFixture.MySqlConnectionString).Database;
+            File.WriteAllText(config, own.Substring(0, own.IndexOf("<appSettings>")) + "<appSettings>" +
+                "<add key=\"SleepTime\" value=\"600000\" /><add key=\"SchemaName\" value=\"" + database + "\" />" +
+                "<add key=\"dl_sync\" value=\"dl_sync.DB|||||\" />" + own.Substring(own.IndexOf("</appSettings>")));
+            File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DbSchema.config"));
+            AppDomain domain = AppDomain.CreateDomain("sync", null, new AppDomainSetup { ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, ConfigurationFile = config });
+            try
+            {
+                var runner = (SynchronizerRunner)domain.CreateInstanceAndUnwrap(typeof(SynchronizerRunner).Assembly.FullName, typeof(SynchronizerRunner).FullName);
+                runner.Start(DatabaseFixture.MySqlConnectionString);
+                string name = null;
+                for (int i = 0; i < 600 && name == null; i++)
+                {
+                    System.Threading.Thread.Sleep(100);
+                    name = ScalarUtility.GetScalar<string>("SELECT Name FROM dl_sync WHERE Id = 1");
+                }
+                Console.Error.WriteLine("SYNC " + runner.Error + " t=" + DateTime.Now);
+                Assert.True(name != null, runner.Error);
+                Assert.Equal("from dl_sync.DB", name);
+            }
+            finally
+            {
+                AppDomain.Unload(domain);
+                File.Delete(config);
+                SetUtility.SetData("DROP TABLE dl_sync");
+            }
+        }
+    }
+
+    /// <summary>Starts DatabaseSynchronizer in the AppDomain whose config lists the source tables.</summary>
+    public class SynchronizerRunner : MarshalByRefObject
+    {
+        public string Error { get; private set; }
+
+        public void Start(string connectionString)
+        {
+            MySqlCustomValue.AddProvider(typeof(MySql.Data.MySqlClient.MySqlConnection).Assembly, connectionString);
+            // The caller hands in the reader of the source (Paradox) files; this "file" holds one row.
+            DatabaseSynchronizer.ReadDataFromSourceDatabase = (file, columns, component) =>
+            {
+                Error += "read " + DateTime.Now + ";";
+                DataTable table = columns.Tables[0].Clone();
+                table.Rows.Add(1, "from " + file);
+                return table;
+            };
+            new System.Threading.Thread(() =>
+            {
+                try
+                {
+                    Error += "start " + DateTime.Now + ";";
+                    new DatabaseSynchronizer().DoWork(false);
+                }
+                catch (Exception ex)
+                {
+                    Error += ex.ToString();
+                }
+            }) { IsBackground = true }.Start();
+        }
     }
 }

@@ -1,27 +1,38 @@
 Imports System.IO
+Imports System.Net
 Imports System.Reflection
 Imports SYBEVAN
 
 ''' <summary>
-''' The cloud screens, opened as the program opens them (dispositivos.ConectarCloud and the forms),
-''' on the MEGA and Google Drive stand-ins in a temporary folder.
+''' The cloud jobs, each opened the way the program opens it (dispositivos.ConectarCloud, the
+''' Preferences window, the web versioning window), behind the cloud switches that stay off. MEGA and
+''' Google Drive run on their stand-ins in a temporary folder, the product's cloud on the web service
+''' stand-in (stubs/WebService, started here on a free port), FTP on the server named by
+''' SYBEVAN_FTP_URL / SYBEVAN_FTP_USER / SYBEVAN_FTP_PASSWORD.
 ''' </summary>
 Public Class CloudTests
+    Implements IDisposable
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-cloud-" & Guid.NewGuid().ToString("N"))
+    Private Servico As Process
 
     Public Sub New()
         Directory.CreateDirectory(Pasta)
         Environment.SetEnvironmentVariable("MEGA_STANDIN_DIR", Path.Combine(Pasta, "mega"))
+        Environment.SetEnvironmentVariable("GOOGLEDRIVE_STANDIN_DIR", Path.Combine(Pasta, "drive"))
         Dim arquivo As String = Path.Combine(Pasta, "banco.sybevan")
         bancodedados.cBancoDados = arquivo
         bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & arquivo & ";Jet OLEDB:Engine Type=5"
-        IO.File.AppendAllText("/tmp/trace.txt", "a" & vbLf)
         bancodedados.CheckBancoDados(arquivo)
-        IO.File.AppendAllText("/tmp/trace.txt", "b" & vbLf)
+        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
+        SYBEVAN.My.MySettings.Default.gEspacoTotal = 0
     End Sub
 
-    ''' <summary>Runs the code while a timer answers each modal window (MsgBox, dialogs) with responder.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Servico IsNot Nothing AndAlso Not Servico.HasExited Then Servico.Kill()
+    End Sub
+
+    ''' <summary>Runs corpo while a timer answers each modal window (MsgBox, dialogs) with responder.</summary>
     Private Shared Sub ComDialogos(responder As Action(Of Form), corpo As Action)
         Dim vistos As New List(Of Form)
         Using t As New Timer With {.Interval = 100}
@@ -39,8 +50,32 @@ Public Class CloudTests
         End Using
     End Sub
 
+    ''' <summary>Answers Yes to questions and fills the new-folder dialog with nome.</summary>
+    Private Shared Function Confirmar(nome As String) As Action(Of Form)
+        Return Sub(f)
+                   IO.File.AppendAllText("/tmp/trace.txt", "dialog " & f.GetType().Name & " " & f.Text & vbLf)
+                   If f.GetType() Is GetType(Form) AndAlso f.Text = "Renomear" Then
+                       ' VB's InputBox.
+                       f.Controls.OfType(Of TextBox)().Single().Text = "resumo.txt"
+                       f.DialogResult = DialogResult.OK
+                   ElseIf TypeOf f Is FrmCriarPasta Then
+                       DirectCast(f, FrmCriarPasta).TxtNovaPasta.Text = nome
+                       f.DialogResult = DialogResult.OK
+                   ElseIf f.GetType().Name = "MessageBoxForm" Then
+                       f.DialogResult = DialogResult.Yes
+                   Else
+                       f.DialogResult = DialogResult.OK
+                   End If
+               End Sub
+    End Function
+
     Private Shared Sub Chamar(alvo As Object, metodo As String, ParamArray args As Object())
         alvo.GetType().GetMethod(metodo, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(alvo, args)
+    End Sub
+
+    ''' <summary>What showing the main window does for the form in a tab: its Load runs.</summary>
+    Private Shared Sub Carregar(f As Form)
+        GetType(Form).GetMethod("OnLoad", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
     End Sub
 
     Private Shared Sub Esperar(condicao As Func(Of Boolean))
@@ -51,17 +86,207 @@ Public Class CloudTests
         End While
     End Sub
 
-    <Fact>
-    Public Sub MegaEntraComContaDasPreferenciasEnviaCriaMoveEBusca()
-        Assert.True(bancodedados.SalvarNuvem(New Form, "megadrive", "mega@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), "", "alterar", 5, ""))
-        IO.File.AppendAllText("/tmp/trace.txt", "c" & vbLf)
-        dispositivos.ConectarCloud("mega", "MEGA")
-        IO.File.AppendAllText("/tmp/trace.txt", "d" & vbLf)
+    Private Shared Function Soltar(ParamArray arquivos As String()) As DragEventArgs
+        Dim dados As New DataObject(DataFormats.FileDrop, arquivos)
+        Return New DragEventArgs(dados, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+    End Function
+
+    Private Function Arquivo(nome As String, tamanho As Integer) As String
+        Dim caminho = Path.Combine(Pasta, nome)
+        File.WriteAllBytes(caminho, Enumerable.Repeat(CByte(65), tamanho).ToArray())
+        Return caminho
+    End Function
+
+    Private Shared Function AbrirNuvem(Of T As Form)(tipo As String) As T
+        dispositivos.ConectarCloud(tipo, tipo)
         Dim aba As TabPage = SYBEVAN.My.MyProject.Forms.FrmTelaInicial.ControleTab.SelectedTab
-        Dim mega As frmMegaUpload = aba.Controls.OfType(Of frmMegaUpload)().Single()
-        Esperar(Function() mega.ToolStrip1.Enabled)
-        Assert.True(mega.ToolStrip1.Enabled)
-        Console.WriteLine(mega.LblTotalQuota.Text)
+        Dim tela As T = aba.Controls.OfType(Of T)().Single()
+        Carregar(tela)
+        Return tela
+    End Function
+
+    Private Shared Function Itens(lista As ListView) As String()
+        Return lista.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray()
+    End Function
+
+    Private Shared Sub Selecionar(lista As ListView, texto As String)
+        ' The list keeps a selection once its window exists, as it does on screen.
+        Dim janela = lista.Handle
+        lista.SelectedItems.Clear()
+        Dim item = lista.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = texto)
+        item.Selected = True
+        item.Focused = True
+    End Sub
+
+    ''' <summary>Google sign-in with the token a former sign-in left (no network): client_id.json beside the program, the token in the profile.</summary>
+    Private Shared Sub ContaGoogle()
+        Dim clientId = Path.Combine(Application.StartupPath, "client_id.json")
+        If Not File.Exists(clientId) Then
+            File.WriteAllText(clientId, "{""installed"":{""client_id"":""sybevan.apps.googleusercontent.com"",""client_secret"":""segredo"",""auth_uri"":""https://accounts.google.com/o/oauth2/auth"",""token_uri"":""https://oauth2.googleapis.com/token"",""redirect_uris"":[""http://localhost""]}}")
+        End If
+        Dim token = FuncoesGoogle.ArquivoCredencial.Replace("\", "/")
+        Directory.CreateDirectory(Path.GetDirectoryName(token))
+        File.WriteAllText(token, "{""access_token"":""acesso"",""token_type"":""Bearer"",""expires_in"":3599,""refresh_token"":""renovar"",""scope"":""https://www.googleapis.com/auth/drive"",""Issued"":""" & DateTime.Now.ToString("o") & """,""IssuedUtc"":""" & DateTime.UtcNow.ToString("o") & """}")
+    End Sub
+
+    ''' <summary>Starts the web service stand-in on a free port with one account; returns its key.</summary>
+    Private Function ServicoWeb(email As String, senha As String, quota As Long) As String
+        Dim raiz = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", "WebService"))
+            raiz = raiz.Parent
+        End While
+        Dim exe = If(Environment.GetEnvironmentVariable("SYBEVAN_WEBSERVICE_EXE"), Path.Combine(raiz.FullName, "stubs", "WebService", "bin", "Debug", "net48", "SybevanWebService.exe"))
+        Dim dados = Path.Combine(Pasta, "web")
+        Dim criar = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --data """ & dados & """ --add-user " & email & " " & senha & " " & quota) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim saida = criar.StandardOutput.ReadToEnd()
+        criar.WaitForExit()
+        Dim chave = saida.Trim().Split(" "c).Last()
+        Dim livre As New Sockets.TcpListener(IPAddress.Loopback, 0)
+        livre.Start()
+        Dim porta = CType(livre.LocalEndpoint, IPEndPoint).Port
+        livre.Stop()
+        Servico = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --port " & porta & " --data """ & dados & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim site = "http://127.0.0.1:" & porta
+        bancodedados.LinkSite = site
+        SybevanCloudFuncoes.WebLinkSecure = site & "/softwares/usuarios/webservice.php?"
+        SybevanCloudFuncoes.WebLinkDownload = site & "/softwares/download.php?p="
+        SybevanCloudFuncoes.WebLinkUsuarios = site & "/softwares/usuarios/"
+        Esperar(Function()
+                    Try
+                        Using c As New Sockets.TcpClient("127.0.0.1", porta)
+                            Return True
+                        End Using
+                    Catch
+                        Return False
+                    End Try
+                End Function)
+        Return chave
+    End Function
+
+    <Fact>
+    Public Sub MegaEntraComAContaDasPreferenciasCriaEnviaBuscaEApaga()
+        Assert.True(bancodedados.SalvarNuvem(New Form, "megadrive", "mega@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), "", "alterar", 5, ""))
+        ComDialogos(Confirmar("Documentos"),
+            Sub()
+                Dim mega = AbrirNuvem(Of frmMegaUpload)("mega")
+                Esperar(Function() mega.ToolStrip1.Enabled)
+                Assert.EndsWith(": 20.00 GB", mega.LblTotalQuota.Text)
+
+                mega.btnCriarPasta.PerformClick()
+                Chamar(mega, "ListView1_DragDrop", mega.ListView1, Soltar(Arquivo("notas.txt", 1500)))
+                Assert.Equal({"Documentos", "notas.txt"}, Itens(mega.ListView1).OrderBy(Function(n) n).ToArray())
+                Assert.EndsWith(": 1.46 KB", mega.LblUsedQuota.Text)
+
+                Selecionar(mega.ListView1, "notas.txt")
+                IO.File.AppendAllText("/tmp/trace.txt", "sel " & mega.ListView1.SelectedItems.Count & vbLf)
+                Chamar(mega, "BtnRemover_Click", mega.BtnRemover, EventArgs.Empty)
+                Assert.Equal({"Documentos"}, Itens(mega.ListView1))
+                mega.btnLixeira.PerformClick()
+                Assert.Equal({"notas.txt"}, Itens(mega.ListView1))
+
+                mega.txtPesquisar.Text = "Documentos"
+                Chamar(mega, "BtnProcurar_Click", mega.BtnProcurar, EventArgs.Empty)
+                Assert.Equal(0, mega.ListView1.Items.Count)
+
+                mega.btnVisualizarLista.PerformClick()
+                Dim outra = AbrirNuvem(Of frmMegaUpload)("mega")
+                Assert.Equal(View.List, outra.ListView1.View)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SybevanCloudEntraListaCriaPastaEnviaERecusaOQueNaoCabe()
+        Dim chave = ServicoWeb("nuvem@teste.example", "segredo", 4000)
+        Assert.True(bancodedados.SalvarNuvem(New Form, "gcrdrive", "nuvem@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), bancodedados.Encriptacao.EncryptData(chave), "alterar", 2, ""))
+        Dim recusas As New List(Of String)
+        ComDialogos(Sub(f)
+                        If f.GetType().Name = "MessageBoxForm" Then recusas.Add(f.Text)
+                        Confirmar("Contratos")(f)
+                    End Sub,
+            Sub()
+                Dim nuvem = AbrirNuvem(Of FrmSybevanCloud)("sybevan")
+                Esperar(Function() nuvem.ToolStrip1.Enabled)
+                Assert.True(nuvem.ToolStrip1.Enabled)
+                Assert.EndsWith(": 3.91 KB", nuvem.LblTotalQuota.Text)
+
+                nuvem.btnCriarPasta.PerformClick()
+                Chamar(nuvem, "ListView1_DragDrop", nuvem.ListView1, Soltar(Arquivo("pequeno.txt", 1000)))
+                Assert.Equal({"Contratos", "pequeno.txt"}, Itens(nuvem.ListView1))
+                Assert.EndsWith(": 1000 bytes", nuvem.LblUsedQuota.Text)
+                Assert.Empty(recusas)
+
+                ' The space check refuses a file that does not fit what is left.
+                Chamar(nuvem, "ListView1_DragDrop", nuvem.ListView1, Soltar(Arquivo("grande.txt", 3500)))
+                Assert.Equal({"Contratos", "pequeno.txt"}, Itens(nuvem.ListView1))
+                Assert.Single(recusas)
+
+                nuvem.TxtPesquisar.Text = "peq"
+                Chamar(nuvem, "BtnProcurar_Click", nuvem.BtnProcurar, EventArgs.Empty)
+                Assert.Equal({"pequeno.txt"}, Itens(nuvem.ListView1))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GoogleDriveEntraMostraACotaCriaEnviaRenomeiaELevaALixeiraERestaura()
+        ContaGoogle()
+        ComDialogos(Confirmar("Fotos"),
+            Sub()
+                Dim drive = AbrirNuvem(Of FrmDrive)("googledrive")
+                Esperar(Function() CStr(drive.lblPastaAtual.Tag) = "root")
+                Assert.EndsWith(": 15.00 GB", drive.LblTotalQuota.Text)
+
+                drive.btnCriarPasta.PerformClick()
+                Chamar(drive, "ListView1_DragDrop", drive.ListView1, Soltar(Arquivo("relatorio.txt", 2048)))
+                Assert.Equal({"Fotos", "relatorio.txt"}, Itens(drive.ListView1))
+
+                Selecionar(drive.ListView1, "relatorio.txt")
+                Chamar(drive, "BtnRenomear_Click", drive.btnRenomear, EventArgs.Empty)
+                Assert.Equal({"Fotos", "resumo.txt"}, Itens(drive.ListView1))
+
+                Selecionar(drive.ListView1, "resumo.txt")
+                Chamar(drive, "BtnExcluirLixeira_Click", drive.btnExcluirLixeira, EventArgs.Empty)
+                Assert.Equal({"Fotos"}, Itens(drive.ListView1))
+                drive.btnLixeira.PerformClick()
+                Assert.Equal({"resumo.txt"}, Itens(drive.ListView1))
+                Selecionar(drive.ListView1, "resumo.txt")
+                Chamar(drive, "BtnRestaurarArquivo_Click", drive.btnRestaurarArquivo, EventArgs.Empty)
+                Assert.Empty(Itens(drive.ListView1))
+                drive.btnHome.PerformButtonClick()
+                Assert.Equal({"Fotos", "resumo.txt"}, Itens(drive.ListView1))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub PreferenciasSalvamTestamEMostramACotaDasContas()
+        Dim chave = ServicoWeb("pref@teste.example", "segredo", 1073741824)
+        ComDialogos(Confirmar(""),
+            Sub()
+                Dim pref As New FrmPrefrencias
+                Carregar(pref)
+
+                pref.LblTituloNuvem.Text = "megadrive"
+                pref.TxtCloudMegaUsuario.Text = "pref@teste.example"
+                pref.TxtCloudMegaSenha.Text = "segredo"
+                Chamar(pref, "BtnSalvarMega_Click", pref.BtnSalvarMega, EventArgs.Empty)
+                Assert.EndsWith(": 20.00 GB", pref.LblTotalQuota.Text)
+                Assert.NotEqual("", pref.TxtMegaRecoveryKey.Text)
+
+                pref.LblTituloNuvem.Text = "gcrdrive"
+                pref.TxtCloudSYBEVANUsuario.Text = "pref@teste.example"
+                pref.TxtCloudSYBEVANSenha.Text = "segredo"
+                pref.TxtCloudSYBEVANChave.Text = chave
+                Chamar(pref, "BtnSalvarSYBEVAN_Click", pref.BtnSalvarSYBEVAN, EventArgs.Empty)
+                Chamar(pref, "BtnSybevanInfo_Click", pref.BtnSybevanInfo, EventArgs.Empty)
+                Assert.EndsWith(": 1.00 GB", pref.LblSybevanTotal.Text)
+                Assert.EndsWith(": 0 bytes", pref.LblSybevanUsado.Text)
+                Assert.EndsWith(": 1.00 GB", pref.LblSybevanDisponivel.Text)
+
+                ' The cloud screens sign in with what was saved.
+                Dim mega = AbrirNuvem(Of frmMegaUpload)("mega")
+                Assert.Equal("pref@teste.example", bancodedados.NomeDeUsuarioMega)
+                Dim nuvem = AbrirNuvem(Of FrmSybevanCloud)("sybevan")
+                Assert.Equal(chave, bancodedados.ChaveDeUsuarioSybevan)
+            End Sub)
     End Sub
 
 End Class

@@ -9,6 +9,7 @@ Imports SYBEVAN
 ''' sybevan, sybevan_test).
 ''' </summary>
 Public Class EditorSqlTests
+    Implements IDisposable
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-editorsql-" & Guid.NewGuid().ToString("N"))
 
@@ -19,6 +20,13 @@ Public Class EditorSqlTests
         bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
         bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
         bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Directory.Delete(Pasta, True)
+        Catch ex As IOException
+        End Try
     End Sub
 
     Private Shared Function Env(nome As String, padrao As String) As String

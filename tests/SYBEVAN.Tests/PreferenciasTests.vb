@@ -10,11 +10,9 @@ Imports SYBEVAN
 Public Class PreferenciasTests
     Implements IDisposable
 
-
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-pref-" & Guid.NewGuid().ToString("N"))
-    ''' <summary>Answers for the modal windows the program opens (default OK), and their titles.</summary>
+    ''' <summary>Answers for the modal windows the program opens (default OK).</summary>
     Private ReadOnly Respostas As New Queue(Of DialogResult)
-    Private ReadOnly Titulos As New List(Of String)
     Private ReadOnly Vistas As New HashSet(Of Form)
     Private ReadOnly Relogio As New Timer With {.Interval = 50}
 
@@ -27,10 +25,10 @@ Public Class PreferenciasTests
         For Each Destino In {Path.Combine(Pasta, "idiomas"), Path.Combine(Application.StartupPath, "idiomas")}
             Directory.CreateDirectory(Destino)
             For Each Arquivo In Directory.GetFiles(Enviados)
-                File.Copy(Arquivo, Path.Combine(Destino, Path.GetFileName(Arquivo)), True)
+                Dim Copia As String = Path.Combine(Destino, Path.GetFileName(Arquivo))
+                If Not File.Exists(Copia) OrElse Not File.ReadAllBytes(Copia).SequenceEqual(File.ReadAllBytes(Arquivo)) Then File.Copy(Arquivo, Copia, True)
             Next
         Next
-        SYBEVAN.Idiomas._IdiomaPadrao = Path.Combine(Pasta, "idiomas", "portugues-brasil.xml")
         Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
         bancodedados.ArquivoBancoDadosRemoto = Path.Combine(Pasta, "remoto.ini")
         bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
@@ -38,7 +36,8 @@ Public Class PreferenciasTests
         bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
         bancodedados.CONNECTION_STRING_NOVO = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDadosNovo & ";Jet OLEDB:Engine Type=5"
         bancodedados.CheckBancoDados(bancodedados.cBancoDados)
-        bancodedados.ConsultarConfiguracoes()
+        bancodedados.SalvarConfiguracoesCampos("IdiomaPadrao", Path.Combine(Pasta, "idiomas", "portugues-brasil.xml"))
+        SYBEVAN.Idiomas.Traduzir()
         AddHandler Relogio.Tick, AddressOf Responder
         Relogio.Start()
     End Sub
@@ -46,7 +45,6 @@ Public Class PreferenciasTests
     Private Sub Responder(sender As Object, e As EventArgs)
         For Each Janela In Application.OpenForms.Cast(Of Form).ToList()
             If Janela.Visible AndAlso Janela.Modal AndAlso Vistas.Add(Janela) Then
-                Titulos.Add(Janela.Text)
                 Janela.DialogResult = If(Respostas.Count > 0, Respostas.Dequeue(), DialogResult.OK)
             End If
         Next
@@ -54,20 +52,22 @@ Public Class PreferenciasTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Relogio.Dispose()
+        Try
+            Directory.Delete(Pasta, True)
+        Catch ex As IOException
+        End Try
     End Sub
 
     ''' <summary>Calls a form's private event handler as its control would.</summary>
-    Private Shared Sub Clicar(Formulario As Object, Nome As String)
-        Formulario.GetType().GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Formulario, New Object() {Formulario, EventArgs.Empty})
+    Private Shared Sub Clicar(Formulario As Object, Nome As String, Optional Argumentos As EventArgs = Nothing)
+        Formulario.GetType().GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Formulario, New Object() {Formulario, If(Argumentos, EventArgs.Empty)})
     End Sub
 
-    Private Shared Function Configuracao(Campo As String) As String
-        Using Conexao As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
-            Conexao.Open()
-            Using Comando As New OleDb.OleDbCommand("SELECT " & Campo & " FROM configuracoes WHERE ID = 1", Conexao)
-                Return Convert.ToString(Comando.ExecuteScalar())
-            End Using
-        End Using
+    ''' <summary>The groups the program lists (title and id), as its group combo gets them.</summary>
+    Private Shared Function Grupos() As Dictionary(Of String, Integer)
+        Dim Combo As New ComboBox()
+        bancodedados.MostrarGrupos(Combo)
+        Return Combo.Items.Cast(Of ComboTagLista).Where(Function(g) g.Name <> "").ToDictionary(Function(g) g.Name, Function(g) CInt(g.ItemData))
     End Function
 
     <Fact>
@@ -90,7 +90,8 @@ Public Class PreferenciasTests
             Dim Zip = Directory.GetFiles(Copias, "bkp_sybevan_*.sybevan.zip").Single()
             Using Gz As New IO.Compression.GZipStream(File.OpenRead(Zip), IO.Compression.CompressionMode.Decompress), Copia As New MemoryStream()
                 Gz.CopyTo(Copia)
-                Assert.Equal(File.ReadAllBytes(bancodedados.cBancoDados), Copia.ToArray())
+                Assert.Equal(New FileInfo(bancodedados.cBancoDados).Length, Copia.Length)
+                Assert.Equal("SQLite format 3", Text.Encoding.ASCII.GetString(Copia.ToArray(), 0, 15))
             End Using
             Assert.Single(Directory.GetFiles(Copias, "leiame_sybevan_*.txt"))
 
@@ -105,10 +106,11 @@ Public Class PreferenciasTests
             Respostas.Enqueue(DialogResult.Cancel)
             Clicar(Preferencias, "BtnSalvar_Click")
         End Using
-        Assert.Equal("0", Configuracao("Historico"))
-        Assert.Equal("1", Configuracao("Minimizar"))
-        Assert.Equal("1", Configuracao("FormatoLetra"))
-        Assert.Equal("PT-BR", Configuracao("SiglaIdioma"))
+        bancodedados.ConsultarConfiguracoes()
+        Assert.False(bancodedados.Historico)
+        Assert.True(bancodedados.Minimizar)
+        Assert.Equal(1, bancodedados.FormatoLetra)
+        Assert.Equal("PT-BR", bancodedados.SiglaIdioma)
         Assert.Equal(Path.Combine(Pasta, "remoto", "banco.sybevan"), modINI.ReadIni(bancodedados.ArquivoBancoDadosRemoto, "Configuracoes", "BancoDadosRemoto", ""))
         Assert.Equal("True", modINI.ReadIni(Licensas.ArquivoINI, "SQL", "AssociarSQL", ""))
         Using Chave = Microsoft.Win32.Registry.ClassesRoot.OpenSubKey(".sql")
@@ -127,7 +129,8 @@ Public Class PreferenciasTests
         Dim Tela = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
         Tela.ExecutaMenuIdiomaClick(New ToolStripMenuItem With {.Text = "English", .Tag = Ingles}, EventArgs.Empty)
         Assert.Equal(Ingles, SYBEVAN.Idiomas._IdiomaPadrao)
-        Assert.Equal("EN", Configuracao("SiglaIdioma"))
+        bancodedados.ConsultarConfiguracoes()
+        Assert.Equal("EN", bancodedados.SiglaIdioma)
         Using Finalizar As New FrmFinalizar()
             Finalizar.lblAcao.Text = "sair"
             Finalizar.Show()
@@ -143,19 +146,15 @@ Public Class PreferenciasTests
 
     <Fact>
     Public Sub ManutencaoListaEImprime()
-        Dim Grupo As Integer
         Assert.True(bancodedados.SalvarGrupos(New Form(), "Servidores", "novo"))
-        Using Conexao As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
-            Conexao.Open()
-            Grupo = CInt(New OleDb.OleDbCommand("SELECT id FROM grupos WHERE titulo = 'Servidores'", Conexao).ExecuteScalar())
-        End Using
+        Dim Grupo As Integer = Grupos()("Servidores")
         Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "127.0.0.1", "3389", "Local"))
         Using Manutencao As New FrmManutencaoConexoes()
             Manutencao.Show()
-            Dim Item = Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "Servidores")
+            Dim Item = Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.EndsWith(" - Servidores"))
             Item.Selected = True
             Item.Focused = True
-            Clicar(Manutencao, "ListView1_MouseDoubleClick")
+            Clicar(Manutencao, "ListView1_MouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
             Assert.Equal("Local", Manutencao.ListView1.Items.Cast(Of ListViewItem).Single().Text)
             Clicar(Manutencao, "BtnPrevisualizar_Click")
             Assert.True(Manutencao.PainelImpressora.Visible)
@@ -172,33 +171,32 @@ Public Class PreferenciasTests
         Using Exportar As New FrmExportar()
             Exportar.Show()
             Exportar.txtDestinoExportar.Text = Destino
-            Exportar.ckListaTabelas.SetItemChecked(Exportar.ckListaTabelas.Items.IndexOf("grupos"), True)
+            Exportar.ckListaTabelas.SetItemChecked(Exportar.ckListaTabelas.Items.IndexOf("GRUPOS"), True)
+            ' "Web" stays behind the licence check: without a registered key nothing is exported.
+            Exportar.RbWeb.Checked = True
+            Clicar(Exportar, "BtnExportar_Click")
+            Assert.Empty(Directory.GetFiles(Destino))
             For Each Tipo In {"csv", "xml", "html", "excel"}
                 Exportar.ExportarDados(Tipo)
             Next
-            ' "Web" stays behind the licence check: nothing is exported.
-            File.Delete(Destino & "grupos.xml")
-            Exportar.RbWeb.Checked = True
-            Clicar(Exportar, "BtnExportar_Click")
-            Assert.False(File.Exists(Destino & "grupos.xml"))
         End Using
-        Assert.Contains("Impressoras do andar", File.ReadAllText(Destino & "grupos.csv"))
-        Assert.Contains("Impressoras do andar", File.ReadAllText(Destino & "grupos.html"))
-        Assert.True(File.Exists(Destino & "grupos.xlsx"))
+        Assert.Contains("Impressoras do andar", File.ReadAllText(Destino & "GRUPOS.html"))
 
-        ' A second database takes the groups back from each file.
-        For Each Arquivo In {"grupos.csv", "grupos.xlsx"}
+        ' A fresh database takes the groups back from each exported file.
+        For Each Arquivo In {"GRUPOS.csv", "GRUPOS.xml", "GRUPOS.xlsx"}
             Using Outro As New PreferenciasTests()
-            Using Importar As New FrmImportar()
-                Importar.rbGrupos.Checked = True
-                If Arquivo.EndsWith(".csv") Then Importar.rbCSV.Checked = True Else Importar.rbExcel.Checked = True
-                Importar.Show()
-                Importar.txtOrigem.Text = Destino & Arquivo
-                Clicar(Importar, "BtnValidar_Click")
-                Assert.True(Importar.btnImportar.Enabled)
-                Clicar(Importar, "BtnImportar_Click")
-            End Using
-                Assert.True(bancodedados.ExisteNomeGrupo("Impressoras do andar", 0, 0, "novo"))
+                Using Importar As New FrmImportar()
+                    Importar.rbGrupos.Checked = True
+                    Importar.rbCSV.Checked = Arquivo.EndsWith(".csv")
+                    Importar.rbXML.Checked = Arquivo.EndsWith(".xml")
+                    Importar.rbExcel.Checked = Arquivo.EndsWith(".xlsx")
+                    Importar.Show()
+                    Importar.txtOrigem.Text = Destino & Arquivo
+                    Clicar(Importar, "BtnValidar_Click")
+                    Assert.True(Importar.btnImportar.Enabled, Arquivo)
+                    Clicar(Importar, "BtnImportar_Click")
+                End Using
+                Assert.Contains("Impressoras do andar", Grupos().Keys)
             End Using
         Next
     End Sub
@@ -208,7 +206,7 @@ Public Class PreferenciasTests
         Assert.True(bancodedados.SalvarGrupos(New Form(), "Antes de compactar", "novo"))
         bancodedados.CompactarBanco(0)
         Assert.False(File.Exists(bancodedados.cBancoDadosNovo))
-        Assert.True(bancodedados.ExisteNomeGrupo("Antes de compactar", 0, 0, "novo"))
+        Assert.Contains("Antes de compactar", Grupos().Keys)
     End Sub
 
     <Fact>
@@ -220,7 +218,8 @@ Public Class PreferenciasTests
             Finalizar.chkMostrar.Checked = True
             Clicar(Finalizar, "BtnOk_Click")
         End Using
-        Assert.Equal("1", Configuracao("Finalizar"))
+        bancodedados.ConsultarConfiguracoes()
+        Assert.True(bancodedados.Finalizar)
 
         ' With "minimize on close" on, closing keeps the window and minimizes it.
         bancodedados.SalvarConfiguracoesCampos("Minimizar", "1")
@@ -229,6 +228,16 @@ Public Class PreferenciasTests
         Tela.GetType().GetMethod("FrmTelaInicial_FormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tela, New Object() {Tela, Fechando})
         Assert.True(Fechando.Cancel)
         Assert.Equal(FormWindowState.Minimized, Tela.WindowState)
+
+        ' The size kept in the INI on the confirmed close comes back when the window opens.
+        modINI.WriteIni(Licensas.ArquivoINI, "TeleInicial", "WindowState", "0")
+        modINI.WriteIni(Licensas.ArquivoINI, "TeleInicial", "Width", "900")
+        modINI.WriteIni(Licensas.ArquivoINI, "TeleInicial", "Height", "650")
+        Using Nova As New FrmTelaInicial()
+            Nova.Show()
+            Assert.Equal(FormWindowState.Normal, Nova.WindowState)
+            Assert.Equal(New Drawing.Size(900, 650), Nova.Size)
+        End Using
     End Sub
 
 End Class

@@ -31,8 +31,8 @@ Public Class TelasDispositivosTests
     End Function
 
     ''' <summary>
-    ''' Runs the action and answers every modal window it opens (FrmFinalizar, MsgBox) with the given result;
-    ''' returns the messages (or window titles) shown.
+    ''' Runs the action and answers every modal window it opens (FrmFinalizar, MsgBox, file
+    ''' dialogs) with the given result; returns the messages (or window titles) shown.
     ''' </summary>
     Private Shared Function Responder(Acao As Action, Optional Resposta As DialogResult = DialogResult.OK) As List(Of String)
         Dim Mensagens As New List(Of String)
@@ -279,7 +279,7 @@ Public Class TelasDispositivosTests
         Chamar(Captura, "BtnCapturar_Click", Captura, EventArgs.Empty)
         Assert.Equal(New Size(120, 80), Captura.PictureBox1.Image.Size)
         ' The save dialog is answered with its proposed name: the folder of the settings.
-        Dim Janelas = Responder(Sub() Chamar(Captura, "BtnSalvar_Click", Captura, EventArgs.Empty))
+        Responder(Sub() Chamar(Captura, "BtnSalvar_Click", Captura, EventArgs.Empty))
         Dim Imagem = Assert.Single(Directory.GetFiles(Destino, "*.png"))
         Using Salva = Image.FromFile(Imagem)
             Assert.Equal(New Size(120, 80), Salva.Size)
@@ -415,6 +415,7 @@ Public Class TelasDispositivosTests
         ' The About box reads its texts beside the program (here the test host's folder).
         Dim PastaTextos = Path.Combine(Application.StartupPath, "PT-BR")
         Dim CriouTextos = Not Directory.Exists(PastaTextos)
+        Dim Textos As New List(Of String)
         Dim ArquivoDicas = Path.Combine(Application.StartupPath, "dicas.xml")
         Dim CriouDicas = Not File.Exists(ArquivoDicas)
         Try
@@ -435,7 +436,10 @@ Public Class TelasDispositivosTests
             ' About and update history.
             Directory.CreateDirectory(PastaTextos)
             For Each Nome In {"sobre.rtf", "politica.rtf"}
-                If Not File.Exists(Path.Combine(PastaTextos, Nome)) Then File.WriteAllText(Path.Combine(PastaTextos, Nome), "{\rtf1 " & Nome & "}")
+                If Not File.Exists(Path.Combine(PastaTextos, Nome)) Then
+                    File.WriteAllText(Path.Combine(PastaTextos, Nome), "{\rtf1 " & Nome & "}")
+                    Textos.Add(Path.Combine(PastaTextos, Nome))
+                End If
             Next
             Using Sobre As New FrmSobre
                 Sobre.Show()
@@ -481,7 +485,8 @@ Public Class TelasDispositivosTests
             End Using
         Finally
             Servico.Kill()
-            If CriouTextos AndAlso Directory.Exists(PastaTextos) Then Directory.Delete(PastaTextos, True)
+            Textos.ForEach(AddressOf File.Delete)
+            If CriouTextos AndAlso Directory.Exists(PastaTextos) Then Directory.Delete(PastaTextos)
             If CriouDicas Then File.Delete(ArquivoDicas)
         End Try
     End Sub

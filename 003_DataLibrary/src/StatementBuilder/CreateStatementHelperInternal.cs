@@ -35,6 +35,9 @@ namespace DataLibrary.StatementBuilder
 
            string startdelimiter = DataBase.BeginDelimiter;
            string endDelimiter = DataBase.EndDelimiter;
+           // As for a DataReader below: a name already delimited (schema.table) is not wrapped again.
+           if (tableName.Contains(startdelimiter)) startdelimiter = "";
+           if (tableName.Contains(endDelimiter)) endDelimiter = "";
 
            string insertText;
            string counters;
