@@ -1,4 +1,4 @@
-Imports System.Data.OleDb
+﻿Imports System.Data.OleDb
 
 ''' <summary>
 ''' Lists the signed-in user's saved connections and opens FrmAutenticacaoRegistro to add or edit
@@ -179,6 +179,11 @@ Public Class FrmAutenticacaoConsulta
         Catch ex As Exception
 
         End Try
+    End Sub
+
+    Private Sub BtnConectar_Click(sender As Object, e As EventArgs) Handles BtnConectar.Click
+        ' FrmAutenticacao reads the chosen row from BtnConectar.Tag once this closes with OK.
+        DialogResult = DialogResult.OK
     End Sub
 
     Private Sub BtnEditar_Click(sender As Object, e As EventArgs)

@@ -492,6 +492,7 @@ Partial Public Class FrmEditorSQL
     Private Function MostrarTabelasPostgres() As Boolean
         Dim MostrarResultado As Boolean = False
         Dim mensagem As String = ""
+        Try
         Dim CON As New NpgsqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
         Dim CMD As New NpgsqlCommand("SELECT table_schema, table_name FROM information_schema.tables WHERE table_catalog = @catalogo AND table_schema NOT IN ('pg_catalog', 'information_schema') ORDER BY table_name", CON)
         CMD.Parameters.AddWithValue("@catalogo", FuncoesSQL.BancoConexao)
@@ -514,6 +515,10 @@ Partial Public Class FrmEditorSQL
                                         TvTabelas.SelectedNode = NoTabelas
                                         MostrarResultado = True
                                     End Sub))
+        Catch ex As Exception
+            ErrorLogs.Logerrors(ex)
+            Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")
+        End Try
 
         Return MostrarResultado
     End Function

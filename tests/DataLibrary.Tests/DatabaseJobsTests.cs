@@ -637,7 +637,6 @@ namespace DataLibrary.Tests
         public void Synchronizer_MergesTheSourceTablesListedInItsSettings()
         {
             CreateTable("dl_sync", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(40) NULL");
-            Console.Error.WriteLine("SYNC start " + DateTime.Now);
             // DoWork loops for ever over every appSetting, so it runs in its own AppDomain whose
             // config is this test's own with only the synchronizer's settings.
             string config = Path.Combine(Path.GetTempPath(), "dl_sync_" + Guid.NewGuid().ToString("N") + ".config");
@@ -646,6 +645,8 @@ namespace DataLibrary.Tests
             File.WriteAllText(config, own.Substring(0, own.IndexOf("<appSettings>")) + "<appSettings>" +
                 "<add key=\"SleepTime\" value=\"600000\" /><add key=\"SchemaName\" value=\"" + database + "\" />" +
                 "<add key=\"dl_sync\" value=\"dl_sync.DB|||||\" />" + own.Substring(own.IndexOf("</appSettings>")));
+            // Seen here: with the schema cache file the other tests wrote, the second AppDomain
+            // blocks under Mono before its first schema read (cause not found), so it starts without.
             File.Delete(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "DbSchema.config"));
             AppDomain domain = AppDomain.CreateDomain("sync", null, new AppDomainSetup { ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, ConfigurationFile = config });
             try
@@ -653,12 +654,11 @@ namespace DataLibrary.Tests
                 var runner = (SynchronizerRunner)domain.CreateInstanceAndUnwrap(typeof(SynchronizerRunner).Assembly.FullName, typeof(SynchronizerRunner).FullName);
                 runner.Start(DatabaseFixture.MySqlConnectionString);
                 string name = null;
-                for (int i = 0; i < 600 && name == null; i++)
+                for (int i = 0; i < 100 && name == null; i++)
                 {
                     System.Threading.Thread.Sleep(100);
                     name = ScalarUtility.GetScalar<string>("SELECT Name FROM dl_sync WHERE Id = 1");
                 }
-                Console.Error.WriteLine("SYNC " + runner.Error + " t=" + DateTime.Now);
                 Assert.True(name != null, runner.Error);
                 Assert.Equal("from dl_sync.DB", name);
             }
@@ -682,7 +682,6 @@ namespace DataLibrary.Tests
             // The caller hands in the reader of the source (Paradox) files; this "file" holds one row.
             DatabaseSynchronizer.ReadDataFromSourceDatabase = (file, columns, component) =>
             {
-                Error += "read " + DateTime.Now + ";";
                 DataTable table = columns.Tables[0].Clone();
                 table.Rows.Add(1, "from " + file);
                 return table;
@@ -691,12 +690,11 @@ namespace DataLibrary.Tests
             {
                 try
                 {
-                    Error += "start " + DateTime.Now + ";";
                     new DatabaseSynchronizer().DoWork(false);
                 }
                 catch (Exception ex)
                 {
-                    Error += ex.ToString();
+                    Error = ex.ToString();
                 }
             }) { IsBackground = true }.Start();
         }

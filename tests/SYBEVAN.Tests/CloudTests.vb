@@ -29,6 +29,10 @@ Public Class CloudTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The cloud tabs opened here close with their screens (and the screens' timers).
+        For Each aba In SYBEVAN.My.MyProject.Forms.FrmTelaInicial.ControleTab.TabPages.Cast(Of TabPage)().Where(Function(t) CStr(t.Tag).StartsWith("#")).ToList()
+            aba.Dispose()
+        Next
         If Servico IsNot Nothing AndAlso Not Servico.HasExited Then Servico.Kill()
     End Sub
 
@@ -50,10 +54,9 @@ Public Class CloudTests
         End Using
     End Sub
 
-    ''' <summary>Answers Yes to questions and fills the new-folder dialog with nome.</summary>
+    ''' <summary>Answers Yes to questions, fills the new-folder dialog with nome and the rename box with resumo.txt.</summary>
     Private Shared Function Confirmar(nome As String) As Action(Of Form)
         Return Sub(f)
-                   IO.File.AppendAllText("/tmp/trace.txt", "dialog " & f.GetType().Name & " " & f.Text & vbLf)
                    If f.GetType() Is GetType(Form) AndAlso f.Text = "Renomear" Then
                        ' VB's InputBox.
                        f.Controls.OfType(Of TextBox)().Single().Text = "resumo.txt"
@@ -178,7 +181,6 @@ Public Class CloudTests
                 Assert.EndsWith(": 1.46 KB", mega.LblUsedQuota.Text)
 
                 Selecionar(mega.ListView1, "notas.txt")
-                IO.File.AppendAllText("/tmp/trace.txt", "sel " & mega.ListView1.SelectedItems.Count & vbLf)
                 Chamar(mega, "BtnRemover_Click", mega.BtnRemover, EventArgs.Empty)
                 Assert.Equal({"Documentos"}, Itens(mega.ListView1))
                 mega.btnLixeira.PerformClick()
@@ -287,6 +289,39 @@ Public Class CloudTests
                 Dim nuvem = AbrirNuvem(Of FrmSybevanCloud)("sybevan")
                 Assert.Equal(chave, bancodedados.ChaveDeUsuarioSybevan)
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AtualizarWebBaixaGruposDoFtpComUsuarioESenhaEAtualizaOGrupo()
+        Dim ftp = Environment.GetEnvironmentVariable("SYBEVAN_FTP_URL")
+        Dim usuario = Environment.GetEnvironmentVariable("SYBEVAN_FTP_USER")
+        Dim senha = Environment.GetEnvironmentVariable("SYBEVAN_FTP_PASSWORD")
+        Assert.False(String.IsNullOrEmpty(ftp), "SYBEVAN_FTP_URL, SYBEVAN_FTP_USER and SYBEVAN_FTP_PASSWORD name the FTP server")
+        ContaGoogle()
+        Assert.True(bancodedados.SalvarGrupos(New Form, "Servidores", "novo"))
+        Dim id = Enumerable.Range(1, 20).First(Function(i) bancodedados.NomeGrupo(i) = "Servidores")
+        Dim nome = "GRUPOS-" & Guid.NewGuid().ToString("N") & ".xml"
+        Dim envio = DirectCast(WebRequest.Create(ftp.TrimEnd("/"c) & "/" & nome), FtpWebRequest)
+        envio.Method = WebRequestMethods.Ftp.UploadFile
+        envio.Credentials = New NetworkCredential(usuario, senha)
+        Dim xml = Text.Encoding.UTF8.GetBytes("<?xml version=""1.0"" encoding=""utf-8""?><GRUPOS><grupos><id>" & id & "</id><grupoprincipal>0</grupoprincipal><titulo>Servidores Web</titulo><tipo>grupo</tipo></grupos></GRUPOS>")
+        Using corpo = envio.GetRequestStream()
+            corpo.Write(xml, 0, xml.Length)
+        End Using
+        envio.GetResponse().Close()
+
+        ComDialogos(Confirmar(""),
+            Sub()
+                Dim web As New FrmAtualizarWeb
+                Carregar(web)
+                web.TxtUrlGruposFtp.Text = ftp.TrimEnd("/"c) & "/" & nome
+                web.TxtUsuario.Text = usuario
+                web.TxtSenha.Text = senha
+                Chamar(web, "BtnImportarGrupoFtp_Click", web.BtnImportarGrupoFtp, EventArgs.Empty)
+                Assert.Equal(1, web.DataGridView1.Rows.Cast(Of DataGridViewRow)().Count(Function(r) Not r.IsNewRow))
+                Chamar(web, "BtnImportar_Click", web.btnImportar, EventArgs.Empty)
+            End Sub)
+        Assert.Equal("Servidores Web", bancodedados.NomeGrupo(id))
     End Sub
 
 End Class

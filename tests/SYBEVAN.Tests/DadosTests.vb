@@ -156,7 +156,7 @@ Public Class DadosTests
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("admin"), Cripto("admin")))
     End Sub
 
-    ''' <summary>Job 2: the login screen lets the right password in, refuses a wrong one and a blocked user, and connects automatically next time when asked.</summary>
+    ''' <summary>Job 2: the login screen lets the right password in, refuses a wrong one and a blocked user, has a new user set a password, and connects automatically next time when asked.</summary>
     <Fact>
     Public Sub LoginAceitaSenhaCertaERecusaErradaEBloqueado()
         NovoBanco()
@@ -176,6 +176,18 @@ Public Class DadosTests
         Assert.Contains(Idiomas._AcessoNegado, Recusas(0))
         Assert.Contains(Idiomas._Bloqueado, Recusas(1))
         Assert.False(Tela.Visible)
+
+        ' A user marked CriarSenha sets a new password in FrmNovaSenha before going in.
+        Assert.True(bancodedados.SalvarUsuario(Cripto("davi"), Cripto("1"), "Davi", Cripto("davi@x"), "", "", "S", "N", "novo"))
+        Login.txtUsuario.Text = "davi" : Login.txtSenha.Text = "1"
+        Responder(Sub() Clicar(Login, "BtnConfirmar_Click"), Tratar:=Sub(Janela)
+                                                                      Dim f = CType(Janela, FrmNovaSenha)
+                                                                      f.txtSenhaAtual.Text = "1" : f.txtNovaSenha.Text = "2"
+                                                                      f.txtPergunta.Text = "Qual é a sua fruta favorita?" : f.txtResposta.Text = "uva"
+                                                                      Clicar(f, "BtnSalvar_Click_1")
+                                                                  End Sub, Tipo:=GetType(FrmNovaSenha))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ? AND CriarSenha = 'N'", Cripto("davi"), Cripto("2")))
+        Tela.Hide()
 
         Login.txtUsuario.Text = "admin" : Login.txtSenha.Text = "admin"
         Login.chkAutomaticamente.Checked = True
@@ -200,7 +212,7 @@ Public Class DadosTests
                             f.txtEmail.Text = Usuario & "@x" : f.txtPergunta.Text = "Qual é a sua fruta favorita?" : f.txtResposta.Text = "uva"
                             Clicar(f, "BtnSalvar_Click")
                         End Sub
-        Dim Novo = Function(Usuario As String, Nome As String) Dialogo(New FrmUsuario With {.Tag = Nothing}, Sub(f)
+        Dim Novo = Function(Usuario As String, Nome As String) Dialogo(New FrmUsuario(), Sub(f)
                                                                                                              f.lblAcao.Text = "novo" : f.lblCodigo.Text = "0"
                                                                                                              Preencher(f, Usuario, Nome)
                                                                                                          End Sub)

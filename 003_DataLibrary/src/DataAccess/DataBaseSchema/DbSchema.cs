@@ -570,8 +570,8 @@ namespace DataLibrary.DataAccess.DataBaseSchema
             {
                 DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
             }
-            // Then inserts the rows of the file in RestoreOrder, the opposite of the deletes.
-            for (int i = 0; i < tableNames.Count; i++)
+            // Then inserts the rows of the file, parents first (RestoreOrder is the drop order).
+            for (int i = tableNames.Count - 1; i >= 0; i--)
             {
                 DataTable table = dataset.Tables[PlainTableName(tableNames[i].Item1)];
                 if (table == null) continue;
@@ -654,8 +654,9 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                     {
                         DataLibrary.DataAccess.SetUtility.SetData("DELETE FROM " + tableNames[i].Item1);
                     }
-                    // Then copies the rows back from each _BAK table, in the opposite order.
-                    for (int i = 0; i < tableNames.Count; i++)
+                    // Then copies the rows back from each _BAK table, parents first (RestoreOrder
+                    // is the drop order).
+                    for (int i = tableNames.Count - 1; i >= 0; i--)
                     {
                         DataTable table = DataTableUtility.GetDataTableFromSelect("SELECT * FROM " + tableNames[i].Item1 + " WHERE 1=0");
                         DataLibrary.DataAccess.SetUtility.SetData(BuildRestoreCommandInternal(table, tableNames[i].Item1, PlainTableName(tableNames[i].Item1) + "_BAK"));
