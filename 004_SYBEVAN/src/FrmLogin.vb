@@ -55,6 +55,7 @@ Public Class FrmLogin
             End If
         End If
         CheckBancoDados(cBancoDados)
+        Traduzir()
 
         ConsultarConfiguracoes()
         If Not ConectarNoSistema Then
