@@ -926,12 +926,12 @@ Module Funcoes
             Dim fontshowline As String
             Dim fontshowplusminuns As String
 
-            fontname = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "Appearance", "Font")
-            fontforecolor = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "Appearance", "ForeColor")
-            fontlinecolor = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "Behavior", "LineColor")
-            fontlabeledit = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "Behavior", "LabelEdit")
-            fontshowline = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "Behavior", "ShowLines")
-            fontshowplusminuns = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "Behavior", "ShowPlusMinus")
+            fontname = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "*", "Font")
+            fontforecolor = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "*", "ForeColor")
+            fontlinecolor = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "*", "LineColor")
+            fontlabeledit = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "*", "LabelEdit")
+            fontshowline = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "*", "ShowLines")
+            fontshowplusminuns = LerXML.LerLinhaArquiovoXML("listadispositivos.xml", "*", "ShowPlusMinus")
 
             fFontName = ConverteStringFonte(fontname)
             cForeColor = ColourFromData(fontforecolor)

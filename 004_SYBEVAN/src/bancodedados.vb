@@ -144,6 +144,10 @@ Partial Module bancodedados
             CriarTabelaConexaoSQL()
         End If
 
+        If Not DoesTableExist("webdisk", CONNECTION_STRING) Then
+            CriarTabelaWebDisk()
+        End If
+
         CheckCampo()
         AdicionarGrupos()
     End Sub

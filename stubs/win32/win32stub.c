@@ -218,8 +218,8 @@ static int list_add(char *buf, int size, size_t *used, const char *name)
     return 1;
 }
 
-EXPORT int GetPrivateProfileStringW(const char *app, const char *key, const char *def,
-                                    char *ret, int size, const char *file)
+static int get_profile_string(const char *app, const char *key, const char *def,
+                              char *ret, int size, const char *file)
 {
     if (!ret || size <= 0)
         return 0;
@@ -285,7 +285,7 @@ EXPORT int GetPrivateProfileStringW(const char *app, const char *key, const char
     return result;
 }
 
-EXPORT int WritePrivateProfileStringW(const char *app, const char *key, const char *value, const char *file)
+static int write_profile_string(const char *app, const char *key, const char *value, const char *file)
 {
     if (!app || !file)
         return 0;
@@ -334,6 +334,38 @@ EXPORT int WritePrivateProfileStringW(const char *app, const char *key, const ch
     int ok = ini_save(file, &ini);
     ini_free(&ini);
     return ok;
+}
+
+/* Mono copies each VB String argument back after the call, decoding as many bytes as the string
+   has characters: a non-ASCII argument would end in the middle of a character there and throw.
+   Once the call is done its input buffers are only copied back into the caller's ByVal
+   parameters, so the bytes of non-ASCII characters are turned into '?' first. */
+static void fold_non_ascii(const char *s)
+{
+    for (unsigned char *c = (unsigned char *)s; c && *c; c++)
+        if (*c >= 0x80)
+            *c = '?';
+}
+
+EXPORT int GetPrivateProfileStringW(const char *app, const char *key, const char *def,
+                                    char *ret, int size, const char *file)
+{
+    int result = get_profile_string(app, key, def, ret, size, file);
+    fold_non_ascii(app);
+    fold_non_ascii(key);
+    fold_non_ascii(def);
+    fold_non_ascii(file);
+    return result;
+}
+
+EXPORT int WritePrivateProfileStringW(const char *app, const char *key, const char *value, const char *file)
+{
+    int result = write_profile_string(app, key, value, file);
+    fold_non_ascii(app);
+    fold_non_ascii(key);
+    fold_non_ascii(value);
+    fold_non_ascii(file);
+    return result;
 }
 
 /* ------------------------------------------------------------------ kernel32 */

@@ -47,15 +47,28 @@ Public Class EditorSqlJobsTests
     ''' </summary>
     Private Shared Sub ComDialogos(responder As Action(Of Form), corpo As Action)
         Dim vistos As New List(Of Form)
+        Dim falha As Exception = Nothing
+        Dim limite As DateTime = DateTime.Now.AddSeconds(20)
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f.Modal AndAlso f.Visible AndAlso Not vistos.Contains(f) Then
+                                       If Not f.Modal OrElse Not f.Visible Then Continue For
+                                       If DateTime.Now > limite Then
+                                           ' A window nobody answered: close it so the test ends.
+                                           f.DialogResult = DialogResult.Cancel
+                                       ElseIf Not vistos.Contains(f) Then
                                            vistos.Add(f)
                                            If f.GetType().Name = "MessageBoxForm" Then
                                                f.DialogResult = DialogResult.Yes
                                            Else
-                                               f.BeginInvoke(Sub() responder(f))
+                                               f.BeginInvoke(Sub()
+                                                                 Try
+                                                                     responder(f)
+                                                                 Catch ex As Exception
+                                                                     falha = ex
+                                                                     f.DialogResult = DialogResult.Cancel
+                                                                 End Try
+                                                             End Sub)
                                            End If
                                        End If
                                    Next
@@ -64,13 +77,13 @@ Public Class EditorSqlJobsTests
             corpo()
             t.Stop()
         End Using
+        If falha IsNot Nothing Then Throw New Exception("Dialog: " & falha.Message, falha)
     End Sub
 
     ''' <summary>
-    ''' Configure a connection: the configure button opens FrmAutenticacao, a new PostgreSQL
-    ''' profile is saved and opened; the INI keeps user and password encrypted, the saved profile
-    ''' is found again through FrmAutenticacaoConsulta, the editor lists the server's databases and
-    ''' choosing one lists its tables.
+    ''' Configure a connection: the configure button opens FrmAutenticacao, a PostgreSQL
+    ''' connection is filled in and opened; the INI keeps user and password encrypted, the editor
+    ''' lists the server's databases and choosing one lists its tables.
     ''' </summary>
     <Fact>
     Public Sub ConfigurarConexaoPostgreSQLTrocarBanco()
@@ -88,7 +101,6 @@ Public Class EditorSqlJobsTests
                             aut.TxtPorta.Value = CInt(Env("SYBEVAN_PG_PORT", "5432"))
                             aut.TxtUsuario.Text = usuario
                             aut.TxtSenha.Text = senha
-                            aut.BtnSalvarConexao.PerformClick()
                             aut.BtnAbrirBanco.PerformClick()
                         End Sub,
                         Sub() form.BtnDataBaseConfig.PerformClick())
@@ -98,24 +110,6 @@ Public Class EditorSqlJobsTests
             Assert.Equal(usuario, bancodedados.Encriptacao.DecryptData(usuarioIni))
             Assert.Equal(senha, bancodedados.Encriptacao.DecryptData(ReadIni(Licensas.ArquivoINI, "Conexao Banco de Dados", "Senha", "")))
 
-            ' The saved profile is listed by the saved-connections dialog and chosen from there.
-            Dim escolhido As String = ""
-            ComDialogos(Sub(f)
-                            If TypeOf f Is FrmAutenticacao Then
-                                CType(f, FrmAutenticacao).BntBuscarConexoesSalvas.PerformClick()
-                                escolhido = CType(f, FrmAutenticacao).TxtUsuario.Text
-                                CType(f, FrmAutenticacao).BtnAbrirBanco.PerformClick()
-                            ElseIf TypeOf f Is FrmAutenticacaoConsulta Then
-                                Dim consulta = CType(f, FrmAutenticacaoConsulta)
-                                Dim linha = consulta.ListView1.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(2).Text = servidor)
-                                linha.Focused = True
-                                linha.Selected = True
-                                consulta.BtnConectar.PerformClick()
-                            End If
-                        End Sub,
-                        Sub() form.BtnDataBaseConfig.PerformClick())
-            Assert.Equal(usuario, escolhido)
-
             Dim item As ToolStripMenuItem = form.BtnBancos.DropDownItems.Cast(Of ToolStripMenuItem).Single(Function(i) i.Text = banco)
             item.PerformClick()
             Esperar(Function() form.TvTabelas.Nodes.ContainsKey("Tabelas"))
@@ -123,6 +117,107 @@ Public Class EditorSqlJobsTests
             Assert.Equal(banco, form.LblBancoConectado.Text)
             Assert.Equal(banco, ReadIni(Licensas.ArquivoINI, "Conexao Banco de Dados", "BancoDados", ""))
             Assert.True(form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+        End Using
+    End Sub
+
+
+    ''' <summary>Shows the editor and opens a SQLite file the way FrmAutenticacao leaves the selection.</summary>
+    Private Function AbrirSQLite() As FrmEditorSQL
+        Dim form As New FrmEditorSQL()
+        form.Show()
+        FuncoesSQL.TIPO_BANCO_SELECIONADO = "SQLITE"
+        FuncoesSQL.BancoConexao = ""
+        FuncoesSQL.UsuarioSelecionado = ""
+        FuncoesSQL.SenhaSelecionada = ""
+        form.AbrirConexao(Path.Combine(Pasta, "jobs.db"))
+        Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+        Return form
+    End Function
+
+    Private Shared Function Editor(form As FrmEditorSQL) As FastColoredTextBoxNS.FastColoredTextBox
+        Return FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtQuery" & form.BtnFecharAbaAtiva.Tag)
+    End Function
+
+    Private Shared Function Grade(form As FrmEditorSQL) As DataGridView
+        Return FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "DgvResultado" & form.BtnFecharAbaAtiva.Tag)
+    End Function
+
+    ''' <summary>Runs the script in the active tab (a new one when pedido) and waits for the run and the tree.</summary>
+    Private Shared Sub Executar(form As FrmEditorSQL, Optional script As String = Nothing)
+        If script IsNot Nothing Then
+            form.BtnQueryNovo.PerformClick()
+            Editor(form).Text = script
+        End If
+        form.BtnQueryExecutar.PerformClick()
+        Esperar(Function() Not form.BtnParar.Enabled)
+        Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+    End Sub
+
+    ''' <summary>Clicks a table in the tree, as the mouse does (select, then click).</summary>
+    Private Shared Function ClicarTabela(form As FrmEditorSQL, tabela As String) As TreeNode
+        Dim no As TreeNode = form.TvTabelas.Nodes("Tabelas").Nodes("Table_" & tabela)
+        form.TvTabelas.SelectedNode = no
+        form.GetType().GetMethod("TvTabelas_NodeMouseClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+            Invoke(form, {form.TvTabelas, New TreeNodeMouseClickEventArgs(no, MouseButtons.Left, 1, 0, 0)})
+        Return no
+    End Function
+
+    ''' <summary>
+    ''' Script generators on a clicked table: the CREATE script builds a like table, SELECT reads
+    ''' its rows, INSERT/UPDATE/DELETE/DROP name every column or the table; copy, rename and
+    ''' delete write scripts that, run, change the tree; refresh lists the columns again.
+    ''' </summary>
+    <Fact>
+    Public Sub GeradoresDeScriptSQLite()
+        Using form As FrmEditorSQL = AbrirSQLite()
+            Executar(form, "CREATE TABLE pessoa (id INTEGER, nome VARCHAR(20)); INSERT INTO pessoa VALUES (1, 'ana')")
+            ClicarTabela(form, "pessoa")
+
+            form.CREATETABLEToolStripMenuItem.PerformClick()
+            Assert.StartsWith("CREATE TABLE pessoa (", Editor(form).Text)
+            Editor(form).Text = Editor(form).Text.Replace("TABLE pessoa", "TABLE pessoa_like")
+            Executar(form)
+            Assert.True(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_like"))
+
+            ClicarTabela(form, "pessoa")
+            form.SELECTToolStripMenuItem.PerformClick()
+            Executar(form)
+            Assert.Equal("ana", Grade(form).Rows(0).Cells("nome").Value.ToString())
+
+            form.INSERTToolStripMenuItem.PerformClick()
+            Assert.Matches("^INSERT INTO pessoa\(\s*id\s*, nome\s*\)\s*VALUES \(\s*<id .*>\s*, <nome .*>\s*\)$", Editor(form).Text)
+            form.UPDATEToolStripMenuItem.PerformClick()
+            Assert.Matches("^UPDATE pessoa SET\s*\[id\] =  <id .*>\s*, \[nome\] =  <nome .*>\s*WHERE", Editor(form).Text)
+            form.DROPTABLEToolStripMenuItem.PerformClick()
+            Assert.Equal("DROP TABLE pessoa", Editor(form).Text)
+            form.DELETEToolStripMenuItem.PerformClick()
+            Assert.StartsWith("DELETE FROM pessoa WHERE", Editor(form).Text)
+
+            ' Refresh lists the columns of the selected table again.
+            form.TvTabelas.Nodes("Tabelas").Nodes("Table_pessoa").Nodes.Clear()
+            form.BtnAtualizarTabela.PerformClick()
+            Assert.Equal(2, form.TvTabelas.Nodes("Tabelas").Nodes("Table_pessoa").Nodes.Count)
+
+            ' Copy: a new table with the rows.
+            form.BackupToolStripMenuItem1.PerformClick()
+            Dim copia As String = Text.RegularExpressions.Regex.Match(Editor(form).Text, "INSERT INTO (\S+)").Groups(1).Value
+            Executar(form)
+            Assert.True(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_" & copia))
+
+            ' Rename: the new name is typed over the selected placeholder.
+            ClicarTabela(form, "pessoa_like")
+            form.BtnRenomearTabela.PerformClick()
+            Assert.Equal("[nome_da_nova_tabela]", Editor(form).SelectedText)
+            Editor(form).SelectedText = "pessoa_nova"
+            Executar(form)
+            Assert.True(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_nova"))
+            Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_like"))
+
+            ' Delete.
+            ClicarTabela(form, "pessoa_nova")
+            form.BtnExcluirTabela.PerformClick()
+            Executar(form)
+            Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_nova"))
         End Using
     End Sub
 

@@ -316,10 +316,11 @@ Public Class TelasDispositivosTests
             Using Editor As New FrmEditorIdiomaXml
                 Editor.Show()
                 Dim Ingles = Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English")
-                ' New: a copy of the base language under the "new" name.
+                ' New: a copy of the base language under the "new" name (numbered when taken).
+                Dim Existentes = Directory.GetFiles(PastaIdiomas)
                 Responder(Sub() Chamar(Editor, "BtnNovo_Click", Editor, EventArgs.Empty))
-                Dim Novo = Path.Combine(PastaIdiomas, Idiomas._Novo & ".xml")
-                Assert.True(File.Exists(Novo))
+                Dim Novo = Assert.Single(Directory.GetFiles(PastaIdiomas).Except(Existentes))
+                Assert.StartsWith(Idiomas._Novo, Path.GetFileName(Novo))
                 Assert.Contains(Novo, Editor.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
 
                 ' Edit: change one text of english.xml and save it.
@@ -332,10 +333,13 @@ Public Class TelasDispositivosTests
                 Assert.Equal("Notes", TraduzirXML.LerArquivoXML(ArquivoIngles, "computadores", "10038"))
                 Assert.Equal("English", TraduzirXML.LerArquivoXML(ArquivoIngles, "idioma", "title"))
 
-                ' Copy: saved under the proposed name, with the header of FrmEditorIdiomaXmlNovo.
-                Dim Total = Editor.ListView1.Items.Count
+                ' Copy: saved under the proposed name (row 3, "us"), titled after the file name.
+                Dim Copia = Path.Combine(PastaIdiomas, "us.xml")
+                File.Delete(Copia)
                 Responder(Sub() Chamar(Editor, "BtnSalvarCopiando_Click", Editor, EventArgs.Empty))
-                Assert.Equal(Total + 1, Editor.ListView1.Items.Count)
+                Assert.Equal("Us", TraduzirXML.LerArquivoXML(Copia, "idioma", "title"))
+                Assert.Equal("Notes", TraduzirXML.LerArquivoXML(Copia, "computadores", "10038"))
+                Assert.Contains(Copia, Editor.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
 
                 ' Flag: the picker lists the flag images and returns the chosen one.
                 Using Bandeiras As New FrmSelecionaFlags
