@@ -387,9 +387,9 @@ Partial Public Class FrmEditorSQL
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
 
-            ' Only CR+LF pairs are removed. A piece that is blank after that is skipped and not
-            ' counted.
-            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, "")
+            ' CR+LF pairs become line feeds, so words on two lines stay apart and a "--" comment
+            ' ends with its line. A piece that is blank after that is skipped and not counted.
+            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, vbLf)
 
             If ConsultaSQL2.Trim() = "" Then
 
@@ -474,7 +474,7 @@ Partial Public Class FrmEditorSQL
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
 
-            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, "")
+            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, vbLf)
 
             If ConsultaSQL2.Trim() = "" Then
 
@@ -554,7 +554,7 @@ Partial Public Class FrmEditorSQL
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
 
-            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, "")
+            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, vbLf)
 
             If ConsultaSQL2.Trim() = "" Then
 
@@ -634,7 +634,7 @@ Partial Public Class FrmEditorSQL
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
 
-            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, "")
+            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, vbLf)
 
             If ConsultaSQL2.Trim() = "" Then
 
@@ -712,7 +712,7 @@ Partial Public Class FrmEditorSQL
 
         For ContadorLinha = 0 To ListaParametrosSQL.Count() - 1
 
-            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, "")
+            ConsultaSQL2 = ListaParametrosSQL(ContadorLinha).Replace(vbNewLine, vbLf)
 
             If ConsultaSQL2.Trim() = "" Then
 

@@ -179,6 +179,7 @@ Public Class CloudTests
                 Chamar(mega, "ListView1_DragDrop", mega.ListView1, Soltar(Arquivo("notas.txt", 1500)))
                 Assert.Equal({"Documentos", "notas.txt"}, Itens(mega.ListView1).OrderBy(Function(n) n).ToArray())
                 Assert.EndsWith(": 1.46 KB", mega.LblUsedQuota.Text)
+                Dim documentos = mega.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) i.Text = "Documentos").Tag
 
                 Selecionar(mega.ListView1, "notas.txt")
                 Chamar(mega, "BtnRemover_Click", mega.BtnRemover, EventArgs.Empty)
@@ -188,6 +189,7 @@ Public Class CloudTests
 
                 mega.txtPesquisar.Text = "Documentos"
                 Chamar(mega, "BtnProcurar_Click", mega.BtnProcurar, EventArgs.Empty)
+                Assert.Equal(documentos, mega.lblPastaAtual.Tag)
                 Assert.Equal(0, mega.ListView1.Items.Count)
 
                 mega.btnVisualizarLista.PerformClick()

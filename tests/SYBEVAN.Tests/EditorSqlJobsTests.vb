@@ -21,6 +21,11 @@ Public Class EditorSqlJobsTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The clicked table's column lists are module-wide: leave none for the next test.
+        FuncoesSQL.CAMPOS_TABELA = ""
+        FuncoesSQL.CAMPOS_CRIAR_TABELA = ""
+        FuncoesSQL.CAMPOS_VALORES_INSERIR = ""
+        FuncoesSQL.CAMPOS_VALORES_UPDATE = ""
         Try
             Directory.Delete(Pasta, True)
         Catch ex As IOException
@@ -150,7 +155,7 @@ Public Class EditorSqlJobsTests
         End If
         form.BtnQueryExecutar.PerformClick()
         Esperar(Function() Not form.BtnParar.Enabled)
-        Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+        Esperar(Function() form.LblNoClicado.Text <> "Carregando..." AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
     End Sub
 
     ''' <summary>Clicks a table in the tree, as the mouse does (select, then click).</summary>
@@ -218,6 +223,85 @@ Public Class EditorSqlJobsTests
             form.BtnExcluirTabela.PerformClick()
             Executar(form)
             Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_nova"))
+        End Using
+    End Sub
+
+    ''' <summary>Finds an item of the active tab's result navigator by its name (plus the tab suffix).</summary>
+    Private Shared Function ItemNavegador(form As FrmEditorSQL, nome As String) As ToolStripItem
+        Dim navegador As BindingNavigator = FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "BindingNavigator" & form.BtnFecharAbaAtiva.Tag)
+        Return navegador.Items(nome & form.BtnFecharAbaAtiva.Tag)
+    End Function
+
+    ''' <summary>Types the path into a file dialog (Mono's) and confirms it with its own button.</summary>
+    Private Shared Sub ResponderArquivo(f As Form, arquivo As String)
+        Dim controles As New List(Of Control)
+        Dim pilha As New Stack(Of Control)({f})
+        While pilha.Count > 0
+            Dim c As Control = pilha.Pop()
+            controles.Add(c)
+            For Each filho As Control In c.Controls
+                pilha.Push(filho)
+            Next
+        End While
+        controles.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = arquivo
+        controles.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Result grid: select all, copy with headers, copy the selection, search a column (Enter
+    ''' steps through the matches), save as CSV and export to Excel through FrmExportarSQL.
+    ''' </summary>
+    <Fact>
+    Public Sub GradeDeResultadoSQLite()
+        Using form As FrmEditorSQL = AbrirSQLite()
+            Executar(form, "CREATE TABLE fruta (id INTEGER, nome VARCHAR(20)); INSERT INTO fruta VALUES (1, 'uva'); INSERT INTO fruta VALUES (2, 'pera'); INSERT INTO fruta VALUES (3, 'uvaia')")
+            Executar(form, "SELECT id, nome FROM fruta ORDER BY id")
+            Dim dgv As DataGridView = Grade(form)
+            Assert.Equal(3, dgv.Rows.Count)
+
+            form.BtnMenuGridSelecionar.PerformClick()
+            Assert.Equal(6, dgv.SelectedCells.Count)
+
+            form.BtnMenuGridCopiarTudo.PerformClick()
+            Dim linhas As String() = Clipboard.GetText().Replace(vbCr, "").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            ' Each line starts with the (empty) row header cell.
+            Assert.Equal({vbTab & "id" & vbTab & "nome", vbTab & "1" & vbTab & "uva", vbTab & "2" & vbTab & "pera", vbTab & "3" & vbTab & "uvaia"}, linhas)
+
+            dgv.ClearSelection()
+            dgv.Rows(1).Cells(1).Selected = True
+            form.BtnMenuGridCopiar.PerformClick()
+            Assert.Equal("pera", Clipboard.GetText())
+
+            ' Search "uva" in the nome column: Enter goes to the first match, Enter again to the next.
+            CType(ItemNavegador(form, "TxtCamposConsulta"), ToolStripComboBox).SelectedIndex = 2
+            Dim busca = CType(ItemNavegador(form, "TxtBuscarConsulta"), ToolStripTextBox)
+            busca.Text = "uva"
+            Dim enter = form.GetType().GetMethod("XTxtBuscarConsulta_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+            enter.Invoke(form, {busca, New KeyEventArgs(Keys.Enter)})
+            Assert.Equal(0, dgv.CurrentCell.RowIndex)
+            Assert.Equal("2 ocorrencia(s)...", ItemNavegador(form, "LblRegistrosEncontrados").Text)
+            enter.Invoke(form, {busca, New KeyEventArgs(Keys.Enter)})
+            Assert.Equal(2, dgv.CurrentCell.RowIndex)
+
+            Dim csv As String = Path.Combine(Pasta, "fruta.csv")
+            ComDialogos(Sub(f) ResponderArquivo(f, csv), Sub() ItemNavegador(form, "BtnResultadoSalvar").PerformClick())
+            Assert.Equal({"id;nome", "1;uva", "2;pera", "3;uvaia"}, File.ReadAllLines(csv))
+
+            Dim xlsx As String = Path.Combine(Pasta, "fruta.xlsx")
+            ComDialogos(Sub(f)
+                            If TypeOf f Is FrmExportarSQL Then
+                                ' The file picker is a picture box: its Click handler, as a mouse click calls it.
+                                f.GetType().GetMethod("BtnSelecionar_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {f, EventArgs.Empty})
+                                Console.WriteLine("ARQ=" & CType(f, FrmExportarSQL).TxtArquivo.Text & " " & CType(f, FrmExportarSQL).BtnExportar.CanSelect & CType(f, FrmExportarSQL).BtnExportar.Visible & CType(f, FrmExportarSQL).BtnExportar.Enabled)
+                                CType(f, FrmExportarSQL).BtnExportar.PerformClick()
+                                Console.WriteLine("RES=" & f.DialogResult.ToString())
+                            Else
+                                Console.WriteLine("DLG=" & f.GetType().Name & " " & f.Text)
+                                ResponderArquivo(f, xlsx)
+                            End If
+                        End Sub,
+                        Sub() ItemNavegador(form, "BtnResultadoSalvarSQL").PerformClick())
+            Assert.True(File.Exists(xlsx))
         End Using
     End Sub
 
