@@ -255,6 +255,9 @@ Partial Public Class FrmEditorSQL
         ' Any answer other than No clears all tabs.
         If Resultado <> MsgBoxResult.No Then
             If ControleTabSQL.TabCount > 0 Then
+                ' Focus leaves the tabs first: under Mono, removing the page that holds the focus
+                ' moves it to the tab control, whose selected page is then already gone.
+                ActiveControl = ControleTabSQL
                 ControleTabSQL.TabPages.Clear()
             End If
         Else

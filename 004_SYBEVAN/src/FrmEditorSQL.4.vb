@@ -486,35 +486,35 @@ Partial Public Class FrmEditorSQL
         Return MostrarResultado
     End Function
     ''' <summary>
-    ''' There is no Try here, so any exception reaches AbrirConexao. LblNoClicado is not reset by
-    ''' this function.
+    ''' A failure to connect or list is logged and shown in a popup, and False is returned.
+    ''' LblNoClicado is not reset by this function.
     ''' </summary>
     Private Function MostrarTabelasPostgres() As Boolean
         Dim MostrarResultado As Boolean = False
         Dim mensagem As String = ""
         Try
-        Dim CON As New NpgsqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
-        Dim CMD As New NpgsqlCommand("SELECT table_schema, table_name FROM information_schema.tables WHERE table_catalog = @catalogo AND table_schema NOT IN ('pg_catalog', 'information_schema') ORDER BY table_name", CON)
-        CMD.Parameters.AddWithValue("@catalogo", FuncoesSQL.BancoConexao)
-        CON.Open()
+            Dim CON As New NpgsqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+            Dim CMD As New NpgsqlCommand("SELECT table_schema, table_name FROM information_schema.tables WHERE table_catalog = @catalogo AND table_schema NOT IN ('pg_catalog', 'information_schema') ORDER BY table_name", CON)
+            CMD.Parameters.AddWithValue("@catalogo", FuncoesSQL.BancoConexao)
+            CON.Open()
 
-        TvTabelas.Invoke(New Action(Sub()
-                                        Dim strDeclarationSnippets As String = ""
-                                        TvTabelas.Nodes.Clear()
-                                        Dim NoTabelas As TreeNode = TvTabelas.Nodes.Add("Tabelas", "Tabelas", 1, 1)
-                                        Using reader As NpgsqlDataReader = CMD.ExecuteReader()
-                                            While reader.Read()
-                                                Dim tablename As String = reader("table_name").ToString
-                                                NoTabelas.Nodes.Add("Table_" & tablename, tablename, 2, 2).Tag = reader("table_schema").ToString & "." & tablename
-                                                strDeclarationSnippets += tablename & ","
-                                            End While
-                                        End Using
-                                        CON.Close()
-                                        If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
-                                        NoTabelas.Expand()
-                                        TvTabelas.SelectedNode = NoTabelas
-                                        MostrarResultado = True
-                                    End Sub))
+            TvTabelas.Invoke(New Action(Sub()
+                                            Dim strDeclarationSnippets As String = ""
+                                            TvTabelas.Nodes.Clear()
+                                            Dim NoTabelas As TreeNode = TvTabelas.Nodes.Add("Tabelas", "Tabelas", 1, 1)
+                                            Using reader As NpgsqlDataReader = CMD.ExecuteReader()
+                                                While reader.Read()
+                                                    Dim tablename As String = reader("table_name").ToString
+                                                    NoTabelas.Nodes.Add("Table_" & tablename, tablename, 2, 2).Tag = reader("table_schema").ToString & "." & tablename
+                                                    strDeclarationSnippets += tablename & ","
+                                                End While
+                                            End Using
+                                            CON.Close()
+                                            If strDeclarationSnippets <> "" Then declarationSnippets = strDeclarationSnippets.TrimEnd(","c).Split(","c)
+                                            NoTabelas.Expand()
+                                            TvTabelas.SelectedNode = NoTabelas
+                                            MostrarResultado = True
+                                        End Sub))
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")

@@ -694,7 +694,7 @@ Partial Module bancodedados
             Previlegio = IIf(Previlegio = -1, 0, Previlegio)
             Dim sSQL As String = ""
 
-            If encontrou Then
+            If Acao = "novo" AndAlso Not encontrou Then
                 sSQL = "INSERT INTO conexaosql (tipo,servidor,autenticacao,previlegio,usuario,senha,bancodados,porta,U_S_E_R_) VALUES (?,?," & Autenticacao & "," & Previlegio & ",?,?,?," & Porta & ",?)"
 
                 comandoConexao.CommandText = sSQL

@@ -10,8 +10,18 @@ Imports SYBEVAN
 ''' </summary>
 <Collection("TelasDispositivos")>
 Public Class DadosTests
+    Implements IDisposable
 
     Private Shared ReadOnly Raiz As String = Path.Combine(Path.GetTempPath(), "sybevan-dados-" & Process.GetCurrentProcess().Id)
+    Private ReadOnly Estado As New EstadoDoPrograma()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Estado.Dispose()
+        Try
+            Directory.Delete(Raiz, True)
+        Catch ex As IOException
+        End Try
+    End Sub
 
     ''' <summary>Points the program at new, not yet existing data files in their own folder.</summary>
     Private Shared Function NovosArquivos() As String

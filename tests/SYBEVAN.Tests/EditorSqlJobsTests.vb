@@ -11,6 +11,7 @@ Public Class EditorSqlJobsTests
     Implements IDisposable
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-editorjobs-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Estado As New EstadoDoPrograma()
 
     Public Sub New()
         Directory.CreateDirectory(Pasta)
@@ -26,6 +27,7 @@ Public Class EditorSqlJobsTests
         FuncoesSQL.CAMPOS_CRIAR_TABELA = ""
         FuncoesSQL.CAMPOS_VALORES_INSERIR = ""
         FuncoesSQL.CAMPOS_VALORES_UPDATE = ""
+        Estado.Dispose()
         Try
             Directory.Delete(Pasta, True)
         Catch ex As IOException
@@ -226,13 +228,21 @@ Public Class EditorSqlJobsTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Calls a button's Click handler as a mouse click does (in a dialog under Mono,
+    ''' Button.PerformClick does nothing: the button is not selectable there).
+    ''' </summary>
+    Private Shared Sub Clicar(f As Form, metodo As String)
+        f.GetType().GetMethod(metodo, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {f, EventArgs.Empty})
+    End Sub
+
     ''' <summary>Finds an item of the active tab's result navigator by its name (plus the tab suffix).</summary>
     Private Shared Function ItemNavegador(form As FrmEditorSQL, nome As String) As ToolStripItem
         Dim navegador As BindingNavigator = FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "BindingNavigator" & form.BtnFecharAbaAtiva.Tag)
         Return navegador.Items(nome & form.BtnFecharAbaAtiva.Tag)
     End Function
 
-    ''' <summary>Types the path into a file dialog (Mono's) and confirms it with its own button.</summary>
+    ''' <summary>Types the path(s) into a file dialog (Mono's) and confirms it with its own button.</summary>
     Private Shared Sub ResponderArquivo(f As Form, arquivo As String)
         Dim controles As New List(Of Control)
         Dim pilha As New Stack(Of Control)({f})
@@ -244,7 +254,7 @@ Public Class EditorSqlJobsTests
             Next
         End While
         controles.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = arquivo
-        controles.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save").PerformClick()
+        controles.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
     End Sub
 
     ''' <summary>
@@ -290,18 +300,148 @@ Public Class EditorSqlJobsTests
             Dim xlsx As String = Path.Combine(Pasta, "fruta.xlsx")
             ComDialogos(Sub(f)
                             If TypeOf f Is FrmExportarSQL Then
-                                ' The file picker is a picture box: its Click handler, as a mouse click calls it.
-                                f.GetType().GetMethod("BtnSelecionar_Click", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, {f, EventArgs.Empty})
-                                Console.WriteLine("ARQ=" & CType(f, FrmExportarSQL).TxtArquivo.Text & " " & CType(f, FrmExportarSQL).BtnExportar.CanSelect & CType(f, FrmExportarSQL).BtnExportar.Visible & CType(f, FrmExportarSQL).BtnExportar.Enabled)
-                                CType(f, FrmExportarSQL).BtnExportar.PerformClick()
-                                Console.WriteLine("RES=" & f.DialogResult.ToString())
+                                Clicar(f, "BtnSelecionar_Click")
+                                Clicar(f, "BtnExportar_Click")
                             Else
-                                Console.WriteLine("DLG=" & f.GetType().Name & " " & f.Text)
                                 ResponderArquivo(f, xlsx)
                             End If
                         End Sub,
                         Sub() ItemNavegador(form, "BtnResultadoSalvarSQL").PerformClick())
             Assert.True(File.Exists(xlsx))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Properties: each option is saved through FrmEditorSqlPropriedades (confirming the question)
+    ''' and shown again when the dialog is opened the next time.
+    ''' </summary>
+    <Fact>
+    Public Sub PropriedadesSalvasELidasDeNovo()
+        Using form As New FrmEditorSQL()
+            form.Show()
+            Dim antes As Boolean() = Nothing
+            ComDialogos(Sub(f)
+                            If TypeOf f Is FrmEditorSqlPropriedades Then
+                                Dim p = CType(f, FrmEditorSqlPropriedades)
+                                antes = {p.ChkExecutaConsultaSQL.Checked, p.chkFecharGuiaBotaoMeio.Checked, p.ChkStringMemo.Checked, p.ChkAbrirBancoAbertura.Checked}
+                                p.ChkExecutaConsultaSQL.Checked = Not antes(0)
+                                p.chkFecharGuiaBotaoMeio.Checked = Not antes(1)
+                                p.ChkStringMemo.Checked = Not antes(2)
+                                p.ChkAbrirBancoAbertura.Checked = Not antes(3)
+                                Clicar(p, "BtnSalvar_Click")
+                            Else
+                                f.DialogResult = DialogResult.OK
+                            End If
+                        End Sub,
+                        Sub() form.BtnPropriedades.PerformClick())
+            Assert.NotNull(antes)
+
+            Dim depois As Boolean() = Nothing
+            ComDialogos(Sub(f)
+                            Dim p = CType(f, FrmEditorSqlPropriedades)
+                            depois = {p.ChkExecutaConsultaSQL.Checked, p.chkFecharGuiaBotaoMeio.Checked, p.ChkStringMemo.Checked, p.ChkAbrirBancoAbertura.Checked}
+                            p.DialogResult = DialogResult.Cancel
+                        End Sub,
+                        Sub() form.BtnPropriedades.PerformClick())
+            Assert.Equal(antes.Select(Function(v) Not v).ToArray(), depois)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Query tabs: Open loads several .sql files into their own tabs and lists them as recent;
+    ''' save writes the tab back, save as writes a new file; a bookmark is listed and jumped to;
+    ''' close all but this, close the tab and close all (each confirmed); a recent file reopens.
+    ''' </summary>
+    <Fact>
+    Public Sub AbasDeConsulta()
+        Dim a As String = Path.Combine(Pasta, "a.sql")
+        Dim b As String = Path.Combine(Pasta, "b.sql")
+        File.WriteAllText(a, "SELECT 1;" & vbCrLf & "SELECT 2;")
+        File.WriteAllText(b, "SELECT 3;")
+        Using form As New FrmEditorSQL()
+            form.Show()
+            ComDialogos(Sub(f) ResponderArquivo(f, """" & a & """ """ & b & """"), Sub() form.BtnQueryAbrir.PerformButtonClick())
+            Dim abas = form.ControleTabSQL.TabPages.Cast(Of TabPage).Select(Function(t) t.Text).ToList()
+            Assert.Contains(a, abas)
+            Assert.Contains(b, abas)
+            Assert.Equal(b, form.ControleTabSQL.SelectedTab.Text)
+            Assert.Equal("SELECT 3;", Editor(form).Text.Trim())
+            Dim recentes = form.BtnQueryAbrir.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text).ToList()
+            Assert.Contains(a, recentes)
+            Assert.Contains(b, recentes)
+
+            Editor(form).Text = "SELECT 4;"
+            form.SalvarToolStripMenuItem.PerformClick()
+            Assert.Equal("SELECT 4;", File.ReadAllText(b))
+            Dim c As String = Path.Combine(Pasta, "c.sql")
+            ComDialogos(Sub(f) ResponderArquivo(f, c), Sub() form.SalvarComoToolStripMenuItem.PerformClick())
+            Assert.Equal("SELECT 4;", File.ReadAllText(c))
+
+            ' Bookmark on line 2, listed in the go-to menu, which moves the caret back there.
+            Editor(form).Text = "SELECT 5;" & vbCrLf & "SELECT 6;" & vbCrLf & "SELECT 7;"
+            Editor(form).SelectionStart = Editor(form).Text.IndexOf("SELECT 6")
+            form.BookmarkPlusButton.PerformClick()
+            Editor(form).SelectionStart = 0
+            form.GetType().GetMethod("GotoButton_DropDownOpening", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, {form.GotoButton, EventArgs.Empty})
+            Assert.Equal(1, form.GotoButton.DropDownItems.Count)
+            form.GotoButton.DropDownItems(0).PerformClick()
+            Assert.Equal(1, Editor(form).Selection.Start.iLine)
+
+            form.BtnQueryNovo.PerformClick()
+            Dim total As Integer = form.ControleTabSQL.TabCount
+            Assert.True(total >= 3)
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharTodasAbasExcetoAtiva.PerformClick())
+            Assert.Equal(1, form.ControleTabSQL.TabCount)
+            form.BtnQueryNovo.PerformClick()
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharAbaAtiva.PerformClick())
+            Assert.Equal(1, form.ControleTabSQL.TabCount)
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharTodasAbas.PerformClick())
+            Assert.Equal(0, form.ControleTabSQL.TabCount)
+
+            form.BtnQueryAbrir.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = a).PerformClick()
+            Assert.Equal(a, form.ControleTabSQL.SelectedTab.Text)
+            Assert.StartsWith("SELECT 1;", Editor(form).Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Tables tree on MariaDB: the details dialog (FrmEditorSQLCampos) lists the table's columns and
+    ''' finds one by name; the tree search marks the matching table.
+    ''' </summary>
+    <Fact>
+    Public Sub DetalhesEPesquisaNaArvoreMariaDB()
+        Using form As New FrmEditorSQL()
+            form.Show()
+            FuncoesSQL.TIPO_BANCO_SELECIONADO = "MYSQL"
+            FuncoesSQL.BancoConexao = Env("SYBEVAN_MYSQL_DATABASE", "sybevan_test")
+            FuncoesSQL.UsuarioSelecionado = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_MYSQL_USER", "sybevan"))
+            FuncoesSQL.SenhaSelecionada = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_MYSQL_PASSWORD", "sybevan"))
+            FuncoesSQL.PortaSelecionada = CInt(Env("SYBEVAN_MYSQL_PORT", "3306"))
+            form.AbrirConexao(Env("SYBEVAN_MYSQL_HOST", "127.0.0.1"))
+            Dim tabela As String = "campos_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER, nome VARCHAR(20))")
+            Try
+                ClicarTabela(form, tabela)
+                Dim colunas As Integer = 0
+                Dim achado As Integer = -1
+                ComDialogos(Sub(f)
+                                Dim campos = CType(f, FrmEditorSQLCampos)
+                                colunas = campos.ListView1.Items.Count
+                                campos.TxtCampo.Text = "nome"
+                                Clicar(campos, "BtnProcurar_Click")
+                                achado = campos.ListView1.SelectedItems(0).Index
+                                campos.Close()
+                            End Sub,
+                            Sub() form.ToolStripMenuDetalhes.PerformClick())
+                Assert.Equal(2, colunas)
+                Assert.Equal(1, achado)
+
+                form.TxtProcurarTabela.Text = tabela
+                form.GetType().GetMethod("TxtProcurarTabela_KeyDown", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(form, {form.TxtProcurarTabela, New KeyEventArgs(Keys.Enter)})
+                Assert.Equal(Drawing.Color.LightSteelBlue, form.TvTabelas.Nodes("Tabelas").Nodes("Table_" & tabela).BackColor)
+            Finally
+                Executar(form, "DROP TABLE " & tabela)
+            End Try
         End Using
     End Sub
 

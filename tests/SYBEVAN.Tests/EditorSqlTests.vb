@@ -12,6 +12,7 @@ Public Class EditorSqlTests
     Implements IDisposable
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-editorsql-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Estado As New EstadoDoPrograma()
 
     ''' <summary>The program's INI file and database in a temporary folder, as at a first start.</summary>
     Public Sub New()
@@ -23,6 +24,7 @@ Public Class EditorSqlTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        Estado.Dispose()
         Try
             Directory.Delete(Pasta, True)
         Catch ex As IOException

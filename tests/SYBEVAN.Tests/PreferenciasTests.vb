@@ -15,19 +15,17 @@ Public Class PreferenciasTests
     Private ReadOnly Respostas As New Queue(Of DialogResult)
     Private ReadOnly Vistas As New HashSet(Of Form)
     Private ReadOnly Relogio As New Timer With {.Interval = 50}
+    Private ReadOnly Estado As New EstadoDoPrograma()
 
     ''' <summary>
     ''' A fresh database, INI files and language files in a temporary folder; the language files
-    ''' shipped beside the program are also put where the program looks for them (its start folder).
+    ''' shipped beside the program are also where the program looks for them (its start folder).
     ''' </summary>
     Public Sub New()
         Dim Enviados As String = Path.Combine(Path.GetDirectoryName(GetType(PreferenciasTests).Assembly.Location), "idiomas")
-        For Each Destino In {Path.Combine(Pasta, "idiomas"), Path.Combine(Application.StartupPath, "idiomas")}
-            Directory.CreateDirectory(Destino)
-            For Each Arquivo In Directory.GetFiles(Enviados)
-                Dim Copia As String = Path.Combine(Destino, Path.GetFileName(Arquivo))
-                If Not File.Exists(Copia) OrElse Not File.ReadAllBytes(Copia).SequenceEqual(File.ReadAllBytes(Arquivo)) Then File.Copy(Arquivo, Copia, True)
-            Next
+        Directory.CreateDirectory(Path.Combine(Pasta, "idiomas"))
+        For Each Arquivo In Directory.GetFiles(Enviados)
+            File.Copy(Arquivo, Path.Combine(Pasta, "idiomas", Path.GetFileName(Arquivo)))
         Next
         Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
         bancodedados.ArquivoBancoDadosRemoto = Path.Combine(Pasta, "remoto.ini")
@@ -52,6 +50,7 @@ Public Class PreferenciasTests
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Relogio.Dispose()
+        Estado.Dispose()
         Try
             Directory.Delete(Pasta, True)
         Catch ex As IOException
@@ -128,20 +127,25 @@ Public Class PreferenciasTests
         Dim Ingles As String = Path.Combine(Pasta, "idiomas", "english.xml")
         Dim Tela = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
         Tela.ExecutaMenuIdiomaClick(New ToolStripMenuItem With {.Text = "English", .Tag = Ingles}, EventArgs.Empty)
-        Assert.Equal(Ingles, SYBEVAN.Idiomas._IdiomaPadrao)
-        bancodedados.ConsultarConfiguracoes()
-        Assert.Equal("EN", bancodedados.SiglaIdioma)
-        Using Finalizar As New FrmFinalizar()
-            Finalizar.lblAcao.Text = "sair"
-            Finalizar.Show()
-            Assert.Equal("&Yes", Finalizar.btnSim.Text)
-            Assert.Equal("Do you want to close the application?", Finalizar.lblMensagem.Text)
-        End Using
-        Using Preferencias As New FrmPrefrencias()
-            Preferencias.Show()
-            Assert.Equal("English", Preferencias.cbmIdioma.Text)
-            Assert.Equal("Exit the program without asking", Preferencias.chkSair.Text)
-        End Using
+        Try
+            Assert.Equal(Ingles, SYBEVAN.Idiomas._IdiomaPadrao)
+            bancodedados.ConsultarConfiguracoes()
+            Assert.Equal("EN", bancodedados.SiglaIdioma)
+            Using Finalizar As New FrmFinalizar()
+                Finalizar.lblAcao.Text = "sair"
+                Finalizar.Show()
+                Assert.Equal("&Yes", Finalizar.btnSim.Text)
+                Assert.Equal("Do you want to close the application?", Finalizar.lblMensagem.Text)
+            End Using
+            Using Preferencias As New FrmPrefrencias()
+                Preferencias.Show()
+                Assert.Equal("English", Preferencias.cbmIdioma.Text)
+                Assert.Equal("Exit the program without asking", Preferencias.chkSair.Text)
+            End Using
+        Finally
+            ' The program's messages go back to Portuguese for the tests after this one.
+            Tela.ExecutaMenuIdiomaClick(New ToolStripMenuItem With {.Text = "Portugues Brasil", .Tag = Path.Combine(Pasta, "idiomas", "portugues-brasil.xml")}, EventArgs.Empty)
+        End Try
     End Sub
 
     <Fact>
@@ -221,13 +225,15 @@ Public Class PreferenciasTests
         bancodedados.ConsultarConfiguracoes()
         Assert.True(bancodedados.Finalizar)
 
-        ' With "minimize on close" on, closing keeps the window and minimizes it.
+        ' With "minimize on close" on, closing keeps the window and minimizes it. The window is
+        ' not shown: Xvfb has no window manager, so a shown window would report Normal.
         bancodedados.SalvarConfiguracoesCampos("Minimizar", "1")
-        Dim Tela = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
-        Dim Fechando As New FormClosingEventArgs(CloseReason.UserClosing, False)
-        Tela.GetType().GetMethod("FrmTelaInicial_FormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tela, New Object() {Tela, Fechando})
-        Assert.True(Fechando.Cancel)
-        Assert.Equal(FormWindowState.Minimized, Tela.WindowState)
+        Using Tela As New FrmTelaInicial()
+            Dim Fechando As New FormClosingEventArgs(CloseReason.UserClosing, False)
+            Tela.GetType().GetMethod("FrmTelaInicial_FormClosing", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Tela, New Object() {Tela, Fechando})
+            Assert.True(Fechando.Cancel)
+            Assert.Equal(FormWindowState.Minimized, Tela.WindowState)
+        End Using
 
         ' The size kept in the INI on the confirmed close comes back when the window opens.
         modINI.WriteIni(Licensas.ArquivoINI, "TeleInicial", "WindowState", "0")

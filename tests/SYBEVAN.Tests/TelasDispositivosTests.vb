@@ -12,12 +12,23 @@ Imports SYBEVAN
 ''' </summary>
 <Collection("TelasDispositivos")>
 Public Class TelasDispositivosTests
+    Implements IDisposable
 
     Private Shared ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-telas-" & Process.GetCurrentProcess().Id)
+    Private ReadOnly Estado As New EstadoDoPrograma()
 
-    ''' <summary>A fresh program database in a temporary folder, made by the program's own code.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Estado.Dispose()
+        Try
+            Directory.Delete(Pasta, True)
+        Catch ex As IOException
+        End Try
+    End Sub
+
+    ''' <summary>A fresh program database and INI file in a temporary folder, made by the program's own code.</summary>
     Private Shared Sub NovoBanco()
         Directory.CreateDirectory(Pasta)
+        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
         Dim Arquivo As String = Path.Combine(Pasta, Guid.NewGuid().ToString("N") & ".sybevan")
         bancodedados.cBancoDados = Arquivo
         bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & Arquivo & ";Jet OLEDB:Engine Type=5"
@@ -172,7 +183,8 @@ Public Class TelasDispositivosTests
         ' test host's folder) with the device's address.
         Dim SaidaMapeamentos = Path.Combine(Pasta, "mapeamentos.txt")
         Dim Mapeamentos = Path.Combine(Application.StartupPath, "RemoteShareGUI.exe")
-        Assert.False(File.Exists(Mapeamentos))
+        ' A script left by an aborted run goes first.
+        File.Delete(Mapeamentos)
         File.Copy(Programa("RemoteShareGUI.exe", SaidaMapeamentos), Mapeamentos)
         Process.Start("chmod", "+x """ & Mapeamentos & """").WaitForExit()
         Try

@@ -1,0 +1,118 @@
+Imports System.Collections.Specialized
+Imports System.IO
+Imports SYBEVAN
+
+''' <summary>
+''' The program's state that lives on from one test to the next: its module fields, My.Settings,
+''' the current folder, the windows left open and the idiomas folder beside the program
+''' (Application.StartupPath, under dotnet test the SDK's test host folder, kept between runs).
+''' Taken when created, with the idiomas folder set to the language files shipped with the
+''' program; all put back on Dispose, the main window (My.Forms) disposed so the next test gets a
+''' new one. While the test runs, a modal window still open after 15 seconds is closed and an
+''' exception thrown in an event handler is kept instead of showing its dialog; either fails the
+''' test on Dispose, so no test waits for a window nobody answers.
+''' </summary>
+Friend NotInheritable Class EstadoDoPrograma
+    Implements IDisposable
+
+    Private ReadOnly PastaIdiomas As String = Path.Combine(Application.StartupPath, "idiomas")
+    Private ReadOnly Idiomas As Dictionary(Of String, Byte())
+    Private ReadOnly Campos As Object()
+    Private ReadOnly Configuracoes As New Dictionary(Of String, Object)
+    Private ReadOnly Janelas As List(Of Form)
+    Private ReadOnly Diretorio As String = Environment.CurrentDirectory
+    Private ReadOnly Vigia As New Timer With {.Interval = 500}
+    Private ReadOnly Modais As New Dictionary(Of Form, DateTime)
+    Private ReadOnly Falhas As New List(Of String)
+
+    Public Sub New()
+        AddHandler Vigia.Tick, AddressOf Vigiar
+        Vigia.Start()
+        AddHandler Application.ThreadException, AddressOf Erro
+        Campos = {Licensas.ArquivoINI, bancodedados.cBancoDados, bancodedados.CONNECTION_STRING, bancodedados.cBancoDadosNovo,
+                  bancodedados.CONNECTION_STRING_NOVO, bancodedados.ArquivoBancoDadosRemoto, bancodedados.LinkSite,
+                  bancodedados.ProgramaTelnet, SYBEVAN.Idiomas._IdiomaPadrao, FuncoesMP3.ArquivoIniMp3, FuncoesMP3.ArquivoPlaylist, FuncoesMP3.lLoop}
+        For Each Propriedade As Configuration.SettingsProperty In SYBEVAN.My.MySettings.Default.Properties
+            Configuracoes(Propriedade.Name) = Copia(SYBEVAN.My.MySettings.Default(Propriedade.Name))
+        Next
+        Janelas = Application.OpenForms.Cast(Of Form).ToList()
+        If Directory.Exists(PastaIdiomas) Then Idiomas = Directory.GetFiles(PastaIdiomas).ToDictionary(Function(a) a, Function(a) File.ReadAllBytes(a))
+        Dim Enviados As String = Path.Combine(Path.GetDirectoryName(GetType(EstadoDoPrograma).Assembly.Location), "idiomas")
+        Colocar(Directory.GetFiles(Enviados).ToDictionary(Function(a) Path.Combine(PastaIdiomas, Path.GetFileName(a)), Function(a) File.ReadAllBytes(a)))
+    End Sub
+
+    Private Sub Vigiar(sender As Object, e As EventArgs)
+        For Each Janela In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToList()
+            If Not Modais.ContainsKey(Janela) Then Modais(Janela) = DateTime.Now
+            If DateTime.Now - Modais(Janela) > TimeSpan.FromSeconds(15) Then
+                Falhas.Add("Modal window left open: " & Janela.GetType().Name & " (" & Janela.Text & ")")
+                Janela.DialogResult = DialogResult.Abort
+            End If
+        Next
+    End Sub
+
+    Private Sub Erro(sender As Object, e As Threading.ThreadExceptionEventArgs)
+        Falhas.Add(e.Exception.ToString())
+    End Sub
+
+    Private Shared Function Copia(Valor As Object) As Object
+        If TypeOf Valor Is StringCollection Then
+            Dim Nova As New StringCollection()
+            Nova.AddRange(CType(Valor, StringCollection).Cast(Of String).ToArray())
+            Return Nova
+        End If
+        Return Valor
+    End Function
+
+    ''' <summary>Makes the idiomas folder hold exactly these files (none: no folder).</summary>
+    Private Sub Colocar(Arquivos As Dictionary(Of String, Byte()))
+        If Arquivos Is Nothing Then
+            If Directory.Exists(PastaIdiomas) Then Directory.Delete(PastaIdiomas, True)
+            Return
+        End If
+        Directory.CreateDirectory(PastaIdiomas)
+        For Each Arquivo In Directory.GetFiles(PastaIdiomas).Where(Function(a) Not Arquivos.ContainsKey(a))
+            File.Delete(Arquivo)
+        Next
+        For Each Arquivo In Arquivos
+            If Not File.Exists(Arquivo.Key) OrElse Not File.ReadAllBytes(Arquivo.Key).SequenceEqual(Arquivo.Value) Then File.WriteAllBytes(Arquivo.Key, Arquivo.Value)
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Vigia.Dispose()
+        RemoveHandler Application.ThreadException, AddressOf Erro
+        For Each Janela In Application.OpenForms.Cast(Of Form).Except(Janelas).ToList()
+            Janela.Dispose()
+        Next
+        SYBEVAN.My.MyProject.Forms.FrmTelaInicial = Nothing
+        Environment.CurrentDirectory = Diretorio
+        Licensas.ArquivoINI = Campos(0)
+        bancodedados.cBancoDados = Campos(1)
+        bancodedados.CONNECTION_STRING = Campos(2)
+        bancodedados.cBancoDadosNovo = Campos(3)
+        bancodedados.CONNECTION_STRING_NOVO = Campos(4)
+        bancodedados.ArquivoBancoDadosRemoto = Campos(5)
+        bancodedados.LinkSite = Campos(6)
+        bancodedados.ProgramaTelnet = Campos(7)
+        SYBEVAN.Idiomas._IdiomaPadrao = Campos(8)
+        FuncoesMP3.ArquivoIniMp3 = Campos(9)
+        FuncoesMP3.ArquivoPlaylist = Campos(10)
+        FuncoesMP3.lLoop = Campos(11)
+        Dim Mudou As Boolean = False
+        For Each Valor In Configuracoes
+            Dim Atual = SYBEVAN.My.MySettings.Default(Valor.Key)
+            If TypeOf Atual Is StringCollection AndAlso TypeOf Valor.Value Is StringCollection Then
+                If CType(Atual, StringCollection).Cast(Of String).SequenceEqual(CType(Valor.Value, StringCollection).Cast(Of String)) Then Continue For
+            ElseIf Object.Equals(Atual, Valor.Value) Then
+                Continue For
+            End If
+            SYBEVAN.My.MySettings.Default(Valor.Key) = Valor.Value
+            Mudou = True
+        Next
+        If Mudou Then SYBEVAN.My.MySettings.Default.Save()
+        Colocar(Idiomas)
+        If Falhas.Count > 0 Then Throw New Xunit.Sdk.XunitException(String.Join(Environment.NewLine, Falhas))
+    End Sub
+
+End Class
