@@ -78,8 +78,8 @@ Partial Module bancodedados
             ' Insert, edit and block only proceed when no other row already uses this username or
             ' email. A duplicate falls through to the final Else and returns False.
             If Acao.ToLower = "novo" And Not encontrou Then
-                strSQL = "INSERT INTO usuarios (usuario,senha,nome,email,telefone,CPFCNPJ,CriarSenha,Bloqueado) VALUES ("
-                strSQL = strSQL & " ? ,"
+                strSQL = "INSERT INTO usuarios (usuario,senha,nome,email,telefone,CPFCNPJ,CriarSenha,Bloqueado,pergunta,resposta) VALUES ("
+                strSQL = strSQL & " ?, ?, ? ,"
                 strSQL = strSQL & " ?,"
                 strSQL = strSQL & " ?,"
                 strSQL = strSQL & " ?,"
@@ -98,6 +98,8 @@ Partial Module bancodedados
                 AdicionarParametro(ComandoConexao, CPFCNPJ)
                 AdicionarParametro(ComandoConexao, CriarSenha)
                 AdicionarParametro(ComandoConexao, Bloqueado)
+                AdicionarParametro(ComandoConexao, Pergunta)
+                AdicionarParametro(ComandoConexao, Resposta)
                 ComandoConexao.ExecuteNonQuery()
                 mensagemRetorno = _RegistroInseridoSucesso
 
@@ -162,14 +164,14 @@ Partial Module bancodedados
                 strSQL = strSQL & " WHERE usuario = ? "
                 strSQL = strSQL & " AND senha    = ?"
                 strSQL = strSQL & " AND pergunta = ? "
-                strSQL = strSQL & " AND resposta = ? "
+                strSQL = strSQL & " AND lcase(resposta) = ? "
 
                 ComandoConexao.CommandText = strSQL
                 AdicionarParametro(ComandoConexao, Encriptacao.EncryptData(NovaSenha))
                 AdicionarParametro(ComandoConexao, Encriptacao.EncryptData(usuario))
                 AdicionarParametro(ComandoConexao, Encriptacao.EncryptData(senha))
                 AdicionarParametro(ComandoConexao, Pergunta)
-                AdicionarParametro(ComandoConexao, Resposta)
+                AdicionarParametro(ComandoConexao, Resposta.ToLower)
                 ComandoConexao.ExecuteNonQuery()
                 mensagemRetorno = _RegistroAlteradoSucesso
 

@@ -525,6 +525,46 @@ namespace DataLibrary.Tests
                 SetUtility.SetData("DROP TABLE dl_nav");
             }
         }
+        private class PagedRows : DataLibrary.DataTableViewEdit.DataTableDefinition
+        {
+            public static string AssociatedTableName = "dl_page";
+
+            public PagedRows() : base(typeof(PagedRows), "Id", null, null)
+            {
+            }
+        }
+
+        [Fact]
+        public void KeyPaging_ReadsPagesInKeyOrder()
+        {
+            CreateTable("dl_page", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_page (Id, Name) VALUES (5, 'e'), (1, 'a'), (4, 'd'), (2, 'b'), (3, 'c')");
+                SchemaUtility.RemoveSchemaFromCache("dl_page");
+                var view = new PagedRows { KeyNames = new[] { "Id" } };
+                view.GenerateSelect();
+                view.RowsPerPage = 2;
+                Func<string> page = () =>
+                {
+                    var rows = ((DataView)view.GetList()).ToTable();
+                    view.LoadMinMaxValues(rows);
+                    return string.Concat(rows.Rows.Cast<DataRow>().Select(r => (string)r["Name"]));
+                };
+
+                Assert.Equal("ab", page());
+                view.MoveNext();
+                Assert.Equal("cd", page());
+                view.MoveNext();
+                Assert.Equal("e", page());
+                view.MovePrevious();
+                Assert.Equal("cd", page());
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_page");
+            }
+        }
         [Fact]
         public void Security_AuthenticatesAndReadsRolesFromTables()
         {

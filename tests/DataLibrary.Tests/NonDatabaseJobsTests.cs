@@ -9,6 +9,7 @@ using System.Linq;
 using System.Reflection;
 using System.Text;
 using DataLibrary.CodeCompilation;
+using DataLibrary.CodeCompilation.Compilation;
 using CodeCompiler = DataLibrary.CodeCompilation.CodeCompiler;
 using DataLibrary.CodeGeneration;
 using DataLibrary.Crypt;
@@ -101,6 +102,52 @@ namespace DataLibrary.Tests
             Assert.Contains("class OrdersDataSetDs", code);
             Assert.Contains("OrdersTableAdapter", code);
             Assert.Contains("LinesTableAdapter", code);
+        }
+
+        [Fact]
+        public void DataSetCodeCompilerBuildsTypedDataSetFromSchemaFile()
+        {
+            var schema = new DataSet("Shop");
+            schema.Tables.Add("Orders").Columns.Add("Id", typeof(int));
+            string xsd = Path.Combine(m_Folder, "Shop.xsd");
+            schema.WriteXmlSchema(xsd);
+            // The compiler splits the output path at backslashes (MONO_IOMAP maps them here).
+            string output = m_Folder.Replace('/', '\\') + "\\Shop.dll";
+
+            // In a fresh domain: the compiler references every loaded assembly, and other tests load
+            // some from folders they delete.
+            AppDomain domain = AppDomain.CreateDomain("TypedDataSet", null, AppDomain.CurrentDomain.SetupInformation);
+            try
+            {
+                domain.SetData("xsd", xsd);
+                domain.SetData("output", output);
+                domain.DoCallBack(CompileTypedDataSet);
+                Assert.Equal("", (string)domain.GetData("errors"));
+            }
+            finally
+            {
+                AppDomain.Unload(domain);
+            }
+            Assembly built = Assembly.LoadFrom(Path.Combine(m_Folder, "Shop.dll"));
+            Assert.NotNull(built.GetType("GeneratedTypedDataSet.Shop"));
+            Assert.NotNull(built.GetType("DataSetHelperGenerated.ShopDs"));
+        }
+
+        private static void CompileTypedDataSet()
+        {
+            AppDomain domain = AppDomain.CurrentDomain;
+            CompilerResults results = DataSetCodeCompiler.GenerateTypedDatasetCode(new CSharpCodeProvider(), (string)domain.GetData("xsd"), (string)domain.GetData("output"), false, null);
+            domain.SetData("errors", string.Join("\n", results.Errors.Cast<CompilerError>().Where(e => !e.IsWarning)));
+        }
+
+        [Fact]
+        public void FontLoaderLoadsFontEmbeddedInAnAssembly()
+        {
+            using (Font font = DataLibrary.Utility.Win32.FontLoader.LoadFontFromResource(typeof(NonDatabaseJobsTests).Assembly, "StandardSymbolsPS.otf", 12))
+            {
+                Assert.Equal("Standard Symbols PS", font.FontFamily.Name);
+                Assert.Equal(12f, font.Size);
+            }
         }
 
         [Fact]

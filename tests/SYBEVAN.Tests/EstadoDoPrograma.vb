@@ -4,11 +4,11 @@ Imports SYBEVAN
 
 ''' <summary>
 ''' The program's state that lives on from one test to the next: its module fields, My.Settings,
-''' the current folder, the windows left open and the idiomas folder beside the program
-''' (Application.StartupPath, under dotnet test the SDK's test host folder, kept between runs).
-''' Taken when created, with the idiomas folder set to the language files shipped with the
-''' program; all put back on Dispose, the main window (My.Forms) disposed so the next test gets a
-''' new one. While the test runs, a modal window still open after 15 seconds is closed and an
+''' the current folder, the windows left open and, for a test that needs the language files
+''' beside the program, the idiomas folder there (Application.StartupPath, under dotnet test the
+''' SDK's test host folder, kept between runs), which is then set to the files shipped with the
+''' program. Taken when created and put back on Dispose, the main window (My.Forms) disposed so
+''' the next test gets a new one. While the test runs, a modal window still open after 15 seconds is closed and an
 ''' exception thrown in an event handler is kept instead of showing its dialog; either fails the
 ''' test on Dispose, so no test waits for a window nobody answers.
 ''' </summary>
@@ -16,6 +16,7 @@ Friend NotInheritable Class EstadoDoPrograma
     Implements IDisposable
 
     Private ReadOnly PastaIdiomas As String = Path.Combine(Application.StartupPath, "idiomas")
+    Private ReadOnly ComIdiomas As Boolean
     Private ReadOnly Idiomas As Dictionary(Of String, Byte())
     Private ReadOnly Campos As Object()
     Private ReadOnly Configuracoes As New Dictionary(Of String, Object)
@@ -25,7 +26,8 @@ Friend NotInheritable Class EstadoDoPrograma
     Private ReadOnly Modais As New Dictionary(Of Form, DateTime)
     Private ReadOnly Falhas As New List(Of String)
 
-    Public Sub New()
+    Public Sub New(Optional ComIdiomas As Boolean = False)
+        Me.ComIdiomas = ComIdiomas
         AddHandler Vigia.Tick, AddressOf Vigiar
         Vigia.Start()
         AddHandler Application.ThreadException, AddressOf Erro
@@ -36,6 +38,7 @@ Friend NotInheritable Class EstadoDoPrograma
             Configuracoes(Propriedade.Name) = Copia(SYBEVAN.My.MySettings.Default(Propriedade.Name))
         Next
         Janelas = Application.OpenForms.Cast(Of Form).ToList()
+        If Not ComIdiomas Then Return
         If Directory.Exists(PastaIdiomas) Then Idiomas = Directory.GetFiles(PastaIdiomas).ToDictionary(Function(a) a, Function(a) File.ReadAllBytes(a))
         Dim Enviados As String = Path.Combine(Path.GetDirectoryName(GetType(EstadoDoPrograma).Assembly.Location), "idiomas")
         Colocar(Directory.GetFiles(Enviados).ToDictionary(Function(a) Path.Combine(PastaIdiomas, Path.GetFileName(a)), Function(a) File.ReadAllBytes(a)))
@@ -111,7 +114,7 @@ Friend NotInheritable Class EstadoDoPrograma
             Mudou = True
         Next
         If Mudou Then SYBEVAN.My.MySettings.Default.Save()
-        Colocar(Idiomas)
+        If ComIdiomas Then Colocar(Idiomas)
         If Falhas.Count > 0 Then Throw New Xunit.Sdk.XunitException(String.Join(Environment.NewLine, Falhas))
     End Sub
 

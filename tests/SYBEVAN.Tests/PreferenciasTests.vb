@@ -15,7 +15,7 @@ Public Class PreferenciasTests
     Private ReadOnly Respostas As New Queue(Of DialogResult)
     Private ReadOnly Vistas As New HashSet(Of Form)
     Private ReadOnly Relogio As New Timer With {.Interval = 50}
-    Private ReadOnly Estado As New EstadoDoPrograma()
+    Private ReadOnly Estado As New EstadoDoPrograma(ComIdiomas:=True)
 
     ''' <summary>
     ''' A fresh database, INI files and language files in a temporary folder; the language files

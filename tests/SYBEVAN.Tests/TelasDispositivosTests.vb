@@ -312,19 +312,14 @@ Public Class TelasDispositivosTests
     Public Sub EditorDeIdiomasCriaEditaCopiaEscolheBandeiraEExclui()
         NovoBanco()
         ' The editor and the flag picker work on the idiomas folder beside the program (here the
-        ' test host's folder); the test fills it with the program's files and takes them away after.
+        ' test host's folder); it holds the program's files while the test runs, and what was
+        ' there before afterwards.
         Dim PastaIdiomas = Path.Combine(Application.StartupPath, "idiomas")
-        Dim Existia = Directory.Exists(PastaIdiomas)
-        Directory.CreateDirectory(PastaIdiomas)
-        Dim Antes = Directory.GetFiles(PastaIdiomas)
-        For Each Arquivo In Directory.GetFiles(IdiomasDoPrograma())
-            If Not File.Exists(Path.Combine(PastaIdiomas, Path.GetFileName(Arquivo))) Then File.Copy(Arquivo, Path.Combine(PastaIdiomas, Path.GetFileName(Arquivo)))
-        Next
-        ' The editor writes a tag with an empty text back as a group; the shipped files' empty
-        ' "nameprogram" entry would unbalance english.xml (reported to the owner of the data files).
-        Dim ArquivoIngles = Path.Combine(PastaIdiomas, "english.xml")
-        File.WriteAllText(ArquivoIngles, File.ReadAllText(ArquivoIngles).Replace("<control name=""nameprogram"" text="""" />", ""))
-        Try
+        Using Pastas As New EstadoDoPrograma(ComIdiomas:=True)
+            ' The editor writes a tag with an empty text back as a group; the shipped files' empty
+            ' "nameprogram" entry would unbalance english.xml (reported to the owner of the data files).
+            Dim ArquivoIngles = Path.Combine(PastaIdiomas, "english.xml")
+            File.WriteAllText(ArquivoIngles, File.ReadAllText(ArquivoIngles).Replace("<control name=""nameprogram"" text="""" />", ""))
             Using Editor As New FrmEditorIdiomaXml
                 Editor.Show()
                 Dim Ingles = Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English")
@@ -367,12 +362,7 @@ Public Class TelasDispositivosTests
                 Responder(Sub() Chamar(Editor, "BtnExcluir_Click", Editor, EventArgs.Empty))
                 Assert.False(File.Exists(Novo))
             End Using
-        Finally
-            For Each Arquivo In Directory.GetFiles(PastaIdiomas).Except(Antes)
-                File.Delete(Arquivo)
-            Next
-            If Not Existia Then Directory.Delete(PastaIdiomas)
-        End Try
+        End Using
     End Sub
 
     <Fact>

@@ -10,11 +10,9 @@ namespace DataLibrary.DataTableViewEdit
         {
             get
             {
-                // Initialised with a plain dictionary. The getter then casts it to PageValueType,
-                // so the first read depends on that cast succeeding.
                 if (PageValueUtility.Item[nameof(DataCommonArea)] == null)
                 {
-                    PageValueUtility.Item[nameof(DataCommonArea)] = new Dictionary<string, object>();
+                    PageValueUtility.Item[nameof(DataCommonArea)] = new PageValueType();
                 }
 
                 return (PageValueType)PageValueUtility.Item[nameof(DataCommonArea)];

@@ -741,9 +741,7 @@ namespace DataLibrary.DataTableViewEdit
             // Server style TOP n wrapper is used.
             if (DataBase.AddedProviders.ContainsKey(DataBase.ProviderName) && DataBase.AddedProviders[DataBase.ProviderName].CustomValue != null)
 	        {
-				// The page size here comes from the session value "RowsPerPage", not from the
-				// numberOfRows argument.
-				var rowsPerPage = DbConvert.ToInt32(HttpContext.Session["RowsPerPage"]);
+				var rowsPerPage = numberOfRows;
 		        // A " ROWNUM <= n" clause produced upstream is neutralized to "(1=1)" so that only
 		        // the outer limit applies; the text must match exactly, e.g. " ROWNUM <= 20" for a
 		        // page of 20.

@@ -129,13 +129,17 @@ namespace DataLibrary.StatementBuilder
 		    {
 		        strSelect = "SELECT TOP " + numberOfRows + " ";
 		    }
+		    // A LIMIT clause (MySql) must follow the ORDER BY it limits; a ROWNUM condition
+		    // (Oracle) stays before it.
+		    string limit = agg.TrimStart().StartsWith("LIMIT ") ? agg : string.Empty;
+		    agg = limit == string.Empty ? agg : string.Empty;
 
 		    // With no minimum values every move, Next included, falls back to the first-page query
 		    // ordered ascending by the keys.
 		    if ((minValues == null) || (move == MoveTo.First))
 		    {
 		        // LoadImage First case
-		        strSelect += impaginatedFieldList + " FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({1})" + agg + " ORDER BY {0}";
+		        strSelect += impaginatedFieldList + " FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({1})" + agg + " ORDER BY {0}" + limit;
 		        string strOrderBy = MakeFieldListInternal(keyNames);
 		        strSelect = string.Format(strSelect, strOrderBy, condition);
 		    }
@@ -146,7 +150,7 @@ namespace DataLibrary.StatementBuilder
 		        string strOrderByOut = MakeOrderByInternal(keyNames, OrderType.Ascending);
 		        if ((move == MoveTo.Previous) || (move == MoveTo.PreviousIncludeCurrent))
 		        {
-		            strSelect = "SELECT " + impaginatedFieldList + " FROM (" + strSelect + "{0} FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({1}) AND ({4}) ORDER BY {2}) T " + agg + " ORDER BY {3}";
+		            strSelect = "SELECT " + impaginatedFieldList + " FROM (" + strSelect + "{0} FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({1}) AND ({4}) ORDER BY {2}" + limit + ") T " + agg + " ORDER BY {3}";
 		            // The comparisons built here refer to key values as @P0, @P1 and so on by key
 		            // position. The parameter loop below creates parameters with those same names.
 		            strWhereBw = MakeWhereBwInternal(tableName, keyNames, decodes, 0, bwValues);
@@ -160,7 +164,7 @@ namespace DataLibrary.StatementBuilder
 		        {
 		            // Last has no key bound. The {1} argument is passed but not used by this
 		            // format string, so only the caller's condition filters the rows.
-		            strSelect = "SELECT " + impaginatedFieldList + " FROM (" + strSelect + "{0} FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({4}) ORDER BY {2}) T " + agg + " ORDER BY {3}";
+		            strSelect = "SELECT " + impaginatedFieldList + " FROM (" + strSelect + "{0} FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({4}) ORDER BY {2}" + limit + ") T " + agg + " ORDER BY {3}";
 		            strWhereBw = MakeWhereBwInternal(tableName, keyNames, decodes, 0, bwValues);
 		            strSelect = string.Format(strSelect, new object[5]{impaginatedFieldList, strWhereBw, strOrderBy, strOrderByOut, condition});
 		        }
@@ -169,7 +173,7 @@ namespace DataLibrary.StatementBuilder
 		            // Forward moves and Current share one template where both inner and outer
 		            // ORDER BY are ascending, so {2} appears twice and the condition is
 		            // placeholder {3}.
-		            strSelect = "SELECT " + impaginatedFieldList + " FROM (" + strSelect + " {0} FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({1}) AND ({3}) ORDER BY {2}) T " + agg + " ORDER BY {2}";
+		            strSelect = "SELECT " + impaginatedFieldList + " FROM (" + strSelect + " {0} FROM " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " WHERE ({1}) AND ({3}) ORDER BY {2}" + limit + ") T " + agg + " ORDER BY {2}";
 		            if ((move == MoveTo.Next) || (move == MoveTo.NextIncludeCurrent))
 		            {
 		                strWhereBw = MakeWhereFwInternal(tableName, keyNames, decodes, 0, bwValues);

@@ -52,11 +52,15 @@ namespace DataLibrary.CodeCompilation.Compilation
                     // reflection; a null result aborts with an exception.
                     Type generatorType = Type.GetType("System.Data.Design.TypedDataSetGenerator, System.Design, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a");
                     if (generatorType == null) throw ExceptionThrower.CreateException("Unable to load System.Data.Design.TypedDataSetGenerator!");
+                    // Mono's generator reads its first argument as a schema file name, .NET's as
+                    // the schema text.
                     ReflectionExecuter.ExecuteMethod(generatorType, "Generate", typeof(string),
-                           new object[]{File.OpenText(stringFromVirtualPath).ReadToEnd(),
+                           new object[]{Type.GetType("Mono.Runtime") != null ? stringFromVirtualPath : File.OpenText(stringFromVirtualPath).ReadToEnd(),
                                   CompileUnit,
                                   GeneratedNamespace, codeDomProvider}
                       );
+                    // Mono's compiler has no default references (csc.rsp gives these on .NET).
+                    if (Type.GetType("Mono.Runtime") != null) CompileUnit.ReferencedAssemblies.AddRange(new[] { "System.dll", "System.Data.dll", "System.Xml.dll" });
                 }
                 //Compile Unit to get assembly
 
@@ -113,9 +117,8 @@ namespace DataLibrary.CodeCompilation.Compilation
                 if (results0 == null) return null;
                 else
                 {
-                    // Any error, warnings included since Errors counts both, stops here and
-                    // returns the first-pass results.
-                    if (results0.Errors.Count > 0) return results0;
+                    // An error stops here and returns the first-pass results.
+                    if (results0.Errors.HasErrors) return results0;
                 }
 
                 //Need to load Assembly after compiling not before!

@@ -11,7 +11,7 @@ namespace DataLibrary.DataAccess.DatabaseHelpers
     /// <summary>
     /// Owns a dataset and fills each of its tables through the matching generated table adapter.
     /// </summary>
-    internal class DataSetHelper
+    public class DataSetHelper
     {
         /// <summary>
         ///     Helper internal object.
@@ -40,6 +40,15 @@ namespace DataLibrary.DataAccess.DatabaseHelpers
         public DataSetHelper(Assembly dataSetAssembly, string containedDataSetName)
         {
             m_DataSetHelperInternal.CreateInternal(dataSetAssembly, containedDataSetName);
+        }
+
+        /// <summary>
+        ///     The helper's DataSet, as the generated helper classes set it.
+        /// </summary>
+        protected DataSet m_ContainedDataSet
+        {
+            get { return m_DataSetHelperInternal.m_ContainedDataSet; }
+            set { m_DataSetHelperInternal.m_ContainedDataSet = value; }
         }
 
         /// <summary>

@@ -161,7 +161,7 @@ namespace DataLibrary.DataAccess.Providers
 
 		public override string CustomMoveFirstCore(string select, int rowsPerPage)
 		{
-			select = "SELECT * FROM (" + select + ") LIMIT 0," + DbConvert.ToString(rowsPerPage);
+			select = "SELECT * FROM (" + select + ") ROWSLIMITED LIMIT 0," + DbConvert.ToString(rowsPerPage);
 			return select;
 		}
 #pragma warning restore 1591
