@@ -8,9 +8,9 @@ Imports SYBEVAN
 ''' beside the program, the idiomas folder there (Application.StartupPath, under dotnet test the
 ''' SDK's test host folder, kept between runs), which is then set to the files shipped with the
 ''' program. Taken when created and put back on Dispose, the main window (My.Forms) disposed so
-''' the next test gets a new one. While the test runs, a modal window still open after 15 seconds is closed and an
-''' exception thrown in an event handler is kept instead of showing its dialog; either fails the
-''' test on Dispose, so no test waits for a window nobody answers.
+''' the next test gets a new one. While the test runs, a modal window still open after 15 seconds
+''' is closed and an exception thrown in an event handler is kept instead of showing its dialog;
+''' either fails the test on Dispose, so no test waits for a window nobody answers.
 ''' </summary>
 Friend NotInheritable Class EstadoDoPrograma
     Implements IDisposable
