@@ -2,6 +2,7 @@ using System;
 using System.CodeDom;
 using System.CodeDom.Compiler;
 using System.Collections.Generic;
+using System.Configuration;
 using System.Data;
 using System.Drawing;
 using System.IO;
@@ -13,6 +14,7 @@ using DataLibrary.CodeCompilation.Compilation;
 using CodeCompiler = DataLibrary.CodeCompilation.CodeCompiler;
 using DataLibrary.CodeGeneration;
 using DataLibrary.Crypt;
+using DataLibrary.DataAccess;
 using DataLibrary.DataAccess.FromXml.CodeGeneration;
 using DataLibrary.DataAccess.TableUtility;
 using DataLibrary.DataAccess.Utility;
@@ -303,12 +305,23 @@ namespace DataLibrary.Tests
         [Fact]
         public void StatementsAreBuiltWithoutDatabase()
         {
-            Assert.Equal("SELECT [Id] , [Name]  FROM [Customers] WHERE ([Id] = {0} OR ([Id] is null AND {0} is null) )",
-                CreateStatementHelper.CreateSelectStatement("Customers", new[] { "Id", "Name" }, new[] { "Id" }, null));
-            Assert.Equal("UPDATE [Customers] SET [Id] = {0}, [Name] = {1} WHERE ([Id] = {2} OR ([Id] is null AND {2} is null) )",
-                CreateStatementHelper.CreateUpdateStatement("Customers", new[] { "Id" }, new[] { "Id", "Name" }));
-            Assert.Equal("([A] = {2} OR ([A] is null AND {2} is null) ) AND ([B] = {3} OR ([B] is null AND {3} is null) )",
-                WhereBuilder.MakePrimaryKeysWhere(new[] { "A", "B" }, 2));
+            // The delimiters come from DataBase's provider, a static setting the database tests point
+            // at MySql: this test sets the SqlClient default it expects and puts the previous one back.
+            ConnectionStringSettings previous = DataBase.ConnectionString;
+            DataBase.ConnectionString = new ConnectionStringSettings("ConnectionString", "", "System.Data.SqlClient");
+            try
+            {
+                Assert.Equal("SELECT [Id] , [Name]  FROM [Customers] WHERE ([Id] = {0} OR ([Id] is null AND {0} is null) )",
+                    CreateStatementHelper.CreateSelectStatement("Customers", new[] { "Id", "Name" }, new[] { "Id" }, null));
+                Assert.Equal("UPDATE [Customers] SET [Id] = {0}, [Name] = {1} WHERE ([Id] = {2} OR ([Id] is null AND {2} is null) )",
+                    CreateStatementHelper.CreateUpdateStatement("Customers", new[] { "Id" }, new[] { "Id", "Name" }));
+                Assert.Equal("([A] = {2} OR ([A] is null AND {2} is null) ) AND ([B] = {3} OR ([B] is null AND {3} is null) )",
+                    WhereBuilder.MakePrimaryKeysWhere(new[] { "A", "B" }, 2));
+            }
+            finally
+            {
+                DataBase.ConnectionString = previous;
+            }
         }
 
         [Fact]

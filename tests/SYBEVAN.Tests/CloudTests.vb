@@ -15,6 +15,10 @@ Public Class CloudTests
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-cloud-" & Guid.NewGuid().ToString("N"))
     Private Servico As Process
+    ''' <summary>The program's state (settings, module fields, the language files beside the program), put back on Dispose.</summary>
+    Private ReadOnly Estado As New EstadoDoPrograma(ComIdiomas:=True)
+    ''' <summary>client_id.json written beside the program by this test, removed on Dispose.</summary>
+    Private ClienteGoogle As String
 
     Public Sub New()
         Directory.CreateDirectory(Pasta)
@@ -34,6 +38,8 @@ Public Class CloudTests
             aba.Dispose()
         Next
         If Servico IsNot Nothing AndAlso Not Servico.HasExited Then Servico.Kill()
+        If ClienteGoogle IsNot Nothing Then File.Delete(ClienteGoogle)
+        Estado.Dispose()
     End Sub
 
     ''' <summary>Runs corpo while a timer answers each modal window (MsgBox, dialogs) with responder.</summary>
@@ -122,9 +128,10 @@ Public Class CloudTests
     End Sub
 
     ''' <summary>Google sign-in with the token a former sign-in left (no network): client_id.json beside the program, the token in the profile.</summary>
-    Private Shared Sub ContaGoogle()
+    Private Sub ContaGoogle()
         Dim clientId = Path.Combine(Application.StartupPath, "client_id.json")
         If Not File.Exists(clientId) Then
+            ClienteGoogle = clientId
             File.WriteAllText(clientId, "{""installed"":{""client_id"":""sybevan.apps.googleusercontent.com"",""client_secret"":""segredo"",""auth_uri"":""https://accounts.google.com/o/oauth2/auth"",""token_uri"":""https://oauth2.googleapis.com/token"",""redirect_uris"":[""http://localhost""]}}")
         End If
         Dim token = FuncoesGoogle.ArquivoCredencial.Replace("\", "/")

@@ -90,20 +90,23 @@ Public Class DadosSenhaTests
     ''' <summary>Job 2: the signed-in user changes the password from the main window with the current password, question and answer.</summary>
     <Fact>
     Public Sub AlterarSenhaPelaTelaInicial()
-        Dim T = TelaComBancoNovo()
-        ' The question is kept as the text the screens show it in the current language.
-        Dim Pergunta As String = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "definirnovasenha", "C1003")
-        Assert.NotEqual("", Pergunta)
-        Assert.True(bancodedados.SalvarUsuario(Cripto("bia"), Cripto("s123"), "Bia", Cripto("bia@x"), "", "", "N", "N", "novo", 0, Pergunta, "uva"))
-        bancodedados.UsuarioLogado = "bia"
-        T.LblUsuarioConectado.Text = "bia"
-        Responder(Sub() Clicar(T, "LblUsuarioConectado_Click"), Tratar:=Sub(Janela)
-                                                                            Dim f = CType(Janela, FrmAlterarSenha)
-                                                                            f.TxtSenhaAtual.Text = "s123" : f.TxtNovaSenha.Text = "s456"
-                                                                            f.txtPergunta.Text = Pergunta : f.txtResposta.Text = "Uva"
-                                                                            Clicar(f, "BtnSalvar_Click")
-                                                                        End Sub, Tipo:=GetType(FrmAlterarSenha))
-        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("bia"), Cripto("s456")))
+        ' The language files where the program reads them (its start folder): a clean machine has none there.
+        Using New EstadoDoPrograma(ComIdiomas:=True)
+            Dim T = TelaComBancoNovo()
+            ' The question is kept as the text the screens show it in the current language.
+            Dim Pergunta As String = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "definirnovasenha", "C1003")
+            Assert.NotEqual("", Pergunta)
+            Assert.True(bancodedados.SalvarUsuario(Cripto("bia"), Cripto("s123"), "Bia", Cripto("bia@x"), "", "", "N", "N", "novo", 0, Pergunta, "uva"))
+            bancodedados.UsuarioLogado = "bia"
+            T.LblUsuarioConectado.Text = "bia"
+            Responder(Sub() Clicar(T, "LblUsuarioConectado_Click"), Tratar:=Sub(Janela)
+                                                                                Dim f = CType(Janela, FrmAlterarSenha)
+                                                                                f.TxtSenhaAtual.Text = "s123" : f.TxtNovaSenha.Text = "s456"
+                                                                                f.txtPergunta.Text = Pergunta : f.txtResposta.Text = "Uva"
+                                                                                Clicar(f, "BtnSalvar_Click")
+                                                                            End Sub, Tipo:=GetType(FrmAlterarSenha))
+            Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("bia"), Cripto("s456")))
+        End Using
     End Sub
 
     ''' <summary>Job 4: a device dragged onto another group moves there; a group is renamed in place.</summary>

@@ -11,7 +11,8 @@ Public Class EditorSqlJobsTests
     Implements IDisposable
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-editorjobs-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly Estado As New EstadoDoPrograma()
+    ' The tab buttons find a tab by the language file's texts: the program's idiomas files stand beside it.
+    Private ReadOnly Estado As New EstadoDoPrograma(ComIdiomas:=True)
 
     Public Sub New()
         Directory.CreateDirectory(Pasta)
@@ -242,7 +243,14 @@ Public Class EditorSqlJobsTests
         Return navegador.Items(nome & form.BtnFecharAbaAtiva.Tag)
     End Function
 
-    ''' <summary>Types the path(s) into a file dialog (Mono's) and confirms it with its own button.</summary>
+    ''' <summary>
+    ''' Answers a file dialog (Mono's) with its own controls. Mono opens the dialog in the folder
+    ''' its saved state (~/.mono/mwf_config) names and refuses any file while that folder is gone
+    ''' ("Desktop://" without a Desktop folder, a test's deleted temporary folder), so its file list
+    ''' is first moved, as entering a folder does, to one that stays: the tests' own folder, where
+    ''' a clean machine's dialog starts. Then the list's selection is cleared (a selected folder
+    ''' would be entered instead) and the full path(s) typed and confirmed.
+    ''' </summary>
     Private Shared Sub ResponderArquivo(f As Form, arquivo As String)
         Dim controles As New List(Of Control)
         Dim pilha As New Stack(Of Control)({f})
@@ -253,6 +261,10 @@ Public Class EditorSqlJobsTests
                 pilha.Push(filho)
             Next
         End While
+        Dim lista As ListView = controles.OfType(Of ListView).Single()
+        Dim pasta As String = Path.GetDirectoryName(GetType(EditorSqlJobsTests).Assembly.Location)
+        lista.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(lista, {Nothing, pasta})
+        lista.SelectedItems.Clear()
         controles.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = arquivo
         controles.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
     End Sub
