@@ -54,7 +54,20 @@ Public Class TelasDispositivosTests
                                                  Mensagens.Add(If(TypeOf Janela Is FrmFinalizar, CType(Janela, FrmFinalizar).lblMensagem.Text, Janela.Text))
                                                  ' A file dialog is confirmed with its own button, which takes the proposed name.
                                                  Dim Confirmar = Todos(Janela).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open")
-                                                 If Resposta = DialogResult.OK AndAlso Confirmar IsNot Nothing Then Confirmar.PerformClick() Else Janela.DialogResult = Resposta
+                                                 If Resposta = DialogResult.OK AndAlso Confirmar IsNot Nothing Then
+                                                     ' Mono opens a file dialog in the folder it used last: the proposed name is taken in the current folder.
+                                                     Dim Lista = Todos(Janela).OfType(Of ListView).FirstOrDefault()
+                                                     Dim Nome = Todos(Janela).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList)
+                                                     If Lista IsNot Nothing AndAlso Nome IsNot Nothing Then
+                                                         Dim Proposto = Nome.Text
+                                                         Lista.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(Lista, {Nothing, Environment.CurrentDirectory})
+                                                         Lista.SelectedItems.Clear()
+                                                         Nome.Text = Proposto
+                                                     End If
+                                                     Confirmar.PerformClick()
+                                                 Else
+                                                     Janela.DialogResult = Resposta
+                                                 End If
                                              End If
                                          Next
                                      End Sub
