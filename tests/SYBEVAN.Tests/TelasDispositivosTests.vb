@@ -45,7 +45,7 @@ Public Class TelasDispositivosTests
     ''' Runs the action and answers every modal window it opens (FrmFinalizar, MsgBox, file
     ''' dialogs) with the given result; returns the messages (or window titles) shown.
     ''' </summary>
-    Private Shared Function Responder(Acao As Action, Optional Resposta As DialogResult = DialogResult.OK) As List(Of String)
+    Private Shared Function Responder(Acao As Action, Optional Resposta As DialogResult = DialogResult.OK, Optional PastaDoDialogo As String = Nothing) As List(Of String)
         Dim Mensagens As New List(Of String)
         Using Relogio As New Timer With {.Interval = 50}
             AddHandler Relogio.Tick, Sub()
@@ -55,12 +55,12 @@ Public Class TelasDispositivosTests
                                                  ' A file dialog is confirmed with its own button, which takes the proposed name.
                                                  Dim Confirmar = Todos(Janela).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open")
                                                  If Resposta = DialogResult.OK AndAlso Confirmar IsNot Nothing Then
-                                                     ' Mono opens a file dialog in the folder it used last: the proposed name is taken in the current folder.
+                                                     ' Mono opens a file dialog without a folder of its own in the one it used last: PastaDoDialogo is where the proposed name is taken.
                                                      Dim Lista = Todos(Janela).OfType(Of ListView).FirstOrDefault()
                                                      Dim Nome = Todos(Janela).OfType(Of ComboBox).FirstOrDefault(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList)
-                                                     If Lista IsNot Nothing AndAlso Nome IsNot Nothing Then
+                                                     If PastaDoDialogo IsNot Nothing AndAlso Lista IsNot Nothing AndAlso Nome IsNot Nothing Then
                                                          Dim Proposto = Nome.Text
-                                                         Lista.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(Lista, {Nothing, Environment.CurrentDirectory})
+                                                         Lista.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(Lista, {Nothing, PastaDoDialogo})
                                                          Lista.SelectedItems.Clear()
                                                          Nome.Text = Proposto
                                                      End If
@@ -184,7 +184,7 @@ Public Class TelasDispositivosTests
         ' Save as .rdp: the file dialog is answered with the proposed name (in the current folder).
         Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
         Try
-            Assert.Single(Responder(Sub() Clicar(GetType(dispositivos), "BtnRemoteDesktopClick", "10004COMPUTADORES#" & Id)).Where(Function(m) m = Idiomas._Sucesso))
+            Assert.Single(Responder(Sub() Clicar(GetType(dispositivos), "BtnRemoteDesktopClick", "10004COMPUTADORES#" & Id), PastaDoDialogo:=Environment.CurrentDirectory).Where(Function(m) m = Idiomas._Sucesso))
         Finally
             Environment.CurrentDirectory = Anterior
         End Try
