@@ -116,7 +116,12 @@ namespace BrightIdeasSoftware
         {
             using (var dialog = new PrintDialog { Document = this, UseEXDialog = true })
                 if (dialog.ShowDialog() == DialogResult.OK)
+                {
+                    // Mono's PrintPreviewControl leaves its preview controller on the document it
+                    // showed; printing goes through the standard one so the pages reach the printer.
+                    PrintController = new StandardPrintController();
                     Print();
+                }
         }
 
         protected override void OnBeginPrint(PrintEventArgs e)
