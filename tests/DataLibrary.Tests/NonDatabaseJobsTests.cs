@@ -194,7 +194,11 @@ namespace DataLibrary.Tests
             CompilerResults results = CodeCompiler.CompileCode(new[] { typeof(Sample).Assembly.Location, typeof(ProxyGenerator).Assembly.Location, "System.dll" },
                 new CSharpCodeProvider(), new[] { unit }, output);
             Assert.False(results.Errors.HasErrors, string.Join("\n", results.Errors.Cast<CompilerError>().Select(e => e.ToString())) + "\n" + code);
-            Assert.NotNull(Assembly.LoadFrom(output).GetType("Proxies.SampleInheritedWrapper"));
+            Type wrapper = Assembly.LoadFrom(output).GetType("Proxies.SampleInheritedWrapper");
+            TypeGetter.Assembly = typeof(Sample).Assembly; // where the wrapper looks the wrapped type up by name
+            object proxy = Activator.CreateInstance(wrapper);
+            Assert.IsType<Sample>(wrapper.GetProperty("MaskedMember").GetValue(proxy));
+            Assert.Equal(42, wrapper.GetMethod("Twice").Invoke(proxy, new object[] { 21 }));
         }
 
         [Fact]

@@ -1277,10 +1277,11 @@ namespace DataLibrary.Reflection
                 at least one of them will be duplicate since property can either have a get either a set or both of them)*/
             for ( int i = 0; i < members.Length - 1; i++ )
             {
-                // Of two equal neighbours, the first is nulled and the last one kept. A null entry
-                // left from an earlier step is not checked before it is compared.
+                // Of two equal neighbours, the one declared lower in the hierarchy is kept in the
+                // later slot and the earlier slot is nulled.
                 if (MemberComparer.Compare(members[i], members[i + 1]) == 0)
                 {
+                    if (members[i].DeclaringType.IsSubclassOf(members[i + 1].DeclaringType)) members[i + 1] = members[i];
                     members[i] = null;
                 }
                 else
