@@ -204,6 +204,7 @@ namespace DataLibrary.Tests
                 {
                     new TableField { FieldName = "Code", FieldType = DatabaseTypes.StringType, StringSize = 10 },
                     new TableField { FieldName = "Name", FieldType = DatabaseTypes.StringType, StringSize = 20, AllowNull = true },
+                    new TableField { FieldName = "Price", FieldType = DatabaseTypes.DecimalType, TotalDecimalSize = 10, DecimalPartSize = 2, AllowNull = true },
                 }));
                 ExecuteUtility.ExecuteCreateTable(tables, DdlUtility.BuildCreateStatement("dl_ddlchild", new[]
                 {
@@ -214,7 +215,8 @@ namespace DataLibrary.Tests
                 ExecuteUtility.ExecuteCreatePrimaryKey(tables, DdlUtility.BuildPrimaryKey("dl_ddlchild", "Code"));
                 ExecuteUtility.ExecuteCreateForeignKey(tables, DdlUtility.BuildForeignKey("dl_ddlchild", "ParentCode", "dl_ddlparent", "Code"));
 
-                SetUtility.SetData("INSERT INTO dl_ddlparent (Code, Name) VALUES ('p', NULL)");
+                SetUtility.SetData("INSERT INTO dl_ddlparent (Code, Name, Price) VALUES ('p', NULL, 12345678.25)");
+                Assert.Equal(12345678.25m, ScalarUtility.GetScalar<decimal>("SELECT Price FROM dl_ddlparent"));
                 SetUtility.SetData("INSERT INTO dl_ddlchild (Code, ParentCode) VALUES ('c', 'p')");
                 Assert.ThrowsAny<Exception>(() => SetUtility.SetData("INSERT INTO dl_ddlchild (Code, ParentCode) VALUES ('d', 'none')"));
                 Assert.ThrowsAny<Exception>(() => SetUtility.SetData("INSERT INTO dl_ddlparent (Code, Name) VALUES ('p', 'dup')"));

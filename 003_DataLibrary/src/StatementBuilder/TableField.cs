@@ -115,7 +115,7 @@ namespace DataLibrary.StatementBuilder
         private string ToStringInternal()
         {
             string retVal = "";
-            // Gives e.g. "Price <decimal type> (10:2) NOT NULL"; a string size wins over a decimal
+            // Gives e.g. "Price <decimal type>(10,2) NOT NULL"; a string size wins over a decimal
             // size, and the decimal part is shown only when above zero.
             retVal += DdlUtilityInternal.RemoveNamePrefix(FieldName) + " " + FieldType;
             if (StringSize > 0)
@@ -126,7 +126,7 @@ namespace DataLibrary.StatementBuilder
             {
                 retVal += "(" + TotalDecimalSize.ToString();
                 if (m_DecimalPartSize > 0)
-                    retVal += ":" + DecimalPartSize.ToString();
+                    retVal += "," + DecimalPartSize.ToString();
                 retVal += ")";
             }
 
