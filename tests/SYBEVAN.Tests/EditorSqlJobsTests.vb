@@ -15,11 +15,7 @@ Public Class EditorSqlJobsTests
     Private ReadOnly Estado As New EstadoDoPrograma(ComIdiomas:=True)
 
     Public Sub New()
-        Directory.CreateDirectory(Pasta)
-        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
-        bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
-        bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
-        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+        EstadoDoPrograma.NovosDados(Pasta)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -16,11 +16,7 @@ Public Class EditorSqlTests
 
     ''' <summary>The program's INI file and database in a temporary folder, as at a first start.</summary>
     Public Sub New()
-        Directory.CreateDirectory(Pasta)
-        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
-        bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
-        bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
-        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+        EstadoDoPrograma.NovosDados(Pasta)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

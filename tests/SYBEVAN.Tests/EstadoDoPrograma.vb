@@ -26,6 +26,15 @@ Friend NotInheritable Class EstadoDoPrograma
     Private ReadOnly Modais As New Dictionary(Of Form, DateTime)
     Private ReadOnly Falhas As New List(Of String)
 
+    ''' <summary>New data files in Pasta: the INI and the database with the schema and seed rows that the program's CheckBancoDados makes.</summary>
+    Public Shared Sub NovosDados(Pasta As String)
+        Directory.CreateDirectory(Pasta)
+        Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
+        bancodedados.cBancoDados = Path.Combine(Pasta, "banco.sybevan")
+        bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & bancodedados.cBancoDados & ";Jet OLEDB:Engine Type=5"
+        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+    End Sub
+
     Public Sub New(Optional ComIdiomas As Boolean = False)
         Me.ComIdiomas = ComIdiomas
         AddHandler Vigia.Tick, AddressOf Vigiar

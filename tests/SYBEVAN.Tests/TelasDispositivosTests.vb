@@ -167,8 +167,6 @@ Public Class TelasDispositivosTests
         ' The web disk starts explorer (here the one in the current folder) on the host's admin$ share.
         Dim SaidaExplorer = Path.Combine(Pasta, "explorer.txt")
         Dim Explorer = Programa("explorer.exe", SaidaExplorer)
-        ' CheckBancoDados does not create the webdisk table yet (reported); the program's own CREATE makes it.
-        If Not bancodedados.DoesTableExist("webdisk", bancodedados.CONNECTION_STRING) Then bancodedados.CriarTabelaWebDisk()
         Assert.True(bancodedados.SalvarWebdisk(New Form, "Arquivos", "admin", "segredo", "files01", "", "smb", 445, 1, "novo"))
         Dim Anterior = Environment.CurrentDirectory
         Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
