@@ -223,6 +223,7 @@ Partial Public Class FrmTelaInicial
         LblUsuarioConectado.Text = bancodedados.UsuarioLogado
         AtualizarListagem("")
         ListarPlugins()
+        ListarUltimasConexoes()
         ' A .sql file given on the command line (FrmLogin) opens in the SQL editor.
         If bancodedados.ArquivoAssociado IsNot Nothing Then dispositivos.AbrirConexaoGrupoEditorSQL("editorsql", ControleTab, bancodedados.ArquivoAssociado)
         Try

@@ -432,6 +432,30 @@ Partial Public Class FrmTelaInicial
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Fills the last-connections combo from ultimasconexoes, newest first, leaving out deleted
+    ''' devices. Each item carries "tipo#id", the key CmbTextoConexao_SelectionChangeCommitted opens.
+    ''' </summary>
+    Public Sub ListarUltimasConexoes()
+        Try
+            Dim myConnOpened As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
+            myConnOpened.Open()
+            ' idconexao is text, so the id is joined as text.
+            Dim myAccessCommand As New OleDb.OleDbCommand("SELECT equipamentos.id, equipamentos.titulo, equipamentos.tipo FROM ultimasconexoes INNER JOIN equipamentos ON ultimasconexoes.idconexao = equipamentos.id & '' WHERE equipamentos.D_E_L_E_T_ = ? ORDER BY ultimasconexoes.id DESC", myConnOpened)
+            myAccessCommand.Parameters.AddWithValue("?", "N")
+            Dim myRs As OleDb.OleDbDataReader = myAccessCommand.ExecuteReader
+            cmbTextoConexao.Items.Clear()
+            Do While myRs.Read()
+                cmbTextoConexao.Items.Add(New ComboTagLista(myRs.Item("titulo").ToString, myRs.Item("tipo").ToString.ToLower & "#" & myRs.Item("id").ToString, Nothing))
+            Loop
+            myRs.Close()
+            myConnOpened.Close()
+        Catch ex As Exception
+            ErrorLogs.Logerrors(ex)
+            Popup.PopupShow(Idiomas._OcorreuErro, ex.Message, "erro64x64")
+        End Try
+    End Sub
+
     Private Sub ExecutaMenuPluginClick(ByVal sender As Object, ByVal e As EventArgs)
         '-- Pra descobrir qual item do menu é, basta fazer:
         Dim mTitle As String = sender.text

@@ -2173,6 +2173,7 @@ Module dispositivos
                         ' succeeds.
                         RDP.Connect()
                         ReceberDadosAcessos(cCodigo, _Conectando)
+                        If SalvarUltimasConexoes(cCodigo) Then FrmTelaInicial.ListarUltimasConexoes()
 
                         FrmTelaInicial.UseWaitCursor = False
                         FrmTelaInicial.Cursor = Cursors.Default
@@ -2277,6 +2278,7 @@ Module dispositivos
                         myWeb.Navigate(cEndereco)
 
                         ReceberDadosAcessos(cCodigo, _Conectando)
+                        If SalvarUltimasConexoes(cCodigo) Then FrmTelaInicial.ListarUltimasConexoes()
                         FrmTelaInicial.ControleTab.Visible = True
                         If FechaListaDispositivos = True Then
                             FrmTelaInicial.FecharMenuDispositivos(0, False)

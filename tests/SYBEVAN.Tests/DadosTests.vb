@@ -382,6 +382,24 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM logacessos"))
     End Sub
 
+    ''' <summary>Job 6: a device connected is listed in the last connections and opens again from there.</summary>
+    <Fact>
+    Public Sub UltimasConexoesListamEReabremODispositivo()
+        Dim T = TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarEquipamentos(1, "impressoras", "", "127.0.0.1", "", "Impressora", "sala"))
+        Dim Id As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'Impressora'")
+        Assert.Empty(T.cmbTextoConexao.Items)
+        Assert.Empty(Responder(Sub() dispositivos.ConectarDispositivo(CStr(Id), "impressoras#" & Id)))
+        Dim Item = Assert.Single(T.cmbTextoConexao.Items.Cast(Of ComboTagLista))
+        Assert.Equal("Impressora", Item.Name)
+
+        ' With its tab closed, choosing the device in the combo connects again.
+        T.ControleTab.TabPages.Clear()
+        T.cmbTextoConexao.SelectedIndex = 0
+        Assert.Empty(Responder(Sub() Clicar(T, "CmbTextoConexao_SelectionChangeCommitted")))
+        Assert.Equal("impressoras#" & Id, CStr(T.ControleTab.SelectedTab.Tag))
+    End Sub
+
     ''' <summary>Job 7: an external program is created, run from the main window's menu and combo, edited and deleted.</summary>
     <Fact>
     Public Sub ProgramaExternoCriadoExecutadoEditadoEExcluido()
