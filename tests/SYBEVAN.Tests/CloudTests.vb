@@ -8,13 +8,15 @@ Imports SYBEVAN
 ''' Preferences window, the web versioning window), behind the cloud switches that stay off. MEGA and
 ''' Google Drive run on their stand-ins in a temporary folder, the product's cloud on the web service
 ''' stand-in (stubs/WebService, started here on a free port), FTP on the server named by
-''' SYBEVAN_FTP_URL / SYBEVAN_FTP_USER / SYBEVAN_FTP_PASSWORD.
+''' SYBEVAN_FTP_URL / SYBEVAN_FTP_USER / SYBEVAN_FTP_PASSWORD, Google's first sign-in on the sign-in
+''' stand-in (stubs/GoogleSignIn, started here with the certificate named by SYBEVAN_GOOGLE_SIGNIN_PFX).
 ''' </summary>
 Public Class CloudTests
     Implements IDisposable
 
     Private ReadOnly Pasta As String = Path.Combine(Path.GetTempPath(), "sybevan-cloud-" & Guid.NewGuid().ToString("N"))
     Private Servico As Process
+    Private EntradaGoogle As Process
     ''' <summary>The program's state (settings, module fields, the language files beside the program), put back on Dispose.</summary>
     Private ReadOnly Estado As New EstadoDoPrograma(ComIdiomas:=True)
     ''' <summary>client_id.json written beside the program by this test, removed on Dispose.</summary>
@@ -38,6 +40,7 @@ Public Class CloudTests
             aba.Dispose()
         Next
         If Servico IsNot Nothing AndAlso Not Servico.HasExited Then Servico.Kill()
+        If EntradaGoogle IsNot Nothing AndAlso Not EntradaGoogle.HasExited Then EntradaGoogle.Kill()
         If ClienteGoogle IsNot Nothing Then File.Delete(ClienteGoogle)
         Estado.Dispose()
     End Sub
@@ -127,8 +130,8 @@ Public Class CloudTests
         item.Focused = True
     End Sub
 
-    ''' <summary>Google sign-in with the token a former sign-in left (no network): client_id.json beside the program, the token in the profile.</summary>
-    Private Sub ContaGoogle()
+    ''' <summary>Google sign-in with the token a former sign-in left (no network): client_id.json beside the program, the token in the profile (none for a first sign-in).</summary>
+    Private Sub ContaGoogle(Optional comToken As Boolean = True)
         Dim clientId = Path.Combine(Application.StartupPath, "client_id.json")
         If Not File.Exists(clientId) Then
             ClienteGoogle = clientId
@@ -136,16 +139,33 @@ Public Class CloudTests
         End If
         Dim token = FuncoesGoogle.ArquivoCredencial.Replace("\", "/")
         Directory.CreateDirectory(Path.GetDirectoryName(token))
+        File.Delete(token)
+        If Not comToken Then Return
         File.WriteAllText(token, "{""access_token"":""acesso"",""token_type"":""Bearer"",""expires_in"":3599,""refresh_token"":""renovar"",""scope"":""https://www.googleapis.com/auth/drive"",""Issued"":""" & DateTime.Now.ToString("o") & """,""IssuedUtc"":""" & DateTime.UtcNow.ToString("o") & """}")
     End Sub
 
-    ''' <summary>Starts the web service stand-in on a free port with one account; returns its key.</summary>
-    Private Function ServicoWeb(email As String, senha As String, quota As Long) As String
+    ''' <summary>The build output of the stand-in in stubs/pasta.</summary>
+    Private Shared Function Substituto(pasta As String, exe As String) As String
         Dim raiz = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", "WebService"))
+        While Not Directory.Exists(Path.Combine(raiz.FullName, "stubs", pasta))
             raiz = raiz.Parent
         End While
-        Dim exe = If(Environment.GetEnvironmentVariable("SYBEVAN_WEBSERVICE_EXE"), Path.Combine(raiz.FullName, "stubs", "WebService", "bin", "Debug", "net48", "SybevanWebService.exe"))
+        Return Path.Combine(raiz.FullName, "stubs", pasta, "bin", "Debug", "net48", exe)
+    End Function
+
+    Private Shared Function Aberta(host As String, porta As Integer) As Boolean
+        Try
+            Using c As New Sockets.TcpClient(host, porta)
+                Return True
+            End Using
+        Catch
+            Return False
+        End Try
+    End Function
+
+    ''' <summary>Starts the web service stand-in on a free port with one account; returns its key.</summary>
+    Private Function ServicoWeb(email As String, senha As String, quota As Long) As String
+        Dim exe = If(Environment.GetEnvironmentVariable("SYBEVAN_WEBSERVICE_EXE"), Substituto("WebService", "SybevanWebService.exe"))
         Dim dados = Path.Combine(Pasta, "web")
         Dim criar = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --data """ & dados & """ --add-user " & email & " " & senha & " " & quota) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Dim saida = criar.StandardOutput.ReadToEnd()
@@ -161,15 +181,7 @@ Public Class CloudTests
         SybevanCloudFuncoes.WebLinkSecure = site & "/softwares/usuarios/webservice.php?"
         SybevanCloudFuncoes.WebLinkDownload = site & "/softwares/download.php?p="
         SybevanCloudFuncoes.WebLinkUsuarios = site & "/softwares/usuarios/"
-        Esperar(Function()
-                    Try
-                        Using c As New Sockets.TcpClient("127.0.0.1", porta)
-                            Return True
-                        End Using
-                    Catch
-                        Return False
-                    End Try
-                End Function)
+        Esperar(Function() Aberta("127.0.0.1", porta))
         Return chave
     End Function
 
@@ -265,6 +277,34 @@ Public Class CloudTests
                 drive.btnHome.PerformButtonClick()
                 Assert.Equal({"Fotos", "resumo.txt"}, Itens(drive.ListView1))
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub GooglePrimeiraEntradaPeloNavegadorAtivaAContaNasPreferencias()
+        Dim pfx = Environment.GetEnvironmentVariable("SYBEVAN_GOOGLE_SIGNIN_PFX")
+        Assert.False(String.IsNullOrEmpty(pfx), "SYBEVAN_GOOGLE_SIGNIN_PFX names the certificate of the sign-in stand-in (accounts.google.com and oauth2.googleapis.com on 127.0.0.1, .ci/run)")
+        ContaGoogle(comToken:=False)
+        EntradaGoogle = Process.Start(New ProcessStartInfo("mono", """" & Substituto("GoogleSignIn", "GoogleSignIn.exe") & """ --pfx """ & pfx & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Esperar(Function() Aberta("accounts.google.com", 443))
+        ' Google's address answers here over a certificate this machine trusts; else the sign-in would wait for the browser forever.
+        Dim resposta = WebExceptionStatus.Success
+        Try
+            WebRequest.Create("https://accounts.google.com/o/oauth2/v2/auth").GetResponse().Close()
+        Catch ex As WebException
+            resposta = ex.Status
+        End Try
+        Assert.Equal(WebExceptionStatus.ProtocolError, resposta)
+        ' The user's browser, which xdg-open starts: it follows the sign-in page's answer back to the program.
+        Environment.SetEnvironmentVariable("BROWSER", "curl -sfL -o /dev/null")
+        ComDialogos(Confirmar(""),
+            Sub()
+                Dim pref As New FrmPrefrencias
+                Carregar(pref)
+                Chamar(pref, "BtnGoogleAtivar_Click", pref.BtnGoogleAtivar, EventArgs.Empty)
+                Assert.Equal("10061", pref.BtnGoogleAtivar.Tag)
+                Assert.EndsWith(": 15.00 GB", pref.LblGoogleTotal.Text)
+            End Sub)
+        Assert.Contains("""refresh_token""", File.ReadAllText(FuncoesGoogle.ArquivoCredencial.Replace("\", "/")))
     End Sub
 
     <Fact>
