@@ -90,14 +90,6 @@ Public Class CloudTests
         GetType(Form).GetMethod("OnLoad", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {EventArgs.Empty})
     End Sub
 
-    Private Shared Sub Esperar(condicao As Func(Of Boolean))
-        Dim fim = DateTime.Now.AddSeconds(20)
-        While Not condicao() AndAlso DateTime.Now < fim
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-    End Sub
-
     Private Shared Function Soltar(ParamArray arquivos As String()) As DragEventArgs
         Dim dados As New DataObject(DataFormats.FileDrop, arquivos)
         Return New DragEventArgs(dados, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)

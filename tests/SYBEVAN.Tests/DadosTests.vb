@@ -58,16 +58,6 @@ Public Class DadosTests
         Return bancodedados.Encriptacao.EncryptData(Texto)
     End Function
 
-    ''' <summary>Pumps the message queue until the condition holds or the time is up.</summary>
-    Private Shared Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 10) As Boolean
-        Dim Fim = DateTime.Now.AddSeconds(Segundos)
-        While Not Condicao() AndAlso DateTime.Now < Fim
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Return Condicao()
-    End Function
-
     ''' <summary>
     ''' Runs the action; while it runs, every modal FrmFinalizar message is answered with the
     ''' given result and each modal window of type T is handed once to Tratar. Returns the

@@ -31,20 +31,6 @@ Public Class EditorSqlJobsTests
         End Try
     End Sub
 
-    Private Shared Function Env(nome As String, padrao As String) As String
-        Dim valor As String = Environment.GetEnvironmentVariable(nome)
-        Return If(String.IsNullOrEmpty(valor), padrao, valor)
-    End Function
-
-    Private Shared Sub Esperar(condicao As Func(Of Boolean))
-        Dim limite As DateTime = DateTime.Now.AddSeconds(20)
-        Do Until condicao() OrElse DateTime.Now > limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>
     ''' Runs corpo while a timer hands each new modal window to responder (its actions run after
     ''' the window's own loop has started); message boxes are answered Yes.

@@ -27,24 +27,6 @@ Public Class EditorSqlTests
         End Try
     End Sub
 
-    Private Shared Function Env(nome As String, padrao As String) As String
-        Dim valor As String = Environment.GetEnvironmentVariable(nome)
-        Return If(String.IsNullOrEmpty(valor), padrao, valor)
-    End Function
-
-    ''' <summary>
-    ''' Pumps messages, so the editor's threads can Invoke onto this thread, until the condition
-    ''' holds (or 30 seconds pass).
-    ''' </summary>
-    Private Shared Sub Esperar(condicao As Func(Of Boolean))
-        Dim limite As DateTime = DateTime.Now.AddSeconds(30)
-        Do Until condicao() OrElse DateTime.Now > limite
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
-        Application.DoEvents()
-    End Sub
-
     ''' <summary>
     ''' Waits until the table listing started by opening the connection has ended (it clears
     ''' LblNoClicado last) and the tree holds the given table, if one is given.

@@ -128,3 +128,25 @@ Friend NotInheritable Class EstadoDoPrograma
     End Sub
 
 End Class
+
+''' <summary>What the tests share besides the program's state.</summary>
+Friend Module Ajudantes
+
+    ''' <summary>Pumps the message queue, so the program's threads can Invoke onto this thread, until the condition holds or the time is up.</summary>
+    Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 30) As Boolean
+        Dim Fim = DateTime.Now.AddSeconds(Segundos)
+        While Not Condicao() AndAlso DateTime.Now < Fim
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        End While
+        Application.DoEvents()
+        Return Condicao()
+    End Function
+
+    ''' <summary>The environment variable, or padrao when it is not set.</summary>
+    Function Env(nome As String, padrao As String) As String
+        Dim valor As String = Environment.GetEnvironmentVariable(nome)
+        Return If(String.IsNullOrEmpty(valor), padrao, valor)
+    End Function
+
+End Module

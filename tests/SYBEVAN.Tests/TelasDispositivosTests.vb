@@ -86,16 +86,6 @@ Public Class TelasDispositivosTests
         Modulo.GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {New Button With {.Tag = Tag}, EventArgs.Empty})
     End Sub
 
-    ''' <summary>Pumps the message queue until the condition holds or the time is up.</summary>
-    Private Shared Function Esperar(Condicao As Func(Of Boolean), Optional Segundos As Integer = 10) As Boolean
-        Dim Fim = DateTime.Now.AddSeconds(Segundos)
-        While Not Condicao() AndAlso DateTime.Now < Fim
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        Return Condicao()
-    End Function
-
     Private Shared ReadOnly Property Tela As FrmTelaInicial
         Get
             Return SYBEVAN.My.MyProject.Forms.FrmTelaInicial
