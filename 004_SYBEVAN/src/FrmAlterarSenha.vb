@@ -49,7 +49,7 @@ Public Class FrmAlterarSenha
             PopupShow(Global.SYBEVAN.TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro, "erro64x64")
         End If
     End Sub
-    Private Sub TxtNovaSenha_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TxtNovaSenha_LostFocus(sender As Object, e As EventArgs) Handles TxtNovaSenha.LostFocus
         Valida()
     End Sub
     Private Sub TxtPergunta_LostFocus(sender As Object, e As EventArgs) Handles txtPergunta.LostFocus
@@ -58,12 +58,12 @@ Public Class FrmAlterarSenha
     Private Sub TxtResposta_LostFocus(sender As Object, e As EventArgs) Handles txtResposta.LostFocus
         Valida()
     End Sub
-    Private Sub TxtSenhaAtual_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TxtSenhaAtual_LostFocus(sender As Object, e As EventArgs) Handles TxtSenhaAtual.LostFocus
         Valida()
     End Sub
     ''' <summary>
-    ''' Salvar is enabled only when all four fields hold something other than blanks. This runs only
-    ''' when the question or answer field loses focus.
+    ''' Salvar is enabled only when all four fields hold something other than blanks. This runs when
+    ''' any of the four fields loses focus.
     ''' </summary>
     Private Sub Valida()
         If TxtNovaSenha.Text.Trim = "" Or

@@ -44,10 +44,10 @@ Public Class FrmEsqueciSenha
         End If
     End Sub
 
-    Private Sub BtnCancelar_Click(sender As Object, e As EventArgs)
+    Private Sub BtnCancelar_Click(sender As Object, e As EventArgs) Handles BtnCancelar.Click
     End Sub
 
-    Private Sub BtnSalvar_Click(sender As Object, e As EventArgs)
+    Private Sub BtnSalvar_Click(sender As Object, e As EventArgs) Handles BtnSalvar.Click
     End Sub
 
     Private Sub TxtEmail_LostFocus(sender As Object, e As EventArgs) Handles txtEmail.LostFocus

@@ -408,8 +408,9 @@ Public Class FrmImportar
         ' validation leaves it off.
         btnImportar.Enabled = False
 
-        ' Clears the previous file's binding before any format is loaded.
+        ' Clears the previous file's binding and columns before any format is loaded.
         DataGridView1.DataSource = Nothing
+        DataGridView1.Columns.Clear()
         DataGridView1.Refresh()
         If txtOrigem.Text.Trim = "" Then
             TelaMensagem(Me, Idiomas._OcorreuErro, Idiomas._ArquivoNaoExiste, False, True, "Ok", My.Resources.erro64x64, 314, 133, "finalizar")

@@ -1057,7 +1057,7 @@ Public Class FrmManutencaoConexoes
 
                 If Not e.CancelEdit Then
                     ' Saved only when no check above cancelled the edit.
-                    AlterarLegenda(titulo, codigo, "", CodigoGrupo)
+                    AlterarLegenda(titulo, codigo, "", IIf(CodigoGrupo = 0, codigo, 0))
                 End If
 
 

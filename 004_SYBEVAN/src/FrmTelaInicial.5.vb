@@ -183,7 +183,7 @@ ORDER BY grupos.titulo
                         ((favoritos.D_E_L_E_T_)= ""N"") And 
                         ((favoritos.U_S_E_R_)=" & bancodedados.IdUsuarioLogado & "))
                     ) TABELA
-                    WHERE grupo = " & tIDGrupo & " or favoritos.grupoprincipal = " & lIDGrupo & " ORDER BY titulo ASC"
+                    WHERE grupo = " & tIDGrupo & " or grupoprincipal = " & lIDGrupo & " ORDER BY titulo ASC"
 
 
                 Dim comandodispositivo = New OleDb.OleDbCommand(SegundoComando, conn)

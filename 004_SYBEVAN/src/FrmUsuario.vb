@@ -168,7 +168,7 @@ Public Class FrmUsuario
         Call Valida()
     End Sub
 
-    Private Sub TxtEmail_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TxtEmail_LostFocus(sender As Object, e As EventArgs) Handles txtEmail.LostFocus
         If txtEmail.Text.Trim = "" Then
             Popup.PopupShow(Idiomas._OcorreuErro, Idiomas._CamposObrigatorios, "erro64x64")
             txtEmail.Focus()
@@ -205,7 +205,7 @@ Public Class FrmUsuario
         Call Valida()
     End Sub
 
-    Private Sub TxtSenha_LostFocus(sender As Object, e As EventArgs)
+    Private Sub TxtSenha_LostFocus(sender As Object, e As EventArgs) Handles txtSenha.LostFocus
         If txtNome.Text.Trim = "" Then
             Popup.PopupShow(Idiomas._OcorreuErro, Idiomas._CamposObrigatorios, "erro64x64")
             txtNome.Focus()

@@ -109,6 +109,42 @@ Public Class DadosSenhaTests
         End Using
     End Sub
 
+    ''' <summary>Types each text into its field and leaves the field (its LostFocus event), in order.</summary>
+    Private Shared Sub Preencher(Campos As Control(), ParamArray Textos() As String)
+        For i As Integer = 0 To Campos.Length - 1
+            Campos(i).Text = Textos(i)
+            GetType(Control).GetMethod("OnLostFocus", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Campos(i), New Object() {EventArgs.Empty})
+        Next
+    End Sub
+
+    ''' <summary>Jobs 2 and 3: Save follows the fields as each is left: a new user's fields filled in order turn it on, a new password cleared turns it off.</summary>
+    <Fact>
+    Public Sub SalvarSegueOsCamposAoSairDeCada()
+        Dim T = TelaComBancoNovo()
+        Dim Usuario As Boolean = False
+        Ajuda("Dialogo", {GetType(FrmUsuario)}, New FrmUsuario(), New Action(Of FrmUsuario)(Sub(f)
+                                                                                                  f.lblAcao.Text = "novo" : f.lblCodigo.Text = "0"
+                                                                                                  Preencher({f.txtUsuario, f.txtSenha, f.txtNome, f.txtEmail}, "carla", "s1", "Carla", "carla@x")
+                                                                                                  Usuario = f.btnSalvar.Enabled
+                                                                                              End Sub))
+        Assert.True(Usuario)
+
+        Dim Cheio As Boolean = False
+        Dim Vazio As Boolean = True
+        bancodedados.UsuarioLogado = "admin"
+        T.LblUsuarioConectado.Text = "admin"
+        Responder(Sub() Clicar(T, "LblUsuarioConectado_Click"), Tratar:=Sub(Janela)
+                                                                            Dim f = CType(Janela, FrmAlterarSenha)
+                                                                            Preencher({f.TxtSenhaAtual, f.TxtNovaSenha, f.txtPergunta, f.txtResposta}, "s1", "s2", "Qual é a sua fruta favorita?", "uva")
+                                                                            Cheio = f.btnSalvar.Enabled
+                                                                            Preencher({f.TxtNovaSenha}, "")
+                                                                            Vazio = f.btnSalvar.Enabled
+                                                                            f.Close()
+                                                                        End Sub, Tipo:=GetType(FrmAlterarSenha))
+        Assert.True(Cheio)
+        Assert.False(Vazio)
+    End Sub
+
     ''' <summary>Job 4: a device dragged onto another group moves there; a group is renamed in place.</summary>
     <Fact>
     Public Sub DispositivoArrastadoParaOutroGrupoEGrupoRenomeado()

@@ -350,8 +350,12 @@ Public Class DadosTests
         Assert.True(bancodedados.SalvarEquipamentos(Grupo, "Computadores", "", "10.0.0.7", "3389", "Banco", "cpd"))
         Dim Id As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'Banco'")
 
-        Assert.True(bancodedados.SalvarFavoritos(CStr(Id), Grupo, 0))
+        ' Marked from the device's menu, which lists the favourites again: the group's entry holds the device.
+        T.lblBotaoClicado.Text = "computadores#" & Id
+        Clicar(T, "FavoritosToolStripMenuItem_Click")
         Assert.True(bancodedados.EhFavorito(Id))
+        Dim Favorito = T.MenusFavoritos.Items.OfType(Of ToolStripMenuItem).Single(Function(i) i.Text = "Servidores")
+        Assert.Contains(Favorito.DropDownItems.Cast(Of ToolStripItem), Function(i) i.Text = "Banco")
         T.ListaTodosDispositivos("serv")
         Assert.Contains(T.MenusFavoritos.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Servidores")
         Assert.Contains(T.MenusPesquisaRapida.Items.Cast(Of ToolStripItem), Function(i) i.Text = "Servidores")

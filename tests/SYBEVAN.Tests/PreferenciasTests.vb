@@ -168,6 +168,63 @@ Public Class PreferenciasTests
     End Sub
 
     <Fact>
+    Public Sub ManutencaoRenomeiaGrupoEDispositivoNoLugar()
+        Assert.True(bancodedados.SalvarGrupos(New Form(), "Servidores", "novo"))
+        Dim Grupo As Integer = Grupos()("Servidores")
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "127.0.0.1", "3389", "Local"))
+        Using Manutencao As New FrmManutencaoConexoes()
+            Manutencao.Show()
+            ' As F2 and typing a new name do: the focused item's label edit ends with the new name.
+            Dim Renomear = Sub(Item As ListViewItem, Nome As String)
+                               Item.Selected = True
+                               Item.Focused = True
+                               Clicar(Manutencao, "ListView1_AfterLabelEdit", New LabelEditEventArgs(Item.Index, Nome))
+                           End Sub
+            Renomear(Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.EndsWith(" - Servidores")), "Filial")
+            Clicar(Manutencao, "ListView1_MouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+            Renomear(Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(), "Banco")
+        End Using
+        Assert.Equal(Grupo, Grupos()("Filial"))
+        Using Manutencao As New FrmManutencaoConexoes()
+            Manutencao.Show()
+            Dim Filial = Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.EndsWith(" - Filial"))
+            Filial.Selected = True
+            Filial.Focused = True
+            Clicar(Manutencao, "ListView1_MouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+            Assert.Equal("Banco", Manutencao.ListView1.Items.Cast(Of ListViewItem).Single().Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImportaXmlDepoisDeCsvNaMesmaJanela()
+        Dim Csv As String = Path.Combine(Pasta, "grupos.csv")
+        Dim Xml As String = Path.Combine(Pasta, "grupos.xml")
+        File.WriteAllText(Csv, "id;titulo;grupoprincipal;tipo" & vbLf & "0;Do CSV;0;conexoes" & vbLf)
+        File.WriteAllText(Xml, "<GRUPOS><GRUPO><id>0</id><titulo>Do XML</titulo><grupoprincipal>0</grupoprincipal><tipo>conexoes</tipo></GRUPO></GRUPOS>")
+        ' Each import ends with a warning for the grid's empty new row; the list is read in the
+        ' same tick that answers it, before it closes.
+        Dim Avisos As New List(Of String)
+        Dim Ler As EventHandler = Sub() Avisos.AddRange(Application.OpenForms.OfType(Of FrmMensagemAviso).SelectMany(Function(m) m.ListBox1.Items.Cast(Of String)))
+        RemoveHandler Relogio.Tick, AddressOf Responder
+        AddHandler Relogio.Tick, Ler
+        AddHandler Relogio.Tick, AddressOf Responder
+        Using Importar As New FrmImportar()
+            Importar.rbGrupos.Checked = True
+            Importar.Show()
+            For Each Arquivo In {Csv, Xml}
+                Importar.rbCSV.Checked = Arquivo Is Csv
+                Importar.rbXML.Checked = Arquivo Is Xml
+                Importar.txtOrigem.Text = Arquivo
+                Clicar(Importar, "BtnValidar_Click")
+                Clicar(Importar, "BtnImportar_Click")
+            Next
+        End Using
+        Assert.Contains("Do CSV", Grupos().Keys)
+        Assert.Contains("Do XML", Grupos().Keys)
+        Assert.Equal({"[" & SYBEVAN.Idiomas._Linha & ": 2] Campo em branco"}, Avisos.Distinct())
+    End Sub
+
+    <Fact>
     Public Sub ExportaEImportaGrupos()
         Assert.True(bancodedados.SalvarGrupos(New Form(), "Impressoras do andar", "novo"))
         Dim Destino As String = Path.Combine(Pasta, "exportar") & Path.DirectorySeparatorChar
