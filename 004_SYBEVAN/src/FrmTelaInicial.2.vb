@@ -224,6 +224,8 @@ Partial Public Class FrmTelaInicial
         AtualizarListagem("")
         ListarPlugins()
         ListarUltimasConexoes()
+        ' The tree's appearance saved by FrmPropriedadeTreeView comes back.
+        Funcoes.RestauraTreeViewXML()
         ' A .sql file given on the command line (FrmLogin) opens in the SQL editor.
         If bancodedados.ArquivoAssociado IsNot Nothing Then dispositivos.AbrirConexaoGrupoEditorSQL("editorsql", ControleTab, bancodedados.ArquivoAssociado)
         Try
@@ -231,6 +233,7 @@ Partial Public Class FrmTelaInicial
             PopularIdiomasMenu(Idiomas._IdiomaPadrao, ListaBandeiras)
             PopularIdiomasMenux(Idiomas._IdiomaPadrao, MenuIdiomas, ListaBandeiras)
             AjustarIdioma(Idiomas._IdiomaPadrao)
+            CarregarPlaylist()
             lblWindows.Text = Funcoes.DadosWindows()
             Licensas.GerenciarLicenca()
             lblProcessador.Text = Funcoes.DadosProcessador()

@@ -658,10 +658,19 @@ Partial Public Class FrmTelaInicial
     End Sub
 
     ''' <summary>
-    ''' Reloads the texts of the program from the language now in Idiomas._IdiomaPadrao.
+    ''' Reloads the texts of the program from the language now in Idiomas._IdiomaPadrao, then the
+    ''' window's own texts and menus from its section of the language file (the play-list menu from
+    ''' the player's). The controls match on their whole tag, since the device panel's buttons carry
+    ''' a five-digit code followed by the device.
     ''' </summary>
     Private Sub TraduzirIdioma()
         Idiomas.Traduzir()
+        TraduzirXML.TraduzirTextos(Idiomas._IdiomaPadrao, "telainicial", Me, Me)
+        TraduzirXML.TraduzirStatusStrip(Idiomas._IdiomaPadrao, "telainicial", Me, StatusStrip1)
+        For Each Menu As ContextMenuStrip In {MenuDeMenus, MenuArvore, MenuBarraStatus, MenuTabs, MenuBotaoMenu, MenuGrupos, MenuBotaoNovo, MenuBotao, MenuBotoes, MenuAbaConexao}
+            TraduzirXML.TraduzirMenuContexto(Idiomas._IdiomaPadrao, "telainicial", Me, Menu)
+        Next
+        TraduzirXML.TraduzirMenuContexto(Idiomas._IdiomaPadrao, "tocador", Me, MenuPlayList)
     End Sub
 
 End Class

@@ -145,6 +145,7 @@ Partial Public Class FrmTelaInicial
                 ' lContinue False means a fresh start, which rebuilds the playlist from ListBox1.
                 ' True means resume the playlist WMP already holds, without rebuilding it.
                 If lContinue = False Then
+                    CarregarPlaylist()
                     FuncoesMP3.LimparArquivoPlaylist()
 
                     Dim pListToPlay As WMPLib.IWMPPlaylist = WMP1.playlistCollection.newPlaylist("soundsToPlay2")
@@ -245,6 +246,22 @@ Partial Public Class FrmTelaInicial
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Fills ListBox1 with the existing files of the play list that the mp3 tab keeps in mp3.ini;
+    ''' Previous and Next are offered while it holds any.
+    ''' </summary>
+    Private Sub CarregarPlaylist()
+        Dim Arquivo As String = ReadIni(FuncoesMP3.ArquivoIniMp3, "Configuração", "Playlist", "")
+        ListBox1.Items.Clear()
+        If IO.File.Exists(Arquivo) Then
+            ListBox1.Items.AddRange(XDocument.Load(Arquivo).Descendants("media").Select(Function(m) CStr(m.Attribute("src"))).Where(AddressOf IO.File.Exists).ToArray())
+        End If
+        BtnAnterior.Enabled = ListBox1.Items.Count > 0
+        BtnProximo.Enabled = BtnAnterior.Enabled
+        BtnAnterior.Visible = BtnAnterior.Enabled
+        BtnProximo.Visible = BtnAnterior.Enabled
     End Sub
 
     Private Sub BtnAnterior_Click(sender As Object, e As EventArgs) Handles BtnAnterior.Click

@@ -142,6 +142,10 @@ Public Class PreferenciasTests
                 Assert.Equal("English", Preferencias.cbmIdioma.Text)
                 Assert.Equal("Exit the program without asking", Preferencias.chkSair.Text)
             End Using
+            ' The main window's own texts and menus, the play-list menu among them.
+            Assert.Equal("Device list", Tela.lblListaComputadores.Text)
+            Assert.Equal("Preferences", Tela.btnConfigPreferencias.Text)
+            Assert.Equal("Stop", Tela.BtnParar.Text)
         Finally
             ' The program's messages go back to Portuguese for the tests after this one.
             Tela.ExecutaMenuIdiomaClick(New ToolStripMenuItem With {.Text = "Portugues Brasil", .Tag = Path.Combine(Pasta, "idiomas", "portugues-brasil.xml")}, EventArgs.Empty)

@@ -278,6 +278,38 @@ Public Class TelasDispositivosTests
     End Sub
 
     <Fact>
+    Public Sub TocadorDaTelaInicialTocaAPlaylistDoMp3Ini()
+        NovoBanco()
+        FuncoesMP3.ArquivoIniMp3 = Path.Combine(Pasta, "mp3.ini")
+        Dim Musicas = {NovoMp3("um.mp3", "Primeira", "banda", "disco"), NovoMp3("dois.mp3", "Segunda", "banda", "disco")}
+        Dim Lista = Path.Combine(Pasta, "lista.wpl")
+        Using Linhas As New ListView
+            Linhas.Items.AddRange(Musicas.Select(Function(m) New ListViewItem With {.Tag = m}).ToArray())
+            CriarPlaylist.CriarArquivoPlaylist(Lista, Linhas)
+        End Using
+        modINI.WriteIni(FuncoesMP3.ArquivoIniMp3, "Configuração", "Playlist", Lista)
+        ' From the start (with the program's language files): the mini control lists the mp3 tab's
+        ' play list and plays it on the main window's player.
+        Using Idiomas As New EstadoDoPrograma(ComIdiomas:=True)
+            Tela.Show()
+            Tela.ControleToolStripMenuItem.PerformClick()
+            Dim Mini = SYBEVAN.My.MyProject.Forms.FrmMiniControle
+            Try
+                Assert.Equal(Musicas, Mini.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)))
+                Chamar(Mini, "BtnPlay_Click", Mini, EventArgs.Empty)
+                Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, Tela.WMP1.playState)
+                Assert.Equal(2, Tela.WMP1.currentPlaylist.count)
+                Chamar(Mini, "BtnProximo_Click", Mini, EventArgs.Empty)
+                Assert.Equal(Musicas(1), Tela.WMP1.URL)
+                Chamar(Mini, "BtnAnterior_Click", Mini, EventArgs.Empty)
+                Assert.Equal(Musicas(0), Tela.WMP1.URL)
+            Finally
+                Mini.Close()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub CapturaDeTelaSalvaAAreaComoImagem()
         NovoBanco()
         Dim Destino = Path.Combine(Pasta, "capturas") & "/"
@@ -383,12 +415,11 @@ Public Class TelasDispositivosTests
                 Chamar(Propriedades, "BntConfirmar_Click", Propriedades, EventArgs.Empty)
             End Using
             Assert.True(File.Exists("listadispositivos.xml"))
-            Using Arvore As New TreeView
-                Funcoes.AlterarTreeViewXML(Arvore)
-                Assert.Equal(Color.DarkRed.ToArgb(), Arvore.ForeColor.ToArgb())
-                Assert.False(Arvore.ShowLines)
-                Assert.Equal(Tela.TreeView1.Font.Name, Arvore.Font.Name)
-            End Using
+            ' The next start's main window reads it back.
+            SYBEVAN.My.MyProject.Forms.FrmTelaInicial = Nothing
+            Tela.Show()
+            Assert.Equal(Color.DarkRed.ToArgb(), Tela.TreeView1.ForeColor.ToArgb())
+            Assert.False(Tela.TreeView1.ShowLines)
         Finally
             Environment.CurrentDirectory = Anterior
         End Try
