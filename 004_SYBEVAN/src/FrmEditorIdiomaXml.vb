@@ -499,7 +499,8 @@ Public Class FrmEditorIdiomaXml
         FrmModificarNo.Text = Origem
         FrmModificarNo.LblOrigem.Text = Origem
         FrmModificarNo.lblArquivo.Text = ArquivoXML
-        If FrmModificarNo.ShowDialog() = Windows.Forms.DialogResult.OK Then
+        FrmModificarNo.Posicao = Posicao
+        If FrmModificarNo.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             Dim Linha2 As Integer = 0
             Dim Linha As Integer = Posicao
             ' Dialog row i is copied into grid row Posicao + i, for example a heading at row 12

@@ -2,11 +2,13 @@ Imports System.Xml
 
 ''' <summary>
 ''' Edits the texts of one group of a language file. Timer1 (enabled by the caller after setting
-''' LblOrigem and lblArquivo) loads the group: a row for the group, then one row per control and
-''' one blank row per closing tag, in the same order as FrmEditorIdiomaXml's grid, so the caller
-''' can copy row i back into its row Posicao + i.
+''' LblOrigem, lblArquivo and Posicao) loads the group: a row for the group, then one row per
+''' control and one blank row per closing tag, in the same order as FrmEditorIdiomaXml's grid, so
+''' the caller can copy row i back into its row Posicao + i. The rows come from the file, their
+''' texts from the owner's grid, so edits not yet saved there are kept.
 ''' </summary>
 Public Class FrmEditorIdiomaXmlForm
+    Public Posicao As Integer
     Declare Function ReleaseCapture Lib "user32.dll" () As Boolean
     Declare Function SendMessage Lib "user32.dll" (ByVal hWnd As System.IntPtr, ByVal Msg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
 
@@ -19,6 +21,10 @@ Public Class FrmEditorIdiomaXmlForm
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         Timer1.Enabled = False
         CarregarGrupo(lblArquivo.Text.Trim, LblOrigem.Text.Trim)
+        Dim Grade As DataGridView = CType(Owner, FrmEditorIdiomaXml).DataGridView1
+        For Each Linha As DataGridViewRow In DataGridView1.Rows
+            Linha.Cells(1).Value = Grade.Rows(Posicao + Linha.Index).Cells(1).Value
+        Next
     End Sub
 
     Private Sub CarregarGrupo(ByVal ArquivoXML As String, ByVal Grupo As String)

@@ -9,8 +9,7 @@ Public Class FrmEditorIdiomaXmlNovo
     Private Sub FrmEditorIdiomaXmlNovo_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         themes.ThemeBotoes(btnOk, False)
         themes.ThemeBotoes(btnCancelar, False)
-        ' The key and the icon are chosen elsewhere (language code and flag picker).
-        txtKey.ReadOnly = True
+        ' The icon is chosen with the flag picker; the key (the language's culture name) is typed here.
         txtIcon.ReadOnly = True
     End Sub
 

@@ -79,7 +79,7 @@ Public Class PreferenciasTests
             Assert.Equal("/usr/bin/telnet", Preferencias.txtTelnet.Text)
             ' The online copy sits behind the cloud licence, which stays closed.
             Assert.False(Preferencias.chkCopiaOnline.Enabled)
-            Assert.Equal("Portugues Brasil", Preferencias.cbmIdioma.Text)
+            Assert.Equal("Portugues BR", Preferencias.cbmIdioma.Text)
 
             ' Backup: gzip copy and readme in the chosen folder.
             Dim Copias As String = Path.Combine(Pasta, "copias") & Path.DirectorySeparatorChar

@@ -77,6 +77,20 @@ Public Class TelasDispositivosTests
         Return Mensagens
     End Function
 
+    ''' <summary>Runs the action and, once a modal T it opens is up and Pronta holds for it (its own start-up done), answers it with Tratar as a person would.</summary>
+    Private Shared Sub Atender(Of T As Form)(Acao As Action, Pronta As Func(Of T, Boolean), Tratar As Action(Of T))
+        Using Relogio As New Timer With {.Interval = 50}
+            AddHandler Relogio.Tick, Sub()
+                                         Dim Janela = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal AndAlso Pronta(f))
+                                         If Janela Is Nothing Then Return
+                                         Relogio.Stop()
+                                         Tratar(Janela)
+                                     End Sub
+            Relogio.Start()
+            Acao()
+        End Using
+    End Sub
+
     Private Shared Function Todos(Pai As Control) As IEnumerable(Of Control)
         Return Pai.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Todos(c)))
     End Function
@@ -317,46 +331,77 @@ Public Class TelasDispositivosTests
         ' there before afterwards.
         Dim PastaIdiomas = Path.Combine(Application.StartupPath, "idiomas")
         Using Pastas As New EstadoDoPrograma(ComIdiomas:=True)
-            ' The editor writes a tag with an empty text back as a group; the shipped files' empty
-            ' "nameprogram" entry would unbalance english.xml (reported to the owner of the data files).
             Dim ArquivoIngles = Path.Combine(PastaIdiomas, "english.xml")
-            File.WriteAllText(ArquivoIngles, File.ReadAllText(ArquivoIngles).Replace("<control name=""nameprogram"" text="""" />", ""))
             Using Editor As New FrmEditorIdiomaXml
                 Editor.Show()
-                Dim Ingles = Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English")
-                ' New: a copy of the base language under the "new" name (numbered when taken).
+                ' New: a copy of the base language under the "new" name (numbered when taken),
+                ' with that name as its file name and title.
                 Dim Existentes = Directory.GetFiles(PastaIdiomas)
                 Responder(Sub() Chamar(Editor, "BtnNovo_Click", Editor, EventArgs.Empty))
                 Dim Novo = Assert.Single(Directory.GetFiles(PastaIdiomas).Except(Existentes))
-                Assert.StartsWith(Idiomas._Novo, Path.GetFileName(Novo))
-                Assert.Contains(Novo, Editor.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
+                Dim NomeNovo = Path.GetFileNameWithoutExtension(Novo)
+                Assert.StartsWith(Idiomas._Novo, NomeNovo)
+                Assert.Equal(NomeNovo, TraduzirXML.LerArquivoXML(Novo, "idioma", "title"))
 
-                ' Edit: change one text of english.xml and save it.
-                Ingles = Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English")
-                Ingles.Focused = True
+                ' Its header: the flag picked in row 7 becomes the icon, and the key typed in the
+                ' header dialog (row 0) a culture name, with which the program starts and loads its texts.
+                Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = Novo).Focused = True
                 Chamar(Editor, "ListView1_Click", Editor, EventArgs.Empty)
-                Dim Linha = Editor.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(r) CStr(r.Cells("Origem").Value) = "10038")
-                Linha.Cells("Traducao").Value = "Notes"
+                Assert.Equal(NomeNovo & ".xml", Editor.DataGridView1.Rows(3).Cells("Traducao").Value)
+                Atender(Of FrmSelecionaFlags)(Sub() Chamar(Editor, "DataGridView1_CellClick", Editor, New DataGridViewCellEventArgs(1, 7)),
+                                              Function(f) f.ListView1.Items.Count > 0,
+                                              Sub(f)
+                                                  f.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "US").Focused = True
+                                                  f.btnConfirmar.PerformClick()
+                                              End Sub)
+                Dim ChaveEditavel As Boolean
+                Atender(Of FrmEditorIdiomaXmlNovo)(Sub() Chamar(Editor, "DataGridView1_CellClick", Editor, New DataGridViewCellEventArgs(0, 0)),
+                                                   Function(f) True,
+                                                   Sub(f)
+                                                       ChaveEditavel = Not f.txtKey.ReadOnly
+                                                       f.txtKey.Text = "FR"
+                                                       f.DialogResult = f.btnOk.DialogResult ' the click on OK (a button that takes no focus)
+                                                   End Sub)
+                Assert.True(ChaveEditavel)
+                Responder(Sub() Chamar(Editor, "BtnSalvar_Click", Editor, EventArgs.Empty))
+                Assert.Equal("US", TraduzirXML.LerArquivoXML(Novo, "idioma", "icon"))
+                Assert.Equal("FR", TraduzirXML.LerArquivoXML(Novo, "idioma", "key"))
+                Assert.Equal("SYBEVAN", TraduzirXML.LerArquivoXML(Novo, "idioma", "nameprogram"))
+                bancodedados.SalvarConfiguracoesCampos("IdiomaPadrao", Novo)
+                Idiomas._Novo = ""
+                Idiomas.Traduzir()
+                Assert.False(String.IsNullOrEmpty(Idiomas._Novo))
+
+                ' Edit: a text of english.xml changed in the grid is what its group's editor shows;
+                ' the group editor's change and the grid's both reach the saved file.
+                Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "English").Focused = True
+                Chamar(Editor, "ListView1_Click", Editor, EventArgs.Empty)
+                Dim Linhas = Editor.DataGridView1.Rows.Cast(Of DataGridViewRow)
+                Linhas.First(Function(r) CStr(r.Cells("Origem").Value) = "10038").Cells("Traducao").Value = "Notes"
+                Dim Grupo = Linhas.First(Function(r) CStr(r.Cells("Origem").Value) = "Computadores").Index
+                Dim Mostrado As String = Nothing
+                Atender(Of FrmEditorIdiomaXmlForm)(Sub() Chamar(Editor, "DataGridView1_CellClick", Editor, New DataGridViewCellEventArgs(0, Grupo)),
+                                                   Function(f) f.DataGridView1.Rows.Count > 0,
+                                                   Sub(f)
+                                                       Dim Grade = f.DataGridView1.Rows.Cast(Of DataGridViewRow)
+                                                       Mostrado = Grade.First(Function(r) CStr(r.Cells(0).Value) = "10038").Cells(1).Value
+                                                       Grade.First(Function(r) CStr(r.Cells(0).Value) = "10014").Cells(1).Value = "Login"
+                                                       f.DialogResult = f.btnOk.DialogResult ' the click on OK (a button that takes no focus)
+                                                   End Sub)
+                Assert.Equal("Notes", Mostrado)
                 Responder(Sub() Chamar(Editor, "BtnSalvar_Click", Editor, EventArgs.Empty))
                 Assert.Equal("Notes", TraduzirXML.LerArquivoXML(ArquivoIngles, "computadores", "10038"))
+                Assert.Equal("Login", TraduzirXML.LerArquivoXML(ArquivoIngles, "computadores", "10014"))
                 Assert.Equal("English", TraduzirXML.LerArquivoXML(ArquivoIngles, "idioma", "title"))
 
-                ' Copy: saved under the proposed name (row 3, "us"), titled after the file name.
-                Dim Copia = Path.Combine(PastaIdiomas, "us.xml")
-                File.Delete(Copia)
-                Responder(Sub() Chamar(Editor, "BtnSalvarCopiando_Click", Editor, EventArgs.Empty))
-                Assert.Equal("Us", TraduzirXML.LerArquivoXML(Copia, "idioma", "title"))
+                ' Copy: saved under the proposed name (row 3, the file's own) in another folder,
+                ' titled after the file name.
+                Directory.CreateDirectory(Pasta)
+                Dim Copia = Path.Combine(Pasta, "english.xml")
+                Responder(Sub() Chamar(Editor, "BtnSalvarCopiando_Click", Editor, EventArgs.Empty), PastaDoDialogo:=Pasta)
+                Assert.Equal("English", TraduzirXML.LerArquivoXML(Copia, "idioma", "title"))
+                Assert.Equal("english.xml", TraduzirXML.LerArquivoXML(Copia, "idioma", "filename"))
                 Assert.Equal("Notes", TraduzirXML.LerArquivoXML(Copia, "computadores", "10038"))
-                Assert.Contains(Copia, Editor.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(2).Text))
-
-                ' Flag: the picker lists the flag images and returns the chosen one.
-                Using Bandeiras As New FrmSelecionaFlags
-                    Bandeiras.Show()
-                    Assert.Contains("US", Bandeiras.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
-                    Bandeiras.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text = "US").Focused = True
-                    Bandeiras.btnConfirmar.PerformClick()
-                    Assert.Equal("US", Bandeiras.lblFlag.Text)
-                End Using
 
                 ' Delete the new file.
                 Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = Novo).Focused = True
@@ -425,6 +470,9 @@ Public Class TelasDispositivosTests
         Dim Textos As New List(Of String)
         Dim ArquivoDicas = Path.Combine(Application.StartupPath, "dicas.xml")
         Dim CriouDicas = Not File.Exists(ArquivoDicas)
+        ' The update history the program ships beside itself.
+        Dim ArquivoHistorico = Path.Combine(Application.StartupPath, "historico.txt")
+        Dim CriouHistorico = Not File.Exists(ArquivoHistorico)
         Try
             ' Tips: the list comes from the web service and is kept in dicas.xml.
             Using Dicas As New FrmTips
@@ -453,9 +501,14 @@ Public Class TelasDispositivosTests
                 Assert.Contains(Application.ProductVersion, Sobre.lblVersaoPrograma.Text)
                 Assert.Contains("sobre.rtf", Sobre.txtDescricao.Text)
             End Using
+            Dim Enviado = Path.Combine(Path.GetDirectoryName(GetType(TelasDispositivosTests).Assembly.Location), "historico.txt")
+            If CriouHistorico Then File.Copy(Enviado, ArquivoHistorico)
             Using Historico As New FrmHistoricoUpdate
                 Historico.Show()
                 Assert.StartsWith("SYBEVAN ", Historico.txtHistorico.Text)
+                For Each Linha In File.ReadAllLines(Enviado)
+                    Assert.Contains(Linha, Historico.txtHistorico.Text)
+                Next
             End Using
 
             ' Open connections and the close-tabs list over two tabs of the main window.
@@ -495,6 +548,7 @@ Public Class TelasDispositivosTests
             Textos.ForEach(AddressOf File.Delete)
             If CriouTextos AndAlso Directory.Exists(PastaTextos) Then Directory.Delete(PastaTextos)
             If CriouDicas Then File.Delete(ArquivoDicas)
+            If CriouHistorico Then File.Delete(ArquivoHistorico)
         End Try
     End Sub
 
