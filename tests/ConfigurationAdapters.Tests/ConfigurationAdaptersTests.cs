@@ -123,6 +123,15 @@ namespace ConfigurationAdapters.Tests
         }
 
         [Fact]
+        public void UriConfig_AddUri_ReadsTheAddedUrisSettings()
+        {
+            IUriConfig config = UriConfig.Instance;
+            config.CurrentUri = new Uri("http://localhost/page?user=ann");
+            config.AddUri(new Uri("http://localhost/other?city=Rome"));
+            Assert.Equal("Rome", config["city"]);
+        }
+
+        [Fact]
         public void AppConfigFactory_GetsSetsCreatesAndDisposesByType()
         {
             var factory = AppConfigFactory.Instance;

@@ -78,6 +78,23 @@ namespace CoreLibrary.Tests
     }
 
     [Fact]
+    public void RemoveAppenderKeepsTheOtherAppendersOfTheThread()
+    {
+      IAppender removed = LoggerFactory.Instance.AddAppender(TraceAppender.CreateAppender());
+      IAppender kept = LoggerFactory.Instance.AddAppender(TraceAppender.CreateAppender());
+      LoggerFactory.Instance.RemoveAppender(removed);
+      try
+      {
+        Assert.DoesNotContain(removed, LoggerFactory.Instance.GetAppenders());
+        Assert.Contains(kept, LoggerFactory.Instance.GetAppenders());
+      }
+      finally
+      {
+        LoggerFactory.Instance.RemoveAppender(kept);
+      }
+    }
+
+    [Fact]
     public void ConsoleAppenderWritesTheMessage()
     {
       TextWriter previous = Console.Out;
@@ -142,15 +159,26 @@ namespace CoreLibrary.Tests
       ThreadProperty.Instance["user"] = "alice";
       object seenByThread = null, seenByTask = null;
 
-      ThreadPassingProperties thread = new ThreadPassingProperties("worker", () => seenByThread = ThreadProperty.Instance["user"], "user");
+      ManualResetEvent changed = new ManualResetEvent(false);
+      object seenAfterChange = null;
+      ThreadPassingProperties thread = new ThreadPassingProperties("worker", () =>
+      {
+        seenByThread = ThreadProperty.Instance["user"];
+        changed.WaitOne();
+        seenAfterChange = ThreadProperty.Instance["user"];
+      }, "user");
       Assert.True(thread.Start());
+      // A change on the creating thread reaches the running thread that still holds the passed value.
+      ThreadProperty.Instance["user"] = "bob";
+      changed.Set();
       thread.Join();
 
       TaskPassingProperties task = new TaskPassingProperties("job", () => seenByTask = ThreadProperty.Instance["user"], true, "user");
       task.Wait();
 
       Assert.Equal("alice", seenByThread);
-      Assert.Equal("alice", seenByTask);
+      Assert.Equal("bob", seenAfterChange);
+      Assert.Equal("bob", seenByTask);
     }
 
     [Fact]

@@ -293,7 +293,7 @@ namespace DataLibrary.Tests
         [Fact]
         public void Merges_FromDataTableValuesAndReader()
         {
-            CreateTable("dl_merge", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            CreateTable("dl_merge", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL, Qty INT NULL");
             CreateTable("dl_mergesrc", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
             try
             {
@@ -307,9 +307,13 @@ namespace DataLibrary.Tests
                 Assert.Equal("new", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
                 Assert.Equal("added", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
 
-                var values = new[] { new[] { WritableTuplet<string, object>.Create("Id", (object)3), WritableTuplet<string, object>.Create("Name", (object)"fromValues") } };
-                ValuesMergeHelper.MergeFromValues(new[] { typeof(int), typeof(string) }, values, "dl_merge", new WritableTuplet<string, object>[0][], "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
+                // Row 3 is new; row 1 exists and only its INT column changes.
+                Func<int, string, int, WritableTuplet<string, object>[]> row = (id, name, qty) => new[] { WritableTuplet<string, object>.Create("Id", (object)id),
+                    WritableTuplet<string, object>.Create("Name", (object)name), WritableTuplet<string, object>.Create("Qty", (object)qty) };
+                var values = new[] { row(3, "fromValues", 0), row(1, "new", 5) };
+                ValuesMergeHelper.MergeFromValues(new[] { typeof(int), typeof(string), typeof(int) }, values, "dl_merge", new WritableTuplet<string, object>[0][], "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
                 Assert.Equal("fromValues", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 3"));
+                Assert.Equal(5, ScalarUtility.GetScalar<int>("SELECT Qty FROM dl_merge WHERE Id = 1"));
 
                 SetUtility.SetData("INSERT INTO dl_mergesrc (Id, Name) VALUES (2, 'fromReader'), (4, 'four')");
                 using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Id, Name FROM dl_mergesrc", CommandType.Text))

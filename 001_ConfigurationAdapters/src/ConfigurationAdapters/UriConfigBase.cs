@@ -38,6 +38,7 @@ namespace ConfigurationAdapters
         /// <param name="uri">The URI.</param>
         public void AddUri(Uri uri)
         {
+            mCurrentUri = uri;
             RefreshDictionary(GetKeyValuePairs(ClearActualValues));
         }
 

@@ -269,7 +269,7 @@ namespace DataLibrary.DataAccess.MergeUtility
 					// The flag is set as soon as any column differs from the stored record. Only
 					// then is an update issued.
 					for (int dex = 0; dex < sourceValues[0].Length; dex++)
-						if (DbConvertUtility.Compare(valuseTypes[dex], sourceRows[0][dex], row[dex]) != 0)
+						if (DbConvertUtility.Compare(valuseTypes[dex], sourceRows[0][dex].Item2, row[dex].Item2) != 0)
 						{
 							haveSameValues = true;
 

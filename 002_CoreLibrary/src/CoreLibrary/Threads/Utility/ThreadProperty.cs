@@ -59,6 +59,10 @@ namespace CoreLibrary.Threads.Utility
       IDictionary<string, object> threadLocalData = null;
       if (ensure)
         threadLocalData = GetThreadLocalDataHelper(thread);
+      else
+        lock (ThreadData)
+          if (ThreadData.ContainsKey(thread ?? Thread.CurrentThread))
+            threadLocalData = ThreadData[thread ?? Thread.CurrentThread];
       if (threadLocalData == null)
         return default(T);
 
