@@ -33,6 +33,13 @@ namespace FastColoredTextBoxNS
             page++;
             Graphics g = e.Graphics;
             RectangleF area = e.MarginBounds;
+            // libgdiplus places text in the printer surface's own unit (points) whatever the page
+            // unit, while it converts lines and text clipping: so a printed page is drawn in points.
+            if (PrintController?.IsPreview != true)
+            {
+                g.PageUnit = GraphicsUnit.Point;
+                area = new RectangleF(area.X * 0.72f, area.Y * 0.72f, area.Width * 0.72f, area.Height * 0.72f);
+            }
             Font font = tb.Font;
             float lineHeight = font.GetHeight(g);
 

@@ -137,6 +137,13 @@ namespace BrightIdeasSoftware
             pageNumber++;
             Graphics g = e.Graphics;
             RectangleF page = e.MarginBounds;
+            // libgdiplus places text in the printer surface's own unit (points) whatever the page
+            // unit, while it converts lines and text clipping: so a printed page is drawn in points.
+            if (PrintController?.IsPreview != true)
+            {
+                g.PageUnit = GraphicsUnit.Point;
+                page = new RectangleF(page.X * 0.72f, page.Y * 0.72f, page.Width * 0.72f, page.Height * 0.72f);
+            }
             float y = page.Top;
 
             y += DrawSplitText(g, HeaderFormat, Header, page, y);
