@@ -2,7 +2,8 @@ Imports System.ComponentModel
 
 ''' <summary>
 ''' Flat button without border and without the dotted focus rectangle, used for the toolbar and
-''' dialog buttons of the borderless forms.
+''' dialog buttons of the borderless forms. It stays selectable, as PerformClick and a form's
+''' AcceptButton click only a button that can be selected.
 ''' </summary>
 Public Class BorderlessFlatButton
     Inherits Button
@@ -11,7 +12,6 @@ Public Class BorderlessFlatButton
         MyBase.New()
         FlatStyle = FlatStyle.Flat
         FlatAppearance.BorderSize = 0
-        SetStyle(ControlStyles.Selectable, False)
     End Sub
 
     ''' <summary>

@@ -8,7 +8,7 @@ Imports System.IO
 
 ''' <summary>
 ''' Dialog that writes each checked table to its own file in the folder shown in txtDestinoExportar.
-''' File names are appended straight onto that text, so the folder must end with "\".
+''' File names are appended straight onto that text, so the folder must end with a separator.
 ''' </summary>
 Public Class FrmExportar
     Private storedx As Integer
@@ -815,9 +815,9 @@ Public Class FrmExportar
         FolderBrowser1.Title = _InformePastaDestino
         FolderBrowser1.RootFolder = PastaExportar
         If FolderBrowser1.ShowDialog() = DialogResult.OK Then
-            ' Upper-cased and given a trailing "\" because file names are appended directly.
-            ' "D:\Dados" becomes "D:\DADOS\".
-            txtDestinoExportar.Text = FolderBrowser1.SelectedPath.ToUpper & "\"
+            ' Given a trailing separator because file names are appended directly.
+            ' "D:\Dados" becomes "D:\Dados\".
+            txtDestinoExportar.Text = FolderBrowser1.SelectedPath & Path.DirectorySeparatorChar
         End If
     End Sub
 End Class

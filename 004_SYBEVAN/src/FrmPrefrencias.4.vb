@@ -311,8 +311,8 @@ Partial Public Class FrmPrefrencias
         End If
 
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
-            ' File names are appended directly to this text later, so it must end with "\".
-            txtDestinoCopia.Text = FolderBrowserDialog1.SelectedPath.ToUpper & "\"
+            ' File names are appended directly to this text later, so it must end with a separator.
+            txtDestinoCopia.Text = FolderBrowserDialog1.SelectedPath & Path.DirectorySeparatorChar
         End If
 
     End Sub
@@ -464,9 +464,8 @@ Partial Public Class FrmPrefrencias
 
                     End If
 
-                    ' The folder is saved only after a successful copy, and in lower case while
-                    ' the picker shows upper case. Windows paths ignore case.
-                    SalvarConfiguracoesCampos("PastaBackup", txtDestinoCopia.Text.ToLower, 0, 1)
+                    ' The folder is saved only after a successful copy.
+                    SalvarConfiguracoesCampos("PastaBackup", txtDestinoCopia.Text, 0, 1)
                     Popup.PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _ArquivoCopiado, "confirmar64x64")
 
                 End If
@@ -490,7 +489,7 @@ Partial Public Class FrmPrefrencias
         End If
 
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
-            txtDestinoImagem.Text = FolderBrowserDialog1.SelectedPath.ToUpper & "\"
+            txtDestinoImagem.Text = FolderBrowserDialog1.SelectedPath & Path.DirectorySeparatorChar
         End If
 
     End Sub
@@ -506,7 +505,7 @@ Partial Public Class FrmPrefrencias
         End If
 
         If FolderBrowserDialog1.ShowDialog() = DialogResult.OK Then
-            txtDestinoExportar.Text = FolderBrowserDialog1.SelectedPath.ToUpper & "\"
+            txtDestinoExportar.Text = FolderBrowserDialog1.SelectedPath & Path.DirectorySeparatorChar
         End If
     End Sub
 

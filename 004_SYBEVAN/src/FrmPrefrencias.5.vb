@@ -22,11 +22,11 @@ Partial Public Class FrmPrefrencias
     Private Sub BtnSalvar_Click(sender As Object, e As EventArgs) Handles BtnSalvar.Click
         If Funcoes.TelaMensagem(Me, Idiomas._Salvar, Idiomas._DesejaSalvar, True, True, "", My.Resources.ajuda64x64, 314, 133, "finalizar") = Windows.Forms.DialogResult.OK Then
 
-            ' Paths are stored in lower case. Option Compare Text already makes string comparisons
-            ' in this file case-insensitive.
-            Dim copia = txtDestinoCopia.Text.ToLower
-            Dim exportFolder = txtDestinoExportar.Text.ToLower
-            Dim imgFolder = txtDestinoImagem.Text.ToLower
+            ' Folders are stored as picked. Option Compare Text makes string comparisons in this
+            ' file case-insensitive.
+            Dim copia = txtDestinoCopia.Text
+            Dim exportFolder = txtDestinoExportar.Text
+            Dim imgFolder = txtDestinoImagem.Text
             ' Each check box is stored as the string "0" or "1".
             Dim chkCopiaOnline2 As String = IIf(chkCopiaOnline.Checked = False, "0", "1")
             Dim chkFecharGuiaBotaoMeio2 As String = IIf(chkFecharGuiaBotaoMeio.Checked = False, "0", "1")

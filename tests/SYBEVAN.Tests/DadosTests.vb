@@ -241,9 +241,10 @@ Public Class DadosTests
     <Fact>
     Public Sub GrupoIncluidoEditadoEExcluidoPelaArvore()
         Dim T = TelaComBancoNovo()
+        ' Enter saves the new group: the window sees the key first (KeyPreview) and clicks Save.
         Responder(Sub() Clicar(T, "GrupoToolStripMenuItem2_Click"), Tratar:=Sub(f)
                                                                             CType(f, FrmGrupos).txtGrupo.Text = "Rede"
-                                                                            Clicar(f, "BtnSalvar_Click")
+                                                                            GetType(FrmGrupos).GetMethod("FrmGrupos_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, New KeyEventArgs(Keys.Enter)})
                                                                         End Sub, Tipo:=GetType(FrmGrupos))
         Dim Id As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Rede' AND D_E_L_E_T_ = 'N'")
         Assert.True(Id > 0)

@@ -81,10 +81,12 @@ Public Class PreferenciasTests
             Assert.False(Preferencias.chkCopiaOnline.Enabled)
             Assert.Equal("Portugues Brasil", Preferencias.cbmIdioma.Text)
 
-            ' Backup: gzip copy and readme in the chosen folder.
-            Dim Copias As String = Path.Combine(Pasta, "copias") & Path.DirectorySeparatorChar
+            ' Backup: the folder is picked in the folder dialog (it opens at the typed folder and is
+            ' answered OK); the gzip copy and readme land in it, and the folder is kept as picked.
+            Dim Copias As String = Path.Combine(Pasta, "Copias")
             Directory.CreateDirectory(Copias)
             Preferencias.txtDestinoCopia.Text = Copias
+            Clicar(Preferencias, "btnProcurarCopia_Click")
             Clicar(Preferencias, "btnCopiaSeguranca_Click")
             Dim Zip = Directory.GetFiles(Copias, "bkp_sybevan_*.sybevan.zip").Single()
             Using Gz As New IO.Compression.GZipStream(File.OpenRead(Zip), IO.Compression.CompressionMode.Decompress), Copia As New MemoryStream()
@@ -93,6 +95,10 @@ Public Class PreferenciasTests
                 Assert.Equal("SQLite format 3", Text.Encoding.ASCII.GetString(Copia.ToArray(), 0, 15))
             End Using
             Assert.Single(Directory.GetFiles(Copias, "leiame_sybevan_*.txt"))
+            Using Outra As New FrmPrefrencias()
+                Outra.Show()
+                Assert.Equal(Copias & Path.DirectorySeparatorChar, Outra.txtDestinoCopia.Text)
+            End Using
 
             ' Save: every setting back to configuracoes, the remote path to remoto.ini and the
             ' .sql association to Mono's registry. "Exit now?" is answered No.
@@ -170,18 +176,22 @@ Public Class PreferenciasTests
     <Fact>
     Public Sub ExportaEImportaGrupos()
         Assert.True(bancodedados.SalvarGrupos(New Form(), "Impressoras do andar", "novo"))
-        Dim Destino As String = Path.Combine(Pasta, "exportar") & Path.DirectorySeparatorChar
+        ' The folder is picked in the folder dialog, which opens at the saved export folder.
+        Dim Destino As String = Path.Combine(Pasta, "Exportar")
         Directory.CreateDirectory(Destino)
+        bancodedados.SalvarConfiguracoesCampos("PastaExportar", Destino)
         Using Exportar As New FrmExportar()
             Exportar.Show()
-            Exportar.txtDestinoExportar.Text = Destino
+            Clicar(Exportar, "BtnProcurarPasta_Click")
+            Destino = Exportar.txtDestinoExportar.Text
             Exportar.ckListaTabelas.SetItemChecked(Exportar.ckListaTabelas.Items.IndexOf("GRUPOS"), True)
             ' "Web" stays behind the licence check: without a registered key nothing is exported.
             Exportar.RbWeb.Checked = True
             Clicar(Exportar, "BtnExportar_Click")
             Assert.Empty(Directory.GetFiles(Destino))
-            For Each Tipo In {"csv", "xml", "html", "excel"}
-                Exportar.ExportarDados(Tipo)
+            For Each Formato In {Exportar.rbCSV, Exportar.rbXML, Exportar.rbHtml, Exportar.rbExcel}
+                Formato.Checked = True
+                Clicar(Exportar, "BtnExportar_Click")
             Next
         End Using
         Assert.Contains("Impressoras do andar", File.ReadAllText(Destino & "GRUPOS.html"))
