@@ -31,6 +31,8 @@ Public Class CloudTests
         bancodedados.CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & arquivo & ";Jet OLEDB:Engine Type=5"
         bancodedados.CheckBancoDados(arquivo)
         Licensas.ArquivoINI = Path.Combine(Pasta, "sybevan.ini")
+        ' The language of a new database, as the program takes it at its start (portugues-brasil.xml).
+        SYBEVAN.Idiomas.Traduzir()
         SYBEVAN.My.MySettings.Default.gEspacoTotal = 0
     End Sub
 
@@ -40,18 +42,20 @@ Public Class CloudTests
             aba.Dispose()
         Next
         If Servico IsNot Nothing AndAlso Not Servico.HasExited Then Servico.Kill()
+        ' The next test's stand-in takes the same port.
+        Servico?.WaitForExit()
         If EntradaGoogle IsNot Nothing AndAlso Not EntradaGoogle.HasExited Then EntradaGoogle.Kill()
         If ClienteGoogle IsNot Nothing Then File.Delete(ClienteGoogle)
         Estado.Dispose()
     End Sub
 
-    ''' <summary>Runs corpo while a timer answers each modal window (MsgBox, dialogs) with responder.</summary>
+    ''' <summary>Runs corpo while a timer answers each modal window (MsgBox, dialogs) with responder, once its own start-up has run.</summary>
     Private Shared Sub ComDialogos(responder As Action(Of Form), corpo As Action)
         Dim vistos As New List(Of Form)
         Using t As New Timer With {.Interval = 100}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                                       If f.Modal AndAlso Not vistos.Contains(f) Then
+                                       If Pronta(f) AndAlso Not vistos.Contains(f) Then
                                            vistos.Add(f)
                                            responder(f)
                                        End If
@@ -72,7 +76,7 @@ Public Class CloudTests
                        f.DialogResult = DialogResult.OK
                    ElseIf TypeOf f Is FrmCriarPasta Then
                        DirectCast(f, FrmCriarPasta).TxtNovaPasta.Text = nome
-                       f.DialogResult = DialogResult.OK
+                       DirectCast(f, FrmCriarPasta).BtnOk.PerformClick()
                    ElseIf f.GetType().Name = "MessageBoxForm" Then
                        f.DialogResult = DialogResult.Yes
                    Else
@@ -155,7 +159,7 @@ Public Class CloudTests
         End Try
     End Function
 
-    ''' <summary>Starts the web service stand-in on a free port with one account; returns its key.</summary>
+    ''' <summary>Starts the web service stand-in with one account where the program's settings point (WebLinkSecure); returns its key.</summary>
     Private Function ServicoWeb(email As String, senha As String, quota As Long) As String
         Dim exe = If(Environment.GetEnvironmentVariable("SYBEVAN_WEBSERVICE_EXE"), Substituto("WebService", "SybevanWebService.exe"))
         Dim dados = Path.Combine(Pasta, "web")
@@ -163,17 +167,10 @@ Public Class CloudTests
         Dim saida = criar.StandardOutput.ReadToEnd()
         criar.WaitForExit()
         Dim chave = saida.Trim().Split(" "c).Last()
-        Dim livre As New Sockets.TcpListener(IPAddress.Loopback, 0)
-        livre.Start()
-        Dim porta = CType(livre.LocalEndpoint, IPEndPoint).Port
-        livre.Stop()
+        Dim porta = New Uri(SYBEVAN.My.MySettings.Default.WebLinkSecure).Port
         Servico = Process.Start(New ProcessStartInfo("mono", """" & exe & """ --port " & porta & " --data """ & dados & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Dim site = "http://127.0.0.1:" & porta
-        bancodedados.LinkSite = site
-        SybevanCloudFuncoes.WebLinkSecure = site & "/softwares/usuarios/webservice.php?"
-        SybevanCloudFuncoes.WebLinkDownload = site & "/softwares/download.php?p="
-        SybevanCloudFuncoes.WebLinkUsuarios = site & "/softwares/usuarios/"
-        Esperar(Function() Aberta("127.0.0.1", porta))
+        ' Its first line says it listens.
+        Assert.StartsWith("SYBEVAN web service stand-in on http://127.0.0.1:" & porta, Servico.StandardOutput.ReadLine())
         Return chave
     End Function
 

@@ -163,7 +163,6 @@ Public Class DadosSenhaTests
                                T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, Nome)
                                T.lblBotaoClicado.Text = "dispositivos#" & Id
                                Responder(Sub() Clicar(T, "PropriedadesToolStripMenuItem_Click"), Tratar:=Sub(Janela)
-                                                                                                            Clicar(Janela, "Timer1_Tick")
                                                                                                             Acao(CType(Janela, FrmDispositivos))
                                                                                                         End Sub, Tipo:=GetType(FrmDispositivos))
                            End Sub

@@ -69,7 +69,7 @@ Public Class DadosTests
         Using Relogio As New Timer With {.Interval = 50}
             AddHandler Relogio.Tick, Sub()
                                          For Each Janela As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                             If Not Janela.Visible OrElse Not Janela.Modal Then Continue For
+                                             If Not Pronta(Janela) Then Continue For
                                              If TypeOf Janela Is FrmFinalizar Then
                                                  Mensagens.Add(CType(Janela, FrmFinalizar).lblMensagem.Text)
                                                  Janela.DialogResult = Resposta
@@ -252,7 +252,6 @@ Public Class DadosTests
 
         T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, "Rede")
         Responder(Sub() Clicar(T, "EditarToolStripMenuItem_Click"), Tratar:=Sub(f)
-                                                                             Clicar(f, "Timer1_Tick")
                                                                              CType(f, FrmGrupos).txtGrupo.Text = "Redes"
                                                                              Clicar(f, "BtnSalvar_Click")
                                                                          End Sub, Tipo:=GetType(FrmGrupos))
@@ -267,7 +266,6 @@ Public Class DadosTests
         T.lblBotaoClicado.Text = "computadores#" & Pc2
         Responder(Sub() Clicar(T, "MoverParaOutroGrupoToolStripMenuItem_Click"), Tratar:=Sub(Janela)
                                                                                              Dim f = CType(Janela, FrmMoverGrupo)
-                                                                                             Clicar(f, "Timer1_Tick")
                                                                                              f.cmbDestino.SelectedIndex = f.cmbDestino.FindStringExact("Destino")
                                                                                              Clicar(f, "BtnConfirmar_Click")
                                                                                          End Sub, Tipo:=GetType(FrmMoverGrupo))
@@ -275,7 +273,6 @@ Public Class DadosTests
 
         T.TreeView1.SelectedNode = No(T.TreeView1.Nodes, "Redes")
         Responder(Sub() Clicar(T, "ExcluirToolStripMenuItem_Click"), Tratar:=Sub(f)
-                                                                              Clicar(f, "Timer1_Tick")
                                                                               Clicar(f, "BtnExcluir_Click")
                                                                           End Sub, Tipo:=GetType(FrmGrupos))
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM grupos WHERE id = ? AND D_E_L_E_T_ = 'S'", Id))

@@ -46,7 +46,7 @@ Public Class EditorSqlJobsTests
                                        If DateTime.Now > limite Then
                                            ' A window nobody answered: close it so the test ends.
                                            f.DialogResult = DialogResult.Cancel
-                                       ElseIf Not vistos.Contains(f) Then
+                                       ElseIf Pronta(f) AndAlso Not vistos.Contains(f) Then
                                            vistos.Add(f)
                                            If f.GetType().Name = "MessageBoxForm" Then
                                                f.DialogResult = DialogResult.Yes

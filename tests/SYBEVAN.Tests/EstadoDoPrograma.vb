@@ -1,5 +1,6 @@
 Imports System.Collections.Specialized
 Imports System.IO
+Imports System.Reflection
 Imports SYBEVAN
 
 ''' <summary>
@@ -10,7 +11,8 @@ Imports SYBEVAN
 ''' program. Taken when created and put back on Dispose, the main window (My.Forms) disposed so
 ''' the next test gets a new one. While the test runs, a modal window still open after 15 seconds
 ''' is closed and an exception thrown in an event handler is kept instead of showing its dialog;
-''' either fails the test on Dispose, so no test waits for a window nobody answers.
+''' either fails the test on Dispose, so no test waits for a window nobody answers. My.Settings
+''' are first read as the program reads them at its start, for a user with no saved settings.
 ''' </summary>
 Friend NotInheritable Class EstadoDoPrograma
     Implements IDisposable
@@ -25,6 +27,7 @@ Friend NotInheritable Class EstadoDoPrograma
     Private ReadOnly Vigia As New Timer With {.Interval = 500}
     Private ReadOnly Modais As New Dictionary(Of Form, DateTime)
     Private ReadOnly Falhas As New List(Of String)
+    Private ReadOnly PastaUsuario As String = Path.Combine(Path.GetTempPath(), "sybevan-usuario-" & Guid.NewGuid().ToString("N"))
 
     ''' <summary>New data files in Pasta: the INI and the database with the schema and seed rows that the program's CheckBancoDados makes.</summary>
     Public Shared Sub NovosDados(Pasta As String)
@@ -40,6 +43,7 @@ Friend NotInheritable Class EstadoDoPrograma
         AddHandler Vigia.Tick, AddressOf Vigiar
         Vigia.Start()
         AddHandler Application.ThreadException, AddressOf Erro
+        ConfiguracoesDoPrograma()
         Campos = {Licensas.ArquivoINI, bancodedados.cBancoDados, bancodedados.CONNECTION_STRING, bancodedados.cBancoDadosNovo,
                   bancodedados.CONNECTION_STRING_NOVO, bancodedados.ArquivoBancoDadosRemoto, bancodedados.LinkSite,
                   bancodedados.ProgramaTelnet, SYBEVAN.Idiomas._IdiomaPadrao, FuncoesMP3.ArquivoIniMp3, FuncoesMP3.ArquivoPlaylist, FuncoesMP3.lLoop}
@@ -51,6 +55,26 @@ Friend NotInheritable Class EstadoDoPrograma
         If Directory.Exists(PastaIdiomas) Then Idiomas = Directory.GetFiles(PastaIdiomas).ToDictionary(Function(a) a, Function(a) File.ReadAllBytes(a))
         Dim Enviados As String = Path.Combine(Path.GetDirectoryName(GetType(EstadoDoPrograma).Assembly.Location), "idiomas")
         Colocar(Directory.GetFiles(Enviados).ToDictionary(Function(a) Path.Combine(PastaIdiomas, Path.GetFileName(a)), Function(a) File.ReadAllBytes(a)))
+    End Sub
+
+    ''' <summary>
+    ''' Points Mono's settings provider at the program's settings file (SYBEVAN.exe.config beside SYBEVAN.exe) and
+    ''' at a user file of this test, then reloads My.Settings. Under the test host it reads neither: its entry assembly
+    ''' is none, so it takes System.dll's file and the host's saved user settings.
+    ''' </summary>
+    Private Sub ConfiguracoesDoPrograma()
+        Dim Provedor As Object = SYBEVAN.My.MySettings.Default.Properties("LinkSite").Provider
+        Dim Leitor As Object = Provedor.GetType().GetField("impl", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Provedor)
+        Leitor.GetType().GetMethod("CreateExeMap", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(Leitor, Nothing)
+        Dim Mapa As Object = Leitor.GetType().GetField("exeMapCurrent", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Leitor)
+        Mapa.ExeConfigFilename = GetType(SYBEVAN.My.MySettings).Assembly.Location & ".config"
+        Mapa.RoamingUserConfigFilename = Path.Combine(PastaUsuario, "user.config")
+        Mapa.LocalUserConfigFilename = Mapa.RoamingUserConfigFilename
+        SYBEVAN.My.MySettings.Default.Reload()
+        ' Mono starts a module when a method naming it is compiled, so those that take values from My.Settings may have
+        ' started before: they take them again, as at the program's start.
+        bancodedados.LinkSite = SYBEVAN.My.MySettings.Default.LinkSite
+        GetType(SybevanCloudFuncoes).TypeInitializer.Invoke(Nothing, Nothing)
     End Sub
 
     Private Sub Vigiar(sender As Object, e As EventArgs)
@@ -124,6 +148,7 @@ Friend NotInheritable Class EstadoDoPrograma
         Next
         If Mudou Then SYBEVAN.My.MySettings.Default.Save()
         If ComIdiomas Then Colocar(Idiomas)
+        If Directory.Exists(PastaUsuario) Then Directory.Delete(PastaUsuario, True)
         If Falhas.Count > 0 Then Throw New Xunit.Sdk.XunitException(String.Join(Environment.NewLine, Falhas))
     End Sub
 
@@ -141,6 +166,27 @@ Friend Module Ajudantes
         End While
         Application.DoEvents()
         Return Condicao()
+    End Function
+
+    ''' <summary>The timers each modal window had running when it was first seen, until they tick.</summary>
+    Private ReadOnly Partidas As New Dictionary(Of Form, List(Of Timer))
+
+    ''' <summary>
+    ''' True once the modal window is up as a person finds it: seen shown on an earlier call, and its own start-up done,
+    ''' i.e. each of its timers that ran when it was first seen has ticked. A window shown again starts over.
+    ''' </summary>
+    Function Pronta(Janela As Form) As Boolean
+        If Not Janela.Visible OrElse Not Janela.Modal Then Return False
+        Dim Pendentes As List(Of Timer) = Nothing
+        If Partidas.TryGetValue(Janela, Pendentes) Then Return Pendentes.Count = 0
+        Pendentes = Janela.GetType().GetFields(BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).
+            Where(Function(c) c.FieldType Is GetType(Timer)).Select(Function(c) CType(c.GetValue(Janela), Timer)).Where(Function(t) t IsNot Nothing AndAlso t.Enabled).ToList()
+        For Each Relogio In Pendentes.ToList()
+            AddHandler Relogio.Tick, Sub() Pendentes.Remove(Relogio)
+        Next
+        Partidas(Janela) = Pendentes
+        AddHandler Janela.VisibleChanged, Sub() If Not Janela.Visible Then Partidas.Remove(Janela)
+        Return False
     End Function
 
     ''' <summary>The environment variable, or padrao when it is not set.</summary>

@@ -44,7 +44,7 @@ Public Class ImpressaoTests
         Using Relogio As New Timer With {.Interval = 50}
             AddHandler Relogio.Tick, Sub()
                                          For Each Janela In Application.OpenForms.Cast(Of Form).ToList()
-                                             If Janela.Visible AndAlso Janela.Modal AndAlso Vistos.Add(Janela) Then
+                                             If Pronta(Janela) AndAlso Vistos.Add(Janela) Then
                                                  If Janela.AcceptButton IsNot Nothing Then Janela.AcceptButton.PerformClick() Else Janela.DialogResult = DialogResult.OK
                                              End If
                                          Next

@@ -42,7 +42,7 @@ Public Class PreferenciasTests
 
     Private Sub Responder(sender As Object, e As EventArgs)
         For Each Janela In Application.OpenForms.Cast(Of Form).ToList()
-            If Janela.Visible AndAlso Janela.Modal AndAlso Vistas.Add(Janela) Then
+            If Pronta(Janela) AndAlso Vistas.Add(Janela) Then
                 Janela.DialogResult = If(Respostas.Count > 0, Respostas.Dequeue(), DialogResult.OK)
             End If
         Next

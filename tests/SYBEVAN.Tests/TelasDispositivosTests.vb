@@ -50,7 +50,7 @@ Public Class TelasDispositivosTests
         Using Relogio As New Timer With {.Interval = 50}
             AddHandler Relogio.Tick, Sub()
                                          For Each Janela In Application.OpenForms.Cast(Of Form).ToList()
-                                             If Janela.Visible AndAlso Janela.Modal Then
+                                             If Pronta(Janela) Then
                                                  Mensagens.Add(If(TypeOf Janela Is FrmFinalizar, CType(Janela, FrmFinalizar).lblMensagem.Text, Janela.Text))
                                                  ' A file dialog is confirmed with its own button, which takes the proposed name.
                                                  Dim Confirmar = Todos(Janela).OfType(Of Button).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open")
