@@ -47,6 +47,7 @@ Public Class CloudTests
         If EntradaGoogle IsNot Nothing AndAlso Not EntradaGoogle.HasExited Then EntradaGoogle.Kill()
         If ClienteGoogle IsNot Nothing Then File.Delete(ClienteGoogle)
         Estado.Dispose()
+        Directory.Delete(Pasta, True)
     End Sub
 
     ''' <summary>Runs corpo while a timer answers each modal window (MsgBox, dialogs) with responder, once its own start-up has run.</summary>
