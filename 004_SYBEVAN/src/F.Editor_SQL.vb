@@ -211,7 +211,7 @@ Partial Public Class FrmEditorSQL
                 Dim _tabFechada As String
                 Dim TxtQuery As FastColoredTextBoxNS.FastColoredTextBox
 
-                BtnFecharAbaAtiva.ToolTipText = "Excluir " + ControleTabSQL.TabPages(ControleTabSQL.SelectedIndex).Text
+                BtnFecharAbaAtiva.ToolTipText = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "editorsql", "10036") & " " + ControleTabSQL.TabPages(ControleTabSQL.SelectedIndex).Text
                 ' The close button's Tag carries the selected tab's suffix. Every handler in this
                 ' form appends it to control names to reach that tab's editor, grid and navigator.
                 BtnFecharAbaAtiva.Tag = ControleTabSQL.TabPages(ControleTabSQL.SelectedIndex).Tag

@@ -109,7 +109,8 @@ Public Class FrmAutenticacao
     ''' <summary>
     ''' Saving needs a type and a non-blank server. The action tag ("novo" or "alterar") and the
     ''' code tag are passed exactly as the last server selection left them. Credentials are
-    ''' encrypted before they are passed.
+    ''' encrypted before they are passed. The database is the one shown by the editor that opened
+    ''' this dialog, kept in BtnBancosAntes.
     ''' </summary>
     Private Sub BtnSalvarConexao_Click(sender As Object, e As EventArgs) Handles BtnSalvarConexao.Click
         If TxtTipoBanco.Text = "" Or TxtServidor.Text.Trim = "" Then
@@ -125,7 +126,7 @@ Public Class FrmAutenticacao
                                  TxtAutenticacao.SelectedIndex,
                                  bancodedados.Encriptacao.EncryptData(TxtUsuario.Text.Trim),
                                  bancodedados.Encriptacao.EncryptData(TxtSenha.Text.Trim),
-                                 FrmEditorSQL.BtnBancos.Text.Trim,
+                                 BtnBancosAntes.Trim,
                                  LblAcaoConexao.Tag,
                                  CInt(LblCodigoConexao.Tag),
                                  CInt(TxtPorta.Value),

@@ -233,6 +233,8 @@ Partial Public Class FrmEditorSQL
             For i As Integer = 0 To ControleTabSQL.TabPages.Count - 1
                 ' Case-insensitive; only the first tab with that name is closed.
                 If Aba.ToLower = ControleTabSQL.TabPages(i).Text.ToLower Then
+                    ' The focus leaves the tabs first, as in BtnFecharTodasAbas_Click.
+                    DivisorTelasPrincipal.ActiveControl = ControleTabSQL
                     ControleTabSQL.TabPages.RemoveAt(i)
                     Exit For
                 End If
@@ -255,9 +257,13 @@ Partial Public Class FrmEditorSQL
         ' Any answer other than No clears all tabs.
         If Resultado <> MsgBoxResult.No Then
             If ControleTabSQL.TabCount > 0 Then
-                ' Focus leaves the tabs first: under Mono, removing the page that holds the focus
-                ' moves it to the tab control, whose selected page is then already gone.
-                ActiveControl = ControleTabSQL
+                ' Under Mono, removing the page that holds the focus moves it to the tab control,
+                ' which reads its selected page before that is updated, and a new selection focuses
+                ' its page again. So the first tab is selected (Clear removes it last, and the
+                ' selection stays until then), and the focus leaves the tabs, through the split
+                ' container holding them, which keeps its own active control.
+                ControleTabSQL.SelectedIndex = 0
+                DivisorTelasPrincipal.ActiveControl = ControleTabSQL
                 ControleTabSQL.TabPages.Clear()
             End If
         Else
@@ -297,22 +303,12 @@ Partial Public Class FrmEditorSQL
     End Sub
 
     Private Sub FecharAbasExetoAtiva(TagBotao As String)
-        Try
-            If ControleTabSQL.TabPages.Count = 1 Then
-                Exit Sub
+        ' From the last tab down, so removing a tab shifts none of those still to be checked.
+        For i As Integer = ControleTabSQL.TabPages.Count - 1 To 0 Step -1
+            If Not TagBotao.ToLower = ControleTabSQL.TabPages(i).Text.ToLower Then
+                ControleTabSQL.TabPages.RemoveAt(i)
             End If
-            For i As Integer = 0 To ControleTabSQL.TabPages.Count - 1
-                ' Removing a tab shifts later tabs down, so one can be skipped and the index can
-                ' run past the end.
-                If Not TagBotao.ToLower = ControleTabSQL.TabPages(i).Text.ToLower Then
-                    ControleTabSQL.TabPages.RemoveAt(i)
-                End If
-            Next
-        Catch ex As Exception
-            ' Starts a new pass over the remaining tabs; this stops once only one tab is left or
-            ' none remain.
-            FecharAbasExetoAtiva(TagBotao)
-        End Try
+        Next
     End Sub
 
     Private Sub ControleTabSQL_MouseDown(sender As Object, e As MouseEventArgs) Handles ControleTabSQL.MouseDown

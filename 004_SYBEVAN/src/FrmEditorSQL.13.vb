@@ -120,9 +120,8 @@ Partial Public Class FrmEditorSQL
 
                 Grid.Refresh()
 
-                ' Every statement type is executed here first. Queries run a second time in Fill
-                ' below.
-                Resultado = cb.DataAdapter.SelectCommand.ExecuteNonQuery
+                ' Each statement is sent once: a query by Fill below, any other here.
+                If {"CREATE TABLE", "DROP TABLE", "ALTER TABLE", "DELETE FROM", "INSERT ", "UPDATE "}.Any(Function(c) Comando.ToUpper.Contains(c)) Then Resultado = cb.DataAdapter.SelectCommand.ExecuteNonQuery
                 ' Indice is zero-based, so Indice 0 shows "#1".
                 LblStatus.Text = "Aguarde, processando #" & (Indice + 1).ToString & "..."
 

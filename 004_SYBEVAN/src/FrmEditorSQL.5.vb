@@ -769,10 +769,11 @@ Partial Public Class FrmEditorSQL
 
     ''' <summary>
     ''' Runs one statement of a batch for the engines reached through their ADO.NET provider, in the
-    ''' flow ProcessamentoSQLite follows for SQLite: ExecuteNonQuery first, then, for anything that is
-    ''' not CREATE/DROP/ALTER TABLE, DELETE, INSERT or UPDATE, Fill into a table bound to the grid
-    ''' through FonteDados. The summary or error entry is added to sResumo, and a failed statement is
-    ''' kept in ConsultaSQLErro. Returns True when rows went to the grid and no statement has failed.
+    ''' flow ProcessamentoSQLite follows for SQLite, sending each statement once: CREATE/DROP/ALTER
+    ''' TABLE, a rename, DELETE, INSERT and UPDATE through ExecuteNonQuery, anything else through Fill
+    ''' into a table bound to the grid through FonteDados. The summary or error entry is added to
+    ''' sResumo, and a failed statement is kept in ConsultaSQLErro. Returns True when rows went to the
+    ''' grid and no statement has failed.
     ''' </summary>
     Private Function ExecutarComandoSQL(Conexao As Common.DbConnection, Adaptador As Common.DbDataAdapter, SQL As String, NomeTabela As String, Indice As Integer, FonteDados As BindingSource, Grid As DataGridView, GridTabela As ToolStripStatusLabel, GridRegistros As ToolStripStatusLabel, GridMensagem As ToolStripStatusLabel, Navegador As BindingNavigator, Resumo As RichTextBox, ByRef sResumo As String, ByRef ConsultaSQLErro As String) As Boolean
         Dim lConsulta As Boolean = False
@@ -788,14 +789,13 @@ Partial Public Class FrmEditorSQL
             Navegador.BindingSource = Nothing
             Grid.DataSource = Nothing
 
-            Dim Resultado As Integer = Adaptador.SelectCommand.ExecuteNonQuery()
             GridMensagem.Text = "Aguarde, processando #" & (Indice + 1).ToString & "..."
 
             If SQL.ToUpper.Contains("CREATE TABLE") Then
                 Mensagem = "Tabela criada com sucesso!"
             ElseIf SQL.ToUpper.Contains("DROP TABLE") Then
                 Mensagem = "Tabela excluída com sucesso!"
-            ElseIf SQL.ToUpper.Contains("ALTER TABLE") Then
+            ElseIf SQL.ToUpper.Contains("ALTER TABLE") Or SQL.ToUpper.Contains("RENAME ") Then
                 Mensagem = "Tabela alterada com sucesso!"
             ElseIf SQL.ToUpper.Contains("DELETE FROM") Then
                 Mensagem = "Registros excluído(s) com sucesso!"
@@ -806,7 +806,7 @@ Partial Public Class FrmEditorSQL
             End If
 
             If Mensagem <> "" Then
-                sResumo += AtualizaResumoSQL(Resultado, Mensagem, SQL.Replace(vbCrLf, ""), Indice)
+                sResumo += AtualizaResumoSQL(Adaptador.SelectCommand.ExecuteNonQuery(), Mensagem, SQL.Replace(vbCrLf, ""), Indice)
             Else
                 lConsulta = True
                 Grid.Visible = True
@@ -839,8 +839,8 @@ Partial Public Class FrmEditorSQL
             ConsultaSQLErro = SQL
         Finally
             Conexao.Close()
-            ' CREATE, DROP or ALTER TABLE reopens the database so the tables tree is listed again.
-            If SQL.ToUpper.Contains("CREATE TABLE") Or SQL.ToUpper.Contains("DROP TABLE") Or SQL.ToUpper.Contains("ALTER TABLE") Then
+            ' CREATE, DROP, ALTER TABLE or a rename reopens the database so the tables tree is listed again.
+            If SQL.ToUpper.Contains("CREATE TABLE") Or SQL.ToUpper.Contains("DROP TABLE") Or SQL.ToUpper.Contains("ALTER TABLE") Or SQL.ToUpper.Contains("RENAME ") Then
                 BtnAbrirConexaoBanco.PerformClick()
             End If
         End Try

@@ -1519,10 +1519,11 @@ Module dispositivos
         End With
         newPanelEditorSQL.Controls.Add(newFrmSQL)
         newFrmSQL.Show()
-        newFrmSQL.AbrirArquivoDragDrop(Files)
 
         ControleTab.Controls.Add(newtabpage)
         ControleTab.SelectedTab = newtabpage
+        ' Opened once the tab is shown, so the editor's Load has run, as for its own "open file".
+        newFrmSQL.AbrirArquivoDragDrop(Files)
 
         ControleTab.ImageList = FrmTelaInicial.ListaImagens16x16
         FrmTelaInicial.Propriedades.Visible = False

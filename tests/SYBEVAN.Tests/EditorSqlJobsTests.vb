@@ -124,6 +124,20 @@ Public Class EditorSqlJobsTests
         Return form
     End Function
 
+    ''' <summary>Shows the editor and opens the MariaDB database the way FrmAutenticacao leaves the selection.</summary>
+    Private Shared Function AbrirMariaDB() As FrmEditorSQL
+        Dim form As New FrmEditorSQL()
+        form.Show()
+        FuncoesSQL.TIPO_BANCO_SELECIONADO = "MYSQL"
+        FuncoesSQL.BancoConexao = Env("SYBEVAN_MYSQL_DATABASE", "sybevan_test")
+        FuncoesSQL.UsuarioSelecionado = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_MYSQL_USER", "sybevan"))
+        FuncoesSQL.SenhaSelecionada = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_MYSQL_PASSWORD", "sybevan"))
+        FuncoesSQL.PortaSelecionada = CInt(Env("SYBEVAN_MYSQL_PORT", "3306"))
+        form.AbrirConexao(Env("SYBEVAN_MYSQL_HOST", "127.0.0.1"))
+        Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+        Return form
+    End Function
+
     Private Shared Function Editor(form As FrmEditorSQL) As FastColoredTextBoxNS.FastColoredTextBox
         Return FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtQuery" & form.BtnFecharAbaAtiva.Tag)
     End Function
@@ -225,6 +239,15 @@ Public Class EditorSqlJobsTests
         Return navegador.Items(nome & form.BtnFecharAbaAtiva.Tag)
     End Function
 
+    ''' <summary>The control and all the controls inside it.</summary>
+    Private Shared Function Controles(raiz As Control) As List(Of Control)
+        Dim lista As New List(Of Control) From {raiz}
+        For Each filho As Control In raiz.Controls
+            lista.AddRange(Controles(filho))
+        Next
+        Return lista
+    End Function
+
     ''' <summary>
     ''' Answers a file dialog (Mono's) with its own controls. Mono opens the dialog in the folder
     ''' its saved state (~/.mono/mwf_config) names and refuses any file while that folder is gone
@@ -234,21 +257,13 @@ Public Class EditorSqlJobsTests
     ''' would be entered instead) and the full path(s) typed and confirmed.
     ''' </summary>
     Private Shared Sub ResponderArquivo(f As Form, arquivo As String)
-        Dim controles As New List(Of Control)
-        Dim pilha As New Stack(Of Control)({f})
-        While pilha.Count > 0
-            Dim c As Control = pilha.Pop()
-            controles.Add(c)
-            For Each filho As Control In c.Controls
-                pilha.Push(filho)
-            Next
-        End While
-        Dim lista As ListView = controles.OfType(Of ListView).Single()
+        Dim todos As List(Of Control) = Controles(f)
+        Dim lista As ListView = todos.OfType(Of ListView).Single()
         Dim pasta As String = Path.GetDirectoryName(GetType(EditorSqlJobsTests).Assembly.Location)
         lista.GetType().GetMethod("ChangeDirectory", {GetType(Object), GetType(String)}).Invoke(lista, {Nothing, pasta})
         lista.SelectedItems.Clear()
-        controles.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = arquivo
-        controles.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
+        todos.OfType(Of ComboBox).First(Function(c) c.DropDownStyle <> ComboBoxStyle.DropDownList).Text = arquivo
+        todos.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Save" OrElse b.Text.Replace("&", "") = "Open").PerformClick()
     End Sub
 
     ''' <summary>
@@ -404,14 +419,7 @@ Public Class EditorSqlJobsTests
     ''' </summary>
     <Fact>
     Public Sub DetalhesEPesquisaNaArvoreMariaDB()
-        Using form As New FrmEditorSQL()
-            form.Show()
-            FuncoesSQL.TIPO_BANCO_SELECIONADO = "MYSQL"
-            FuncoesSQL.BancoConexao = Env("SYBEVAN_MYSQL_DATABASE", "sybevan_test")
-            FuncoesSQL.UsuarioSelecionado = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_MYSQL_USER", "sybevan"))
-            FuncoesSQL.SenhaSelecionada = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_MYSQL_PASSWORD", "sybevan"))
-            FuncoesSQL.PortaSelecionada = CInt(Env("SYBEVAN_MYSQL_PORT", "3306"))
-            form.AbrirConexao(Env("SYBEVAN_MYSQL_HOST", "127.0.0.1"))
+        Using form As FrmEditorSQL = AbrirMariaDB()
             Dim tabela As String = "campos_" & Guid.NewGuid().ToString("N").Substring(0, 8)
             Executar(form, "CREATE TABLE " & tabela & " (id INTEGER, nome VARCHAR(20))")
             Try
@@ -437,6 +445,104 @@ Public Class EditorSqlJobsTests
                 Executar(form, "DROP TABLE " & tabela)
             End Try
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' A connection profile saved from an editor keeps the database that editor shows: the saved
+    ''' MariaDB profile, opened from the dialog, connects to it again.
+    ''' </summary>
+    <Fact>
+    Public Sub PerfilSalvoAbreOBancoDoEditorMariaDB()
+        Using form As FrmEditorSQL = AbrirMariaDB()
+            ComDialogos(Sub(f)
+                            Dim aut = TryCast(f, FrmAutenticacao)
+                            If aut Is Nothing Then Return
+                            aut.BtnNovaConexao.PerformClick()
+                            aut.TxtTipoBanco.SelectedIndex = 4
+                            aut.TxtServidor.Text = Env("SYBEVAN_MYSQL_HOST", "127.0.0.1")
+                            aut.TxtPorta.Value = CInt(Env("SYBEVAN_MYSQL_PORT", "3306"))
+                            aut.TxtUsuario.Text = Env("SYBEVAN_MYSQL_USER", "sybevan")
+                            aut.TxtSenha.Text = Env("SYBEVAN_MYSQL_PASSWORD", "sybevan")
+                            aut.BtnSalvarConexao.PerformClick()
+                            aut.BtnAbrirBanco.PerformClick()
+                        End Sub,
+                        Sub() form.BtnDataBaseConfig.PerformClick())
+            Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+            Assert.Equal(Env("SYBEVAN_MYSQL_DATABASE", "sybevan_test"), form.BtnBancos.Text)
+            Assert.True(form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' "Renomear" on a MariaDB table: the script runs once, without an error, and the tree lists the
+    ''' table under its new name only.
+    ''' </summary>
+    <Fact>
+    Public Sub RenomearTabelaMariaDB()
+        Using form As FrmEditorSQL = AbrirMariaDB()
+            Dim tabela As String = "renomear_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER)")
+            Try
+                ClicarTabela(form, tabela)
+                form.BtnRenomearTabela.PerformClick()
+                Editor(form).SelectedText = tabela & "_novo"
+                Executar(form)
+                Assert.DoesNotContain("[error]", CType(FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtResumo" & form.BtnFecharAbaAtiva.Tag), RichTextBox).Text)
+                Assert.True(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_" & tabela & "_novo"))
+                Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_" & tabela))
+            Finally
+                Executar(form, "DROP TABLE IF EXISTS " & tabela & "; DROP TABLE IF EXISTS " & tabela & "_novo")
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' The editor in a tab of the main window: "close all but this" keeps the active query tab and
+    ''' "close all" closes every one (each confirmed), and the window goes on painting.
+    ''' </summary>
+    <Fact>
+    Public Sub FecharAbasNoEditorDaJanelaPrincipal()
+        Dim tela As FrmTelaInicial = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        tela.Show()
+        dispositivos.AbrirConexaoGrupoEditorSQL("editorsql", tela.ControleTab)
+        Dim form As FrmEditorSQL = Controles(tela.ControleTab).OfType(Of FrmEditorSQL).Single()
+        For i As Integer = 1 To 3
+            form.BtnQueryNovo.PerformClick()
+        Next
+        Dim ativa As TabPage = form.ControleTabSQL.SelectedTab
+        ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharTodasAbasExcetoAtiva.PerformClick())
+        Assert.Equal({ativa}, form.ControleTabSQL.TabPages.Cast(Of TabPage)())
+        form.BtnQueryNovo.PerformClick()
+        ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharTodasAbas.PerformClick())
+        Esperar(Function() False, 1)
+        Assert.Equal(0, form.ControleTabSQL.TabCount)
+    End Sub
+
+    ''' <summary>
+    ''' A .sql file given at the program's start opens in the main window's editor, whose tab then
+    ''' takes a keystroke: the text is marked changed and the caret's line is shown.
+    ''' </summary>
+    <Fact>
+    Public Sub ArquivoSqlDaLinhaDeComando()
+        Dim arquivo As String = Path.Combine(Pasta, "inicio.sql")
+        File.WriteAllText(arquivo, "SELECT 1;")
+        bancodedados.ArquivoAssociado = {arquivo}
+        Dim tela As FrmTelaInicial = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        Try
+            tela.Show()
+        Finally
+            bancodedados.ArquivoAssociado = Nothing
+        End Try
+        Dim form As FrmEditorSQL = Controles(tela.ControleTab).OfType(Of FrmEditorSQL).Single()
+        Dim aba As TabPage = form.ControleTabSQL.SelectedTab
+        Assert.Equal(arquivo, aba.Text)
+        Dim editor = Controles(aba).OfType(Of FastColoredTextBoxNS.FastColoredTextBox).Single()
+        Assert.StartsWith("SELECT 1;", editor.Text)
+        editor.SelectedText = "-"
+        GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor, {New KeyEventArgs(Keys.OemMinus)})
+        Dim rodape As StatusStrip = Controles(aba).OfType(Of StatusStrip).Single(Function(s) s.Name = "StatusStripQuery" & aba.Tag)
+        Assert.Equal("Texto alterado", rodape.Items("LblAlterou" & aba.Tag).ToolTipText)
+        Assert.Equal("Ln 1", rodape.Items("LblLinha" & aba.Tag).Text)
     End Sub
 
 End Class
