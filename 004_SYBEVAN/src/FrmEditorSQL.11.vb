@@ -257,11 +257,10 @@ Partial Public Class FrmEditorSQL
         ' Any answer other than No clears all tabs.
         If Resultado <> MsgBoxResult.No Then
             If ControleTabSQL.TabCount > 0 Then
-                ' Under Mono, removing the page that holds the focus moves it to the tab control,
-                ' which reads its selected page before that is updated, and a new selection focuses
-                ' its page again. So the first tab is selected (Clear removes it last, and the
-                ' selection stays until then), and the focus leaves the tabs, through the split
-                ' container holding them, which keeps its own active control.
+                ' Under Mono, removing the page that holds the focus hands it to the tab control,
+                ' which then reads a selected page already gone, and a new selection focuses its
+                ' page again: the first tab (removed last) is selected, and the focus leaves the
+                ' tabs through their split container, which keeps its own active control.
                 ControleTabSQL.SelectedIndex = 0
                 DivisorTelasPrincipal.ActiveControl = ControleTabSQL
                 ControleTabSQL.TabPages.Clear()

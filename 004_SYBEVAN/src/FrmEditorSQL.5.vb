@@ -839,7 +839,8 @@ Partial Public Class FrmEditorSQL
             ConsultaSQLErro = SQL
         Finally
             Conexao.Close()
-            ' CREATE, DROP, ALTER TABLE or a rename reopens the database so the tables tree is listed again.
+            ' CREATE, DROP, ALTER TABLE or a rename reopens the database so the tables tree is listed
+            ' again.
             If SQL.ToUpper.Contains("CREATE TABLE") Or SQL.ToUpper.Contains("DROP TABLE") Or SQL.ToUpper.Contains("ALTER TABLE") Or SQL.ToUpper.Contains("RENAME ") Then
                 BtnAbrirConexaoBanco.PerformClick()
             End If

@@ -142,6 +142,10 @@ Public Class EditorSqlJobsTests
         Return FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtQuery" & form.BtnFecharAbaAtiva.Tag)
     End Function
 
+    Private Shared Function Resumo(form As FrmEditorSQL) As String
+        Return CType(FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtResumo" & form.BtnFecharAbaAtiva.Tag), RichTextBox).Text
+    End Function
+
     Private Shared Function Grade(form As FrmEditorSQL) As DataGridView
         Return FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "DgvResultado" & form.BtnFecharAbaAtiva.Tag)
     End Function
@@ -174,7 +178,9 @@ Public Class EditorSqlJobsTests
     <Fact>
     Public Sub GeradoresDeScriptSQLite()
         Using form As FrmEditorSQL = AbrirSQLite()
-            Executar(form, "CREATE TABLE pessoa (id INTEGER, nome VARCHAR(20)); INSERT INTO pessoa VALUES (1, 'ana')")
+            ' Each statement is sent once: a second CREATE INDEX would fail.
+            Executar(form, "CREATE TABLE pessoa (id INTEGER, nome VARCHAR(20)); CREATE INDEX pessoa_id ON pessoa (id); INSERT INTO pessoa VALUES (1, 'ana')")
+            Assert.DoesNotContain("[error]", Resumo(form))
             ClicarTabela(form, "pessoa")
 
             form.CREATETABLEToolStripMenuItem.PerformClick()
@@ -487,7 +493,7 @@ Public Class EditorSqlJobsTests
                 form.BtnRenomearTabela.PerformClick()
                 Editor(form).SelectedText = tabela & "_novo"
                 Executar(form)
-                Assert.DoesNotContain("[error]", CType(FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtResumo" & form.BtnFecharAbaAtiva.Tag), RichTextBox).Text)
+                Assert.DoesNotContain("[error]", Resumo(form))
                 Assert.True(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_" & tabela & "_novo"))
                 Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_" & tabela))
             Finally
