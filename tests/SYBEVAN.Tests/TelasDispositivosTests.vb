@@ -292,6 +292,25 @@ Public Class TelasDispositivosTests
     End Sub
 
     <Fact>
+    Public Sub ArquivosRecentesDoMp3FicamParaOProximoInicio()
+        Directory.CreateDirectory(Pasta)
+        FuncoesMP3.ArquivoIniMp3 = Path.Combine(Pasta, "mp3.ini")
+        FuncoesMP3.ArquivoPlaylist = ""
+        Dim Lista = Path.Combine(Pasta, "recente.wpl")
+        Using Tocador As New FrmMp3
+            Tocador.Show()
+            ' As opening a play list does; the list is saved with My.Settings.Save.
+            Chamar(Tocador, "UpdateRecentFiles", Lista)
+        End Using
+        ' The next start reads My.Settings again from SYBEVAN.exe.config and the user's saved file.
+        SYBEVAN.My.MySettings.Default.Reload()
+        Using Tocador As New FrmMp3
+            Tocador.Show()
+            Assert.Contains(Lista, Tocador.BtnAbrir.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub TocadorDaTelaInicialTocaAPlaylistDoMp3Ini()
         NovoBanco()
         FuncoesMP3.ArquivoIniMp3 = Path.Combine(Pasta, "mp3.ini")
