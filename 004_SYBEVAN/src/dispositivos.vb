@@ -355,7 +355,7 @@ Module dispositivos
     ''' <summary>
     ''' Shows the cloud-drive tab for a group. An existing tab with the same title, compared
     ''' ignoring case, is just selected; otherwise a new tab is built with one PainelButton per
-    ''' enabled cloud flag.
+    ''' enabled cloud flag and one per device of the group.
     ''' </summary>
     Public Sub AbrirConexaoGrupo(ByVal TAGID As String, ByVal TituloAba As String, ByVal Combo As ComboBox, ByVal ControleTab As TabControl)
         'Verificando se aba está aberta, caso esteja só apresentá-la.
@@ -625,6 +625,42 @@ Module dispositivos
                 AddHandler BotaoMEGA.MouseHover, AddressOf TLPanelMouseHover
                 nTable.Controls.Add(BotaoMEGA, 5, 1)
             End If
+            'Criando botoes para os dispositivos do grupo; a Tag "tipo#id" é a do item na árvore
+            Dim nConexao As New OleDb.OleDbConnection(CONNECTION_STRING)
+            nConexao.Open()
+            Dim cmdequipamentos As New OleDb.OleDbCommand("SELECT * FROM equipamentos WHERE D_E_L_E_T_='N' AND grupo = ? ORDER BY titulo ASC", nConexao)
+            cmdequipamentos.Parameters.AddWithValue("?", CInt(GrupoSelecionado))
+            Dim drequipamentos As OleDbDataReader = cmdequipamentos.ExecuteReader
+            While drequipamentos.Read
+                Dim BotaoDispositivo As New PainelButton
+                With BotaoDispositivo
+                    .Name = "Btn" & drequipamentos("tipo").ToString & drequipamentos("ID").ToString
+                    .Button1.Tag = drequipamentos("tipo").ToString & "#" & drequipamentos("ID").ToString
+                    .BotaoTexto = drequipamentos("Titulo").ToString
+                    .BackColor = Color.FromArgb(240, 240, 240)
+                    .ContextMenuStrip = FrmTelaInicial.MenuBotoes
+                    .BotaoBackColor = Color.White
+                    .BotaoForeColor = Color.SteelBlue
+                    .Height = 128
+                    .Width = 128
+                    .Button1.ImageList = FrmTelaInicial.ListaImagens64x64
+                    .Button1.ImageAlign = ContentAlignment.TopCenter
+                    .Button1.ImageIndex = ImagemBotao(drequipamentos("imagem").ToString)
+                    .LinkLabel1.Text = .BotaoTexto
+                    .LinkLabel1.Tag = .Button1.Tag
+                    ' The favourites icon of the panel button saves cloud favourites only.
+                    .BtnFavoritos.Visible = False
+                End With
+                ' BotaoClick reads the mouse button: MouseClick hands it the MouseEventArgs, which Mono's
+                ' Click (EventArgs.Empty) does not.
+                AddHandler BotaoDispositivo.Button1.MouseClick, AddressOf BotaoClick
+                AddHandler BotaoDispositivo.Button1.MouseDown, AddressOf BotaoMouseDown
+                AddHandler BotaoDispositivo.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
+                AddHandler BotaoDispositivo.MouseHover, AddressOf TLPanelMouseHover
+                nTable.Controls.Add(BotaoDispositivo)
+            End While
+            drequipamentos.Close()
+            nConexao.Close()
 
             nTable.AutoScroll = True
         End If
@@ -1135,6 +1171,8 @@ Module dispositivos
                     .UseShellExecute = True
                     .Arguments = cEndereco
                     .FileName = Path.Combine(Application.StartupPath, "RemoteShareGUI.exe")
+                    ' RemoteShareGUI opens a share with the explorer.exe of its working folder.
+                    .WorkingDirectory = Application.StartupPath
                     .WindowStyle = ProcessWindowStyle.Normal
                     ' The runas verb asks Windows for elevation and needs UseShellExecute True. A
                     ' refused elevation raises an exception, which the Catch logs.
@@ -2058,6 +2096,11 @@ Module dispositivos
                         ' page's client area.
                         RDP.Dock = DockStyle.Fill
                         newtabpage.Controls.Add(RDP)
+                        ' The button row docks at the bottom of the tab, under its grey top line;
+                        ' the tab's menu offers the same actions.
+                        PainelItemBotoes.Controls.Add(PainelItemBotoesTop)
+                        newtabpage.Controls.Add(PainelItemBotoes)
+                        newtabpage.ContextMenuStrip = newMenuStrip
                         RDP.Visible = True
                         RDP.Focus()
                         TraduzirTextosControles(_IdiomaPadrao, "conexoes", FrmTelaInicial, PainelItemBotoes)

@@ -107,8 +107,12 @@ Public Class TelasDispositivosTests
             Assert.Equal("127.0.0.1", Rdp.Server)
             Assert.Equal("admin", Rdp.UserName)
             Assert.True(Esperar(Function() Rdp.Connected = 1))
-            ' Log off from the tab's button: the session ends and its tab goes.
-            Dim Mensagens = Responder(Sub() Clicar(GetType(dispositivos), "BtnLogoffClick", "10118COMPUTADORES#" & Id))
+            ' Log off from the tab's own button row (its menu offers the same actions): the
+            ' session ends and its tab goes.
+            Assert.Equal("MenuAbaConexao", Aba.ContextMenuStrip.Name)
+            Dim Logoff = CType(Aba.Controls.Find("btnLogoff" & Id, True).Single(), Button)
+            ' The main window is not shown here, so the click is raised as a mouse click raises it.
+            Dim Mensagens = Responder(Sub() GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Logoff, {EventArgs.Empty}))
             Assert.Single(Mensagens)
             Assert.Equal(0, CInt(Rdp.Connected))
             Assert.DoesNotContain(Aba, Tela.ControleTab.TabPages.Cast(Of TabPage))
@@ -145,7 +149,7 @@ Public Class TelasDispositivosTests
     End Function
 
     <Fact>
-    Public Sub TelnetDiscoWebRdpEMapeamentosUsamOEnderecoDoDispositivo()
+    Public Sub TelnetDiscoWebERdpUsamOEnderecoDoDispositivo()
         NovoBanco()
         Dim SaidaTelnet = Path.Combine(Pasta, "telnet.txt")
         bancodedados.ProgramaTelnet = Programa("putty.exe", SaidaTelnet)
@@ -179,21 +183,60 @@ Public Class TelasDispositivosTests
         Dim Rdp = File.ReadAllLines(Path.Combine(Path.GetDirectoryName(Explorer), "Conexao#" & Id & ".rdp"))
         Assert.Contains("full address:s:sw01", Rdp)
         Assert.Contains("username:s:admin", Rdp)
+    End Sub
 
-        ' Mapeamentos starts RemoteShareGUI.exe from the program's folder (here a script in the
-        ' test host's folder) with the device's address.
-        Dim SaidaMapeamentos = Path.Combine(Pasta, "mapeamentos.txt")
-        Dim Mapeamentos = Path.Combine(Application.StartupPath, "RemoteShareGUI.exe")
-        ' A script left by an aborted run goes first.
-        File.Delete(Mapeamentos)
-        File.Copy(Programa("RemoteShareGUI.exe", SaidaMapeamentos), Mapeamentos)
-        Process.Start("chmod", "+x """ & Mapeamentos & """").WaitForExit()
+    <Fact>
+    Public Sub GrupoMostraODispositivoEMapeamentosListaSeusCompartilhamentos()
+        NovoBanco()
+        Assert.True(bancodedados.SalvarGrupos(New Form, "Servidores", "novo"))
+        Dim Grupo = Enumerable.Range(1, 20).First(Function(i) bancodedados.NomeGrupo(i) = "Servidores")
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "sw01", titulo:="Arquivos"))
+        ' The main window with its tree; the group's "Mais detalhes" opens its tab.
+        Tela.Show()
+        Tela.AtualizarListagem("")
+        Tela.TreeView1.SelectedNode = Tela.TreeView1.Nodes.Cast(Of TreeNode).Single(Function(n) CStr(n.Tag) = "CONEXOES#" & Grupo)
+        Tela.MaisDetalhesToolStripMenuItem.PerformClick()
+        Dim Botao = Todos(Tela.ControleTab.SelectedTab).OfType(Of PainelButton).Single()
+        Assert.Equal("Arquivos", Botao.BotaoTexto)
+        ' A left click on the device's button (the window messages of press and release) fills
+        ' the panel beside the tabs.
+        For Each Mensagem In {&H201, &H202}
+            GetType(Button).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Botao.Button1, {Message.Create(Botao.Button1.Handle, Mensagem, New IntPtr(If(Mensagem = &H201, 1, 0)), New IntPtr(5 << 16 Or 5))})
+        Next
+        Dim Mapeamentos = Tela.PainelPropriedades.Controls.OfType(Of Button).Single(Function(b) b.Name.StartsWith("btnMapeamentos"))
+
+        ' Mapeamentos starts the real RemoteShareGUI.exe from the program's folder (here the test
+        ' host's), which then needs what the build puts beside SYBEVAN.exe. The WMI stand-in reads
+        ' the PC's shares from <XDG_DATA_HOME>/Wmi/<pc>.shares: here a pipe, so the test sees
+        ' RemoteShareGUI ask for sw01's list and hands it the list.
+        Dim Copiados = {"RemoteShareGUI.exe", "Wmi.dll", "MetroSuite.dll", "explorer.exe", "System.Resources.Extensions.dll"}.Where(Function(n) n = "RemoteShareGUI.exe" OrElse Not File.Exists(Path.Combine(Application.StartupPath, n))).ToList()
+        Copiados.ForEach(Sub(n) File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TelasDispositivosTests).Assembly.Location), n), Path.Combine(Application.StartupPath, n), True))
+        Dim Lista = Path.Combine(Pasta, "Wmi", "sw01.shares")
+        Directory.CreateDirectory(Path.GetDirectoryName(Lista))
+        Process.Start("mkfifo", """" & Lista & """").WaitForExit()
+        Dim Dados = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+        Environment.SetEnvironmentVariable("XDG_DATA_HOME", Pasta)
+        ' The program's folder, not the current one, is RemoteShareGUI's working folder.
+        Environment.CurrentDirectory = Pasta
+        Dim Entrega = Threading.Tasks.Task.Run(Sub() File.WriteAllText(Lista, "docs" & vbTab & "C:\docs" & vbTab & "Documentos" & vbLf))
+        Dim Comando = Function(p As Process)
+                          Try
+                              Return File.ReadAllText("/proc/" & p.Id & "/cmdline")
+                          Catch ex As IOException
+                              Return ""
+                          End Try
+                      End Function
+        Dim Gui As Process = Nothing
         Try
-            Clicar(GetType(dispositivos), "BtnMapeamentosClick", "10011COMPUTADORES#" & Id)
-            Assert.True(Esperar(Function() File.Exists(SaidaMapeamentos)))
-            Assert.Equal("sw01", File.ReadAllText(SaidaMapeamentos))
+            Mapeamentos.PerformClick()
+            Assert.True(Entrega.Wait(30000), "RemoteShareGUI did not ask the WMI stand-in for sw01's shares")
+            Gui = Process.GetProcesses().Where(Function(p) Comando(p).EndsWith("RemoteShareGUI.exe" & vbNullChar & "sw01" & vbNullChar)).OrderBy(Function(p) p.StartTime).Last()
+            Assert.True(File.Exists("/proc/" & Gui.Id & "/cwd/explorer.exe"))
         Finally
-            File.Delete(Mapeamentos)
+            If Not Entrega.IsCompleted Then File.ReadAllText(Lista)
+            If Gui IsNot Nothing Then Gui.Kill()
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", Dados)
+            Copiados.ForEach(Sub(n) File.Delete(Path.Combine(Application.StartupPath, n)))
         End Try
     End Sub
 
