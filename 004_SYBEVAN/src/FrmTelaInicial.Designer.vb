@@ -402,19 +402,19 @@ Partial Class FrmTelaInicial
         Me.Propriedades.Dock = System.Windows.Forms.DockStyle.Right
         Me.Propriedades.Location = New System.Drawing.Point(1129, 0)
         Me.Propriedades.Name = "Propriedades"
-        Me.Propriedades.Size = New System.Drawing.Size(5, 727)
+        Me.Propriedades.Size = New System.Drawing.Size(250, 727)
         Me.Propriedades.TabIndex = 15
         Me.Propriedades.Visible = False
         '
         'PainelPropriedades
         '
         Me.PainelPropriedades.BackColor = System.Drawing.Color.White
+        Me.PainelPropriedades.Dock = System.Windows.Forms.DockStyle.Fill
         Me.PainelPropriedades.Location = New System.Drawing.Point(220, 1)
         Me.PainelPropriedades.Name = "PainelPropriedades"
         Me.PainelPropriedades.Padding = New System.Windows.Forms.Padding(5)
         Me.PainelPropriedades.Size = New System.Drawing.Size(21, 662)
         Me.PainelPropriedades.TabIndex = 0
-        Me.PainelPropriedades.Visible = False
         '
         'Splitter1
         '

@@ -86,6 +86,13 @@ Public Class TelasDispositivosTests
         Modulo.GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {New Button With {.Tag = Tag}, EventArgs.Empty})
     End Sub
 
+    ''' <summary>A left click on the button, as its window receives it (press and release); the panels' flat buttons take no PerformClick.</summary>
+    Private Shared Sub Clique(Botao As Button)
+        For Each Mensagem In {&H201, &H202}
+            GetType(Button).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Botao, {Message.Create(Botao.Handle, Mensagem, New IntPtr(If(Mensagem = &H201, 1, 0)), New IntPtr(5 << 16 Or 5))})
+        Next
+    End Sub
+
     Private Shared ReadOnly Property Tela As FrmTelaInicial
         Get
             Return SYBEVAN.My.MyProject.Forms.FrmTelaInicial
@@ -111,8 +118,7 @@ Public Class TelasDispositivosTests
             ' session ends and its tab goes.
             Assert.Equal("MenuAbaConexao", Aba.ContextMenuStrip.Name)
             Dim Logoff = CType(Aba.Controls.Find("btnLogoff" & Id, True).Single(), Button)
-            ' The main window is not shown here, so the click is raised as a mouse click raises it.
-            Dim Mensagens = Responder(Sub() GetType(Button).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Logoff, {EventArgs.Empty}))
+            Dim Mensagens = Responder(Sub() Clique(Logoff))
             Assert.Single(Mensagens)
             Assert.Equal(0, CInt(Rdp.Connected))
             Assert.DoesNotContain(Aba, Tela.ControleTab.TabPages.Cast(Of TabPage))
@@ -198,11 +204,8 @@ Public Class TelasDispositivosTests
         Tela.MaisDetalhesToolStripMenuItem.PerformClick()
         Dim Botao = Todos(Tela.ControleTab.SelectedTab).OfType(Of PainelButton).Single()
         Assert.Equal("Arquivos", Botao.BotaoTexto)
-        ' A left click on the device's button (the window messages of press and release) fills
-        ' the panel beside the tabs.
-        For Each Mensagem In {&H201, &H202}
-            GetType(Button).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Botao.Button1, {Message.Create(Botao.Button1.Handle, Mensagem, New IntPtr(If(Mensagem = &H201, 1, 0)), New IntPtr(5 << 16 Or 5))})
-        Next
+        ' A click on the device's button fills the panel beside the tabs.
+        Clique(Botao.Button1)
         Dim Mapeamentos = Tela.PainelPropriedades.Controls.OfType(Of Button).Single(Function(b) b.Name.StartsWith("btnMapeamentos"))
 
         ' Mapeamentos starts the real RemoteShareGUI.exe from the program's folder (here the test
@@ -228,7 +231,7 @@ Public Class TelasDispositivosTests
                       End Function
         Dim Gui As Process = Nothing
         Try
-            Mapeamentos.PerformClick()
+            Clique(Mapeamentos)
             Assert.True(Entrega.Wait(30000), "RemoteShareGUI did not ask the WMI stand-in for sw01's shares")
             Gui = Process.GetProcesses().Where(Function(p) Comando(p).EndsWith("RemoteShareGUI.exe" & vbNullChar & "sw01" & vbNullChar)).OrderBy(Function(p) p.StartTime).Last()
             Assert.True(File.Exists("/proc/" & Gui.Id & "/cwd/explorer.exe"))
