@@ -634,7 +634,6 @@ Module dispositivos
             While drequipamentos.Read
                 Dim BotaoDispositivo As New PainelButton
                 With BotaoDispositivo
-                    .Name = "Btn" & drequipamentos("tipo").ToString & drequipamentos("ID").ToString
                     .Button1.Tag = drequipamentos("tipo").ToString & "#" & drequipamentos("ID").ToString
                     .BotaoTexto = drequipamentos("Titulo").ToString
                     .BackColor = Color.FromArgb(240, 240, 240)
