@@ -236,6 +236,8 @@ Partial Public Class FrmEditorSQL
                     ' The focus leaves the tabs first, as in BtnFecharTodasAbas_Click.
                     DivisorTelasPrincipal.ActiveControl = ControleTabSQL
                     ControleTabSQL.TabPages.RemoveAt(i)
+                    ' Mono raises no SelectedIndexChanged when the next tab takes the closed one's index.
+                    TabControl1_SelectedIndexChanged(ControleTabSQL, EventArgs.Empty)
                     Exit For
                 End If
             Next

@@ -525,6 +525,29 @@ Public Class EditorSqlJobsTests
     End Sub
 
     ''' <summary>
+    ''' Closing the selected middle one of three query tabs: the tab shown next is the one the editor's
+    ''' handlers work on, and it takes a keystroke (the text is marked changed, the caret's line shown).
+    ''' </summary>
+    <Fact>
+    Public Sub FecharAbaDoMeio()
+        Using form As New FrmEditorSQL()
+            form.Show()
+            For i As Integer = 1 To 3
+                form.BtnQueryNovo.PerformClick()
+            Next
+            form.ControleTabSQL.SelectedIndex = form.ControleTabSQL.TabCount - 2
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharAbaAtiva.PerformClick())
+            Dim aba As TabPage = form.ControleTabSQL.SelectedTab
+            Dim editor = Controles(aba).OfType(Of FastColoredTextBoxNS.FastColoredTextBox).Single()
+            editor.SelectedText = "-"
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor, {New KeyEventArgs(Keys.OemMinus)})
+            Dim rodape As StatusStrip = Controles(aba).OfType(Of StatusStrip).Single(Function(s) s.Name = "StatusStripQuery" & aba.Tag)
+            Assert.Equal("Texto alterado", rodape.Items("LblAlterou" & aba.Tag).ToolTipText)
+            Assert.Equal("Ln 1", rodape.Items("LblLinha" & aba.Tag).Text)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' A .sql file given at the program's start opens in the main window's editor, whose tab then
     ''' takes a keystroke: the text is marked changed and the caret's line is shown.
     ''' </summary>
