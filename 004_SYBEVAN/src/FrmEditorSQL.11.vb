@@ -233,11 +233,12 @@ Partial Public Class FrmEditorSQL
             For i As Integer = 0 To ControleTabSQL.TabPages.Count - 1
                 ' Case-insensitive; only the first tab with that name is closed.
                 If Aba.ToLower = ControleTabSQL.TabPages(i).Text.ToLower Then
+                    ' Under Mono, the next tab that takes a closed selected tab's index is neither shown
+                    ' nor announced (SelectedIndexChanged): it is selected before the close.
+                    If i = ControleTabSQL.SelectedIndex AndAlso i < ControleTabSQL.TabCount - 1 Then ControleTabSQL.SelectedIndex = i + 1
                     ' The focus leaves the tabs first, as in BtnFecharTodasAbas_Click.
                     DivisorTelasPrincipal.ActiveControl = ControleTabSQL
                     ControleTabSQL.TabPages.RemoveAt(i)
-                    ' Mono raises no SelectedIndexChanged when the next tab takes the closed one's index.
-                    TabControl1_SelectedIndexChanged(ControleTabSQL, EventArgs.Empty)
                     Exit For
                 End If
             Next

@@ -38,6 +38,8 @@ namespace FastColoredTextBoxNS
             SyntaxHighlighter = new SyntaxHighlighter();
             selection = new Range(this);
             lines.Add(new Line("", nextLineId++));
+            // White of its own, as the editor is drawn, not the parent's colour: a re-enabled editor takes it back.
+            BackColor = Color.White;
 
             editor = new EditorBox(this)
             {

@@ -525,8 +525,8 @@ Public Class EditorSqlJobsTests
     End Sub
 
     ''' <summary>
-    ''' Closing the selected middle one of three query tabs: the tab shown next is the one the editor's
-    ''' handlers work on, and it takes a keystroke (the text is marked changed, the caret's line shown).
+    ''' Closing the selected middle one of three query tabs: the next tab is shown, and it is the one the
+    ''' editor's handlers work on: it takes a keystroke (the text is marked changed, the caret's line shown).
     ''' </summary>
     <Fact>
     Public Sub FecharAbaDoMeio()
@@ -539,11 +539,28 @@ Public Class EditorSqlJobsTests
             ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharAbaAtiva.PerformClick())
             Dim aba As TabPage = form.ControleTabSQL.SelectedTab
             Dim editor = Controles(aba).OfType(Of FastColoredTextBoxNS.FastColoredTextBox).Single()
+            Assert.True(editor.Visible)
             editor.SelectedText = "-"
             GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor, {New KeyEventArgs(Keys.OemMinus)})
             Dim rodape As StatusStrip = Controles(aba).OfType(Of StatusStrip).Single(Function(s) s.Name = "StatusStripQuery" & aba.Tag)
             Assert.Equal("Texto alterado", rodape.Items("LblAlterou" & aba.Tag).ToolTipText)
             Assert.Equal("Ln 1", rodape.Items("LblLinha" & aba.Tag).Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' After the question of closing a tab (a modal box, which disables the window under Mono), the
+    ''' remaining query's text area is white again, not the black of the panel around it.
+    ''' </summary>
+    <Fact>
+    Public Sub EditorBrancoDepoisDaPergunta()
+        Using form As New FrmEditorSQL()
+            form.Show()
+            form.BtnQueryNovo.PerformClick()
+            form.BtnQueryNovo.PerformClick()
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharAbaAtiva.PerformClick())
+            Assert.Equal(1, form.ControleTabSQL.TabCount)
+            Assert.Equal(Drawing.Color.White, Controles(Editor(form)).OfType(Of RichTextBox).Single().BackColor)
         End Using
     End Sub
 
