@@ -159,15 +159,17 @@ namespace CoreLibrary.Tests
       ThreadProperty.Instance["user"] = "alice";
       object seenByThread = null, seenByTask = null;
 
-      ManualResetEvent changed = new ManualResetEvent(false);
+      ManualResetEvent read = new ManualResetEvent(false), changed = new ManualResetEvent(false);
       object seenAfterChange = null;
       ThreadPassingProperties thread = new ThreadPassingProperties("worker", () =>
       {
         seenByThread = ThreadProperty.Instance["user"];
+        read.Set();
         changed.WaitOne();
         seenAfterChange = ThreadProperty.Instance["user"];
       }, "user");
       Assert.True(thread.Start());
+      read.WaitOne();
       // A change on the creating thread reaches the running thread that still holds the passed value.
       ThreadProperty.Instance["user"] = "bob";
       changed.Set();

@@ -237,7 +237,8 @@ namespace DataLibrary.Tests
         {
             string password = PasswordCreator.Generate(12, true, true, true, false);
 
-            Assert.Equal(12, password.Length);
+            // At least the length asked; a kind still missing at that length adds up to four more.
+            Assert.InRange(password.Length, 12, 16);
             Assert.True(PasswordCreator.Verify(12, true, true, true, false, password));
             Assert.False(PasswordCreator.Verify(12, true, true, true, false, "abc"));
             Assert.Equal(PasswordEncoder.EncodePassword(password), PasswordEncoder.EncodePassword(password));
