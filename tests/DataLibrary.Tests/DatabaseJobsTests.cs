@@ -307,13 +307,15 @@ namespace DataLibrary.Tests
                 Assert.Equal("new", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
                 Assert.Equal("added", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
 
-                // Row 3 is new; row 1 exists and only its INT column changes.
+                // Rows 1 and 2 exist and only their INT column changes (the second reuses the update
+                // statement, matching the capitalised key column); row 3, after them, is new.
                 Func<int, string, int, WritableTuplet<string, object>[]> row = (id, name, qty) => new[] { WritableTuplet<string, object>.Create("Id", (object)id),
                     WritableTuplet<string, object>.Create("Name", (object)name), WritableTuplet<string, object>.Create("Qty", (object)qty) };
-                var values = new[] { row(3, "fromValues", 0), row(1, "new", 5) };
+                var values = new[] { row(1, "new", 5), row(2, "added", 6), row(3, "fromValues", 0) };
                 ValuesMergeHelper.MergeFromValues(new[] { typeof(int), typeof(string), typeof(int) }, values, "dl_merge", new WritableTuplet<string, object>[0][], "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
                 Assert.Equal("fromValues", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 3"));
                 Assert.Equal(5, ScalarUtility.GetScalar<int>("SELECT Qty FROM dl_merge WHERE Id = 1"));
+                Assert.Equal(6, ScalarUtility.GetScalar<int>("SELECT Qty FROM dl_merge WHERE Id = 2"));
 
                 SetUtility.SetData("INSERT INTO dl_mergesrc (Id, Name) VALUES (2, 'fromReader'), (4, 'four')");
                 using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Id, Name FROM dl_mergesrc", CommandType.Text))

@@ -88,9 +88,8 @@ namespace DataLibrary.StatementBuilder
                 var loopTo1 = rowWithOriginalValues.Length - 1;
                 for (j1 = 0; j1 <= loopTo1; j1++)
                 {
-                    // Only the row's column name is lowered here, so a WHERE column name
-                    // containing capitals never matches.
-                    if ((rowWithOriginalValues[j1].Item1.ToLower() ?? "") == (s ?? ""))
+                    // The row's column name and the WHERE column name are compared without regard to case.
+                    if ((rowWithOriginalValues[j1].Item1.ToLower() ?? "") == (s.ToLower() ?? ""))
                         break;
                 }
 
