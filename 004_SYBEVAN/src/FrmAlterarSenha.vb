@@ -43,7 +43,7 @@ Public Class FrmAlterarSenha
         If bancodedados.SalvarUsuario(lblUsuario.Text.Trim, TxtSenhaAtual.Text.Trim, "", "", "", "", "", "", "alterarsenhaatual", 0, txtPergunta.Text.Trim, txtResposta.Text.Trim, TxtNovaSenha.Text.Trim) Then
             PopupShow(Global.SYBEVAN.TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._Sucesso, "confirmar64x64")
             lblSalvando.Visible = False
-            Close()
+            DialogResult = DialogResult.OK
         Else
             lblSalvando.Visible = False
             PopupShow(Global.SYBEVAN.TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro, "erro64x64")

@@ -47,14 +47,15 @@ Public Class FrmImportar
             mensagemerro = Idiomas._mensagemerroimportacaogrupo
 
             Try
-                ' The count equals the grid's row count and becomes the bar's Maximum, so the last
-                ' row fills it.
+                ' The count equals the grid's row count less its empty new row and becomes the
+                ' bar's Maximum, so the last row fills it.
                 For Each row As DataGridViewRow In DataGridView1.Rows  ' Faz A contagem para montar o total da barra de progresso.
-                    maxrows = maxrows + 1
+                    If Not row.IsNewRow Then maxrows = maxrows + 1
                 Next
                 BarraProgresso1.Maximum = maxrows
 
                 For Each row As DataGridViewRow In DataGridView1.Rows
+                    If row.IsNewRow Then Continue For
                     numberID = numberID + 1
                     BarraProgresso1.Visible = True
                     BarraProgresso1.Value += 1
@@ -133,7 +134,7 @@ Public Class FrmImportar
 
                 Try
                     For Each row As DataGridViewRow In DataGridView1.Rows  ' Faz A contagem para montar o total da barra de progresso.
-                        maxrows = maxrows + 1
+                        If Not row.IsNewRow Then maxrows = maxrows + 1
                     Next
                     BarraProgresso1.Maximum = maxrows
 
@@ -143,7 +144,7 @@ Public Class FrmImportar
                         ' counted. Line numbers in the warnings and the progress bar then count
                         ' only the rows that were read, so "Linha 3" may not be the third grid
                         ' row, and the bar can stop short of its Maximum.
-                        If IsDBNull(row.Cells("grupo").Value) = False Then
+                        If Not row.IsNewRow AndAlso IsDBNull(row.Cells("grupo").Value) = False Then
                             numberID = numberID + 1
                             BarraProgresso1.Visible = True
                             BarraProgresso1.Value += 1
@@ -261,11 +262,12 @@ Public Class FrmImportar
                     End If
 
                     For Each row As DataGridViewRow In DataGridView1.Rows       ' Faz A contagem para montar o total da barra de progresso.
-                        maxrows = maxrows + 1
+                        If Not row.IsNewRow Then maxrows = maxrows + 1
                     Next
                     BarraProgresso1.Maximum = maxrows
 
                     For Each row As DataGridViewRow In DataGridView1.Rows       ' Inicia a Importação.
+                        If row.IsNewRow Then Continue For
                         numberID = numberID + 1
                         BarraProgresso1.Visible = True
                         BarraProgresso1.Value += 1

@@ -206,9 +206,9 @@ Public Class FrmUsuario
     End Sub
 
     Private Sub TxtSenha_LostFocus(sender As Object, e As EventArgs) Handles txtSenha.LostFocus
-        If txtNome.Text.Trim = "" Then
+        If txtSenha.Text.Trim = "" Then
             Popup.PopupShow(Idiomas._OcorreuErro, Idiomas._CamposObrigatorios, "erro64x64")
-            txtNome.Focus()
+            txtSenha.Focus()
             Exit Sub
         End If
 

@@ -99,12 +99,19 @@ Public Class DadosSenhaTests
             Assert.True(bancodedados.SalvarUsuario(Cripto("bia"), Cripto("s123"), "Bia", Cripto("bia@x"), "", "", "N", "N", "novo", 0, Pergunta, "uva"))
             bancodedados.UsuarioLogado = "bia"
             T.LblUsuarioConectado.Text = "bia"
-            Responder(Sub() Clicar(T, "LblUsuarioConectado_Click"), Tratar:=Sub(Janela)
+            ' A change refused for a wrong current password leaves the dialog open; closed then, it brings no restart message.
+            Assert.Empty(Responder(Sub() Clicar(T, "LblUsuarioConectado_Click"), Tratar:=Sub(Janela)
+                                                                                             Dim f = CType(Janela, FrmAlterarSenha)
+                                                                                             Preencher({f.TxtSenhaAtual, f.TxtNovaSenha, f.txtPergunta, f.txtResposta}, "s000", "s456", Pergunta, "Uva")
+                                                                                             f.btnSalvar.PerformClick()
+                                                                                             f.Close()
+                                                                                         End Sub, Tipo:=GetType(FrmAlterarSenha)))
+            Assert.Equal({Idiomas._ReinicieParaTerEfeitos}, Responder(Sub() Clicar(T, "LblUsuarioConectado_Click"), Tratar:=Sub(Janela)
                                                                                 Dim f = CType(Janela, FrmAlterarSenha)
                                                                                 f.TxtSenhaAtual.Text = "s123" : f.TxtNovaSenha.Text = "s456"
                                                                                 f.txtPergunta.Text = Pergunta : f.txtResposta.Text = "Uva"
                                                                                 Clicar(f, "BtnSalvar_Click")
-                                                                            End Sub, Tipo:=GetType(FrmAlterarSenha))
+                                                                            End Sub, Tipo:=GetType(FrmAlterarSenha)))
             Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("bia"), Cripto("s456")))
         End Using
     End Sub
@@ -117,17 +124,20 @@ Public Class DadosSenhaTests
         Next
     End Sub
 
-    ''' <summary>Jobs 2 and 3: Save follows the fields as each is left: a new user's fields filled in order turn it on, a new password cleared turns it off.</summary>
+    ''' <summary>Jobs 2 and 3: Save follows the fields as each is left: a new user's fields filled in order turn it on (with no "required fields" popup on the way), a new password cleared turns it off.</summary>
     <Fact>
     Public Sub SalvarSegueOsCamposAoSairDeCada()
         Dim T = TelaComBancoNovo()
         Dim Usuario As Boolean = False
+        Dim Aviso As Boolean = True
         Ajuda("Dialogo", {GetType(FrmUsuario)}, New FrmUsuario(), New Action(Of FrmUsuario)(Sub(f)
                                                                                                   f.lblAcao.Text = "novo" : f.lblCodigo.Text = "0"
                                                                                                   Preencher({f.txtUsuario, f.txtSenha, f.txtNome, f.txtEmail}, "carla", "s1", "Carla", "carla@x")
                                                                                                   Usuario = f.btnSalvar.Enabled
+                                                                                                  Aviso = Application.OpenForms.Cast(Of Form).Any(Function(p) p.Controls.OfType(Of Label).Any(Function(l) l.Text = Idiomas._CamposObrigatorios))
                                                                                               End Sub))
         Assert.True(Usuario)
+        Assert.False(Aviso)
 
         Dim Cheio As Boolean = False
         Dim Vazio As Boolean = True

@@ -211,8 +211,8 @@ Public Class PreferenciasTests
         Dim Xml As String = Path.Combine(Pasta, "grupos.xml")
         File.WriteAllText(Csv, "id;titulo;grupoprincipal;tipo" & vbLf & "0;Do CSV;0;conexoes" & vbLf)
         File.WriteAllText(Xml, "<GRUPOS><GRUPO><id>0</id><titulo>Do XML</titulo><grupoprincipal>0</grupoprincipal><tipo>conexoes</tipo></GRUPO></GRUPOS>")
-        ' Each import ends with a warning for the grid's empty new row; the list is read in the
-        ' same tick that answers it, before it closes.
+        ' A warning list (none is due: the grid's empty new row is no row of the file) is read in
+        ' the same tick that answers it, before it closes.
         Dim Avisos As New List(Of String)
         Dim Ler As EventHandler = Sub() Avisos.AddRange(Application.OpenForms.OfType(Of FrmMensagemAviso).SelectMany(Function(m) m.ListBox1.Items.Cast(Of String)))
         RemoveHandler Relogio.Tick, AddressOf Responder
@@ -231,7 +231,7 @@ Public Class PreferenciasTests
         End Using
         Assert.Contains("Do CSV", Grupos().Keys)
         Assert.Contains("Do XML", Grupos().Keys)
-        Assert.Equal({"[" & SYBEVAN.Idiomas._Linha & ": 2] Campo em branco"}, Avisos.Distinct())
+        Assert.Empty(Avisos)
     End Sub
 
     <Fact>
