@@ -40,7 +40,8 @@ namespace SybevanWebService
             if (All().Any(a => string.Equals(a.Email, email, StringComparison.OrdinalIgnoreCase))) return null;
             var bytes = new byte[8];
             using (var rng = RandomNumberGenerator.Create()) rng.GetBytes(bytes);
-            string key = BitConverter.ToString(bytes).Replace("-", "").ToLowerInvariant();
+            // Upper-case hex: the cloud screen names the root folder by replacing the key in the upper-cased path.
+            string key = BitConverter.ToString(bytes).Replace("-", "");
             File.AppendAllText(FilePath, email + "\t" + Hash(password) + "\t" + key + "\t" + quota + "\n", Program.Utf8);
             Directory.CreateDirectory(Path.Combine(Program.DataFolder, "cloud", key));
             return key;
