@@ -6,9 +6,9 @@ Partial Public Class FrmEditorSQL
 
 
     Private Sub NovaAbaQuery()
-        ' The number of existing tabs decides the suffix for every control name and for the tab
-        ' Tag, which later name lookups depend on.
-        Dim contador = FuncoesSQL.ContaTabPages(ControleTabSQL)
+        ' The highest Tag of the open tabs decides the suffix for every control name and for the
+        ' tab Tag, which later name lookups depend on, so a tab closed in the middle leaves no twin.
+        Dim contador = ControleTabSQL.TabPages.Cast(Of TabPage)().Select(Function(aba) CInt(aba.Tag)).DefaultIfEmpty().Max()
 
         Dim statusResultado As New ToolStripStatusLabel
         Dim statusResultado0 As New ToolStripStatusLabel

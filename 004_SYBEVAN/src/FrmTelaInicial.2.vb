@@ -226,8 +226,10 @@ Partial Public Class FrmTelaInicial
         ListarUltimasConexoes()
         ' The tree's appearance saved by FrmPropriedadeTreeView comes back.
         Funcoes.RestauraTreeViewXML()
-        ' A .sql file given on the command line (FrmLogin) opens in the SQL editor.
-        If bancodedados.ArquivoAssociado IsNot Nothing Then dispositivos.AbrirConexaoGrupoEditorSQL("editorsql", ControleTab, bancodedados.ArquivoAssociado)
+        ' A .sql file given on the command line (FrmLogin) opens in the SQL editor once FrmLogin's Show,
+        ' which shows this window from its Load, has ended: under Mono that end hands the focus to the
+        ' hidden login's text box, which its closing leaves to no control, and the editor would take no typing.
+        If bancodedados.ArquivoAssociado IsNot Nothing Then BeginInvoke(New MethodInvoker(Sub() dispositivos.AbrirConexaoGrupoEditorSQL("editorsql", ControleTab, bancodedados.ArquivoAssociado)))
         Try
             Idiomas.InsereBandeiras(Idiomas._IdiomaPadrao, ListaBandeiras)
             PopularIdiomasMenu(Idiomas._IdiomaPadrao, ListaBandeiras)

@@ -549,6 +549,26 @@ Public Class EditorSqlJobsTests
     End Sub
 
     ''' <summary>
+    ''' With query tabs #1-#3 open and #2 closed, "Novo" opens a tab of its own: closing the active
+    ''' tab then closes that new one, not #3.
+    ''' </summary>
+    <Fact>
+    Public Sub NovaAbaDepoisDeFecharUmaDoMeio()
+        Using form As New FrmEditorSQL()
+            form.Show()
+            For i As Integer = 1 To 3
+                form.BtnQueryNovo.PerformClick()
+            Next
+            Dim abas = form.ControleTabSQL.TabPages.Cast(Of TabPage)().ToArray()
+            form.ControleTabSQL.SelectedIndex = 1
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharAbaAtiva.PerformClick())
+            form.BtnQueryNovo.PerformClick()
+            ComDialogos(Sub(f) f.DialogResult = DialogResult.Yes, Sub() form.BtnFecharAbaAtiva.PerformClick())
+            Assert.Equal({abas(0), abas(2)}, form.ControleTabSQL.TabPages.Cast(Of TabPage)())
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' After the question of closing a tab (a modal box, which disables the window under Mono), the
     ''' remaining query's text area is white again, not the black of the panel around it.
     ''' </summary>
@@ -565,8 +585,9 @@ Public Class EditorSqlJobsTests
     End Sub
 
     ''' <summary>
-    ''' A .sql file given at the program's start opens in the main window's editor, whose tab then
-    ''' takes a keystroke: the text is marked changed and the caret's line is shown.
+    ''' A .sql file given at the program's start (FrmLogin shows the main window and closes) opens in
+    ''' the main window's editor, which holds the focus once the login has closed, so typing goes there;
+    ''' its tab takes a keystroke: the text is marked changed and the caret's line is shown.
     ''' </summary>
     <Fact>
     Public Sub ArquivoSqlDaLinhaDeComando()
@@ -574,8 +595,10 @@ Public Class EditorSqlJobsTests
         File.WriteAllText(arquivo, "SELECT 1;")
         bancodedados.ArquivoAssociado = {arquivo}
         Dim tela As FrmTelaInicial = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+        Dim login As New FrmLogin()
         Try
-            tela.Show()
+            login.Show()
+            Esperar(Function() login.IsDisposed)
         Finally
             bancodedados.ArquivoAssociado = Nothing
         End Try
@@ -584,6 +607,7 @@ Public Class EditorSqlJobsTests
         Assert.Equal(arquivo, aba.Text)
         Dim editor = Controles(aba).OfType(Of FastColoredTextBoxNS.FastColoredTextBox).Single()
         Assert.StartsWith("SELECT 1;", editor.Text)
+        Assert.True(Controles(editor).OfType(Of RichTextBox).Single().Focused)
         editor.SelectedText = "-"
         GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(editor, {New KeyEventArgs(Keys.OemMinus)})
         Dim rodape As StatusStrip = Controles(aba).OfType(Of StatusStrip).Single(Function(s) s.Name = "StatusStripQuery" & aba.Tag)
