@@ -1780,13 +1780,11 @@ Partial Class FrmTelaInicial
         Me.MaisDetalhesToolStripMenuItem.Name = "MaisDetalhesToolStripMenuItem"
         Me.MaisDetalhesToolStripMenuItem.Size = New System.Drawing.Size(151, 26)
         Me.MaisDetalhesToolStripMenuItem.Text = "Mais detalhes"
-        Me.MaisDetalhesToolStripMenuItem.Visible = False
         '
         'ToolStripSeparator14
         '
         Me.ToolStripSeparator14.Name = "ToolStripSeparator14"
         Me.ToolStripSeparator14.Size = New System.Drawing.Size(148, 6)
-        Me.ToolStripSeparator14.Visible = False
         '
         'ImportarToolStripMenuItem1
         '

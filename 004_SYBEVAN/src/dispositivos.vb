@@ -461,7 +461,7 @@ Module dispositivos
                 If EhFavoritoCloud(BotaoSYBEVANAppCloud.Button1.Tag) = True Then
                     BotaoSYBEVANAppCloud.BtnFavoritos.Visible = False
                 End If
-                AddHandler BotaoSYBEVANAppCloud.Button1.Click, AddressOf BotaoClick
+                AddHandler BotaoSYBEVANAppCloud.Button1.MouseClick, AddressOf BotaoClick
                 AddHandler BotaoSYBEVANAppCloud.Button1.MouseDown, AddressOf BotaoMouseDown
                 AddHandler BotaoSYBEVANAppCloud.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
                 AddHandler BotaoSYBEVANAppCloud.MouseHover, AddressOf TLPanelMouseHover
@@ -494,7 +494,7 @@ Module dispositivos
                 If EhFavoritoCloud(BotaoDropBox.Button1.Tag) = True Then
                     BotaoDropBox.BtnFavoritos.Visible = False
                 End If
-                AddHandler BotaoDropBox.Button1.Click, AddressOf BotaoClick
+                AddHandler BotaoDropBox.Button1.MouseClick, AddressOf BotaoClick
                 AddHandler BotaoDropBox.Button1.MouseDown, AddressOf BotaoMouseDown
                 AddHandler BotaoDropBox.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
                 AddHandler BotaoDropBox.MouseHover, AddressOf TLPanelMouseHover
@@ -525,7 +525,7 @@ Module dispositivos
                 If EhFavoritoCloud(BotaoGoogleDrive.Button1.Tag) = True Then
                     BotaoGoogleDrive.BtnFavoritos.Visible = False
                 End If
-                AddHandler BotaoGoogleDrive.Button1.Click, AddressOf BotaoClick
+                AddHandler BotaoGoogleDrive.Button1.MouseClick, AddressOf BotaoClick
                 AddHandler BotaoGoogleDrive.Button1.MouseDown, AddressOf BotaoMouseDown
                 AddHandler BotaoGoogleDrive.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
                 AddHandler BotaoGoogleDrive.MouseHover, AddressOf TLPanelMouseHover
@@ -556,7 +556,7 @@ Module dispositivos
                 If EhFavoritoCloud(BotaoOnedrive.Button1.Tag) = True Then
                     BotaoOnedrive.BtnFavoritos.Visible = False
                 End If
-                AddHandler BotaoOnedrive.Button1.Click, AddressOf BotaoClick
+                AddHandler BotaoOnedrive.Button1.MouseClick, AddressOf BotaoClick
                 AddHandler BotaoOnedrive.Button1.MouseDown, AddressOf BotaoMouseDown
                 AddHandler BotaoOnedrive.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
                 AddHandler BotaoOnedrive.MouseHover, AddressOf TLPanelMouseHover
@@ -587,7 +587,7 @@ Module dispositivos
                 If EhFavoritoCloud(BotaoAmazonDrive.Button1.Tag) = True Then
                     BotaoAmazonDrive.BtnFavoritos.Visible = False
                 End If
-                AddHandler BotaoAmazonDrive.Button1.Click, AddressOf BotaoClick
+                AddHandler BotaoAmazonDrive.Button1.MouseClick, AddressOf BotaoClick
                 AddHandler BotaoAmazonDrive.Button1.MouseDown, AddressOf BotaoMouseDown
                 AddHandler BotaoAmazonDrive.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
                 AddHandler BotaoAmazonDrive.MouseHover, AddressOf TLPanelMouseHover
@@ -619,7 +619,7 @@ Module dispositivos
                 If EhFavoritoCloud(BotaoMEGA.Button1.Tag) = True Then
                     BotaoMEGA.BtnFavoritos.Visible = False
                 End If
-                AddHandler BotaoMEGA.Button1.Click, AddressOf BotaoClick
+                AddHandler BotaoMEGA.Button1.MouseClick, AddressOf BotaoClick
                 AddHandler BotaoMEGA.Button1.MouseDown, AddressOf BotaoMouseDown
                 AddHandler BotaoMEGA.LinkLabel1.LinkClicked, AddressOf BotaoLinkClicked
                 AddHandler BotaoMEGA.MouseHover, AddressOf TLPanelMouseHover
@@ -950,7 +950,7 @@ Module dispositivos
                         FrmTelaInicial.PainelPropriedades.Controls.Clear()
                         FrmTelaInicial.PainelPropriedades.Controls.Add(txttextos)
 
-                        ' Telnet, RDP export, full screen and mappings are offered only for tipo
+                        ' Telnet, console, RDP export, full screen and mappings are offered only for tipo
                         ' "computadores". Telnet also needs the ProgramaTelnet file to exist and
                         ' the telnet column to be "1".
                         If cTipo.ToLower = "computadores" Then
@@ -959,6 +959,7 @@ Module dispositivos
                                     FrmTelaInicial.PainelPropriedades.Controls.Add(btnTelnet)
                                 End If
                             End If
+                            FrmTelaInicial.PainelPropriedades.Controls.Add(btnconsole)
                             FrmTelaInicial.PainelPropriedades.Controls.Add(btnRDP)
                             FrmTelaInicial.PainelPropriedades.Controls.Add(btnTelaCheia)
                             FrmTelaInicial.PainelPropriedades.Controls.Add(btnMappings)

@@ -180,7 +180,15 @@ Public Class CloudTests
         Assert.True(bancodedados.SalvarNuvem(New Form, "megadrive", "mega@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), "", "alterar", 5, ""))
         ComDialogos(Confirmar("Documentos"),
             Sub()
-                Dim mega = AbrirNuvem(Of frmMegaUpload)("mega")
+                ' A click on the MEGA button of the Cloud Drive App tab (its switch on) opens the screen.
+                Licensas.lCloudMega = True
+                Dim principal = SYBEVAN.My.MyProject.Forms.FrmTelaInicial
+                principal.AtualizarListagem("")
+                Dim nuvens = principal.TreeView1.Nodes.Cast(Of TreeNode)().Single(Function(n) CStr(n.Tag).ToLower().Contains("clouddriveapp"))
+                dispositivos.AbrirConexaoGrupo(nuvens.Tag, nuvens.Text, principal.cmbTextoConexao, principal.ControleTab)
+                Clique(CType(principal.ControleTab.SelectedTab.Controls.Find("BtnMega", True).Single(), PainelButton).Button1)
+                Dim mega = principal.ControleTab.SelectedTab.Controls.OfType(Of frmMegaUpload)().Single()
+                Carregar(mega)
                 Esperar(Function() mega.ToolStrip1.Enabled)
                 Assert.EndsWith(": 20.00 GB", mega.LblTotalQuota.Text)
 

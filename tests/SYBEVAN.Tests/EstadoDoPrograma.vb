@@ -46,7 +46,7 @@ Friend NotInheritable Class EstadoDoPrograma
         ConfiguracoesDoPrograma()
         Campos = {Licensas.ArquivoINI, bancodedados.cBancoDados, bancodedados.CONNECTION_STRING, bancodedados.cBancoDadosNovo,
                   bancodedados.CONNECTION_STRING_NOVO, bancodedados.ArquivoBancoDadosRemoto, bancodedados.LinkSite,
-                  bancodedados.ProgramaTelnet, SYBEVAN.Idiomas._IdiomaPadrao, FuncoesMP3.ArquivoIniMp3, FuncoesMP3.ArquivoPlaylist, FuncoesMP3.lLoop}
+                  bancodedados.ProgramaTelnet, SYBEVAN.Idiomas._IdiomaPadrao, FuncoesMP3.ArquivoIniMp3, FuncoesMP3.ArquivoPlaylist, FuncoesMP3.lLoop, Licensas.lCloudMega}
         For Each Propriedade As Configuration.SettingsProperty In SYBEVAN.My.MySettings.Default.Properties
             Configuracoes(Propriedade.Name) = Copia(SYBEVAN.My.MySettings.Default(Propriedade.Name))
         Next
@@ -135,6 +135,7 @@ Friend NotInheritable Class EstadoDoPrograma
         FuncoesMP3.ArquivoIniMp3 = Campos(9)
         FuncoesMP3.ArquivoPlaylist = Campos(10)
         FuncoesMP3.lLoop = Campos(11)
+        Licensas.lCloudMega = Campos(12)
         Dim Mudou As Boolean = False
         For Each Valor In Configuracoes
             Dim Atual = SYBEVAN.My.MySettings.Default(Valor.Key)
@@ -188,6 +189,17 @@ Friend Module Ajudantes
         AddHandler Janela.VisibleChanged, Sub() If Not Janela.Visible Then Partidas.Remove(Janela)
         Return False
     End Function
+
+    ''' <summary>
+    ''' A click of the mouse on the control at the point (5, 5 if none; the left button unless Direito), as its window
+    ''' receives it: moved there, pressed and released. The panels' flat buttons take no PerformClick.
+    ''' </summary>
+    Sub Clique(Controle As Control, Optional Ponto As Drawing.Point = Nothing, Optional Direito As Boolean = False)
+        If Ponto.IsEmpty Then Ponto = New Drawing.Point(5, 5)
+        For Each Mensagem In {(&H200, 0), If(Direito, (&H204, 2), (&H201, 1)), If(Direito, (&H205, 0), (&H202, 0))}
+            GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Controle, {Message.Create(Controle.Handle, Mensagem.Item1, New IntPtr(Mensagem.Item2), New IntPtr(Ponto.Y << 16 Or Ponto.X))})
+        Next
+    End Sub
 
     ''' <summary>The environment variable, or padrao when it is not set.</summary>
     Function Env(nome As String, padrao As String) As String

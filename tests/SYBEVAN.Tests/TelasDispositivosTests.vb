@@ -100,13 +100,6 @@ Public Class TelasDispositivosTests
         Modulo.GetMethod(Nome, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {New Button With {.Tag = Tag}, EventArgs.Empty})
     End Sub
 
-    ''' <summary>A left click on the button, as its window receives it (press and release); the panels' flat buttons take no PerformClick.</summary>
-    Private Shared Sub Clique(Botao As Button)
-        For Each Mensagem In {&H201, &H202}
-            GetType(Button).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Botao, {Message.Create(Botao.Handle, Mensagem, New IntPtr(If(Mensagem = &H201, 1, 0)), New IntPtr(5 << 16 Or 5))})
-        Next
-    End Sub
-
     Private Shared ReadOnly Property Tela As FrmTelaInicial
         Get
             Return SYBEVAN.My.MyProject.Forms.FrmTelaInicial
@@ -210,25 +203,28 @@ Public Class TelasDispositivosTests
         NovoBanco()
         Assert.True(bancodedados.SalvarGrupos(New Form, "Servidores", "novo"))
         Dim Grupo = Enumerable.Range(1, 20).First(Function(i) bancodedados.NomeGrupo(i) = "Servidores")
-        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "sw01", titulo:="Arquivos"))
-        ' The main window with its tree; the group's "Mais detalhes" opens its tab.
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "localhost", titulo:="Arquivos"))
+        ' The main window with its tree; a right click on the group offers its "Mais detalhes", which opens its tab.
         Tela.Show()
         Tela.AtualizarListagem("")
-        Tela.TreeView1.SelectedNode = Tela.TreeView1.Nodes.Cast(Of TreeNode).Single(Function(n) CStr(n.Tag) = "CONEXOES#" & Grupo)
-        Tela.MaisDetalhesToolStripMenuItem.PerformClick()
+        Dim No = Tela.TreeView1.Nodes.Cast(Of TreeNode).Single(Function(n) CStr(n.Tag) = "CONEXOES#" & Grupo)
+        Clique(Tela.TreeView1, No.Bounds.Location + New Size(5, 5), Direito:=True)
+        Assert.True(Tela.MaisDetalhesToolStripMenuItem.Visible)
+        Clique(Tela.MenuGrupos, Tela.MaisDetalhesToolStripMenuItem.Bounds.Location + New Size(5, 5))
         Dim Botao = Todos(Tela.ControleTab.SelectedTab).OfType(Of PainelButton).Single()
         Assert.Equal("Arquivos", Botao.BotaoTexto)
         ' A click on the device's button fills the panel beside the tabs.
         Clique(Botao.Button1)
         Dim Mapeamentos = Tela.PainelPropriedades.Controls.OfType(Of Button).Single(Function(b) b.Name.StartsWith("btnMapeamentos"))
+        Dim BotaoConsole = Tela.PainelPropriedades.Controls.OfType(Of Button).Single(Function(b) b.Name.StartsWith("btnConsole"))
 
         ' Mapeamentos starts the real RemoteShareGUI.exe from the program's folder (here the test
         ' host's), which then needs what the build puts beside SYBEVAN.exe. The WMI stand-in reads
         ' the PC's shares from <XDG_DATA_HOME>/Wmi/<pc>.shares: here a pipe, so the test sees
-        ' RemoteShareGUI ask for sw01's list and hands it the list.
+        ' RemoteShareGUI ask for localhost's list and hands it the list.
         Dim Copiados = {"RemoteShareGUI.exe", "Wmi.dll", "MetroSuite.dll", "explorer.exe", "System.Resources.Extensions.dll"}.Where(Function(n) n = "RemoteShareGUI.exe" OrElse Not File.Exists(Path.Combine(Application.StartupPath, n))).ToList()
         Copiados.ForEach(Sub(n) File.Copy(Path.Combine(Path.GetDirectoryName(GetType(TelasDispositivosTests).Assembly.Location), n), Path.Combine(Application.StartupPath, n), True))
-        Dim Lista = Path.Combine(Pasta, "Wmi", "sw01.shares")
+        Dim Lista = Path.Combine(Pasta, "Wmi", "localhost.shares")
         Directory.CreateDirectory(Path.GetDirectoryName(Lista))
         Process.Start("mkfifo", """" & Lista & """").WaitForExit()
         Dim Dados = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
@@ -246,8 +242,8 @@ Public Class TelasDispositivosTests
         Dim Gui As Process = Nothing
         Try
             Clique(Mapeamentos)
-            Assert.True(Entrega.Wait(30000), "RemoteShareGUI did not ask the WMI stand-in for sw01's shares")
-            Gui = Process.GetProcesses().Where(Function(p) Comando(p).EndsWith("RemoteShareGUI.exe" & vbNullChar & "sw01" & vbNullChar)).OrderBy(Function(p) p.StartTime).Last()
+            Assert.True(Entrega.Wait(30000), "RemoteShareGUI did not ask the WMI stand-in for localhost's shares")
+            Gui = Process.GetProcesses().Where(Function(p) Comando(p).EndsWith("RemoteShareGUI.exe" & vbNullChar & "localhost" & vbNullChar)).OrderBy(Function(p) p.StartTime).Last()
             Assert.True(File.Exists("/proc/" & Gui.Id & "/cwd/explorer.exe"))
         Finally
             If Not Entrega.IsCompleted Then File.ReadAllText(Lista)
@@ -255,6 +251,12 @@ Public Class TelasDispositivosTests
             Environment.SetEnvironmentVariable("XDG_DATA_HOME", Dados)
             Copiados.ForEach(Sub(n) File.Delete(Path.Combine(Application.StartupPath, n)))
         End Try
+
+        ' Console opens the PC's remote desktop in a tab, on its console session.
+        Clique(BotaoConsole)
+        Dim Rdp = Tela.ControleTab.SelectedTab.Controls.OfType(Of AxMSTSCLib.AxMsRdpClient9NotSafeForScripting).Single()
+        Assert.Equal("localhost", Rdp.Server)
+        Assert.True(Rdp.AdvancedSettings9.ConnectToServerConsole)
     End Sub
 
     ''' <summary>A short silent MP3 with an ID3v2.3 tag holding title, artist and album.</summary>
