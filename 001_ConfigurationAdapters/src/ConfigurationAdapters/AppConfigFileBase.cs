@@ -72,7 +72,7 @@ namespace ConfigurationAdapters
                     var lCompanyName = lAttrCompany != null ? lAttrCompany.Company : lAssembly.GetName().Name;
                     lResult = Path.Combine(EnvironmentVariableUtility.Instance.ExpandEnvironmentVariables(lResult),
                         lCompanyName,
-                        Path.GetFileName(Location));
+                        Path.GetFileName(Location ?? FileName));
                 }
 
                 if (ArgumentGetter.Instance != null)
