@@ -279,10 +279,10 @@ namespace ConfigurationAdapters
                 if (number < 0)
                     number = arguments.Length;
 
-                if (number < indexQuotation)
+                if (indexQuotation < 0 || number < indexQuotation)
                 {
                     args.Add(arguments.Substring(0, number));
-                    arguments = arguments.Substring(number + 1).TrimStart();
+                    arguments = arguments.Substring(Math.Min(number + 1, arguments.Length)).TrimStart();
                 }
                 else
                 {
@@ -303,7 +303,7 @@ namespace ConfigurationAdapters
                         break;
 
                     // Skips the closing quote and the character after it before parsing the rest.
-                    arguments = arguments.Substring(quotationMark + 2).TrimStart();
+                    arguments = arguments.Substring(Math.Min(quotationMark + 2, arguments.Length)).TrimStart();
                 }
             }
             while (number > 0 && arguments.Length > 0);
