@@ -50,7 +50,7 @@ namespace ConfigurationAdapters
         {
             Stream lresult;
             var lDir = Path.GetDirectoryName(path);
-                Directory.CreateDirectory(lDir);
+                if (!string.IsNullOrEmpty(lDir)) Directory.CreateDirectory(lDir);
 
                 if (File.Exists(path)) File.Delete(path);
                 lresult = File.OpenWrite(path);
