@@ -41,7 +41,8 @@ namespace ConfigurationAdapters
 
             string[] keyValuePairs =
                 passingConfig.InstanceDictionary.Keys.Select(key =>
-                        key + StringLookup.GetString12() + passingConfig.InstanceDictionary[key])
+                        key + StringLookup.GetString12() +
+                        Uri.EscapeDataString(Convert.ToString(passingConfig.InstanceDictionary[key])))
                     .ToArray();
             uriConfig.CurrentUri =
                 new Uri(UriExtender.GetUriWithoutQueryString(uriConfig.CurrentUri)?.ToString() +

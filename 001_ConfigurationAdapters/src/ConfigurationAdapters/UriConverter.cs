@@ -47,7 +47,7 @@ namespace ConfigurationAdapters
 
         internal static string[] SplitUri(Uri baseUri)
         {
-            var value = HttpUtility.Instance.UrlDecode(baseUri.ToString(), Encoding.UTF8);
+            var value = baseUri.ToString();
             var valueList = new List<string>();
 
             while (!string.IsNullOrEmpty(value))
@@ -55,12 +55,12 @@ namespace ConfigurationAdapters
                 Tuple<int, string> tuple = FindPrefixIndex(value);
                 if (tuple != null)
                 {
-                    valueList.Add(value.Substring(0, tuple.Item1));
+                    valueList.Add(HttpUtility.Instance.UrlDecode(value.Substring(0, tuple.Item1), Encoding.UTF8));
                     value = value.Substring(tuple.Item1 + tuple.Item2.Length - 1);
                 }
                 else if (!string.IsNullOrEmpty(value))
                 {
-                    valueList.Add(value);
+                    valueList.Add(HttpUtility.Instance.UrlDecode(value, Encoding.UTF8));
                     value = null;
                 }
             }
