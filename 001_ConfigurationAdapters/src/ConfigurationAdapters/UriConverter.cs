@@ -42,7 +42,7 @@ namespace ConfigurationAdapters
                                StringLookup.GetString13();
             }
 
-            return returnValue.Substring(0, returnValue.Length - 1);
+            return instanceDictionary.Count == 0 ? returnValue : returnValue.Substring(0, returnValue.Length - 1);
         }
 
         internal static string[] SplitUri(Uri baseUri)
