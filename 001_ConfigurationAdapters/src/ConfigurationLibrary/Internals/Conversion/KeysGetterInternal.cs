@@ -30,11 +30,11 @@ namespace ConfigurationLibrary.Internals.Conversion
                             ? null
                             : suffexes
                                 .Where(item => args[deepRunning].Contains(item))
-                                .Select(item => args[deepRunning].Substring(1, args[deepRunning].IndexOf(item, StringComparison.Ordinal) - 1))
+                                .Select(item => args[deepRunning].Substring(lPrefix.Length, args[deepRunning].IndexOf(item, StringComparison.Ordinal) - lPrefix.Length))
                                 .OrderBy(pItem => pItem.Length)
                                 .FirstOrDefault();
                         if (lKey != null) lList.Add(lKey);
-                        else lList.Add(args[deepRunning].Substring(1));
+                        else lList.Add(args[deepRunning].Substring(lPrefix.Length));
                     }
             }
 
