@@ -105,9 +105,6 @@ namespace DataLibrary.CodeGeneration
             }
 
             String code = DataLibrary.CodeCompilation.CodeCompiler.GenerateCodeAsString(provider, outputCode, true);
-            // The directory is taken as everything before the last backslash, so outputFile must
-            // contain a '\\' or Substring throws.
-            DataLibrary.Utility.PermissionUtility.AddEveryoneFullControlToDirectoryPermissions(outputFile.Substring(0, outputFile.LastIndexOf('\\')));
             StreamWriter writer = new StreamWriter(File.OpenWrite(outputFile));
             // A plain string replace is applied to every occurrence of find in the generated code.
             writer.Write(code.Replace(find, replace));
