@@ -268,8 +268,11 @@ namespace DataLibrary.CodeGeneration
                             new CodeCastExpression(typeof(DbCommand[]), invoke)));
                         // Closes the "Properties" region. This works only because this property is
                         // emitted after all the other properties.
-                        property.EndDirectives.Add(new CodeRegionDirective(
-                            CodeRegionMode.End, "Properties"));
+                        if (tmpDataSet.Tables.Count > 0)
+                        {
+                            property.EndDirectives.Add(new CodeRegionDirective(
+                                CodeRegionMode.End, "Properties"));
+                        }
                         newType.Members.Add(property);
                         #endregion
 
