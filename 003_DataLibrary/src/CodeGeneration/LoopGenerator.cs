@@ -28,13 +28,14 @@ namespace DataLibrary.CodeGeneration
         ///<returns>The generated Do-While statement instance</returns>
         public static CodeStatement Do(CodeMemberMethod method, CodeExpression testCondition, params CodeStatement[] statements)
         {
-            // CodeDom has no separate do-while node, so this builds a CodeIterationStatement with
-            // no init and no increment step; code providers emit that as a for loop with only a
-            // test, which checks the condition before the first pass, so the body can run zero
-            // times rather than at least once.
-            var loop = new CodeIterationStatement(null,
-                                                                           testCondition,
-                                                                           null,
+            // CodeDom has no separate do-while node, so this builds a CodeIterationStatement whose
+            // init declares a first-pass flag, whose test ORs that flag with the condition and
+            // whose increment clears the flag, so the body runs at least once before the
+            // condition decides whether to loop again.
+            var firstPass = new CodeVariableReferenceExpression("doFirstPass" + Guid.NewGuid().ToString("N"));
+            var loop = new CodeIterationStatement(new CodeVariableDeclarationStatement(typeof(bool), firstPass.VariableName, new CodePrimitiveExpression(true)),
+                                                                           testCondition == null ? null : new CodeBinaryOperatorExpression(firstPass, CodeBinaryOperatorType.BooleanOr, testCondition),
+                                                                           new CodeAssignStatement(firstPass, new CodePrimitiveExpression(false)),
                                                                            new CodeStatement[] { });
             // The body starts empty and the passed statements are appended in order; a params call
             // with no statements yields a loop with an empty body.
@@ -67,12 +68,9 @@ namespace DataLibrary.CodeGeneration
         ///<returns>The generated Do-While statement instance</returns>
         public static CodeStatement Do(CodeMemberMethod method, CodeExpression testCondition, CodeStatementCollection statements)
         {
-            // Same shape as the array overload: no init and no increment, so the test runs before
-            // each pass including the first.
-            var loop = new CodeIterationStatement(null,
-                                                                           testCondition,
-                                                                           null,
-                                                                           new CodeStatement[] { });
+            // Same shape as the array overload: the first-pass flag lets the body run once before
+            // the test decides.
+            var loop = (CodeIterationStatement)Do(null, testCondition);
             // AddRange copies the references out of the passed collection, so later changes to
             // that collection do not alter this loop's body, though the statement objects
             // themselves are shared.
