@@ -94,13 +94,14 @@ namespace DataLibrary.CodeGeneration
             var initArray = new CodeArrayCreateExpression(elementType, size);
             declare.InitExpression = initArray;
             // The declared type is worked out by looking up the element's base type name as a
-            // runtime type; a name that does not resolve, such as a type being generated, falls
-            // back to object, so the declaration becomes an object array while the initializer
-            // keeps the real element type.
-            var type = Type.GetType(elementType.BaseType ?? "") ?? typeof(object);
+            // runtime type; a name that does not resolve, such as a type being generated, is
+            // declared as a one-dimensional array of the element type reference itself.
+            var type = Type.GetType(elementType.BaseType ?? "");
             // A zero-length array of the resolved type is made only to get its array type, for
             // example int resolves to a type for int[].
-            declare.Type = UtilityGenerator.TypeReference(System.Array.CreateInstance(type, 0).GetType());
+            declare.Type = type != null
+                ? UtilityGenerator.TypeReference(System.Array.CreateInstance(type, 0).GetType())
+                : new CodeTypeReference(elementType, 1);
             // The statement is added only after name, initializer and type are all set.
             UtilityGenerator.AddStatement(member, declare);
             return declare;
