@@ -107,7 +107,7 @@ namespace DataLibrary.Collections {
         /// </summary>
         public int UpperBoundX {
             get {
-                return m_BidimensionalTypedArrayInternal.m_LowerBoundX + m_BidimensionalTypedArrayInternal.m_Container.Count;
+                return m_BidimensionalTypedArrayInternal.m_LowerBoundX + m_BidimensionalTypedArrayInternal.m_Container.Count - 1;
             }
         }
 
@@ -121,7 +121,7 @@ namespace DataLibrary.Collections {
                 }
 
                 // Measured from row 0 only, like SizeY.
-                return m_BidimensionalTypedArrayInternal.m_LowerBoundY + m_BidimensionalTypedArrayInternal.m_Container[0].Count;
+                return m_BidimensionalTypedArrayInternal.m_LowerBoundY + m_BidimensionalTypedArrayInternal.m_Container[0].Count - 1;
             }
         }
 
