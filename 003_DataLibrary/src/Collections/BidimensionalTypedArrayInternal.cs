@@ -93,6 +93,10 @@ namespace DataLibrary.Collections {
         internal void InsertInternal(int x, int y) {
             if (x - m_LowerBoundX >= m_Container.Count) {
                 GrowXInternal(x - m_LowerBoundX + 1);
+
+                while (m_Container[x - m_LowerBoundX].Count < SiteYInternal()) {
+                    m_Container[x - m_LowerBoundX].Add(default(T));
+                }
             }
 
             bool blnIsSizeYGrown = false;
