@@ -13,7 +13,12 @@ namespace DataLibrary.Collections {
         /// <summary>
         /// Gets or sets a value that represents the table or query that contains the Data.
         /// </summary>
-        public string TableOrPageName { get; set; } = HttpContext.Request.Url.AbsoluteUri;
+        public string TableOrPageName {
+            get { return _tableOrPageName ?? HttpContext.Request.Url.AbsoluteUri; }
+            set { _tableOrPageName = value; }
+        }
+
+        private string _tableOrPageName;
 
         /// <summary>
         /// Gets a value that represents the current common area of the Session.
