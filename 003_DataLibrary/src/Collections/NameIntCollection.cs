@@ -16,6 +16,7 @@ namespace DataLibrary.Collections {
     internal class NameIntCollection : INameIntCollection {
         internal const string DefaultSessionIdName = "__Session_ID__";
         internal NameIntCollectionInternal m_NameIntCollectionInternal;
+        private readonly Dictionary<string, Timer> m_ExpiringObjects = new Dictionary<string, Timer>();
 
         public NameIntCollection()
             : this(null) {
@@ -68,7 +69,7 @@ namespace DataLibrary.Collections {
         public NameValueCollection ServerVariables {
             get {
                 if (HttpContextInternal.SystemWeb != null) {
-                    object localResponse = HttpContextInternal.GetPropertyValueFromSystemWeb("ServerVariables");
+                    object localResponse = HttpContextInternal.GetPropertyValueFromSystemWeb("Request");
 
                     if (localResponse == null) return null;
 
@@ -97,7 +98,8 @@ namespace DataLibrary.Collections {
 
         public int Timeout {
             get {
-                return (int)GetPropertyValue("Session", "Timeout", -1);
+                object localTimeout = GetPropertyValue("Session", "Timeout", -1);
+                return localTimeout == null ? -1 : (int)localTimeout;
             }
         }
 
@@ -114,7 +116,7 @@ namespace DataLibrary.Collections {
                 return (string)GetPropertyValue("Request", "ContentType", null);
             }
             set {
-                SetPropertyValue("Request", "ContentType", value);
+                SetPropertyValue("Response", "ContentType", value);
             }
         }
 
@@ -188,23 +190,33 @@ namespace DataLibrary.Collections {
         }
 
         /// <summary>
-        /// Each call replaces the stored timer, so only the last timed key keeps a reference the
-        /// callback can dispose.
+        /// Each timed key keeps its own timer, which the callback disposes when that key expires.
         /// </summary>
         public void Add(string key, object value, int timeToExpire) {
             Add(key, value);
 
             // The dueTime and period are both timeToExpire in milliseconds; the callback disposes
             // the timer on its first run.
-            Timer localExpiringObject = new Timer(ScheduledWorkCallback, key, timeToExpire, timeToExpire);
-            m_NameIntCollectionInternal.m_ExpiringObject = localExpiringObject;
+            lock (m_ExpiringObjects) {
+                Timer localPrevious;
+                if (m_ExpiringObjects.TryGetValue(key, out localPrevious)) localPrevious.Dispose();
+                Timer localExpiringObject = new Timer(ScheduledWorkCallback, key, timeToExpire, timeToExpire);
+                m_NameIntCollectionInternal.m_ExpiringObject = localExpiringObject;
+                m_ExpiringObjects[key] = localExpiringObject;
+            }
         }
 
         /// <summary>
-        /// Disposes the most recently stored timer, which may not be the one that fired.
+        /// Disposes the timer stored for the expiring key.
         /// </summary>
         public void ScheduledWorkCallback(object sender) {
-            m_NameIntCollectionInternal.m_ExpiringObject.Dispose();
+            lock (m_ExpiringObjects) {
+                Timer localExpiringObject;
+                if (m_ExpiringObjects.TryGetValue((string)sender, out localExpiringObject)) {
+                    m_ExpiringObjects.Remove((string)sender);
+                    localExpiringObject.Dispose();
+                }
+            }
             Remove((string)sender);
         }
 
