@@ -79,7 +79,10 @@ namespace DataLibrary.Crypt
                     provider = new RijndaelManaged();
                     break;
                 default:
-                    break;
+                    inStream.Close();
+                    outStream.Close();
+                    e.Dispose();
+                    throw new ArgumentException(StringResource.GetString("The file format is not recognized."));
             }
 
             if (provider != null)
@@ -199,7 +202,7 @@ namespace DataLibrary.Crypt
                 CryptoStream CryptStream = new CryptoStream(outStream, provider.CreateDecryptor(), CryptoStreamMode.Write);
                 CryptStream.Write(Convert.FromBase64String(value.Substring(256)), 0, Convert.FromBase64String(value.Substring(256)).Length);
                 CryptStream.FlushFinalBlock();
-                string result = System.Text.Encoding.ASCII.GetString(outStream.ToArray());
+                string result = System.Text.Encoding.UTF8.GetString(outStream.ToArray());
                 outStream.Close();
                 CryptStream.Clear();
                 provider.Clear();
@@ -342,7 +345,7 @@ namespace DataLibrary.Crypt
 
             CryptoStream CryptStream = new CryptoStream(outStream, provider.CreateEncryptor(), CryptoStreamMode.Write);
             
-            CryptStream.Write(System.Text.Encoding.ASCII.GetBytes(value), 0, System.Text.Encoding.ASCII.GetBytes(value).Length);
+            CryptStream.Write(System.Text.Encoding.UTF8.GetBytes(value), 0, System.Text.Encoding.UTF8.GetBytes(value).Length);
             CryptStream.FlushFinalBlock();
 
             string result = beginning + Convert.ToBase64String(outStream.ToArray());
@@ -401,6 +404,9 @@ namespace DataLibrary.Crypt
                 if (e.Cancel)
                     break;
             }
+
+            if (bytesTotal == 0)
+                provider.TransformFinalBlock(buffer, 0, 0);
 
             inStream.Close();
 
