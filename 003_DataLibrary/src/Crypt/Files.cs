@@ -42,7 +42,7 @@ namespace DataLibrary.Crypt
         /// Wrapper for Windows API Call CreateFile.
         /// See: http://msdn.microsoft.com/en-us/library/aa363858(v=VS.85).aspx
         /// </summary>
-        [DllImport("Kernel32.dll")]
+        [DllImport("Kernel32.dll", CharSet = CharSet.Unicode)]
         private static extern IntPtr CreateFile(string lpFileName, FileAccess dwDesiredAccess,
             FileShare dwShareMode, Int32 lpSecurityAttributes, CreationDisposition dwCreationDisposition, FlagsAndAttributes dwFlagsAndAttributes, Int32 hTemplateFile);
 
