@@ -189,7 +189,7 @@ namespace DataLibrary.CrystalReports
 
             foreach (string cString in cStringProperties)
             {
-                var propertiesKeyValue = cString.Split('=');
+                var propertiesKeyValue = cString.Split(new[] { '=' }, 2);
 
                 if (propertiesKeyValue[0] == "Data Source")
                 {

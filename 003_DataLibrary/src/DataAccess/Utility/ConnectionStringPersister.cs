@@ -82,7 +82,7 @@ namespace DataLibrary.DataAccess.Utility
       {
         if (!string.IsNullOrEmpty(parts[i]))
         {
-          string[] nameAndValue = parts[i].Split('=');
+          string[] nameAndValue = parts[i].Split(new[] { '=' }, 2);
           keyValuePair[i, 0] = nameAndValue[0].Trim().ToLower();
           keyValuePair[i, 1] = nameAndValue[1].Trim();
         }
