@@ -311,9 +311,9 @@ namespace DataLibrary.DataAccess.Batch
                     }
                     if (endDelimiterPosition >= 0)
                     {
-                        // The substring stops before the end delimiter, so the removed text and
-                        // the renamed name both leave it out of the count.
-                        replaceString = part.Substring(startDelimiterPosition, endDelimiterPosition - startDelimiterPosition);
+                        // The substring runs through the end delimiter, so the removed text
+                        // includes it and the renamed name leaves both delimiters out.
+                        replaceString = part.Substring(startDelimiterPosition, endDelimiterPosition + endDelimiter.Length - startDelimiterPosition);
                         identifierReplace = replaceString.Substring(beginDelimiter.Length, replaceString.Length - (beginDelimiter.Length + endDelimiter.Length));
                         DataBase.PatchIdentifier(ref identifierReplace);
                     }
@@ -374,12 +374,12 @@ namespace DataLibrary.DataAccess.Batch
                         sourceString = replacePart.Item2;
                         continue;
                     }
-                    if(replacePart.Item1[0] !='*' && replacePart.Item1[replacePart.Item1.Length-1] =='*' && sourceString.Contains(replacePart.Item1.Substring(0, replacePart.Item1.Length-2)))
+                    if(replacePart.Item1[0] !='*' && replacePart.Item1[replacePart.Item1.Length-1] =='*' && sourceString.Contains(replacePart.Item1.Substring(0, replacePart.Item1.Length-1)))
                     {
                         sourceString = sourceString.Substring(0, sourceString.IndexOf(replacePart.Item1.Substring(0, replacePart.Item1.Length - 1), StringComparison.Ordinal)) + replacePart.Item2;
                         continue;
                     }
-                    if(replacePart.Item1[0] =='*' && replacePart.Item1[replacePart.Item1.Length-1] !='*' && sourceString.Contains(replacePart.Item1.Substring(0, replacePart.Item1.Length-2)))
+                    if(replacePart.Item1[0] =='*' && replacePart.Item1[replacePart.Item1.Length-1] !='*' && sourceString.Contains(replacePart.Item1.Substring(1, replacePart.Item1.Length-1)))
                     {
                         sourceString = replacePart.Item2 + sourceString.Substring((sourceString.IndexOf(replacePart.Item1.Substring(1, replacePart.Item1.Length - 1), StringComparison.Ordinal) + replacePart.Item1.Length - 1));
                         continue;
