@@ -356,10 +356,14 @@ namespace DataLibrary.DataAccess.CommandBuilders
             insertStringValues += ")";
 
             List<WritableTuplet<string, DbType, string, DataRowVersion>> tuplets = new List<WritableTuplet<string, DbType, string, DataRowVersion>>();
-            // Parameters are made for every column, auto-increment ones included, even though
-            // those are absent from the statement text.
+            // Parameters are made only for the columns in the statement text, so auto-increment
+            // ones are skipped and the parameters stay aligned by position.
             for (int i = 0; i < fieldNames.Length; i++)
             {
+                if (isAutoIncrement[i])
+                {
+                    continue;
+                }
                 tuplets.Add(WritableTuplet<string, DbType, string, DataRowVersion>.Create(ParameterNamesUtility.GetParameterName(fieldNames[i]), DbTypeMapper.ToDbType(fieldTypes[i]), fieldNames[i], DataRowVersion.Current));
             }
             string returnvalue = insertString + insertStringValues;
