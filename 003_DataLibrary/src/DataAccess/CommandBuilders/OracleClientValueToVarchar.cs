@@ -2,6 +2,7 @@ using System.Data.Common;
 using DataLibrary.DataAccess.DataBaseSchema;
 using DataLibrary.DataAccess.Utility;
 using System;
+using System.Globalization;
 
 namespace DataLibrary.DataAccess.CommandBuilders
 {
@@ -62,10 +63,10 @@ namespace DataLibrary.DataAccess.CommandBuilders
 
         public override string GetDecimalValue(object value)
         {
-            // Uses the current culture, so the decimal separator depends on the thread culture.
+            // Uses the invariant culture, so the decimal separator is always a period.
             return
                 Convert.ToDecimal(
-                    value).ToString();
+                    value).ToString(CultureInfo.InvariantCulture);
         }
 
         #endregion
@@ -74,12 +75,12 @@ namespace DataLibrary.DataAccess.CommandBuilders
 
         public override string GetBinaryValue(byte[] value)
         {
-            var returnvalue = "0h";
+            var returnvalue = "hextoraw('";
             for (int j = 0; j < value.Length; j++)
             {
                 returnvalue += value[j].ToString("X2");
             }
-            return returnvalue;
+            return returnvalue + "')";
         }
 
         #endregion
