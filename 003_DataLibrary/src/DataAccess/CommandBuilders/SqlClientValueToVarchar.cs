@@ -61,7 +61,7 @@ namespace DataLibrary.DataAccess.CommandBuilders
         {
             return
                 Convert.ToDecimal(
-                    value).ToString();
+                    value).ToString(System.Globalization.CultureInfo.InvariantCulture);
         }
 
         #endregion
@@ -70,7 +70,7 @@ namespace DataLibrary.DataAccess.CommandBuilders
 
         public override string GetBinaryValue(byte[] value)
         {
-            var returnvalue = "0h";
+            var returnvalue = "0x";
             for (int j = 0; j < value.Length; j++)
             {
                 returnvalue += value[j].ToString("X2");
