@@ -47,7 +47,7 @@ namespace DataLibrary.DataAccess
         {
             get
             {
-                NameValueCollection outsAppSettings = System.Configuration.ConfigurationManager.AppSettings;
+                NameValueCollection outsAppSettings = new NameValueCollection(System.Configuration.ConfigurationManager.AppSettings);
 
                 // The dictionary key enumerator is advanced by hand, once per outer iteration, so
                 // its position stays in step with i.
