@@ -86,8 +86,7 @@ namespace DataLibrary.DataAccess.DDL
       // "A, B" give "UN_TAB".
       string constraintName = "UN_" + RemoveNamePrefix(tableName+ primaryKeyColumns.Replace(", ",""));
       DataBase.PatchIdentifier(ref constraintName , 3);
-      string primaryKeyColumns1 = RemoveNamePrefix(primaryKeyColumns);
-      DataBase.PatchIdentifier(ref primaryKeyColumns1);
+      string primaryKeyColumns1 = string.Join(", ", primaryKeyColumns.Split(',').Select(c => Batch.BatchDataBaseUtility.GetPatchedIdentifier(RemoveNamePrefix(c.Trim()))));
       string Statement = "ALTER TABLE " + tableName1 + " ADD CONSTRAINT " + constraintName + " UNIQUE (" + primaryKeyColumns1 + ")";
       return Statement;
       }
