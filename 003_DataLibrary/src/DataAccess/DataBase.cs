@@ -28,6 +28,7 @@ namespace DataLibrary.DataAccess
     public class DataBase
     {
         private static Dictionary<string, AddedProvider> m_AddedProviders;
+        private static object m_DataLibraryKey;
 
         #region Internal
 
@@ -50,7 +51,8 @@ namespace DataLibrary.DataAccess
             // The key is a CRC32 of the machine name plus the result of looking up that name as an
             // account, so it stays the same on one machine.
             string str = String.Format("{0}: {1}", machineName, SidHelper.LookupAccountName(null, machineName, out referencedomainName, out use));
-            HttpContextInternal.Session["DataLibraryKey"] = Crc32.Compute(str);
+            m_DataLibraryKey = Crc32.Compute(str);
+            HttpContextInternal.Session["DataLibraryKey"] = m_DataLibraryKey;
         }
 
         static public void AddConnectionStringToReadToConfigFile(string configFilePath, string connectionStringToRead, string connectionString,
@@ -645,13 +647,17 @@ namespace DataLibrary.DataAccess
         }
 
         /// <summary>
-        /// Uppercase hex of the CRC stored by the static constructor; an empty string if the
-        /// session has no key.
+        /// Uppercase hex of the CRC computed by the static constructor; copied into the session
+        /// when the session has no key yet.
         /// </summary>
         static public string DataLibraryKey
         {
             get
             {
+                if (HttpContextInternal.Session["DataLibraryKey"] == null)
+                {
+                    HttpContextInternal.Session["DataLibraryKey"] = m_DataLibraryKey;
+                }
                 return String.Format("{0:X}", HttpContextInternal.Session["DataLibraryKey"]);
             }
         }
