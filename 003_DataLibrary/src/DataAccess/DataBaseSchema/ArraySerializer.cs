@@ -343,7 +343,11 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                     }
                     else
                     {
-                        if (objectValues[j].Item2.IsSubclassOf(typeof(Enum)))
+                        if (objectValues[j].Item2 == typeof(System.Type))
+                        {
+                            objectValues[j].Item3 = nameIntCollection[name] = System.Type.GetType(propertyValueAsker.Items_NonStatic[name, ""]);
+                        }
+                        else if (objectValues[j].Item2.IsSubclassOf(typeof(Enum)))
                         {
                             // Enum values are parsed from their stored text. Enum.Parse throws on
                             // empty or unknown text.
