@@ -102,6 +102,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                     }
                 }
                 
+                bool openedHere = false;
                 try
                 {
                     if(dbCommand.Connection.State != ConnectionState.Open)
@@ -109,6 +110,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                         try
                         {
                             dbCommand.Connection.Open();
+                            openedHere = true;
                         }
                         catch(Exception e)
                         {
@@ -137,6 +139,10 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                 catch(Exception ex)
                 {
                     DataBase.DbError = ex;
+                    if(openedHere)
+                    {
+                        dbCommand.Connection.Close();
+                    }
                     throw ExceptionThrower.CreateException("Error in GetDataKeyInfo\n" + CommandDescriber.GetCommandDescription(dbCommand) + "\n" + ex.Message, ex);
                 }
             }
@@ -403,11 +409,13 @@ namespace DataLibrary.DataAccess.DataBaseSchema
 
             if(numOfNullsOrDuplicates > 0)
             {
-                // Only names, sizes and types are compacted; allowDbNull and isAutoIncrement keep
-                // the original length, so their indexes no longer line up after a duplicate.
+                // Names, sizes, types, allowDbNull and isAutoIncrement are compacted together, so
+                // their indexes keep lining up after a duplicate.
                 string[] tmpStrLst = new string[fieldName.Length - numOfNullsOrDuplicates];
                 int[] tmpIntLst = new int[fieldName.Length - numOfNullsOrDuplicates];
                 Type[] tmpTypLst = new Type[fieldName.Length - numOfNullsOrDuplicates];
+                bool[] tmpNullLst = new bool[fieldName.Length - numOfNullsOrDuplicates];
+                bool[] tmpAutoLst = new bool[fieldName.Length - numOfNullsOrDuplicates];
                 index = 0;
                 numOfNullsOrDuplicates = 0;
                 for(; index < fieldName.Length; index++)
@@ -417,6 +425,8 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                         tmpStrLst[numOfNullsOrDuplicates] = fieldName[index];
                         tmpIntLst[numOfNullsOrDuplicates] = columnSizes[index];
                         tmpTypLst[numOfNullsOrDuplicates] = fieldType[index];
+                        tmpNullLst[numOfNullsOrDuplicates] = allowDbNull[index];
+                        tmpAutoLst[numOfNullsOrDuplicates] = isAutoIncrement[index];
                         numOfNullsOrDuplicates++;
                     }
                 }
@@ -424,6 +434,8 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                 fieldName = tmpStrLst;
                 columnSizes = tmpIntLst;
                 fieldType = tmpTypLst;
+                allowDbNull = tmpNullLst;
+                isAutoIncrement = tmpAutoLst;
             }
 
             numOfNullsOrDuplicates = 0;
