@@ -179,19 +179,22 @@ namespace DataLibrary.DataAccess.DataBaseSchema
         /// </summary>
         public void SaveIfModified(string tableName, WritableTuplet<string, string>[] stringValues, WritableTuplet<string, Array>[] arrayValues)
         {   
-            bool found=false;
-            for(int i=0;i<ObjectsInCache.Count;i++)
+            lock(ObjectsInCache)
             {
-                if(ObjectsInCache[i]==tableName)
+                bool found=false;
+                for(int i=0;i<ObjectsInCache.Count;i++)
                 {
-                    found=true;
-                    break;
+                    if(ObjectsInCache[i]==tableName)
+                    {
+                        found=true;
+                        break;
+                    }
                 }
-            }
-            
-            if(!found)
-            {
-                ObjectsInCache.Add(tableName);
+                
+                if(!found)
+                {
+                    ObjectsInCache.Add(tableName);
+                }
             }
                
             // With no config file the table is still registered in the cache list, but nothing is
@@ -211,7 +214,10 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                 }
                 
                 DataLibrary.Collections.NameIntCollection applicationState=WebForms.HttpContextInternal.Application;          
-                ArraySerializer.SaveAsProperyValues(ConfigFile, KeyName, ObjectsInCache, stringValuesToSave, arrayValuesToSave, applicationState);
+                lock(ObjectsInCache)
+                {
+                    ArraySerializer.SaveAsProperyValues(ConfigFile, KeyName, ObjectsInCache, stringValuesToSave, arrayValuesToSave, applicationState);
+                }
             }
         }
 
@@ -335,9 +341,13 @@ namespace DataLibrary.DataAccess.DataBaseSchema
         public static void Clear()
         {   
             // Only clears the application entries; the names stay in the cached-object list.
-            foreach(string tableName in SchemaUtilityInternal._propertyValueUtility.ObjectsInCache)
+            List<string> objectsInCache = SchemaUtilityInternal._propertyValueUtility.ObjectsInCache;
+            lock(objectsInCache)
             {
-                Clear(tableName);
+                foreach(string tableName in objectsInCache)
+                {
+                    Clear(tableName);
+                }
             }
         }
 
@@ -470,9 +480,12 @@ namespace DataLibrary.DataAccess.DataBaseSchema
 
             // Removes the name from the shared list so that a later GetSchema reads the table
             // again.
-            if(tablesWithSchemaInCache.Contains(tableName))
+            lock(tablesWithSchemaInCache)
             {
-                tablesWithSchemaInCache.Remove(tableName);
+                if(tablesWithSchemaInCache.Contains(tableName))
+                {
+                    tablesWithSchemaInCache.Remove(tableName);
+                }
             }
 
         }
