@@ -169,6 +169,13 @@ namespace DataLibrary.DataAccess.DatabaseHelpers
                     m_TableAdapters.Remove(tableAdapter.GetType().Name);
 
                     m_TableAdapters.Add(tableAdapter.GetType().Name, tableAdapter);
+
+                    string typeName = tableAdapter.GetType().Name;
+                    if (typeName.EndsWith("TableAdapter", StringComparison.Ordinal))
+                    {
+                        m_DataAdapters[typeName.Substring(0, typeName.Length - "TableAdapter".Length)] =
+                            (DbDataAdapter)ReflectionExecuter.GetPropertyValue(tableAdapter, "Adapter", typeof(DbDataAdapter), null, null, null);
+                    }
                 }
             }
         }
