@@ -35,7 +35,7 @@ namespace DataLibrary.DataAccess.ForeignKeys
         "SELECT CONSTRAINT_SCHEMA+'.'+CONSTRAINT_NAME FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS where (CONSTRAINT_TYPE='Primary Key' or CONSTRAINT_TYPE='UNIQUE') and TABLE_SCHEMA+'.'+TABLE_NAME={0}",
         "SELECT b.TABLE_SCHEMA+'.'+b.TABLE_NAME  FROM INFORMATION_SCHEMA.REFERENTIAL_CONSTRAINTS a join INFORMATION_SCHEMA.TABLE_CONSTRAINTS b on a.CONSTRAINT_SCHEMA+'.'+ a.CONSTRAINT_NAME=b.CONSTRAINT_SCHEMA+'.'+b.CONSTRAINT_NAME where a.UNIQUE_CONSTRAINT_SCHEMA+'.'+ a.UNIQUE_CONSTRAINT_NAME={0}",
         "SELECT TABLE_SCHEMA+'.'+TABLE_NAME FROM INFORMATION_SCHEMA.TABLES where table_type='base table'",
-        "SELECT '" + "" + "' + c.TABLE_SCHEMA + '" + "" + "." + "" + "' + c.TABLE_NAME + '" + "" + "' FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS AS a INNER JOIN INFORMATION_SCHEMA.REFERENTIAL_CONSTRAINTS AS b ON '" + "" + "' + b.CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + b.CONSTRAINT_NAME + '" + "" + "' = '" + "" + "' + a.CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + a.CONSTRAINT_NAME + '" + "" + "' INNER JOIN INFORMATION_SCHEMA.TABLE_CONSTRAINTS AS c ON '" + "" + "' + b.UNIQUE_CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + b.UNIQUE_CONSTRAINT_NAME + '" + "" + "' = '" + "" + "' + c.CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + c.CONSTRAINT_NAME + '" + "" + "' WHERE     (a.CONSTRAINT_TYPE = 'foreign key') AND ('" + "" + "' + a.TABLE_SCHEMA + '" + "" + "." + "" + "' + a.TABLE_NAME + '" + "" + "' = {0}) AND (c.CONSTRAINT_TYPE = 'primary key' OR c.CONSTRAINT_TYPE = 'unique key')" ,
+        "SELECT '" + "" + "' + c.TABLE_SCHEMA + '" + "" + "." + "" + "' + c.TABLE_NAME + '" + "" + "' FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS AS a INNER JOIN INFORMATION_SCHEMA.REFERENTIAL_CONSTRAINTS AS b ON '" + "" + "' + b.CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + b.CONSTRAINT_NAME + '" + "" + "' = '" + "" + "' + a.CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + a.CONSTRAINT_NAME + '" + "" + "' INNER JOIN INFORMATION_SCHEMA.TABLE_CONSTRAINTS AS c ON '" + "" + "' + b.UNIQUE_CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + b.UNIQUE_CONSTRAINT_NAME + '" + "" + "' = '" + "" + "' + c.CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + c.CONSTRAINT_NAME + '" + "" + "' WHERE     (a.CONSTRAINT_TYPE = 'foreign key') AND ('" + "" + "' + a.TABLE_SCHEMA + '" + "" + "." + "" + "' + a.TABLE_NAME + '" + "" + "' = {0}) AND (c.CONSTRAINT_TYPE = 'primary key' OR c.CONSTRAINT_TYPE = 'unique')" ,
 
         "SELECT A.ForeignKeyConstraint, A.UniqueConstraint FROM (SELECT '" + "" + "' + CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + CONSTRAINT_NAME + '" + "" + "' AS ForeignKeyConstraint, '" + "" + "' + UNIQUE_CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + UNIQUE_CONSTRAINT_NAME + '" + "" + "' AS UniqueConstraint FROM INFORMATION_SCHEMA.REFERENTIAL_CONSTRAINTS) AS A INNER JOIN (SELECT '" + "" + "' + CONSTRAINT_SCHEMA + '" + "" + "." + "" + "' + CONSTRAINT_NAME + '" + "" + "' AS ForeignKeyConstraint FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS WHERE (TABLE_SCHEMA + '" + "" + "." + "" + "' + TABLE_NAME = {0})) AS b ON A.UniqueConstraint = b.ForeignKeyConstraint ",
         "select COLUMN_NAME from INFORMATION_SCHEMA.CONSTRAINT_COLUMN_USAGE where CONSTRAINT_SCHEMA+'.'+CONSTRAINT_NAME={0}" ,
@@ -116,6 +116,7 @@ namespace DataLibrary.DataAccess.ForeignKeys
         {
         results.Add(WritableTuplet<string , string>.Create((string) reader[0] , (string) reader[1]));
         }
+      reader.Close();
       return results.ToArray();
       }
 
@@ -190,6 +191,7 @@ namespace DataLibrary.DataAccess.ForeignKeys
       while (allTables.Count > 0)
         {
         List<WritableTuplet<string, string[]>> referencedTables = null;
+        int countBefore = allTables.Count;
         for (int i = 0; i < allTables.Count; i++)
           {
           WritableTuplet<string, string[]>[] myRefencedTables = GetReferencedTablesInternal(allTables[i].Item1);
@@ -231,6 +233,12 @@ namespace DataLibrary.DataAccess.ForeignKeys
             break;
             }
           }
+        if (allTables.Count == countBefore)
+          {
+          // A reference cycle leaves no table free; take the first remaining one to go on.
+          orderedTables.Add(allTables[0]);
+          allTables.RemoveAt(0);
+          }
         }
       return orderedTables.ToArray();
       }
@@ -248,6 +256,7 @@ namespace DataLibrary.DataAccess.ForeignKeys
       List<WritableTuplet<string, string[]>> referencingTables = null;
       while (allTables.Count > 0)
         {
+        int countBefore = allTables.Count;
         for (int i = 0; i < allTables.Count; i++)
           {
           WritableTuplet<string, string[]>[] myReferencingTables = GetReferencingTablesInternal(allTables[i].Item1);
@@ -287,6 +296,12 @@ namespace DataLibrary.DataAccess.ForeignKeys
 
             break;
             }
+          }
+        if (allTables.Count == countBefore)
+          {
+          // A reference cycle leaves no table free; take the first remaining one to go on.
+          orderedTables.Add(allTables[0]);
+          allTables.RemoveAt(0);
           }
         }
       return orderedTables.ToArray();
