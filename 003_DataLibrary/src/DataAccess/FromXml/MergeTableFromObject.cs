@@ -67,10 +67,9 @@ namespace DataLibrary.DataAccess.FromXml
 
         public bool CheckDone
         {
-            // Uses the backing field, not the lazy property, so it throws until another member has
-            // created the internal object.
-            get { return m_MergeTableFromObjectInternal.m_CheckDone; }
-            set { m_MergeTableFromObjectInternal.m_CheckDone = value; }
+            // Uses the lazy property, so the internal object is created on first use.
+            get { return MergeTableFromObjectInternal.m_CheckDone; }
+            set { MergeTableFromObjectInternal.m_CheckDone = value; }
         }
 
         public StringBuilder SqlBuffer
@@ -194,6 +193,10 @@ namespace DataLibrary.DataAccess.FromXml
                     {
                         ret += " + ";
                     }
+                    else
+                    {
+                        ret = "";
+                    }
                     ret += "(select count(*) from " + tableName + " where " + mappings[fkClassName].FindFieldNameByPropertyName(fk.TargetTableTypePropertyName) + "={0})";
                 }
             }
@@ -202,17 +205,17 @@ namespace DataLibrary.DataAccess.FromXml
 
 
         /// <summary>
-        /// Flattens the foreign keys of every mapping into one dictionary keyed by class name; a
-        /// class with two or more foreign keys makes Add throw on a duplicate key.
+        /// Flattens the foreign keys of every mapping into one dictionary keyed by class name
+        /// joined with the foreign key's own key, so a class may hold several foreign keys.
         /// </summary>
         private static Dictionary<string, ForeignKeyDefinition> GetAllForeignKeyDefinitions(TableMappingsType mappings)
         {
             var ret = new Dictionary<string, ForeignKeyDefinition>();
             foreach (string className in mappings.Keys)
             {
-                foreach (ForeignKeyDefinition fk in mappings[className].ForeignKeys.Values)
+                foreach (var fkEntry in mappings[className].ForeignKeys)
                 {
-                    ret.Add(className, fk);
+                    ret.Add(className + "." + fkEntry.Key, fkEntry.Value);
                 }
             }
             return ret;
@@ -512,9 +515,8 @@ namespace DataLibrary.DataAccess.FromXml
 
         public string NameSuggesterGetTableOrFieldName(string nameForPrefix, string name)
         {
-            // Reads the backing field directly, so it throws if the internal object has not been
-            // created yet.
-            return MergeTableFromObjectUtility.GetTableOrFieldNameWithEventualPrefix(this.m_MergeTableFromObjectInternal.m_UsePrefix, nameForPrefix, name);
+            // Reads through the lazy property, so the internal object is created if needed.
+            return MergeTableFromObjectUtility.GetTableOrFieldNameWithEventualPrefix(this.MergeTableFromObjectInternal.m_UsePrefix, nameForPrefix, name);
         }
 
         public void GetTypePropertiesOrFields(Type sourceType, out PropertyInfo[] properties, out FieldInfo[] fields)
