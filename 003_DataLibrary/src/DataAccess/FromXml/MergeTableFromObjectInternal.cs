@@ -378,7 +378,7 @@ namespace DataLibrary.DataAccess.FromXml
 
                                     if (childDbDataReader.Read())
                                     {
-                                        ProcessPropertyOrField(localMergeTableFromObject, targetObject, name, fields, ifield, elementType, dbDataReader, type);
+                                        ProcessPropertyOrField(localMergeTableFromObject, targetObject, name, fields, ifield, elementType, childDbDataReader, type);
                                     }
 
                                     childDbDataReader.Close();
@@ -1315,6 +1315,8 @@ namespace DataLibrary.DataAccess.FromXml
 
                         string[] fieldNames = SchemaUtility.Metadata[tableName].FieldNames;
 
+                        SchemaUtility.GetSchema(tableName, out _, out Type[] childFieldTypes, out _, out _, out _, out _, out _);
+
                         for (int j = 0; j < arrayProperties[arrayPropety].Item3.Count; j++)
                         {
                             // The parent key is taken from values using the list mapping's key
@@ -1346,7 +1348,7 @@ namespace DataLibrary.DataAccess.FromXml
                             cloneFields.Add(DataBase.ConvertNamesToUpperCase ?
                                  mapping.PropertyTableFields[1].Item2.ToUpper() : mapping.PropertyTableFields[1].Item2, val);
 
-                            var primaryKeyInserted2 = CompletePrimaryKeyValues(tableName, fieldTypes, primaryKeys, fieldNames, cloneFields);
+                            var primaryKeyInserted2 = CompletePrimaryKeyValues(tableName, childFieldTypes, primaryKeys, fieldNames, cloneFields);
 
                             SaveToDatabase(selectedType, cloneFields,
                                             primaryKeyInserted2, out tableName);
@@ -1407,7 +1409,7 @@ namespace DataLibrary.DataAccess.FromXml
                     {
                         for (int j = 0; j < val[0].Length; j++)
                         {
-                            values.Add(DataBase.ConvertNamesToUpperCase ? primaryKeys[j].ToUpper() : primaryKeys[j], val[0][j]);
+                            ValuesAdd(values, primaryKeys[j], val[0][j]);
                         }
 
                         // A match supplies every key column at once from the first found row, so
@@ -1434,10 +1436,10 @@ namespace DataLibrary.DataAccess.FromXml
                         }
                     }
 
-                    // fieldTypes is indexed here by key position, while the next value below uses
-                    // the type at the column position found by name.
+                    // fieldTypes is indexed here by the column position found by name, as is the
+                    // next value below.
                     var maxValue =
-                        ValueSearcherUtility.GetMaxValue(tableName, primaryKeys[i], fieldTypes[i]);
+                        ValueSearcherUtility.GetMaxValue(tableName, primaryKeys[i], fieldTypes[index]);
 
                     int index2;
 
@@ -2014,13 +2016,13 @@ namespace DataLibrary.DataAccess.FromXml
         }
 
         /// <summary>
-        /// Widens the column to the next multiple of m_StringSize above its current width: with a
-        /// width of 30 and a step of 25 this gives (30/25+1)*25 = 50.
+        /// Widens the column to the next multiple of m_StringSize above the length of the new
+        /// value: a value of length 30 with a step of 25 gives (30/25+1)*25 = 50.
         /// </summary>
         private static string EnsureFieldSize(Dictionary<string, object> values, string tableName, DataRow dataRow, string key)
         {
             dataRow.Table.Columns[key].MaxLength =
-                ((dataRow.Table.Columns[key].MaxLength /
+                (((values[key] is byte[] ? ((byte[])values[key]).Length : DbConvert.ToString(values[key]).Length) /
                   m_StringSize) +
                  1) * m_StringSize;
 
