@@ -156,9 +156,9 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
                   targetPropertyName = foreignKeyAttribute.TargetTableTypePropertyName;
                   if (targetPropertyName == null)
                   {
-                    // This reads the same null attribute value again, so the identifier is patched
-                    // from null.
-                    targetPropertyName = foreignKeyAttribute.TargetTableTypePropertyName;
+                    // Without an explicit name, the target's primary key name is used and the
+                    // identifier is patched from it.
+                    targetPropertyName = tablesMappings[foreignKeyAttribute.TargetTableType.Name].PrimaryKeyPropertyName;
                     targetPropertyName = BatchDataBaseUtility.GetPatchedIdentifier(targetPropertyName);
                     targetPropertyName = MergeTableFromObjectUtility.GetFieldNameRemovingCollision(fieldNamesToCreate, targetPropertyName);
                     fieldNamesToCreate.Add(new WritableTuplet<string, string, DbType, int>(foreignKeyAttribute.SourceTypePropertyName, targetPropertyName,  m.FindFieldTypeByPropertyName(tablesMappings[foreignKeyAttribute.TargetTableType.Name].PrimaryKeyPropertyName), m.FindFieldSizeByPropertyName(tablesMappings[foreignKeyAttribute.TargetTableType.Name].PrimaryKeyPropertyName)));
