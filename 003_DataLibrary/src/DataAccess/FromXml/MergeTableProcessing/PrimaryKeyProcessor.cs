@@ -75,7 +75,8 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
                                                         "_" +
                                                         primaryKeyPropertyName.Substring(NameSuggester.PrefixLenght + 1);
                         }
-                        if (primaryKeyPropertyName.EndsWith(NameSuggester.IdSuffix))
+                        if (primaryKeyPropertyName.EndsWith(NameSuggester.IdSuffix) &&
+                            primaryKeyPropertyName.Length > NameSuggester.IdSuffix.Length)
                         {
                             // Cuts the suffix plus the one character before it, then re-adds it
                             // after an underscore. This assumes a separator already stands just
