@@ -161,7 +161,7 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableUtility
                 {
                     // Setting idx to -1 makes the next iteration start at 0. Each clash appends a
                     // growing counter, so the loop ends once no table matches.
-                    prefix = prefix.Substring(prefix.Length - 2) + index.ToString() + "_";
+                    prefix = prefix.Substring(0, prefix.Length - 2) + index.ToString() + "_";
                     idx = -1;
                     index++;
                 }
@@ -252,11 +252,11 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableUtility
                     upperedNolowerFieldName = fieldName.ToUpper();
                 }
             }
-            index = 0;
-            // Turns stacked suffixes into a number. With "_Dup", "Name_Dup_Dup" becomes "Name_D2".
+            index = 1;
+            // Turns stacked suffixes into a number. With "_Dup", "Name_Dup_Dup" becomes "Name_2".
             // Length + 1 keeps the first character of the suffix. This loop only ends if the
             // suffix is non-empty.
-            while (fieldName.EndsWith(dupSuffix))
+            while (fieldName.EndsWith(dupSuffix + dupSuffix))
             {
                 index++;
                 if (index > 1)
@@ -390,12 +390,11 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableUtility
             string prefix = null;
             if (usePrefix)
             {
-                // Assumes both names are longer than PrefixLenght. A shorter name throws an
-                // IndexOutOfRangeException.
-                if (nameForPrefix[NameSuggester.PrefixLenght] == '_')
+                // A name not longer than PrefixLenght is taken as having no prefix.
+                if (nameForPrefix.Length > NameSuggester.PrefixLenght && nameForPrefix[NameSuggester.PrefixLenght] == '_')
                     prefix = nameForPrefix.Substring(0, NameSuggester.PrefixLenght);
                 // A name that already has a prefix followed by a single segment is taken as final.
-                if (name[NameSuggester.PrefixLenght] == '_' && !name.Substring(NameSuggester.PrefixLenght + 1).Contains("_"))
+                if (name.Length > NameSuggester.PrefixLenght && name[NameSuggester.PrefixLenght] == '_' && !name.Substring(NameSuggester.PrefixLenght + 1).Contains("_"))
                     return name;
                 if (prefix != null)
                     return prefix + "_" + (name.EndsWith("_" + NameSuggester.IdSuffix) ? NameSuggester.IdSuffix : name.Replace("_", ""));
