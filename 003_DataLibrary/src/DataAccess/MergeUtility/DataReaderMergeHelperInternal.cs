@@ -307,13 +307,8 @@ namespace DataLibrary.DataAccess.MergeUtility
                 {
                     if (UpdateFromDataReaderInternal(sourceDataReader, tableName, sourceTableName, primaryKeys, ref updateSql, processRowBeforeSave))
                     {
-                        // UpdateFromDataReaderInternal already raises RowUpdated in its finally,
-                        // so a successful update raises the event twice; InsertFromDataReader does
-                        // the same with RowInserted.
-                        if (DataReaderMergeHelper.RowUpdated != null)
-                        {
-                            DataReaderMergeHelper.RowUpdated(null, DataReaderRowEventArgs.Create(sourceDataReader));
-                        }
+                        // UpdateFromDataReaderInternal already raises RowUpdated in its finally;
+                        // InsertFromDataReader does the same with RowInserted.
                         rowsInserted++;
                     }
                     else
@@ -324,10 +319,6 @@ namespace DataLibrary.DataAccess.MergeUtility
                 }
                 else if (InsertFromDataReader(sourceDataReader, tableName, sourceTableName, ref insertSql, processRowBeforeSave, primaryKeys, otherFieldValues))
                 {
-                    if (DataReaderMergeHelper.RowInserted != null)
-                    {
-                        DataReaderMergeHelper.RowInserted(null, DataReaderRowEventArgs.Create(sourceDataReader));
-                    }
                     rowsInserted++;
                 }
                 else
@@ -428,6 +419,11 @@ namespace DataLibrary.DataAccess.MergeUtility
             else
             {
                 parameters = ParameterBuilder.MakeUpdateParameters(sourceDataReader, columnsUsedInWhere);
+            }
+
+            if (processRowBeforeSave != null)
+            {
+                processRowBeforeSave(sourceDataReader, parameters, sourceTableName, columnsUsedInWhere);
             }
 
             dataValidationFieldName = SetDataValidator.ValidateSetDataFromTableName(parameters, tableName);
