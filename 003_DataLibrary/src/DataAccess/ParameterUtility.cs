@@ -333,9 +333,9 @@ namespace DataLibrary.DataAccess
                 }
                 else
                 {
-                    // The object is built a second time here, so even when T is DbParameter it is
-                    // created by reflection, not by the factory.
-                    parameters[i] = (T) typeof(T).GetConstructor(new Type[0]).Invoke(new object[0]);
+                    // The object is built a second time here by reflection for a concrete T; when
+                    // T is DbParameter the one created by the factory is kept.
+                    parameters[i] = (typeof(T) == typeof(DbParameter)) ? parameters[i] : (T) typeof(T).GetConstructor(new Type[0]).Invoke(new object[0]);
                     if (addNew)
                     {
                         parameters[i].ParameterName = "@New" + ((enumerator.Current != null) ? enumerator.Current.ToString() : null);
