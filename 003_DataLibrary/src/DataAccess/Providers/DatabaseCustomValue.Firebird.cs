@@ -141,9 +141,25 @@ namespace DataLibrary.DataAccess.Providers
 				throw new ArgumentNullException("where");
 			}
 
-			where = "lower(" + (string)HttpContextInternal.Request["DescField"] + ") LIKE lower('%" + strDesc.Replace("'", "''").Replace("€€", "''") + "%')";
+			where = "lower(" + CheckFieldName((string)HttpContextInternal.Request["DescField"]) + ") LIKE lower('%" + strDesc.Replace("'", "''").Replace("€€", "''") + "%')";
 
 			return where;
+		}
+
+		private static string CheckFieldName(string name)
+		{
+			if (name != null)
+			{
+				foreach (char c in name)
+				{
+					if (!char.IsLetterOrDigit(c) && c != '_' && c != '$' && c != '.' && c != '"')
+					{
+						throw new ArgumentException("Invalid field name.", "DescField");
+					}
+				}
+			}
+
+			return name;
 		}
 		#endregion
 
