@@ -150,9 +150,19 @@ namespace DataLibrary.DataAccess.Providers
 				throw new ArgumentNullException("where");
 			}
 
-			where = "lower(" + (string)HttpContextInternal.Request["DescField"] + ") LIKE lower('%" + strDesc.Replace("'", "''").Replace("€€", "''") + "%')";
+			where = "lower(" + QuoteIdentifier((string)HttpContextInternal.Request["DescField"]) + ") LIKE lower('%" + strDesc.Replace("'", "''").Replace("€€", "''") + "%')";
 
 			return where;
+		}
+
+		/// <summary>
+		/// Quotes a possibly qualified field name as a MySql identifier.
+		/// </summary>
+		/// <param name="name">The field name.</param>
+		/// <returns>The quoted identifier</returns>
+		private static string QuoteIdentifier(string name)
+		{
+			return "`" + (name ?? "").Replace("`", "").Replace(".", "`.`") + "`";
 		}
 		#endregion
 
