@@ -67,7 +67,8 @@ namespace DataLibrary.DataAccess
         /// </summary>
         private static int DoSaveInternal(DataRow[] dataRowsToSave, DbDataAdapter dbDataAdapter, bool doResolveConflicts)
         {
-            DataTable tableToSave = new DataTable() { TableName = dataRowsToSave[0].Table.TableName };
+            DataTable tableToSave = dataRowsToSave[0].Table.Clone();
+            tableToSave.TableName = dataRowsToSave[0].Table.TableName;
 
             foreach (DataRow row in dataRowsToSave)
             {
@@ -79,7 +80,15 @@ namespace DataLibrary.DataAccess
                 // the save.
                 return DataBase.DataSetConflictResolver.DoSave(true, tableToSave.TableName, tableToSave);
             }
-            return DoSaveInternal(tableToSave, dbDataAdapter);
+            int saved = DoSaveInternal(tableToSave, dbDataAdapter);
+            foreach (DataRow row in dataRowsToSave)
+            {
+                if (row.RowState != DataRowState.Detached)
+                {
+                    row.AcceptChanges();
+                }
+            }
+            return saved;
         }
 
         private static int DoSaveInternal(DataTable dataTableToSave, DbDataAdapter dbDataAdapter)
