@@ -125,8 +125,8 @@ namespace DataLibrary.DataAccess.SimpleDataAccess {
             return DbConvert.ToByte(this.GetValue(ordinal));
         }
         /// <summary>
-        /// dataOffset and the return value ignore the real remaining length: exactly length bytes
-        /// are copied, and Array.Copy throws if fewer are available. A null field yields 0.
+        /// Copies at most length bytes starting at dataOffset and returns the number copied; a null
+        /// buffer returns the field length. A null field yields 0.
         /// </summary>
         public override long GetBytes(int ordinal, long dataOffset, byte[] buffer, int bufferOffset, int length)
         {
@@ -135,9 +135,14 @@ namespace DataLibrary.DataAccess.SimpleDataAccess {
             {
                 return 0;
             }
-            Array.Copy(sourceArray, dataOffset, buffer, bufferOffset, length);
+            if (buffer == null)
+            {
+                return sourceArray.Length;
+            }
+            int count = (int)Math.Max(0, Math.Min(length, sourceArray.Length - dataOffset));
+            Array.Copy(sourceArray, dataOffset, buffer, bufferOffset, count);
 
-            return length;
+            return count;
         }
         public override char GetChar(int ordinal)
         {
@@ -150,9 +155,14 @@ namespace DataLibrary.DataAccess.SimpleDataAccess {
             {
                 return 0;
             }
-            Array.Copy(sourceArray, dataOffset, buffer, bufferOffset, length);
+            if (buffer == null)
+            {
+                return sourceArray.Length;
+            }
+            int count = (int)Math.Max(0, Math.Min(length, sourceArray.Length - dataOffset));
+            Array.Copy(sourceArray, dataOffset, buffer, bufferOffset, count);
 
-            return length;
+            return count;
         }
         public override Guid GetGuid(int ordinal)
         {
