@@ -522,6 +522,13 @@ namespace DataLibrary.DataAccess.SimpleDataAccess
             }
         }
 
+        protected override void OnRowChanged(DataRowChangeEventArgs e)
+        {
+            base.OnRowChanged(e);
+            if (e.Action == DataRowAction.Change)
+                OnRowChanged(new DataRowChangeEventArgsAllowCancel(e.Row, e.Action));
+        }
+
         protected virtual void OnRowChanged(DataRowChangeEventArgsAllowCancel e)
         {
             // Handlers receive a fresh args object, so a cancel is read from newEventArgs, not
