@@ -385,13 +385,19 @@ namespace DataLibrary.DataAccess.SimpleDataAccess
         }
 
         /// <summary>
-        /// Stores the values for later loads; the column "Lato" on the current Data also gets its
-        /// default set at once.
+        /// Stores the values for later loads; the columns of the current Data also get these
+        /// defaults set at once.
         /// </summary>
         public void SetDefaultValues(params WritableTuplet<string, object>[] values)
         {
             m_DefaultValues = values;
-            Data.Columns["Lato"].DefaultValue = "P"; //Def un valor per defecte de la taula cv_sin_casa
+            if (values != null)
+            {
+                foreach (WritableTuplet<string, object> defaultValue in values)
+                {
+                    Data.Columns[defaultValue.Item1].DefaultValue = defaultValue.Item2;
+                }
+            }
         }
     }
 }
