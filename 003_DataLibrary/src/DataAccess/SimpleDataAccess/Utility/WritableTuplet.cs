@@ -100,9 +100,8 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
 
         public static WritableTuplet<TFirstType> Parse(string value)
         {
-            // Empty pieces are removed, so an empty item shifts later items left and fewer values
-            // than expected can make the index throw.
-            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.RemoveEmptyEntries);
+            // Empty pieces are kept, so an empty item keeps its own slot.
+            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.None);
             return new WritableTuplet<TFirstType>(InvokeParse<TFirstType>(values[0]));
         }
     }
@@ -220,7 +219,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
         {
             // An item whose text contains the separator splits wrongly; Parse reads back what
             // ToString wrote only if no item text holds it.
-            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.RemoveEmptyEntries);
+            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.None);
             return new WritableTuplet<TFirstType, TSecondType>(InvokeParse<TFirstType>(values[0]),
                                                                InvokeParse<TSecondType>(values[1]));
         }
@@ -260,7 +259,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
 
         public static new WritableTuplet<TFirstType, TSecondType, TThirdType> Parse(string value)
         {
-            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.RemoveEmptyEntries);
+            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.None);
             return new WritableTuplet<TFirstType, TSecondType, TThirdType>(InvokeParse<TFirstType>(values[0]),
                                                                            InvokeParse<TSecondType>(values[1]),
                                                                            InvokeParse<TThirdType>(values[2]));
@@ -302,7 +301,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
 
         public static new WritableTuplet<TFirstType, TSecondType, TThirdType, TFourthType> Parse(string value)
         {
-            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.RemoveEmptyEntries);
+            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.None);
             return new WritableTuplet<TFirstType, TSecondType, TThirdType, TFourthType>(InvokeParse<TFirstType>(values[0]),
                                                                                          InvokeParse<TSecondType>(values[1]),
                                                                                          InvokeParse<TThirdType>(values[2]),
@@ -316,7 +315,7 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
             : WritableTuplet<TFirstType, TSecondType, TThirdType, TFourthType>
     {
         /// <summary>
-        /// Set by the constructor and written by ToString, but a separate field from the public
+        /// Set by the constructor and written by ToString, and read and set through the public
         /// Fifth property.
         /// </summary>
         private TFifthType Item5;
@@ -336,8 +335,8 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
 
         public TFifthType Fifth
         {
-            get;
-            set;
+            get { return Item5; }
+            set { Item5 = value; }
         }
 
         public static new WritableTuplet<TFirstType, TSecondType, TThirdType, TFourthType, TFifthType>
@@ -353,11 +352,11 @@ namespace DataLibrary.DataAccess.SimpleDataAccess.Utility
         }
 
         /// <summary>
-        /// Needs at least five non-empty pieces, or the index throws.
+        /// Needs at least five pieces, or the index throws.
         /// </summary>
         public static new WritableTuplet<TFirstType, TSecondType, TThirdType, TFourthType, TFifthType> Parse(string value)
         {
-            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.RemoveEmptyEntries);
+            string[] values = value.Split(new[] { Sepatator }, StringSplitOptions.None);
             return new WritableTuplet<TFirstType, TSecondType, TThirdType, TFourthType, TFifthType>(InvokeParse<TFirstType>(values[0]),
                                                                                          InvokeParse<TSecondType>(values[1]),
                                                                                          InvokeParse<TThirdType>(values[2]),
