@@ -234,12 +234,13 @@ namespace DataLibrary.DataAccess.SqlUtility
             if (mapping != null && mapping.KeyValues.Count > 0)
             {
                 string w = "";
+                int firstIndex = keyValues.Count;
                 for (int i = 0; i < mapping.KeyValues.Count; i++)
                 {
                     // Placeholder indexes continue after the values already in keyValues, so each
                     // table gets unique indexes, e.g. with 2 existing values the first key becomes
                     // "Id={2}". keyValues is appended to in place, so the caller's list grows.
-                    w = w + mapping.KeyValues[i].Item1 + "={" + (i + keyValues.Count) + "}";
+                    w = w + mapping.KeyValues[i].Item1 + "={" + (i + firstIndex) + "}";
                     keyValues.Add(mapping.KeyValues[i].Item2);
                     if (i < mapping.KeyValues.Count - 1)
                     {
@@ -293,10 +294,9 @@ namespace DataLibrary.DataAccess.SqlUtility
             }
             if (!string.IsNullOrEmpty(fileName))
             {
-                // When writing a file, a new empty list is passed, so the caller's keyValues never
-                // receives the mapping key values.
+                // When writing a file, the caller's keyValues also receives the mapping key values.
                 return GenerateSqlFileFromTableNames(command + " {0}{1}", BatchDataBaseUtility.LongSeparatorString,
-                    fileName, mappings, new List<object>(), tablesToUse);
+                    fileName, mappings, keyValues, tablesToUse);
             }
             return CreateScriptFromTableNames(command + " {0}{1}", BatchDataBaseUtility.LongSeparatorString,
                 mappings, keyValues, tablesToUse);
