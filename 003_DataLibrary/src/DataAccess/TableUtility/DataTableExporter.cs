@@ -30,7 +30,7 @@ namespace DataLibrary.DataAccess.TableUtility
          {
             for (int k = 0; k < sourceTable.Columns.Count; k++)
             {
-               sb.Append(sourceTable.Rows[j][k]);
+               sb.Append(EscapeCsv(sourceTable.Rows[j][k]));
                if (k < sourceTable.Columns.Count - 1)
                {
                   sb.Append(",");
@@ -43,6 +43,16 @@ namespace DataLibrary.DataAccess.TableUtility
 
 
 
+
+      private static string EscapeCsv(object value)
+      {
+         string s = value == null ? string.Empty : value.ToString();
+         if (s.IndexOfAny(new[] { ',', '"', '\r', '\n' }) >= 0)
+         {
+            return "\"" + s.Replace("\"", "\"\"") + "\"";
+         }
+         return s;
+      }
 
       #endregion
    }
