@@ -32,8 +32,9 @@ namespace DataLibrary.DataAccess.TableUtility
                     return (DataSet)cachedResult;
                 }
             }
-            // Every source table appends its own columns to one shared result table, so a DataSet
-            // with more than one table yields a single table holding all of them.
+            // Every source table appends its rows to one shared result table, adding only the
+            // columns it still lacks, so a DataSet with more than one table yields a single table
+            // holding all of them.
             DataSet retValue = new DataSet();
             DataTableWithPositioning retTable = new DataTableWithPositioning();
             foreach (DataTable dtb in sourceDataSet.Tables)
@@ -43,7 +44,8 @@ namespace DataLibrary.DataAccess.TableUtility
                 // "0","1","2","3".
                 for (int j = 0; j <= dtb.Rows.Count; j++ )
                 {
-                    retTable.Columns.Add(Convert.ToString(j));
+                    if (!retTable.Columns.Contains(Convert.ToString(j)))
+                        retTable.Columns.Add(Convert.ToString(j));
                 }
                 for (int i=0;i< dtb.Columns.Count;i++ )
                 {
@@ -79,7 +81,7 @@ namespace DataLibrary.DataAccess.TableUtility
             if (HttpContextInternal.Session["DoSaveInCache"] != null)
             {
                 if (ReturnValueCacher.IsCachedResultPresent(null, (MethodInfo)MethodBase.GetCurrentMethod(),
-                    out cachedResult, out cachedKey, sourceDataTable))
+                    out cachedResult, out cachedKey, sourceDataTable, columnNamesInRotatedTable))
                 {
                     return (DataTableWithPositioning)cachedResult;
                 }
@@ -142,7 +144,7 @@ namespace DataLibrary.DataAccess.TableUtility
             if (HttpContextInternal.Session["DoSaveInCache"] != null)
             {
                 if (ReturnValueCacher.IsCachedResultPresent(null, (MethodInfo)MethodBase.GetCurrentMethod(),
-                    out cachedResult, out cachedKey, sourceDataTable))
+                    out cachedResult, out cachedKey, sourceDataTable, fieldName, columnNamesInRotatedTable))
                 {
                     return (DataTable)cachedResult;
                 }
@@ -190,17 +192,17 @@ namespace DataLibrary.DataAccess.TableUtility
                     }
                 }
 
-                // Cell 0 takes the source column name, overwriting the first value-named column,
-                // and cell j takes source row j-1.
+                // Cell 0 takes the source column name and each value-named column takes the value
+                // from its own source row; with no custom names the first of these overwrites it.
                 for (int i = 0; i < dtb.Columns.Count; i++)
                 {
                     DataRow dr = retValue.NewRow();
                     dr[0] = dtb.Columns[i].ToString();
-                    // This loop stops before Rows.Count, unlike the other overloads, so the last
-                    // value-named column is never filled.
-                    for (int j = 1; j < dtb.Rows.Count; j++)
+                    // The value-named columns are the last Rows.Count columns of the result.
+                    int offset = retValue.Columns.Count - dtb.Rows.Count;
+                    for (int j = 0; j < dtb.Rows.Count; j++)
                     {
-                        dr[j] = dtb.Rows[j-1][i];
+                        dr[offset + j] = dtb.Rows[j][i];
                     }
                     retValue.Rows.Add(dr);
                 }
