@@ -61,7 +61,7 @@ namespace DataLibrary.DataAccess.TableValues
       /// <returns>The value wanted.</returns> 
       private static object GetNextValueInternal(string tableName, string fieldName)
       {
-         return ScalarUtility.GetScalar<object>("select case when (select count(*) from " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " r0)=0 then 1 else (select r1." + DataBase.BeginDelimiter + fieldName + DataBase.EndDelimiter + "+1 from " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " r1 where (select COUNT(*) from " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " r2 where r2." + DataBase.BeginDelimiter + fieldName + DataBase.EndDelimiter + "=r1." + DataBase.BeginDelimiter + fieldName + DataBase.EndDelimiter + "+1)=0) end;");
+         return ScalarUtility.GetScalar<object>("select case when (select count(*) from " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " r0)=0 then 1 else (select min(r1." + DataBase.BeginDelimiter + fieldName + DataBase.EndDelimiter + ")+1 from " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " r1 where (select COUNT(*) from " + DataBase.BeginDelimiter + tableName + DataBase.EndDelimiter + " r2 where r2." + DataBase.BeginDelimiter + fieldName + DataBase.EndDelimiter + "=r1." + DataBase.BeginDelimiter + fieldName + DataBase.EndDelimiter + "+1)=0) end;");
       }
       #endregion
 
@@ -190,15 +190,14 @@ namespace DataLibrary.DataAccess.TableValues
                         if (numeric >= 0)
                         {
                            int pos = numeric;
-                           numeric = int.Parse(val.Substring(numeric)) + 1;
-                           val = val.Substring(0, pos);
+                           val = val.Substring(0, pos) + IncrementDigits(val.Substring(pos));
 
                         }
                         else
                         {
                            numeric = 1;
+                           val += numeric.ToString();
                         }
-                        val += numeric.ToString();
 
                         ret = val;
                         break;
@@ -209,6 +208,24 @@ namespace DataLibrary.DataAccess.TableValues
             }
          }
          return ret;
+      }
+
+      /// <summary>
+      /// Adds one to a string of digits, keeping its leading zeros.
+      /// </summary>
+      private static string IncrementDigits(string digits)
+      {
+         char[] chars = digits.ToCharArray();
+         for (int i = chars.Length - 1; i >= 0; i--)
+         {
+            if (chars[i] < '9')
+            {
+               chars[i]++;
+               return new string(chars);
+            }
+            chars[i] = '0';
+         }
+         return "1" + new string(chars);
       }
       #endregion
    }
