@@ -89,7 +89,7 @@ namespace DataLibrary.DataAccess.Types
                     case "System.Data.SqlClient":
                         return SqlDataType.DateTime;
                     case "System.Data.Odbc":
-                        return System.Data.Odbc.OdbcType.Date;
+                        return System.Data.Odbc.OdbcType.DateTime;
                     case "System.Data.OleDb":
                         return System.Data.OleDb.OleDbType.Date;
                 }
