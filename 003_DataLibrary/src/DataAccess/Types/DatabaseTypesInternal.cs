@@ -49,7 +49,7 @@ namespace DataLibrary.DataAccess.Types
             }
             if (valueType.FullName == typeof(short).FullName)
             {
-                returnValue = DatabaseTypes.TinyIntType;
+                returnValue = DatabaseTypes.ShortType;
                 return;
 
             }
