@@ -10,8 +10,8 @@ namespace DataLibrary.DataAccess.Utility
   public class CommandDescriber
   {
     /// <summary>
-    /// Lists the text, each parameter and the connection string. The connection string goes
-    /// straight into logs, and a null Connection throws.
+    /// Lists the text, each parameter and the connection's data source and database. A null
+    /// Connection throws.
     /// </summary>
     public static string GetCommandDescription(DbCommand databaseCommand)
     {
@@ -44,7 +44,7 @@ namespace DataLibrary.DataAccess.Utility
         returnValue += "    " + databaseCommand.Parameters[i].ParameterName + sourceColumnAndNullMapping + ":" + valueFormatted + "\n";
       }
       returnValue += "Connection String:\n";
-      returnValue += ("    " + databaseCommand.Connection.ConnectionString);
+      returnValue += ("    Data Source=" + databaseCommand.Connection.DataSource + ";Database=" + databaseCommand.Connection.Database);
       return returnValue;
     }
 
@@ -55,6 +55,7 @@ namespace DataLibrary.DataAccess.Utility
     public static string GetCommandDescriptionReplacingParametersWithValues(DbCommand databaseCommand)
     {
       string returnValue = databaseCommand.CommandText + "\n";
+      int questionMarkSearchStart = 0;
 
       for (int i = 0; i < databaseCommand.Parameters.Count; i++)
       {
@@ -69,13 +70,13 @@ namespace DataLibrary.DataAccess.Utility
         else
           valueFormatted = InternalDataBaseUtility.ToCharInternal(value);
 
-        // Positional "?" parameters are filled in order, each replacing the first "?" left. The
-        // index is taken from the original CommandText, so it drifts once an earlier value is
-        // longer or shorter than one character.
+        // Positional "?" parameters are filled in order, each replacing the next "?" after the
+        // previously inlined value.
         if (databaseCommand.Parameters[i].ParameterName == "?")
         {
-          int questionMarkPosition = databaseCommand.CommandText.IndexOf("?");
+          int questionMarkPosition = returnValue.IndexOf("?", questionMarkSearchStart);
           returnValue = returnValue.Substring(0, questionMarkPosition) + valueFormatted + returnValue.Substring(questionMarkPosition + 1);
+          questionMarkSearchStart = questionMarkPosition + valueFormatted.Length;
         }
         else
           returnValue = returnValue.Replace(databaseCommand.Parameters[i].ParameterName, valueFormatted);
