@@ -89,6 +89,14 @@ namespace DataLibrary.DataAccess.Utility
         {
           commandPart = commandPart.Substring(part2.Length).Trim();
         }
+        else if (part2 != null && part1 == "select ")
+        {
+          int part2Index = commandPart.ToLower().IndexOf(" " + part2);
+          if (part2Index >= 0)
+          {
+            commandPart = commandPart.Substring(part2Index + 1 + part2.Length).Trim();
+          }
+        }
         int spaceIndex = commandPart.IndexOf(' ');
         tableName = spaceIndex < 0 ? commandPart : commandPart.Substring(0, spaceIndex);
         if (tableName.StartsWith(DataBase.BeginDelimiter))
