@@ -76,7 +76,7 @@ namespace DataLibrary.DataAccess.Utility
       }
       else
       {
-        security = "Trusted Connection=True;";
+        security = "Trusted_Connection=True;";
       }
       if (!string.IsNullOrEmpty(userPassword))
       {
