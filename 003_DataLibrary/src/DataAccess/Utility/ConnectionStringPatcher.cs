@@ -85,7 +85,7 @@ namespace DataLibrary.DataAccess.Utility
           string neConnectionString = PatchConnectionString(databaseConnection.ConnectionString);
           if (DataBase.IsPatchingConnectionString && databaseConnection.ConnectionString != null && databaseConnection.ConnectionString != neConnectionString)
           {
-            databaseConnection.ConnectionString = neConnectionString;
+            databaseConnection = new ConnectionStringSettings(databaseConnection.Name, neConnectionString, databaseConnection.ProviderName);
           }
         }
       }
