@@ -27,7 +27,7 @@ namespace DataLibrary.DataAccess.Utility
         databaseCommand.CommandText = sqlSelect;
       }
       DbDataAdapter dataAdapter = null;
-      if (databaseConnection != null)
+      if (databaseCommand != null)
       {
         dataAdapter = BuildDataAdapter(tableDataTypes, tableName, conflictOption, databaseCommand);
       }
