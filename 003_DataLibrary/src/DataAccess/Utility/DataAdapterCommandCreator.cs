@@ -17,7 +17,7 @@ namespace DataLibrary.DataAccess.Utility
     public static string GetUpdateCommand(string tableName, string[] fieldNames, WritableTuplet<string, object>[] fieldsToReplace, WritableTuplet<string, object>[] originalFieldsToReplace)
     {
       int replaced;
-      return DataAdapterCommandCreatorInternal.DoGetUpdateCommand(tableName, fieldNames, fieldsToReplace, out replaced) + CreateWhere(fieldNames, originalFieldsToReplace, 0);
+      return DataAdapterCommandCreatorInternal.DoGetUpdateCommand(tableName, fieldNames, fieldsToReplace, out replaced) + CreateWhere(fieldNames, originalFieldsToReplace, replaced - fieldNames.Length);
     }
     public static string GetUpdateCommand(string tableName, string[] fieldNames, WritableTuplet<string, object>[] fieldsToReplace, string where)
     {
