@@ -128,7 +128,7 @@ namespace DataLibrary.DataAccess.Utility
         /// <summary>
         /// With ReplaceStringParametersWithValue, input string parameters are inlined as quoted
         /// literals with quotes doubled; all other parameters are bound normally. A name is only
-        /// replaced when followed by a space or ')'.
+        /// replaced when followed by a space or ')', or when it ends the command text.
         /// </summary>
         public static void ArrangeCommandRemovingStringParameters(DbParameter[] parameters, DbCommand databaseCommand)
         {
@@ -145,6 +145,8 @@ namespace DataLibrary.DataAccess.Utility
                             databaseCommand.CommandText = databaseCommand.CommandText
                                 .Replace(parameter.ParameterName + " ", "'" + escapedValue + "' ")
                                 .Replace(parameter.ParameterName + ")", "'" + escapedValue + "') ");
+                            if (databaseCommand.CommandText.EndsWith(parameter.ParameterName, StringComparison.Ordinal))
+                                databaseCommand.CommandText = databaseCommand.CommandText.Substring(0, databaseCommand.CommandText.Length - parameter.ParameterName.Length) + "'" + escapedValue + "'";
                         }
                         else
                             databaseCommand.Parameters.Add(parameter);
