@@ -50,6 +50,18 @@ namespace DataLibrary.DataAccess.Utility
     {
       return value;
     }
+    private static string CheckFieldName(string value)
+    {
+      if (value == null)
+        return value;
+      string delimiters = DataBase.BeginDelimiter.ToString() + DataBase.EndDelimiter.ToString();
+      foreach (char c in value)
+      {
+        if (!char.IsLetterOrDigit(c) && c != '_' && c != '.' && delimiters.IndexOf(c) < 0)
+          throw new System.ArgumentException("Invalid field name.", "DescField");
+      }
+      return value;
+    }
     internal void CustomShowFilters(string tableName, object ctl, string clientId, string id, ref string strFlt, bool isDate, ref string sep, System.Type lookupButtonType, JavascriptHelperCallDocumentAll javascriptHelperCallDocumentAll)
     {
 
@@ -98,12 +110,12 @@ namespace DataLibrary.DataAccess.Utility
       string parDesc;
       if (m_CustomValue.IsCaseSensitive)
       {
-        descField = m_CustomValue.CustomToLower((string)HttpContextInternal.Request["DescField"]);
+        descField = m_CustomValue.CustomToLower(CheckFieldName((string)HttpContextInternal.Request["DescField"]));
         parDesc = m_CustomValue.CustomToLower("'%" + strDesc.Replace("'", "''").Replace("€€", "''") + "%'");
       }
       else
       {
-        descField = (string)HttpContextInternal.Request["DescField"];
+        descField = CheckFieldName((string)HttpContextInternal.Request["DescField"]);
         parDesc = "'%" + strDesc.Replace("'", "''").Replace("€€", "''") + "%'";
       }
       strWhere = tmp + descField + " LIKE " + parDesc;
