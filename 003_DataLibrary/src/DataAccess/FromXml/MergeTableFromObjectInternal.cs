@@ -939,7 +939,7 @@ namespace DataLibrary.DataAccess.FromXml
 
                 if (!CheckIfPropertyIsArrayType(arrayProperties, name))
                 {
-                    if (thisTableMappingPropertyTableFields[ifield].Item3 == DbType.AnsiString && thisTableMappingPropertyTableFields[ifield].Item4 != m_StringSize)
+                    if ((thisTableMappingPropertyTableFields[ifield].Item3 == DbType.AnsiString || thisTableMappingPropertyTableFields[ifield].Item3 == DbType.String) && thisTableMappingPropertyTableFields[ifield].Item4 != m_StringSize)
                     {
                         thisTableMappingPropertyTableFields[ifield].Item4 = m_StringSize;
                     }
@@ -992,6 +992,7 @@ namespace DataLibrary.DataAccess.FromXml
                     }
 
                     if (thisTableMappingPropertyTableFields[ifield].Item3 == DbType.AnsiString ||
+                        thisTableMappingPropertyTableFields[ifield].Item3 == DbType.String ||
                         thisTableMappingPropertyTableFields[ifield].Item3 == DbType.AnsiStringFixedLength ||
                         thisTableMappingPropertyTableFields[ifield].Item3 == DbType.Binary)
                     {

@@ -91,8 +91,12 @@ namespace DataLibrary.DataAccess.Utility
                 m_DbTypeList.Add(entry);
             }
             {
-                // Strings map to the non-Unicode AnsiString and VarChar. DbType.String and
-                // NVarChar have no entry, so converting them throws.
+                // Strings map to the Unicode String and NVarChar. The later AnsiString and VarChar
+                // entry is only reached by DbType and SqlDbType lookups.
+                DbTypeMapEntry entry = new DbTypeMapEntry(typeof(string), DbType.String, SqlDbType.NVarChar);
+                m_DbTypeList.Add(entry);
+            }
+            {
                 DbTypeMapEntry entry = new DbTypeMapEntry(typeof(string), DbType.AnsiString, SqlDbType.VarChar);
                 m_DbTypeList.Add(entry);
             }
