@@ -40,8 +40,14 @@ namespace DataLibrary.DataAccess.Utility
           Match match = format.Match(s);
           if (match.Success)
           {
-              result = new Guid(s);
-              return true;
+              try
+              {
+                  result = new Guid(s);
+                  return true;
+              }
+              catch (FormatException)
+              {
+              }
           }
           result = Guid.Empty;
           return false;
