@@ -85,7 +85,7 @@ namespace DataLibrary.DataAccess.Utility
             string[] split = commandText.Split(new string[] { "?" }, StringSplitOptions.RemoveEmptyEntries);
 
             //go from the next-to-the-last item onwards to find its columnName
-            for (int i = 0; i < split.Length - 1; i++)
+            for (int i = 0; i < (commandText.EndsWith("?", StringComparison.Ordinal) ? split.Length : split.Length - 1); i++)
             {
                 split[i] = split[i].Trim();
                 int index = split[i].Length - 1;
@@ -94,7 +94,7 @@ namespace DataLibrary.DataAccess.Utility
                 //before a ? there can be either a parenthesis, or > or < or = or , or the word LIKE
                 while (split[i][index] == ',' || split[i][index] == '(' || split[i][index] == '<' || split[i][index] == '>' || split[i][index] == '=' || (split[i].Substring(index).Length >= 5 && split[i].Substring(index, 5).ToUpper() == " LIKE"))
                 {
-                    if (split[i][index] == '(') //case WHERE col IN (?)
+                    if (split[i][index] == '(' && split[i].ToUpper().LastIndexOf(" IN") >= 0) //case WHERE col IN (?)
                     {
                         // For "col IN (?", everything from the last " IN" on is cut off, so the
                         // text ends with the column name.
