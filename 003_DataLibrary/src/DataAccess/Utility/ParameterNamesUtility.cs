@@ -172,7 +172,7 @@ namespace DataLibrary.DataAccess.Utility
                 // Outside SqlClient and the registered providers, names become '?'.
                 if (DataBase.Factory.GetType().Name.Contains("SqlClient"))
                 {
-                    result = "@" + prefix + columnName;
+                    result = (prefix != null && prefix.StartsWith("@") ? prefix : "@" + prefix) + columnName;
                 }
                 else
                 {
