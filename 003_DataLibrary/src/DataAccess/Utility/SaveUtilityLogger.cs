@@ -80,15 +80,21 @@ namespace DataLibrary.DataAccess.Utility
             // Because can make a recursive call this is needed
             DataBase.IsLoggingEnabled = false;
             DataBase.IsPatchingConnectionString = false;
-            // A row is inserted even when the table is not registered; then the Action text is
-            // empty.
-            SetUtility.SetData("INSERT INTO [Security].[WbL_WebLog] ([WbL_Date], [WbL_UserName], [WbL_Action], [WbL_RemoteIp], [WbL_TableName]) VALUES ({0}, {1}, {2}, {3}, {4})",
-                DateTime.Now, HttpContextInternal.UserName, sb.ToString(), HttpContextInternal.RemoteIp, tableName);
+            try
+            {
+                // A row is inserted even when the table is not registered; then the Action text is
+                // empty.
+                SetUtility.SetData("INSERT INTO [Security].[WbL_WebLog] ([WbL_Date], [WbL_UserName], [WbL_Action], [WbL_RemoteIp], [WbL_TableName]) VALUES ({0}, {1}, {2}, {3}, {4})",
+                    DateTime.Now, HttpContextInternal.UserName, sb.ToString(), HttpContextInternal.RemoteIp, tableName);
 
-            // Do the processing of this action if it was passed this class
-            DataBase.ProcessActionIfNeeded(sb.ToString(), tableName);
-            DataBase.IsPatchingConnectionString = true;
-            DataBase.IsLoggingEnabled = true;
+                // Do the processing of this action if it was passed this class
+                DataBase.ProcessActionIfNeeded(sb.ToString(), tableName);
+            }
+            finally
+            {
+                DataBase.IsPatchingConnectionString = true;
+                DataBase.IsLoggingEnabled = true;
+            }
         }
 
         /// <summary>

@@ -133,18 +133,24 @@ namespace DataLibrary.DataAccess.Utility
                     DataBase.IsPatchingConnectionString = false;
                     try
                     {
+                        try
+                        {
 
-                        SetUtility.SetData(
-                           "INSERT INTO [Security].[WbL_WebLog] ([WbL_Date] ,[WbL_UserName] ,[WbL_Action] ,[WbL_RemoteIp]) VALUES ({0},{1}, {2}, {3}, {4})",
-                           DateTime.Now, HttpContextInternal.UserName, sb.ToString(), HttpContextInternal.RemoteIp, tableName);
+                            SetUtility.SetData(
+                               "INSERT INTO [Security].[WbL_WebLog] ([WbL_Date] ,[WbL_UserName] ,[WbL_Action] ,[WbL_RemoteIp]) VALUES ({0},{1}, {2}, {3}, {4})",
+                               DateTime.Now, HttpContextInternal.UserName, sb.ToString(), HttpContextInternal.RemoteIp, tableName);
+                        }
+                        catch (Exception ex)
+                        {
+                            throw ExceptionThrower.CreateException("Error in DoLogCommand", ex);
+                        }
+                        DataBase.ProcessActionIfNeeded(sb.ToString(), tableName);
                     }
-                    catch (Exception ex)
+                    finally
                     {
-                        throw ExceptionThrower.CreateException("Error in DoLogCommand", ex);
+                        DataBase.IsPatchingConnectionString = oldValue;
+                        DataBase.IsLoggingEnabled = true;
                     }
-                    DataBase.ProcessActionIfNeeded(sb.ToString(), tableName);
-                    DataBase.IsPatchingConnectionString = oldValue;
-                    DataBase.IsLoggingEnabled = true;
                 }
                 
             }
