@@ -180,9 +180,8 @@ namespace DataLibrary.DataAccess.Utility
         internal static string MakePrimaryKeysWhereInternal(string[] primaryKeys, Operators[] operators, string[] parameterNames)
         {
             string ret = "";
-            // Extra keys beyond parameterNames are silently dropped. When the lists differ in
-            // length, the final " AND " check uses primaryKeys.Length, so the clause can end with
-            // a trailing AND.
+            // Extra keys beyond parameterNames are silently dropped. The " AND " separator is
+            // only added between conditions that are actually emitted.
             for (int i = 0; i < primaryKeys.Length && i < parameterNames.Length; i++)
             {             
                 string r = ret;
@@ -229,7 +228,7 @@ namespace DataLibrary.DataAccess.Utility
                           " " + OperatorUtility.ToString(operators[i]) + parameterNames[i] + ")";
                 }
                 
-                if (i != primaryKeys.Length - 1)
+                if (i + 1 < primaryKeys.Length && i + 1 < parameterNames.Length)
                 {
                     ret = ret + " AND ";
                 }
