@@ -477,7 +477,7 @@ namespace DataLibrary.DataTableViewEdit
             //se non le ho riempite uso quelle che trovo
 
             //controllo se ho trovato tutte le chiavi in DataCommonArea
-            if (MaxValues == null && MinValues == null)
+            if (IsUnset(m_MaxValues) && IsUnset(m_MinValues))
             {
                 bool usePrimaryKeys = true;
                 foreach (string field in FieldNames)
@@ -688,6 +688,22 @@ namespace DataLibrary.DataTableViewEdit
         #endregion
 
         #region Utility
+
+        private static bool IsUnset(object[] values)
+        {
+            if (values == null)
+            {
+                return true;
+            }
+            foreach (object value in values)
+            {
+                if (value != null)
+                {
+                    return false;
+                }
+            }
+            return true;
+        }
 
         private void ReturnRefreshedParameters(IEnumerable<DbParameter> parameters)
         {
