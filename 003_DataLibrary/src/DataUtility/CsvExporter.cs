@@ -87,6 +87,7 @@ namespace DataLibrary.DataUtility
                 DataBase.OneTimeConnectionString = settings;
             }
             StreamWriter sw = null;
+            DbDataReader dataReader = null;
 
             try
             {
@@ -94,7 +95,7 @@ namespace DataLibrary.DataUtility
                 sw = new StreamWriter(dsResullt);
                 // Closing brackets are doubled so the sheet name stays inside the bracketed
                 // identifier. A null name becomes an empty identifier.
-                DbDataReader dataReader = DataReaderUtility.GetDataReader("SELECT * FROM [" + (worksheetName ?? "").Replace("]", "]]") + "]");
+                dataReader = DataReaderUtility.GetDataReader("SELECT * FROM [" + (worksheetName ?? "").Replace("]", "]]") + "]");
                 while (dataReader.Read())
                 {
                     string line = "";
@@ -102,16 +103,16 @@ namespace DataLibrary.DataUtility
                     {
                         // Every field is quoted and followed by a comma, including the last one,
                         // e.g. fields 1 and x give "1","x",.
-                        line = line + "\"" + dataReader[i] + "\",";
+                        line = line + "\"" + Convert.ToString(dataReader[i]).Replace("\"", "\"\"") + "\",";
                     }
                     sw.WriteLine(line);
                 }
                 // Closing the writer flushes it into the memory stream. ToArray still works on a
-                // closed MemoryStream. Bytes are decoded as ASCII, so characters outside ASCII
-                // come out as "?".
+                // closed MemoryStream. Bytes are decoded as UTF-8, the encoding the writer
+                // uses by default.
                 sw.Close();
                 dsResullt.Close();
-                return Encoding.ASCII.GetString(dsResullt.ToArray());
+                return Encoding.UTF8.GetString(dsResullt.ToArray());
             }
             catch (Exception ex)
             {
@@ -120,6 +121,7 @@ namespace DataLibrary.DataUtility
             }
             finally
             {
+                if (dataReader != null) dataReader.Close();
                 if (conn != null && conn.State == ConnectionState.Open) conn.Close();
                 if (conn != null) conn.Dispose();
                 if (sw != null) sw.Close();
