@@ -27,7 +27,7 @@ namespace DataLibrary.DataUtility
         }
         public static string DoExportToFile(string workSheetName, string fileName, string sqlSelect, params object[] parameterValues)
         {
-            StreamWriter outputFileStream = new StreamWriter(File.OpenWrite(fileName));
+            StreamWriter outputFileStream = new StreamWriter(File.Create(fileName));
 
             DoExportToStream(workSheetName, outputFileStream, sqlSelect, parameterValues);
 
@@ -39,7 +39,7 @@ namespace DataLibrary.DataUtility
 
         public static string DoExportToFile(string workSheetName, string fileName, string sqlSelect, params DbParameter[] parameters)
         {
-            StreamWriter outputFileStream = new StreamWriter(File.OpenWrite(fileName));
+            StreamWriter outputFileStream = new StreamWriter(File.Create(fileName));
 
             DoExportToStream(workSheetName, outputFileStream, sqlSelect, parameters);
 
@@ -50,13 +50,13 @@ namespace DataLibrary.DataUtility
         }
         public static void DoExportToStream(string workSheetName, TextWriter outputFileStream, string sqlSelect, params object[] parameterValues)
         {
-            DbDataReader dataReader = DataReaderUtility.GetDataReader(sqlSelect, parameterValues);
-            ExcelExporterInternal.DoExportInternal(workSheetName, outputFileStream, dataReader);
+            using (DbDataReader dataReader = DataReaderUtility.GetDataReader(sqlSelect, parameterValues))
+                ExcelExporterInternal.DoExportInternal(workSheetName, outputFileStream, dataReader);
         }
         public static void DoExportToStream(string workSheetName, TextWriter outputFileStream, string sqlSelect, params DbParameter[] parameters)
         {
-            DbDataReader dataReader = DataReaderUtility.GetDataReader(sqlSelect, parameters);
-            ExcelExporterInternal.DoExportInternal(workSheetName, outputFileStream, dataReader);
+            using (DbDataReader dataReader = DataReaderUtility.GetDataReader(sqlSelect, parameters))
+                ExcelExporterInternal.DoExportInternal(workSheetName, outputFileStream, dataReader);
         }
     }
     ///<summary>
@@ -121,6 +121,7 @@ namespace DataLibrary.DataUtility
                 }
                 sb.Append("\r\n");
             }
+            dataReader.Close();
             if (conn != null)
             {
                 if (DataBase.DoDisposeClosingConnections) conn.Dispose(); else conn.Close();
