@@ -165,7 +165,7 @@ namespace DataLibrary.DbGenerationUtility
                     "Add",
                     CodeGeneration.ExpressionGenerator.ObjectInstantiation(
                     CodeGeneration.UtilityGenerator.TypeReference(parameterType),
-                    CodeGeneration.ExpressionGenerator.VariableReferenceExpression(param),
+                    new CodePrimitiveExpression(param),
                         value)));
             }
             else
@@ -178,7 +178,7 @@ namespace DataLibrary.DbGenerationUtility
                     "Add",
                     CodeGeneration.ExpressionGenerator.ObjectInstantiation(
                     CodeGeneration.UtilityGenerator.TypeReference(parameterType),
-                    CodeGeneration.ExpressionGenerator.VariableReferenceExpression(param))));
+                    new CodePrimitiveExpression(param))));
             }
             return statement;
         }
