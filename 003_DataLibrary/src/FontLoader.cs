@@ -1,3 +1,4 @@
+using System.Collections.Generic;
 using System.Drawing;
 using System.Drawing.Text;
 
@@ -8,6 +9,7 @@ namespace DataLibrary
     /// </summary>
     public class FontLoader
     {
+        private static readonly List<PrivateFontCollection> loadedCollections = new List<PrivateFontCollection>();
         /// <summary>
         /// Loads a font definition from file, returns its font family as well
         /// as the loaded font definition file, so that the font file can be later disposed by the caller.
@@ -42,9 +44,13 @@ namespace DataLibrary
             if (family == null)
             {
                 PrivateFontCollection fontCollection;
-                // This collection is never disposed and goes out of scope while the family remains
+                // This collection is kept referenced so it stays alive while the family remains
                 // in use.
                 family = LoadFontFamily(fontFileName, out fontCollection);
+                lock (loadedCollections)
+                {
+                    loadedCollections.Add(fontCollection);
+                }
             }
 
             return new Font(family, size, fontStyle);
