@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
@@ -23,10 +24,11 @@ namespace KeyboardHooker
         public static int WmHotKey = 0x0312;
 
         /// <summary>
-        /// Only the most recently registered id is kept, so UnregisterHotKey frees only the last
-        /// hotkey.
+        /// The most recently registered id; every registered id is also kept in _keyIds so that
+        /// UnregisterHotKey frees all of them.
         /// </summary>
         private static int _keyId;
+        private static readonly HashSet<int> _keyIds = new HashSet<int>();
 
         #endregion
 
@@ -77,6 +79,7 @@ namespace KeyboardHooker
             // The id is the window handle plus the full key value, including modifiers, truncated
             // to int.
             _keyId = (int) ((long) handle + (int) key);
+            _keyIds.Add(_keyId);
 
             // The native boolean result is ignored, so a key already taken elsewhere fails
             // silently.
@@ -88,8 +91,8 @@ namespace KeyboardHooker
 
         public static void RegisterPrintScreenHotKey(IntPtr handle)
         {
-            // Registers PrintScreen with several modifier combinations; each call overwrites
-            // _keyId, so only the last combination can be unregistered.
+            // Registers PrintScreen with several modifier combinations; each id is kept so all
+            // combinations can be unregistered.
             Keys key;
             //In order to register PrintScreen key you need to register ALT+PrintScreen and SHIFT+PrintScreen
             //and ALT+SHIFT+PrintScreen and CTRL+ALT+PrintScreen and CTRL+ALT+SHIFT+PrintScreen
@@ -117,9 +120,13 @@ namespace KeyboardHooker
         {
             try
             {
-                // Uses the id from the last registration, whatever handle is passed.
-                UnregisterHotKey(handle,
-                                 _keyId);
+                // Uses every registered id, whatever handle is passed.
+                foreach (int keyId in _keyIds)
+                {
+                    UnregisterHotKey(handle,
+                                     keyId);
+                }
+                _keyIds.Clear();
             }
             catch (Exception ex)
             {
