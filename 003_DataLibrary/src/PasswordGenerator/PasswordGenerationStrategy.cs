@@ -10,8 +10,11 @@ namespace DataLibrary.PasswordGenerator
 
         public static string GeneratePassword(List<PasswordRequirement> reqs)
         {
-            strategy.Init(reqs);
-            return strategy.GeneratePassword();
+            lock (strategy)
+            {
+                strategy.Init(reqs);
+                return strategy.GeneratePassword();
+            }
         }
     }
 
