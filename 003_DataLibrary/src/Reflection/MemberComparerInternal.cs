@@ -95,7 +95,7 @@ namespace DataLibrary.Reflection
                 // name, then parameter type names in turn.
                 if (((MethodInfo)x).GetParameters().Length < ((MethodInfo)y).GetParameters().Length) return -1;
                 if (((MethodInfo)x).GetParameters().Length > ((MethodInfo)y).GetParameters().Length) return 1;
-                if (((MethodInfo)x).IsStatic != ((MethodInfo)y).IsStatic) return -1;
+                if (((MethodInfo)x).IsStatic != ((MethodInfo)y).IsStatic) return ((MethodInfo)x).IsStatic ? -1 : 1;
                 
                 var compareValue = ((MethodInfo)x).ReturnType.ToString().CompareTo(((MethodInfo)y).ReturnType.ToString());
                 
