@@ -163,8 +163,8 @@ namespace DataLibrary.Reflection
             codeNamespace.Imports.Add(new CodeNamespaceImport("System"));
 
             // These are passed by ref into GenerateTypeCode, which may leave them as they are. For
-            // a non-class type the values from the previous iteration stay behind and would be
-            // added again, so they are not reset per type.
+            // a non-class type the values from the previous iteration would stay behind and be
+            // added again, so they are reset per type.
             CodeTypeDeclaration wrapper = null;
             CodeTypeDeclaration inheritWrapper = null;
 
@@ -172,6 +172,8 @@ namespace DataLibrary.Reflection
             //Iterates trough given types and generates code according to given parameters
             foreach (Type type in types)
             {
+                wrapper = null;
+                inheritWrapper = null;
                 // Each call generates up to two declarations for one type: the wrapper and a
                 // subclass of it that exposes the wrapped constructors directly.
                 ProxyGenerator.GenerateTypeCode(type, refactorAllAsPublic, refactorPublic, refactorProtected, refactorPrivate, generateNestedTypes, levelNumber, ref wrapper, ref inheritWrapper);
@@ -576,6 +578,10 @@ namespace DataLibrary.Reflection
                 else if (isPrivate)
                 {
                     result = MemberAttributes.Family;
+                }
+                else
+                {
+                    result = MemberAttributes.Public;
                 }
             }
             else
