@@ -165,15 +165,15 @@ namespace DataLibrary.Reflection
 
         static internal System.Reflection.MethodInfo GetPrivateEventMethodInternal(Type sourceObjectType, object sourceObject, string memberName, Type memberType, EventMethod eventMethod)
         {
-            // The ancestor list is always read for sourceObjectType, not for the type variable, so
-            // climbing BaseType never changes which events are looked at.
+            // The event list is read for the type variable, so climbing BaseType moves the search
+            // to each ancestor in turn.
             Type type = sourceObjectType ?? sourceObject.GetType();
             EventInfo memInfo = null;
             try
             {
                 do
                 {
-                    EventInfo[] eventInfos = ReflectionHelper.GetAllEvents(sourceObjectType, true, true, true);
+                    EventInfo[] eventInfos = ReflectionHelper.GetAllEvents(type, true, true, true);
                     foreach (EventInfo eventInfo in eventInfos)
                     {
                         if (eventInfo.Name == memberName)
@@ -224,9 +224,9 @@ namespace DataLibrary.Reflection
             {
                 do
                 {
-                    // The same remark applies: the search reads sourceObjectType on every pass,
-                    // and a null sourceObjectType is handed to the helper unchanged.
-                    FieldInfo[] fieldInfos = ReflectionHelper.GetAllFields(sourceObjectType, true, true, true, true);
+                    // The same remark applies: the search reads the type variable on every pass,
+                    // so each ancestor is searched in turn.
+                    FieldInfo[] fieldInfos = ReflectionHelper.GetAllFields(type, true, true, true, true);
                     foreach (FieldInfo fieldInfo in fieldInfos )
                     {
                         if (fieldInfo.Name == memberName)
