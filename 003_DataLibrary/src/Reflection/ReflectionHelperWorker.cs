@@ -18,7 +18,7 @@ namespace DataLibrary.Reflection
         internal static MethodInfo[] DoGetAllMethodsInternal(ref Type sourceObjectType, bool getPublic, bool getProtected,
                                                              bool getPrivate, bool navigateHierarchy)
         {
-            // Static members are always included, and getProtected adds instance members (see
+            // Static and instance members are always included (see
             // InitializeBindingFlags).
             var bindingFlags = InitializeBindingFlags(getPublic, getProtected, getPrivate);
 
@@ -357,7 +357,7 @@ namespace DataLibrary.Reflection
         }
 
         /// <summary>
-        /// Static is always set. getProtected adds Instance, not a visibility flag, so with
+        /// Static and Instance are always set. getProtected adds no visibility flag, so with
         /// getPublic and getPrivate both false nothing is found. Visibility is only narrowed
         /// afterwards by IsPublic, IsFamily and IsPrivate checks.
         /// </summary>
@@ -365,7 +365,8 @@ namespace DataLibrary.Reflection
         {
             BindingFlags result = BindingFlags.IgnoreCase | BindingFlags.InvokeMethod | BindingFlags.CreateInstance |
                                   BindingFlags.GetField | BindingFlags.SetField | BindingFlags.GetProperty |
-                                  BindingFlags.SetProperty | BindingFlags.IgnoreReturn | BindingFlags.OptionalParamBinding | BindingFlags.Static;
+                                  BindingFlags.SetProperty | BindingFlags.IgnoreReturn | BindingFlags.OptionalParamBinding | BindingFlags.Static |
+                                  BindingFlags.Instance;
 
             if (getPublic)
             {
