@@ -144,11 +144,11 @@ namespace DataLibrary.Reflection
             int itemCount = 0;
             for (int i = 0; i < allTypes.Length; i++)
             {
-                if (allTypes[i].IsPublic && !getPublic)
+                if (allTypes[i].IsNestedPublic && !getPublic)
                 {
                     allTypes[i] = null;
                 }
-                else if (allTypes[i].IsVisible && !getVisible)
+                else if (!allTypes[i].IsNestedPublic && !getVisible)
                 {
                     allTypes[i] = null;
                 }
