@@ -47,11 +47,11 @@ namespace DataLibrary.Security
             {
                 if (aplName != null)
                 {
-                    reader = DataAccess.DataReaderUtility.GetDataReader(strSql, CommandType.Text, usrName, tblName, aplName);
+                    reader = DataAccess.DataReaderUtility.GetDataReaderWithDbParameters(strSql, CommandType.Text, usrName, tblName, aplName);
                 }
                 else
                 {
-                    reader = DataAccess.DataReaderUtility.GetDataReader(strSql, CommandType.Text, usrName, tblName);
+                    reader = DataAccess.DataReaderUtility.GetDataReaderWithDbParameters(strSql, CommandType.Text, usrName, tblName);
                 }
                 if (reader == null)
                 {
@@ -80,7 +80,7 @@ namespace DataLibrary.Security
                     {
                         where += " AND ";
                     }
-                    where += reader.GetString(reader.GetOrdinal("TbR_Where"));
+                    where += "(" + reader.GetString(reader.GetOrdinal("TbR_Where")) + ")";
                 } while (reader.Read());
                 reader.Close();
             }
@@ -94,6 +94,7 @@ namespace DataLibrary.Security
                 {
                     reader.Close();
                 }
+                throw;
             }
             where = ArrangeWhereParameters(where);
             WebForms.PageValueUtility.SessionValue["OtherTables" + tableName] = otherTables;
@@ -150,11 +151,11 @@ namespace DataLibrary.Security
             {
                 if (aplName != null)
                 {
-                    reader = DataAccess.DataReaderUtility.GetDataReader(strSql, CommandType.Text, usrName, tblName, aplName);
+                    reader = DataAccess.DataReaderUtility.GetDataReaderWithDbParameters(strSql, CommandType.Text, usrName, tblName, aplName);
                 }
                 else
                 {
-                    reader = DataAccess.DataReaderUtility.GetDataReader(strSql, CommandType.Text, usrName, tblName);
+                    reader = DataAccess.DataReaderUtility.GetDataReaderWithDbParameters(strSql, CommandType.Text, usrName, tblName);
                 }
                 if (reader == null)
                 {
@@ -187,6 +188,7 @@ namespace DataLibrary.Security
                 {
                     reader.Close();
                 }
+                throw;
             }
             WebForms.PageValueUtility.SessionValue[action + tableName] = ret;
             return ret;
@@ -217,7 +219,7 @@ namespace DataLibrary.Security
                 {
                     reader.Close();
                 }
-                return true;
+                return false;
             }
             return null;
         }
@@ -253,7 +255,7 @@ namespace DataLibrary.Security
             string[] applications;
             roles = GetUserRoles(userName, applicationName, null, out applications);
             return GetSchemaPrefix() + "TbR_TableRights join " + GetSchemaPrefix()
-                + "Rls_Roles on TbR_TableRights.Rls_Id=Rls_Roles.Rls_id where Tbr_LogInsert is not null or Tbr_LogInsert <>'' or Tbr_LogUpdate is not null or Tbr_LogUpdate <>'' or Tbr_LogDelete is not null or Tbr_LogDelete <>'' and Rls_Name in "
+                + "Rls_Roles on TbR_TableRights.Rls_Id=Rls_Roles.Rls_id where (Tbr_LogInsert is not null or Tbr_LogInsert <>'' or Tbr_LogUpdate is not null or Tbr_LogUpdate <>'' or Tbr_LogDelete is not null or Tbr_LogDelete <>'') and Rls_Name in "
                 + ParameterManipulation.GetWhereWithIn(roles);
         }
 
@@ -472,7 +474,7 @@ namespace DataLibrary.Security
             int count = 0;
             if (reader.Read())
             {
-                table = DataTableUtility.GetDataTableFromSelect("select * from Security.WbL_WebLog where Table_Name={0} and WbL_Date>=dateadd(millisecond,-{0},{1})", CommandType.Text, tableName, reader["WLT_Milliseconds"], DateTime.Now);
+                table = DataTableUtility.GetDataTableFromSelect("select * from Security.WbL_WebLog where Table_Name={0} and WbL_Date>=dateadd(millisecond,-{1},{2})", CommandType.Text, tableName, reader["WLT_Milliseconds"], DateTime.Now);
                 string s = DbConvert.ToString(reader["WLT_ActionToCall"]);
                 count = DbConvert.ToInt32(reader["WLT_Number"]);
             }
@@ -501,7 +503,7 @@ namespace DataLibrary.Security
             string[] roles;
             if (aplId != null)
             {
-                roles = SqlUtility.SqlCommandCreator.GetStringArrayFromSelect(rolesSelect + " AND (UHS_UserHasRole.Apl_Id=({1})) or UHS_UserHasRole.Apl_Id = 0", userName, aplId);
+                roles = SqlUtility.SqlCommandCreator.GetStringArrayFromSelect(rolesSelect + " AND (UHS_UserHasRole.Apl_Id=({1}) or UHS_UserHasRole.Apl_Id = 0)", userName, aplId);
             }
             else
             {
@@ -611,14 +613,14 @@ namespace DataLibrary.Security
             {
                 string userLiteral = EscapeSqlLiteral(userName);
                 string applicationLiteral = EscapeSqlLiteral(applicationName);
-                strSql = "SELECT * FROM (SELECT     '" + userLiteral + "' Usr_Name, TbR_TableRights.Tbl_Name,  TbR_TableRights.Tbr_OtherTables,  TbR_TableRights.TbR_Where, TbR_TableRights.Tbr_CanInsert,  "
-                                                + "TbR_TableRights.Tbr_CanUpdate, TbR_TableRights.Tbr_CanDelete, TbR_TableRights.Tbr_UseWhereInIUD  FROM         " + GetSchemaPrefix() + "Rls_Roles INNER JOIN "
+                strSql = "SELECT * FROM (SELECT     Usr_Users.Usr_Name, TbR_TableRights.Tbl_Name,  TbR_TableRights.Tbr_OtherTables,  TbR_TableRights.TbR_Where, TbR_TableRights.Tbr_CanInsert,  "
+                                                + "TbR_TableRights.Tbr_CanUpdate, TbR_TableRights.Tbr_CanDelete, TbR_TableRights.Tbr_UseWhereInIUD, TbR_TableRights.Tbr_LogInsert, TbR_TableRights.Tbr_LogUpdate, TbR_TableRights.Tbr_LogDelete  FROM         " + GetSchemaPrefix() + "Rls_Roles INNER JOIN "
                                                 + "" + GetSchemaPrefix() + "UHS_UserHasRole ON Rls_Roles.Rls_Id = UHS_UserHasRole.Rls_Id "
                                                 + "INNER JOIN " + GetSchemaPrefix() + "Usr_Users ON UHS_UserHasRole.Usr_Name = Usr_Users.Usr_Name INNER JOIN "
                                                 + "" + GetSchemaPrefix() + "TbR_TableRights ON Rls_Roles.Rls_Id = TbR_TableRights.Rls_Id WHERE UHS_UserHasRole.Apl_Id = TbR_TableRights.Apl_Id AND "
                                                 + " (UHS_UserHasRole.Apl_Id = (SELECT Apl_Id FROM " + GetSchemaPrefix() + "Apl_Applications where Apl_Name='" + applicationLiteral + "') or UHS_UserHasRole.Apl_Id = 0) UNION "
                                                 + "SELECT '" + userLiteral + "', Tbl_Name,Tbr_OtherTables, Tbr_Where, TbR_TableRights.Tbr_CanInsert,  "
-                                    + "TbR_TableRights.Tbr_CanUpdate, TbR_TableRights.Tbr_CanDelete, TbR_TableRights.Tbr_UseWhereInIUD"
+                                    + "TbR_TableRights.Tbr_CanUpdate, TbR_TableRights.Tbr_CanDelete, TbR_TableRights.Tbr_UseWhereInIUD, TbR_TableRights.Tbr_LogInsert, TbR_TableRights.Tbr_LogUpdate, TbR_TableRights.Tbr_LogDelete"
                                     + "  FROM " + GetSchemaPrefix() + "Tbr_TableRights WHERE Tbr_TableRights.Rls_Id=1 AND "
                                                 + "(Tbr_TableRights.Apl_Id = (SELECT Apl_Id FROM " + GetSchemaPrefix() + "Apl_Applications where Apl_Name='" + applicationLiteral + "') or Tbr_TableRights.Apl_Id = 0)) T ";
             }
