@@ -69,7 +69,7 @@ namespace DataLibrary.Serialization {
                     AllowNull = true
                 };
                 bool requiresSerialize;
-                if(fi[i].Name.Substring(0, 2) == "m_") {
+                if(fi[i].Name.StartsWith("m_")) {
                     int pos = 0;
                     for(int j = 0; j < fi[i].Name.Length; j++) {
                         if(fi[i].Name[j] == '_') {
@@ -140,7 +140,7 @@ namespace DataLibrary.Serialization {
                     typeToSerialize == typeof(Enum) || typeToSerialize.IsSubclassOf(typeof(Enum)) ||
                     typeToSerialize == typeof(Boolean) || typeToSerialize.IsSubclassOf(typeof(Boolean)) ||
                     typeToSerialize == typeof(Single) || typeToSerialize.IsSubclassOf(typeof(Single)) ||
-                    typeToSerialize == typeof(Single) || typeToSerialize.IsSubclassOf(typeof(Single)) ||
+                    typeToSerialize == typeof(Double) || typeToSerialize.IsSubclassOf(typeof(Double)) ||
                     typeToSerialize == typeof(Decimal) || typeToSerialize.IsSubclassOf(typeof(Decimal)) ||
                     typeToSerialize == typeof(String) || typeToSerialize.IsSubclassOf(typeof(String)) ||
                     typeToSerialize.IsSubclassOf(typeof(Array)));
@@ -162,7 +162,7 @@ namespace DataLibrary.Serialization {
         }
 
         internal static string CreateForeignKeyForCollection(ref Type typeToSerialize, string objectName, List<string> generatedTables, ref string strOtherRet, Type originalType, string tmpPrefixO, string tmpPrefixT, TableField[] tft) {
-            strOtherRet += BuildCreateTable(typeToSerialize, objectName, false, generatedTables, true, null, null);
+            strOtherRet += BuildCreateTable(typeToSerialize, objectName, false, generatedTables, true, null, ObjectSerializer.GenerateTableName(objectName, typeToSerialize, null));
 
             ObjectSerializer.SerializedTypes.Add(SerializationUtility.ExtractFullName(originalType, objectName));
 
@@ -185,7 +185,7 @@ namespace DataLibrary.Serialization {
                 if(keys.PropertyType.FullName != null) {
                     ObjectSerializer.SerializedTypes.Add(keys.PropertyType.FullName.Replace("'", "_"));
                 }
-                strOtherRet += "ALTER TABLE " + tableName +
+                strOtherRet += "ALTER TABLE " + ObjectSerializer.GenerateTableName(objectName, originalType, null) +
                                " ADD CONSTRAINT FK_" + tft[1].FieldName.Replace("'", "_") + SerializationUtility.ExtractName(originalType, objectName) +
                                " FOREIGN KEY (" + tft[1].FieldName.Replace("'", "_") + ") " + "REFERENCES " + tableName + "(" + tmpPrefixT + "Id)" + DdlUtility.StatementSeparator + "\n\n";
 
@@ -202,8 +202,8 @@ namespace DataLibrary.Serialization {
                 if(values.PropertyType.FullName != null) {
                     ObjectSerializer.SerializedTypes.Add(values.PropertyType.FullName.Replace("'", "_"));
                 }
-                strOtherRet += "ALTER TABLE " + tableName +
-                               " ADD CONSTRAINT FK_" + tft[1].FieldName.Replace("'", "_") + SerializationUtility.ExtractName(originalType, objectName) +
+                strOtherRet += "ALTER TABLE " + ObjectSerializer.GenerateTableName(objectName, originalType, null) +
+                               " ADD CONSTRAINT FK_" + tft[2].FieldName.Replace("'", "_") + SerializationUtility.ExtractName(originalType, objectName) +
                                " FOREIGN KEY (" + tft[2].FieldName.Replace("'", "_") + ") " + "REFERENCES " + tableName +
                                "(" + tmpPrefixD + "Id)" + DdlUtility.StatementSeparator + "\n\n";
 
