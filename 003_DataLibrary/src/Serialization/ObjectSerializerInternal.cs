@@ -257,11 +257,8 @@ namespace DataLibrary.Serialization
 
                 if (keyEnumerator.Current != null)
                 {
-                    keyElements = Array.CreateInstance(keyEnumerator.Current.GetType(), keys.Count);
-                    if (valueEnumerator.Current != null)
-                    {
-                        valueElements = Array.CreateInstance(valueEnumerator.Current.GetType(), values.Count);
-                    }
+                    keyElements = Array.CreateInstance(GetCommonElementType(keys), keys.Count);
+                    valueElements = Array.CreateInstance(GetCommonElementType(values), values.Count);
                 }
                 bool moveNext;
                 int i = 0;
@@ -279,6 +276,18 @@ namespace DataLibrary.Serialization
                 keyElements = new object[0];
                 valueElements = new object[0];
             }
+        }
+
+        private static Type GetCommonElementType(ICollection collection)
+        {
+            Type common = null;
+            foreach (object item in collection)
+            {
+                if (item == null) continue;
+                if (common == null) common = item.GetType();
+                else if (common != item.GetType()) return typeof(object);
+            }
+            return common ?? typeof(object);
         }
 
         internal static SerializationType ExtractValueInternal(string objectName, ref object value, string parentTable,
@@ -538,7 +547,7 @@ namespace DataLibrary.Serialization
                 }
                 else
                 {
-                    valueType = valueElements.GetValue(0).GetType();
+                    valueType = valueElements.GetValue(0) != null ? valueElements.GetValue(0).GetType() : valueElements.GetType().GetElementType();
                     ObjectSerializer.ValueTypes.Add(tableName, valueType);
                 }
                 tmpPrefixV = StringHelper.PrefixFromName(SerializationUtility.ExtractInversName(valueType, "Value"), 3) +
@@ -849,6 +858,8 @@ namespace DataLibrary.Serialization
                     {
                             SetUtility.SetData("INSERT INTO " + originalTableName + "Ids VALUES ( -1)");
                     }
+                    SetUtility.SetData("INSERT INTO " + originalTableName + "Ids VALUES (" +
+                                       ObjectSerializer.GetNextObjectSerializationId(objectToSerialize, originalTableName).ToString() + ")");
                     // Add the object to the list
                     ObjectSerializer.SerializedObjects.Add(objectToSerialize);
                 }
