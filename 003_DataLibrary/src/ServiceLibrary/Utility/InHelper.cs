@@ -33,8 +33,8 @@ namespace ServiceLibrary.Utility
                     continue;
                 }
                 
-                // Throws InvalidCastException when value itself does not implement IComparable.
-                if (((System.IComparable)value).CompareTo(arrayWithValue) == 0)
+                // Skipped when value itself is null or does not implement IComparable.
+                if (value is System.IComparable && ((System.IComparable)value).CompareTo(arrayWithValue) == 0)
                 {
                     return true;
                 }
