@@ -73,7 +73,7 @@ namespace DataLibrary.StatementBuilder
                    || otherFieldValues.Length != 0 && i == (sourceDataRowColumnNamesLen - autoincrementCount - 1)) //last one but nonZero otherFieldValues
                {
                    insertText += (i < sourceDataRowColumnNamesLen - autoincrementCount - 1 ? ", " : "");
-                   if (ignoreCounters || i != (sourceDataRowColumnNamesLen - autoincrementCount - 1))
+                   if (i != (sourceDataRowColumnNamesLen - autoincrementCount - 1))
                        continue;
 
                    if (otherFieldValues.Length != 0)
@@ -96,11 +96,11 @@ namespace DataLibrary.StatementBuilder
            for (int i = 0; i < otherFieldValues.Length; i++)
            {
 
-               insertText += startdelimiter + otherFieldValues[i].Item1 + startdelimiter;
+               insertText += (i == 0 && sourceDataRowColumnNamesLen - autoincrementCount > 0 ? ", " : "") + startdelimiter + otherFieldValues[i].Item1 + endDelimiter;
                if (i != (otherFieldValues.Length - 1))
-                   insertText = ", " + insertText;
+                   insertText += ", ";
                else
-                   insertText = ", " + insertText + ") values (";
+                   insertText += ") values (";
            }
 
            for (int i = 0; i < sourceDataRowColumnNamesLen; i++)
@@ -110,7 +110,7 @@ namespace DataLibrary.StatementBuilder
                    || otherFieldValues.Length != 0 && i == sourceDataRowColumnNamesLen - autoincrementCount - 1) //last one but nonZero otherFieldValues
                {
                    insertText += (i < sourceDataRowColumnNamesLen - autoincrementCount - 1 ? ", " : "");
-                   if (ignoreCounters || i != (sourceDataRowColumnNamesLen - autoincrementCount - 1))
+                   if (i != (sourceDataRowColumnNamesLen - autoincrementCount - 1))
                        continue;
 
                    if (otherFieldValues.Length != 0)
@@ -133,16 +133,16 @@ namespace DataLibrary.StatementBuilder
 
            for (int i = 0; i < otherFieldValues.Length; i++)
            {
-               insertText += "{"+(i+sourceDataRowColumnNamesLen).ToString()+"}";
-               if (i != (otherFieldValues.Length - 1))               
-                   insertText = ", " + insertText;               
+               insertText += (i == 0 && sourceDataRowColumnNamesLen - autoincrementCount > 0 ? ", " : "") + "{"+(i+sourceDataRowColumnNamesLen).ToString()+"}";
+               if (i != (otherFieldValues.Length - 1))
+                   insertText += ", ";
                else
-                   insertText = ", " + insertText + ")";
+                   insertText += ")";
            }
 
            if(ignoreCounters)
            {
-               insertText = ArrangeInsertForCountersInternal(tableName, out insertText, false);
+               insertText += ArrangeInsertForCountersInternal(tableName, out counters, false);
            }
 
            return insertText;
@@ -347,6 +347,9 @@ namespace DataLibrary.StatementBuilder
               else
                   identityInsertText += ")";
           }
+
+          string identityOffText;
+          identityInsertText += ArrangeInsertForCountersInternal(tableName, out identityOffText, false);
 
           return identityInsertText;
       }
