@@ -45,7 +45,7 @@ namespace DataLibrary.StringHelpers
     {
       // "[<link]" is a character class matching one of those letters, not the word "link"; each
       // match also takes any text before the tag.
-      MatchCollection matches = Regex.Matches(html, "[^<]*[<link][^t]+type=[\"']?text/css[^>]+[>]");
+      MatchCollection matches = Regex.Matches(html, "[^<]*[<link][^>]+?type=[\"']?text/css[^>]+[>]");
       var returnList = new List<string>();
       foreach (Match aMatch in matches)
       {
@@ -56,7 +56,7 @@ namespace DataLibrary.StringHelpers
 
     public static List<string> ExtractImagesValues(string html)
     {
-      MatchCollection matches = Regex.Matches(html, "[^<]*[<img][^s]+src=[\"'][^>]+[>]");
+      MatchCollection matches = Regex.Matches(html, "[^<]*[<img][^>]+?src=[\"'][^>]+[>]");
       var returnList = new List<string>();
       foreach (Match aMatch in matches)
       {
