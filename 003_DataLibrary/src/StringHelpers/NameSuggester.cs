@@ -147,10 +147,10 @@ namespace DataLibrary.StringHelpers
     public static string GetTableOrFieldName(string nameForPrefix, string name)
     {
       string prefix = GetPrefix(nameForPrefix);
-      if (UsePrefix && name.StartsWith(prefix + '_'))
+      if (UsePrefix && name.StartsWith(prefix))
       {
-        // Removes PrefixLenght characters, e.g. "Cst" from "Cst_Name", leaving "_Name".
-        name = name.Substring(PrefixLenght);
+        // Removes the prefix, e.g. "Cst_" from "Cst_Name", leaving "Name".
+        name = name.Substring(prefix.Length);
       }
       return prefix + SuggestNameCamelCase(name, -1);
     }
