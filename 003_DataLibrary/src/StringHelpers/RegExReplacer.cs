@@ -31,9 +31,9 @@ namespace DataLibrary.StringHelpers
 
     public static string XmlCommentRegExp { get; set; } = @"(///[^/].*\n)|(///\n)";
 
-    public static string StringRegExp { get; set; } = @"""([^""]|\.)*""";
+    public static string StringRegExp { get; set; } = @"""([^""\\]|\\.)*""";
 
-    public static string OtherStringRegExp { get; set; } = @"'([^']|\.)*'";
+    public static string OtherStringRegExp { get; set; } = @"'([^'\\]|\\.)*'";
 
     public static string CommentRegExp { get; set; } = @"(//[^/].*\n)|(/[*]([^/*]|[*]+[^/*])*[*]+/)[\n]?";
 
@@ -154,6 +154,8 @@ namespace DataLibrary.StringHelpers
       textToProcess = Regex.Replace(textToProcess, PreProcessorDirectivesRegExp, ReplaceStringCr);
       if (!RemoveAlsoXmlComments)
         textToProcess = Regex.Replace(textToProcess, XmlCommentRegExp, MaskXmlComment);
+      else
+        textToProcess = Regex.Replace(textToProcess, XmlCommentRegExp, RemoveText);
       textToProcess = RemoveCsComment(textToProcess);
       textToProcess = Regex.Replace(textToProcess, StringRegExp, ReplaceString);
       textToProcess = Regex.Replace(textToProcess, processJavaScript ? OtherStringRegExp : m_OtherStringNoJsRegExp, ReplaceString);
