@@ -95,29 +95,41 @@ namespace DataLibrary.Utility.Checksum
         {
             // The shared instance keeps its register between calls, so it must be reset before
             // every static compute.
-            m_DefaultCrc.Initialize();
-            return ToInt16(m_DefaultCrc.ComputeHash(asciiString));
+            lock (m_DefaultCrc)
+            {
+                m_DefaultCrc.Initialize();
+                return ToInt16(m_DefaultCrc.ComputeHash(asciiString));
+            }
         }
 
         // Fingerpint format short
         public static short Compute(Stream inputStream)
         {
-            m_DefaultCrc.Initialize();
-            return ToInt16(m_DefaultCrc.ComputeHash(inputStream));
+            lock (m_DefaultCrc)
+            {
+                m_DefaultCrc.Initialize();
+                return ToInt16(m_DefaultCrc.ComputeHash(inputStream));
+            }
         }
 
         // Fingerpint format short
         public static short Compute(byte[] buffer)
         {
-            m_DefaultCrc.Initialize();
-            return ToInt16(m_DefaultCrc.ComputeHash(buffer));
+            lock (m_DefaultCrc)
+            {
+                m_DefaultCrc.Initialize();
+                return ToInt16(m_DefaultCrc.ComputeHash(buffer));
+            }
         }
 
         // Fingerpint format short
         public static short Compute(byte[] buffer, int offset, int count)
         {
-            m_DefaultCrc.Initialize();
-            return ToInt16(m_DefaultCrc.ComputeHash(buffer, offset, count));
+            lock (m_DefaultCrc)
+            {
+                m_DefaultCrc.Initialize();
+                return ToInt16(m_DefaultCrc.ComputeHash(buffer, offset, count));
+            }
         }
 
         /// <summary>
