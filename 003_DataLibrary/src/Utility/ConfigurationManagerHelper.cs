@@ -46,6 +46,12 @@ namespace DataLibrary.Utility
         /// <returns></returns>
         public static bool GetValueIfDefined(string name, bool defaultValue)
         {
+            string value = ConfigurationManager.AppSettings[name];
+            if (value == "false" || value == "0")
+            {
+                return false;
+            }
+
             // bool.Parse throws for a defined value that is not true or false, such as "1" or
             // "yes".
             return bool.Parse(GetValueIfDefined(name, defaultValue ? "true" : "false"));
