@@ -66,13 +66,18 @@ namespace DataLibrary.Utility
 
                 if (!string.IsNullOrEmpty(_filename))
                 {
-                    // The file is deleted before writing so that OpenWrite does not leave trailing
-                    // bytes from a longer old file.
-                    File.Delete(_filename);
-                    FileStream sw = File.OpenWrite(_filename);
-                    _document.PreserveWhitespace = true;
-                    _document.Save(sw);
-                    sw.Close();
+                    // The document is written to a new temporary file, which then takes the place
+                    // of the original, so a failed write leaves the old file untouched.
+                    string tempFilename = _filename + ".tmp";
+                    using (FileStream sw = File.Create(tempFilename))
+                    {
+                        _document.PreserveWhitespace = true;
+                        _document.Save(sw);
+                    }
+                    if (File.Exists(_filename))
+                        File.Replace(tempFilename, _filename, null);
+                    else
+                        File.Move(tempFilename, _filename);
                 }
 
 
