@@ -126,9 +126,11 @@ namespace DataLibrary.Utility
 				string destFile = destinationDirectoryName + "\\" + file;
 				if (sourceFile != destFile)
 				{
-					// Passing the result of this call is discarded, so destFile keeps its original
-					// name. A same-size duplicate at the destination is deleted here.
-					EnsureNotExistance(sourceFile, destFile, CheckFileExistance, DoDeleteFile);
+					// The free name found by this call replaces destFile. A same-size duplicate at
+					// the destination is deleted here.
+					string uniqueDestFile = destFile;
+					EnsureNotExistance(sourceFile, destFile, CheckFileExistance, (d, o) => { DoDeleteFile(d, o); uniqueDestFile = d; });
+					destFile = uniqueDestFile;
 					// With no confirm delegate every file is moved, Thumbs.db included; the
 					// Thumbs.db check applies only when a delegate is given.
 					if (askConfirm == null || (askConfirm(string.Format("Move '{0}' to '{1}'?", sourceFile, destFile)) && !destFile.EndsWith("Thumbs.db")))
@@ -232,8 +234,8 @@ namespace DataLibrary.Utility
 				{
 					try
 					{
-						if ((t != DateTime.MinValue || t >= (DateTime.Now.AddYears(10)) &&
-							 t <= (DateTime.Now.AddYears(10))))
+						if (t != DateTime.MinValue &&
+							 t <= (DateTime.Now.AddYears(10)))
 						{
 							File.SetCreationTime(fileName, t);
 							File.SetLastWriteTime(fileName, t);
