@@ -89,8 +89,11 @@ namespace DataLibrary.Utility
 
 		public static string GetValueFromHtml(string responseData, string prefix, string subbix)
 		{
-			// A missing prefix or suffix makes Substring throw instead of returning empty.
-			string value = responseData.Substring(responseData.IndexOf(prefix) + prefix.Length);
+			// A missing prefix or suffix throws instead of returning empty.
+			int start = responseData.IndexOf(prefix);
+			if (start < 0)
+				throw new ArgumentOutOfRangeException("prefix");
+			string value = responseData.Substring(start + prefix.Length);
 			value = value.Substring(0, value.IndexOf(subbix));
 			return value;
 		}
