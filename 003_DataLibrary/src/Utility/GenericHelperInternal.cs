@@ -33,7 +33,7 @@ namespace DataLibrary.Utility
 			{
 				array = new T[newSize, newSizeSecond];
 			}
-			else if (oldArray.Length != newSize)
+			else if (oldArray.GetLength(0) != newSize || oldArray.GetLength(1) != newSizeSecond)
 			{
 				T[,] local0 = new T[newSize, newSizeSecond];
 				// Copies the overlapping rows and columns; new cells keep their default value.
