@@ -21,8 +21,7 @@ namespace DataLibrary.Utility
 				throw new ArgumentNullException("s");
 
 			// Accepts 32 hex digits, the hyphenated form in optional braces or parentheses, and
-			// the {0x..,{...}} form. A string that matches but is malformed can still make new
-			// Guid throw.
+			// the {0x..,{...}} form. A string that matches but is malformed returns false.
 			Regex format =
 				new Regex(
 
@@ -30,8 +29,14 @@ namespace DataLibrary.Utility
 			Match match = format.Match(s);
 			if (match.Success)
 			{
-				result = new Guid(s);
-				return true;
+				try
+				{
+					result = new Guid(s);
+					return true;
+				}
+				catch (FormatException)
+				{
+				}
 			}
 			result = Guid.Empty;
 			return false;
