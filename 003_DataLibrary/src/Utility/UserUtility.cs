@@ -52,7 +52,7 @@ namespace DataLibrary.Utility
         {
             // The machine name is placed inside a WMI object path between single quotes.
             ManagementObject objComputerSystem = new ManagementObject("Win32_ComputerSystem.Name='" + Environment.MachineName + "'");
-            return objComputerSystem["Workgroup"].ToString();
+            return Convert.ToString(objComputerSystem["Workgroup"]);
         }
 
         /// <summary>
