@@ -2,6 +2,7 @@ using System.Drawing;
 using System.Drawing.Text;
 using System.IO;
 using System.Reflection;
+using System.Runtime.InteropServices;
 using DataLibrary.EmbeddedResources;
 
 namespace DataLibrary.Utility.Win32
@@ -45,10 +46,10 @@ namespace DataLibrary.Utility.Win32
             byte[] fontBytesBuffer = memoryStream.GetBuffer();
             unsafe
             {
-                // The array is pinned only for the AddMemoryFont call.
-                fixed (byte* memoryBuffer = fontBytesBuffer)
+                // The data is copied to unmanaged memory that stays valid for the collection's lifetime.
                 {
-                    System.IntPtr pMemoryFont = new System.IntPtr(memoryBuffer);
+                    System.IntPtr pMemoryFont = Marshal.AllocCoTaskMem(fontBytesBuffer.Length);
+                    Marshal.Copy(fontBytesBuffer, 0, pMemoryFont, fontBytesBuffer.Length);
                     fontCollection.AddMemoryFont(pMemoryFont, fontBytesBuffer.Length);
                 }
             }
