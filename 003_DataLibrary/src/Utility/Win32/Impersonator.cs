@@ -2,6 +2,7 @@ using System;
 using System.Configuration;
 using System.Diagnostics;
 using System.Runtime.InteropServices;
+using System.Security;
 using System.Security.Principal;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.UtilityClasses;
@@ -137,9 +138,9 @@ namespace DataLibrary.Utility.Win32
             string userName;
             InitializeImpersonation(out userName, out password, out domainName);
             ImpersonatorValue = new Impersonator();
-            // The result is ignored, so a failed logon leaves the call running as the current
-            // identity.
-            ImpersonatorValue.impersonateValidUser(userName, domainName, password);
+            // A failed logon stops the call instead of leaving it running as the current identity.
+            if (!ImpersonatorValue.impersonateValidUser(userName, domainName, password))
+                throw new InvalidOperationException("Logon failed for the configured user.");
         }
 
         /// <summary>
@@ -203,7 +204,8 @@ namespace DataLibrary.Utility.Win32
         private void undoImpersonation()
         {
             // Revert impersonation
-            m_ImpersonationContext.Undo();
+            if (m_ImpersonationContext != null)
+                m_ImpersonationContext.Undo();
         }
 
         /// <summary>
@@ -220,9 +222,9 @@ namespace DataLibrary.Utility.Win32
         {
             string output = null;
             Impersonator impersonator = new Impersonator();
-            // The result is not checked, so on logon failure the command runs as the caller and
-            // the undo in finally throws.
-            impersonator.Impersonate(userName, password, domainName);
+            // On logon failure the command is not run.
+            if (!impersonator.Impersonate(userName, password, domainName))
+                throw new InvalidOperationException("Logon failed for the given user.");
             try
             {
                 Process process = new Process();
@@ -231,6 +233,12 @@ namespace DataLibrary.Utility.Win32
                 if (arguments != null)
                     processStartInfo.Arguments = string.Join(" ", arguments);
                 processStartInfo.CreateNoWindow = false;
+                processStartInfo.UserName = userName;
+                processStartInfo.Domain = domainName;
+                SecureString securePassword = new SecureString();
+                foreach (char c in password ?? string.Empty)
+                    securePassword.AppendChar(c);
+                processStartInfo.Password = securePassword;
                 int wait = GetWaitTime(requestMilliseconds);
                 // The wait comes from GetWaitTime: -1 unless set in config or by the request.
                 output = ProcessLauncherRedirector.LaunchProcessRedirectingStandardOutputError(processStartInfo, wait);
