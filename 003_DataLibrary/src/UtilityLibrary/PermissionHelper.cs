@@ -25,7 +25,7 @@ namespace DataLibrary.UtilityLibrary
 
             directorySecurity.AddAccessRule(new FileSystemAccessRule(user, fileSystemRights,
                                                     InheritanceFlags.ObjectInherit | InheritanceFlags.ContainerInherit,
-                                                    PropagationFlags.InheritOnly,
+                                                    PropagationFlags.None,
                                                     accessControlType));
             directory.SetAccessControl(directorySecurity);
         }
