@@ -9,7 +9,8 @@ namespace DataLibrary.UtilityLibrary
     public class SetupUtility
     {
         /// <summary>
-        /// Arguments containing "=" or ":" become session entries, and "=" is tested first, so
+        /// Arguments containing "=", or ":" other than a drive colon such as "C:\x", become session
+        /// entries, and "=" is tested first, so
         /// "Path=C:\x" gives key Path and value "C:\x". A repeated key makes Add throw. Other
         /// arguments after index 0 are joined with spaces into arguments.
         /// </summary>
@@ -23,13 +24,13 @@ namespace DataLibrary.UtilityLibrary
             {
                 if (args[i].Contains("=")) // read session properties
                 {
-                    // Only the text before a second separator is kept, so "A=b=c" gives value "b".
-                    var property = args[i].Split('=');
+                    // Only the first separator splits, so "A=b=c" gives value "b=c".
+                    var property = args[i].Split(new[] { '=' }, 2);
                     var key = property[0];
                     var value = property[1];
                     session.Add(key, value);
                 }
-                else if (args[i].Contains(":"))
+                else if (args[i].Contains(":") && args[i].IndexOf(":\\", StringComparison.Ordinal) != 1)
                 {
                     var property = args[i].Split(':');
                     var key = property[0];
@@ -114,7 +115,7 @@ namespace DataLibrary.UtilityLibrary
 
         /// <summary>
         /// Builds "key=value" pairs separated by single spaces, e.g. {A:1, B:2} gives "A=1 B=2".
-        /// Values are not quoted, so a value containing spaces arrives split.
+        /// Values containing spaces are enclosed in double quotes.
         /// </summary>
         private static string GetArguments(Dictionary<string, string> session)
         {
@@ -125,7 +126,12 @@ namespace DataLibrary.UtilityLibrary
                 {
                     it.MoveNext();
                     var key = it.Current;
-                    values.Add(string.Join("=", key, session[key]));
+                    var value = session[key];
+                    if (value != null && value.Contains(" "))
+                    {
+                        value = "\"" + value + "\"";
+                    }
+                    values.Add(string.Join("=", key, value));
                 }
                 return string.Join(" ", values.ToArray());
             }
