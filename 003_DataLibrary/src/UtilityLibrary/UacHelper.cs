@@ -93,9 +93,9 @@ namespace DataLibrary.UtilityLibrary
             // throw.
             args.RemoveAt(0);
             finalCommandLineArgs = args.ToArray();
-            // Arguments are joined with single spaces and not quoted. For example
-            // {"app.exe","/a","b c"} with parent 1234 gives "/a b c /ParentProcess:1234".
-            startInfo.Arguments = String.Join(" ", finalCommandLineArgs) + (parent != null ? " /ParentProcess:" + parent.Id.ToString() : "");
+            // Arguments are joined with single spaces; those containing a space are quoted. For example
+            // {"app.exe","/a","b c"} with parent 1234 gives "/a "b c" /ParentProcess:1234".
+            startInfo.Arguments = String.Join(" ", finalCommandLineArgs.Select(a => a.Contains(" ") ? "\"" + a + "\"" : a)) + (parent != null ? " /ParentProcess:" + parent.Id.ToString() : "");
 
             startInfo.UseShellExecute = true;
             // The "runas" verb asks for elevation and takes effect only with shell execute on.
