@@ -163,7 +163,7 @@ namespace DataLibrary.UtilityLibrary
 
         public static void Maximize(IntPtr windowHandle)
         {
-            ShowWindow(windowHandle, WindowShowStyle.ShowNoActivate);
+            ShowWindow(windowHandle, WindowShowStyle.Maximize);
         }
     }
 }
