@@ -170,7 +170,7 @@ namespace DataLibrary.WebForms
             {
                 object coll = HttpContext.GetApplication != null ? HttpContext.GetApplication() : null;
                 // Returns null only when a current context exists but has no Application property.
-                if (GetApplication(out coll))
+                if (HttpContext.GetApplication == null && GetApplication(out coll))
                 {
                     return null;
                 }
@@ -205,7 +205,7 @@ namespace DataLibrary.WebForms
             get
             {
                 object coll = HttpContext.GetRequest != null ? HttpContext.GetRequest() : null;
-                if (GetRequest(out coll))
+                if (HttpContext.GetRequest == null && GetRequest(out coll))
                 {
                     return null;
                 }
@@ -222,7 +222,7 @@ namespace DataLibrary.WebForms
             get
             {
                 object coll = HttpContext.GetResponse != null ? HttpContext.GetResponse() : null;
-                if (GetResponse(out coll))
+                if (HttpContext.GetResponse == null && GetResponse(out coll))
                 {
                     return null;
                 }
@@ -399,6 +399,10 @@ namespace DataLibrary.WebForms
                 {
                     return;
                 }
+                if (pi == null || pi.GetSetMethod() == null)
+                {
+                    return;
+                }
                 pi.GetSetMethod().Invoke(m_HttpContext, new object[] { value });
             }
         }
@@ -526,10 +530,10 @@ namespace DataLibrary.WebForms
         internal static void CacheItem(string key, object value, int timeToExpire)
         {
             // Does nothing until the Application property has built m_Application. Before adding,
-            // it clears the entry stored under the literal name "Key".
-            if (m_Application != null && m_Application["Key"] != null)
+            // it clears any entry already stored under the given key.
+            if (m_Application != null && m_Application[key] != null)
             {
-                m_Application["Key"] = null;
+                m_Application[key] = null;
             }
             if (m_Application != null)
             {
@@ -690,8 +694,14 @@ namespace DataLibrary.WebForms
                                 if (DataBase.m_AllAllocatedConnections[strId] == reclaimList)
                                 {
                                     DataBase.m_AllAllocatedConnections.Remove(strId);
+                                    break;
                                 }
                             }
+                        }
+                        if (OpenedSessions[i] != DataBase.SessionId)
+                        {
+                            OpenedSessions.RemoveAt(i);
+                            i--;
                         }
                     }
                 }
