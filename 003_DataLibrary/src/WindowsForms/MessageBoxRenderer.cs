@@ -33,8 +33,8 @@ namespace DataLibrary.WindowsForms
         {
             if (MessageBoxDelegate != null)
             {
-                // This calls the same method with the same arguments again.
-                MessageBox(message, parameters);
+                // This hands the message to the session's delegate.
+                MessageBoxDelegate(message, parameters);
             }
             else
             {
