@@ -101,7 +101,9 @@ namespace RemoteShare
                         strShareName = (string)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(argsArray0[1]), typeof(string));
                     if (copyBack[4])
                         shareinfo = (string)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(argsArray0[4]), typeof(string));
-                    Conversions.ToInteger(ret);
+                    int retCode = Conversions.ToInteger(ret);
+                    if (retCode != 0)
+                        Interaction.MsgBox("Error occured while trying to create shares on remote pc.\r\nCheck if you have the necessary rights and/or that the path is valid.\r\nReturn code: " + retCode.ToString(), MsgBoxStyle.OkOnly, null);
                 }
                 else
                 {
@@ -112,8 +114,8 @@ namespace RemoteShare
             {
                 ProjectData.SetProjectError(ex);
                 var exception = ex;
-                // All WMI failures end here, so CreateShare reports errors only through this
-                // message box and never throws to the caller.
+                // All WMI exceptions end here, so CreateShare reports errors only through message
+                // boxes and never throws to the caller.
                 Interaction.MsgBox("Error occured while trying to create shares on remote pc.\r\nCheck if you have the necessary rights and/or that the pc is turned on.\r\n" + exception.ToString(), MsgBoxStyle.OkOnly, null);
                 ProjectData.ClearProjectError();
             }
@@ -273,8 +275,8 @@ namespace RemoteShare
             else
             {
                 // Listing starts automatically only when a computer name came from the command
-                // line; PerformClick runs Button2_Click, which lists shares for ComputerName.
-                Button2.PerformClick();
+                // line; Button2_Click is called directly and lists shares for ComputerName.
+                Button2_Click(Button2, EventArgs.Empty);
             }
 
             TextBox1.Focus();
