@@ -288,7 +288,7 @@ namespace WebBrowserLibrary.Utility
 
                 if( provincia.ToLower().LastIndexOf("como", StringComparison.Ordinal) >=0) tuples.Add(new Tuple<int, string>(provincia.ToLower().LastIndexOf("como", StringComparison.Ordinal),"CO"));
 
-                if( provincia.ToLower().LastIndexOf("enna", StringComparison.Ordinal) >=0) tuples.Add(new Tuple<int, string>(provincia.ToLower().LastIndexOf("enna", StringComparison.Ordinal),"EN"));
+                if( provincia.ToLower().LastIndexOf("enna", StringComparison.Ordinal) >=0 && (provincia.ToLower().LastIndexOf("ravenna", StringComparison.Ordinal) < 0 || provincia.ToLower().LastIndexOf("enna", StringComparison.Ordinal) != provincia.ToLower().LastIndexOf("ravenna", StringComparison.Ordinal) + 3)) tuples.Add(new Tuple<int, string>(provincia.ToLower().LastIndexOf("enna", StringComparison.Ordinal),"EN"));
 
                 if( provincia.ToLower().LastIndexOf("roma", StringComparison.Ordinal) >=0) tuples.Add(new Tuple<int, string>(provincia.ToLower().LastIndexOf("roma", StringComparison.Ordinal),"RM"));
 
