@@ -76,6 +76,27 @@ namespace ConfigurationAdapters.Tests
         }
 
         [Fact]
+        public void XmlAppConfig_SavesToBareFileName()
+        {
+            WriteXmlConfig("app.exe", ("Name", "first"));
+            IAppConfig config = AppConfig.Instance;
+            config.Location = Path.Combine(_dir, "app.exe");
+            config.SaveLocation = "bare.exe.config";
+
+            var previous = Environment.CurrentDirectory;
+            Environment.CurrentDirectory = _dir;
+            try
+            {
+                Assert.True(config.Save());
+            }
+            finally
+            {
+                Environment.CurrentDirectory = previous;
+            }
+            Assert.True(File.Exists(Path.Combine(_dir, "bare.exe.config")));
+        }
+
+        [Fact]
         public void JsonConfig_ReadsAndSavesAppSettings()
         {
             File.WriteAllText(Path.Combine(_dir, "app.json"), "{\"appSettings\":{\"Name\":\"first\",\"Rate\":\"2.5\"}}");
