@@ -97,6 +97,14 @@ namespace ConfigurationAdapters.Tests
         }
 
         [Fact]
+        public void XmlAppConfig_WithoutLocationGetsSaveLocation()
+        {
+            IAppConfig config = AppConfig.CreateNewInstance(true);
+            config.Location = null;
+            Assert.False(string.IsNullOrEmpty(config.SaveLocation));
+        }
+
+        [Fact]
         public void JsonConfig_ReadsAndSavesAppSettings()
         {
             File.WriteAllText(Path.Combine(_dir, "app.json"), "{\"appSettings\":{\"Name\":\"first\",\"Rate\":\"2.5\"}}");
