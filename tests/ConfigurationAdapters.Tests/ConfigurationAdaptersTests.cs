@@ -152,6 +152,22 @@ namespace ConfigurationAdapters.Tests
         }
 
         [Fact]
+        public void UriConfig_SavesValueWithAmpersandAndEquals()
+        {
+            IUriConfig config = UriConfig.Instance;
+            config.CurrentUri = new Uri("http://localhost/page?user=ann");
+            config["user"] = "a&b=c";
+            var path = Path.Combine(_dir, "uri.txt");
+            using (var stream = File.Create(path))
+                Assert.True(config.Save(null, stream));
+
+            AppConfigFactory.Instance = null;
+            IUriConfig reloaded = UriConfig.Instance;
+            reloaded.CurrentUri = new Uri(File.ReadAllText(path));
+            Assert.Equal("a&b=c", reloaded["user"]);
+        }
+
+        [Fact]
         public void UriConfig_AddUri_ReadsTheAddedUrisSettings()
         {
             IUriConfig config = UriConfig.Instance;
