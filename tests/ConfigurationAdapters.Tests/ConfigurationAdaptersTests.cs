@@ -281,6 +281,13 @@ namespace ConfigurationAdapters.Tests
             Assert.Equal("http://localhost:8080/app/page", uri.GetUriWithoutQueryString().ToString());
         }
 
+        [Fact]
+        public void KeysGetter_StripsWholeLongPrefix()
+        {
+            Assert.Equal(new[] { "name", "verbose" },
+                KeysGetter.Instance.GetKeys(new[] { "--name=x", "--verbose" }, new[] { "--" }, new[] { "=" }));
+        }
+
         private class LinesConfig : AppConfigBase
         {
             public LinesConfig(Stream stream) : base(false)
