@@ -13,6 +13,7 @@ using DataLibrary.CodeCompilation;
 using DataLibrary.CodeCompilation.Compilation;
 using CodeCompiler = DataLibrary.CodeCompilation.CodeCompiler;
 using DataLibrary.CodeGeneration;
+using DataLibrary.Collections;
 using DataLibrary.Crypt;
 using DataLibrary.DataAccess;
 using DataLibrary.DataAccess.FromXml.CodeGeneration;
@@ -104,6 +105,19 @@ namespace DataLibrary.Tests
             Assert.Contains("class OrdersDataSetDs", code);
             Assert.Contains("OrdersTableAdapter", code);
             Assert.Contains("LinesTableAdapter", code);
+        }
+
+        public class EmptyDataSet : DataSet
+        {
+        }
+
+        [Fact]
+        public void DataSetHelperGeneratorClosesOnlyOpenedRegionsForDataSetWithoutTables()
+        {
+            CodeCompileUnit unit = DataSetHelperGenerator.GenerateDataSetHelper(typeof(EmptyDataSet).Assembly, typeof(EmptyDataSet).FullName, "Helpers", typeof(EmptyDataSet));
+
+            string code = CodeCompiler.GenerateCodeAsString(new CSharpCodeProvider(), unit, true);
+            Assert.Equal(code.Split(new[] { "#region" }, StringSplitOptions.None).Length, code.Split(new[] { "#endregion" }, StringSplitOptions.None).Length);
         }
 
         [Fact]
