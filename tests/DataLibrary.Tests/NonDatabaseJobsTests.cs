@@ -121,6 +121,27 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void LoopGeneratorDoRunsBodyOnceWhenConditionIsFalse()
+        {
+            var method = new CodeMemberMethod { Name = "Run", Attributes = MemberAttributes.Public | MemberAttributes.Static, ReturnType = new CodeTypeReference(typeof(int)) };
+            method.Statements.Add(new CodeVariableDeclarationStatement(typeof(int), "n", new CodePrimitiveExpression(0)));
+            var n = new CodeVariableReferenceExpression("n");
+            var increment = new CodeAssignStatement(n, new CodeBinaryOperatorExpression(n, CodeBinaryOperatorType.Add, new CodePrimitiveExpression(1)));
+            LoopGenerator.Do(method, new CodePrimitiveExpression(false), increment);
+            LoopGenerator.Do(method, new CodePrimitiveExpression(false), new CodeStatementCollection { increment });
+            method.Statements.Add(new CodeMethodReturnStatement(n));
+            var type = new CodeTypeDeclaration("Loops");
+            type.Members.Add(method);
+            var unit = new CodeCompileUnit();
+            unit.Namespaces.Add(new CodeNamespace("Generated") { Types = { type } });
+
+            CompilerResults results = new CSharpCodeProvider().CompileAssemblyFromDom(new CompilerParameters { GenerateInMemory = true }, unit);
+
+            Assert.False(results.Errors.HasErrors, string.Join("\n", results.Errors.Cast<CompilerError>().Select(e => e.ToString())));
+            Assert.Equal(2, results.CompiledAssembly.GetType("Generated.Loops").GetMethod("Run").Invoke(null, null));
+        }
+
+        [Fact]
         public void DataSetCodeCompilerBuildsTypedDataSetFromSchemaFile()
         {
             var schema = new DataSet("Shop");
