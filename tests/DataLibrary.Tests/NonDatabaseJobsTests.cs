@@ -142,6 +142,16 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void StatementGeneratorDeclaresArrayOfUnresolvedElementType()
+        {
+            var declare = StatementGenerator.Array(null, new CodeTypeReference("Generated.Item"), "items", 3);
+
+            var writer = new StringWriter();
+            new CSharpCodeProvider().GenerateCodeFromStatement(declare, writer, new CodeGeneratorOptions());
+            Assert.Contains("Generated.Item[] items", writer.ToString());
+        }
+
+        [Fact]
         public void DataSetCodeCompilerBuildsTypedDataSetFromSchemaFile()
         {
             var schema = new DataSet("Shop");
