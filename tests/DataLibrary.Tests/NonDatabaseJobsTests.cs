@@ -266,6 +266,21 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void CryptoKeepsNonAsciiTextHashesEmptyFileAndRefusesUnknownFormat()
+        {
+            string empty = Path.Combine(m_Folder, "empty.txt");
+            string unknown = Path.Combine(m_Folder, "unknown.enc");
+            File.WriteAllBytes(empty, new byte[0]);
+            File.WriteAllText(unknown, new string('x', 300));
+            using (Crypto crypto = new Crypto())
+            {
+                Assert.Equal("café ñ", crypto.DecryptStringFromBase64String(crypto.EncryptStringToBase64String("café ñ", "pw"), "pw"));
+                Assert.Equal(Convert.ToBase64String(System.Security.Cryptography.SHA512.Create().ComputeHash(new byte[0])), crypto.HashFileToBase64String(empty));
+                Assert.Throws<ArgumentException>(() => crypto.DecryptFile(unknown, Path.Combine(m_Folder, "unknown.dec"), "password"));
+            }
+        }
+
+        [Fact]
         public void AesAndEncryptorStringsRoundTrip()
         {
             string aes = AesCrypto.EncryptStringAES("hello world", "shared");
