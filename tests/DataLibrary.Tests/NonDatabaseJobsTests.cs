@@ -281,6 +281,14 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void BidimensionalTypedArrayReportsLastIndexes()
+        {
+            var array = new BidimensionalTypedArray<int>(3, 2);
+            Assert.Equal(2, array.UpperBoundX);
+            Assert.Equal(1, array.UpperBoundY);
+        }
+
+        [Fact]
         public void AesAndEncryptorStringsRoundTrip()
         {
             string aes = AesCrypto.EncryptStringAES("hello world", "shared");
