@@ -289,6 +289,14 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void BidimensionalTypedArrayInsertsInNewRow()
+        {
+            var array = new BidimensionalTypedArray<int>(3, 2);
+            array.Insert(3, 1);
+            Assert.Equal(0, array[3, 1]);
+        }
+
+        [Fact]
         public void AesAndEncryptorStringsRoundTrip()
         {
             string aes = AesCrypto.EncryptStringAES("hello world", "shared");
