@@ -297,6 +297,18 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void SessionKeysAddedWithExpiryEachExpire()
+        {
+            var session = DataLibrary.WebForms.HttpContext.Session;
+            session.Add("expiresFirst", "1", 50);
+            session.Add("expiresSecond", "2", 300);
+
+            System.Threading.Thread.Sleep(1000);
+            Assert.False(session.ContainsKey("expiresFirst"));
+            Assert.False(session.ContainsKey("expiresSecond"));
+        }
+
+        [Fact]
         public void AesAndEncryptorStringsRoundTrip()
         {
             string aes = AesCrypto.EncryptStringAES("hello world", "shared");
