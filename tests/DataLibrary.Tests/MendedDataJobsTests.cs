@@ -1,0 +1,69 @@
+using System;
+using System.Configuration;
+using System.Data;
+using System.Data.Common;
+using System.Globalization;
+using System.Linq;
+using System.Threading;
+using DataLibrary.DataAccess;
+using DataLibrary.DataAccess.Batch;
+using DataLibrary.DataAccess.CommandBuilders;
+using DataLibrary.DataAccess.DatabaseHelpers;
+using DataLibrary.DataAccess.DataBaseSchema;
+using DataLibrary.DataAccess.DDL;
+using DataLibrary.DataAccess.GenSQL;
+using DataLibrary.DataAccess.SimpleDataAccess.Utility;
+using DataLibrary.DataAccess.Utility;
+using Xunit;
+
+namespace DataLibrary.Tests
+{
+    /// <summary>
+    /// Script, statement, schema and helper jobs on plain input, against MariaDB where a job runs
+    /// SQL.
+    /// </summary>
+    [Collection("Database")]
+    public class MendedDataJobsTests
+    {
+        public MendedDataJobsTests(DatabaseFixture fixture)
+        {
+            DatabaseFixture.UseMySql();
+        }
+
+        private static void CreateTable(string name, string columns)
+        {
+            SetUtility.SetData("DROP TABLE IF EXISTS " + name);
+            SetUtility.SetData("CREATE TABLE " + name + " (" + columns + ")");
+        }
+
+        [Fact]
+        public void InsertScript_WritesDecimalsAndBinariesAsLiteralsTheServerTakes()
+        {
+            CreateTable("dl_literals", "Id INT NOT NULL PRIMARY KEY, Price DECIMAL(5,2) NULL, Data VARBINARY(4) NULL");
+            CultureInfo culture = Thread.CurrentThread.CurrentCulture;
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_literals (Id, Price, Data) VALUES (1, 1.5, 0x0AFF)");
+                ValueToVarchar.ValueHelper["MySql.Data.MySqlClient"] = new SqlClientValueToVarchar();
+                Thread.CurrentThread.CurrentCulture = new CultureInfo("de-DE");
+                string inserts;
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT * FROM dl_literals", CommandType.Text))
+                {
+                    inserts = SqlInsertGenerator.MakeInsertsFromDataReader(reader, "dl_literals");
+                }
+                SetUtility.SetData("DELETE FROM dl_literals");
+                BatchDataBaseUtility.ExecuteScriptStepByStep(WhatToDo.DoSetData, "", "", inserts, "\nGO\n", "", new WritableTuplet<string, string, bool>[0]);
+
+                Assert.Equal(1.5m, ScalarUtility.GetScalar<decimal>("SELECT Price FROM dl_literals WHERE Id = 1"));
+                Assert.Equal(new byte[] { 0x0A, 0xFF }, ScalarUtility.GetScalar<byte[]>("SELECT Data FROM dl_literals WHERE Id = 1"));
+                Assert.Equal("1.5", new OracleClientValueToVarchar().GetDecimalValue(1.5m));
+                Assert.Equal("hextoraw('0AFF')", new OracleClientValueToVarchar().GetBinaryValue(new byte[] { 0x0A, 0xFF }));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = culture;
+                SetUtility.SetData("DROP TABLE dl_literals");
+            }
+        }
+    }
+}
