@@ -65,5 +65,15 @@ namespace DataLibrary.Tests
                 SetUtility.SetData("DROP TABLE dl_literals");
             }
         }
+
+        [Fact]
+        public void ScriptTail_RenamesDelimitedNamesAndAppliesALeadingStarRule()
+        {
+            DataTable table = BatchDataBaseUtility.ExecuteScriptStepByStep(WhatToDo.ReturnDataTable, "[", "]", "SELECT 7 AS [Seven]", "\nGO\n", "",
+                new[] { WritableTuplet<string, string, bool>.Create("* AS", "SELECT 8 AS", false) });
+
+            Assert.Equal("Seven", table.Columns[0].ColumnName);
+            Assert.Equal(8, Convert.ToInt32(table.Rows[0][0]));
+        }
     }
 }
