@@ -75,5 +75,19 @@ namespace DataLibrary.Tests
             Assert.Equal("Seven", table.Columns[0].ColumnName);
             Assert.Equal(8, Convert.ToInt32(table.Rows[0][0]));
         }
+
+        [Fact]
+        public void UniqueConstraint_NamesEveryListedColumnWithoutItsPrefix()
+        {
+            DdlUtility.DoRemovePrefix = true;
+            try
+            {
+                Assert.EndsWith(" UNIQUE (Code, Name)", DdlUtility.BuildUniqueConstraint("t_Shop", "t_Code, t_Name"));
+            }
+            finally
+            {
+                DdlUtility.DoRemovePrefix = false;
+            }
+        }
     }
 }
