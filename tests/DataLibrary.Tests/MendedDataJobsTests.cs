@@ -89,5 +89,17 @@ namespace DataLibrary.Tests
                 DdlUtility.DoRemovePrefix = false;
             }
         }
+
+        [Fact]
+        public void AdapterInsert_HasAParameterForEachColumnItWrites()
+        {
+            string select, update, delete, insert;
+            WritableTuplet<string, DbType, string, DataRowVersion>[] updateParameters, deleteParameters, insertParameters;
+
+            DataAdapterHelper.CreateCommandsTexts("dl_adapter_" + Guid.NewGuid().ToString("N"), new[] { "Id", "Name" }, new[] { typeof(int), typeof(string) }, new[] { true, false },
+                out select, out updateParameters, out update, out deleteParameters, out delete, out insertParameters, out insert);
+
+            Assert.Equal(new[] { "Name" }, insertParameters.Select(p => p.Item3).ToArray());
+        }
     }
 }
