@@ -101,5 +101,21 @@ namespace DataLibrary.Tests
 
             Assert.Equal(new[] { "Name" }, insertParameters.Select(p => p.Item3).ToArray());
         }
+
+        public class OrdersTableAdapter
+        {
+            public DbDataAdapter Adapter { get; } = new MySql.Data.MySqlClient.MySqlDataAdapter();
+            public int Fill(DataTable table) { return 0; }
+        }
+
+        [Fact]
+        public void DataSetHelper_GivesTheAdapterOfATableAdapterPassedIn()
+        {
+            var dataSet = new DataSet();
+            dataSet.Tables.Add("Orders");
+            var tableAdapter = new OrdersTableAdapter();
+
+            Assert.Same(tableAdapter.Adapter, new DataSetHelper(dataSet, new object[] { tableAdapter }).Adapter("Orders"));
+        }
     }
 }
