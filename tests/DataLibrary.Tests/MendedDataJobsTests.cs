@@ -117,5 +117,19 @@ namespace DataLibrary.Tests
 
             Assert.Same(tableAdapter.Adapter, new DataSetHelper(dataSet, new object[] { tableAdapter }).Adapter("Orders"));
         }
+
+        [Fact]
+        public void AppSettings_ShowsThePatchedValueOfASetting()
+        {
+            DataAccess.ConfigurationManager.PatchAppSettingValues["smtpPort"] = value => "2525";
+            try
+            {
+                Assert.Equal("2525", DataAccess.ConfigurationManager.AppSettings["smtpPort"]);
+            }
+            finally
+            {
+                DataAccess.ConfigurationManager.PatchAppSettingValues.Remove("smtpPort");
+            }
+        }
     }
 }
