@@ -131,5 +131,16 @@ namespace DataLibrary.Tests
                 DataAccess.ConfigurationManager.PatchAppSettingValues.Remove("smtpPort");
             }
         }
+
+        [Fact]
+        public void ConnectionStringParts_KeepAPasswordHoldingAnEqualsSign()
+        {
+            string dataSource, catalog, user, password;
+
+            ConnectionStringPersister.GetPartsFromConectionString(new ConnectionStringSettings("Cs", "Data Source=db;Initial Catalog=shop;User ID=ann;Password=a=b"),
+                out dataSource, out catalog, out user, out password);
+
+            Assert.Equal("a=b", password);
+        }
     }
 }
