@@ -142,5 +142,28 @@ namespace DataLibrary.Tests
 
             Assert.Equal("a=b", password);
         }
+
+        [Fact]
+        public void SchemaFromSelect_KeepsNullabilityAndAutoIncrementInLineWithRepeatedColumns()
+        {
+            CreateTable("dl_repeat", "Id INT NOT NULL AUTO_INCREMENT PRIMARY KEY, Name VARCHAR(10) NULL, Code INT NOT NULL");
+            try
+            {
+                string[] names, primaryKeys, uniqueKeys;
+                Type[] types;
+                int[] sizes;
+                bool[] allowDbNull, autoIncrement;
+
+                SchemaUtility.GetSchemaFromSelect("SELECT Id, Id, Name, Code FROM dl_repeat", out names, out types, out primaryKeys, out sizes, out uniqueKeys, out allowDbNull, out autoIncrement);
+
+                Assert.Equal(new[] { "Id", "Name", "Code" }, names);
+                Assert.Equal(new[] { false, true, false }, allowDbNull);
+                Assert.Equal(new[] { true, false, false }, autoIncrement);
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_repeat");
+            }
+        }
     }
 }
