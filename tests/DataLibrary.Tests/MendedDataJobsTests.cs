@@ -165,5 +165,11 @@ namespace DataLibrary.Tests
                 SetUtility.SetData("DROP TABLE dl_repeat");
             }
         }
+
+        [Fact]
+        public void MergeTableFromObject_SuggestsAFieldNameOnAFreshInstance()
+        {
+            Assert.Equal("Number", new DataAccess.FromXml.MergeTableFromObject().NameSuggesterGetTableOrFieldName("Orders", "Number"));
+        }
     }
 }
