@@ -143,6 +143,13 @@ namespace DataLibrary.Tests
                 Assert.Equal("Anna", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_save WHERE Id = 1"));
                 Assert.Equal("Cid", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_save WHERE Id = 3"));
                 Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_save"));
+
+                // A table that saves at once stores a changed value.
+                var positioned = new DataTableWithPositioning { TableName = "dl_save" };
+                positioned.Merge(DataTableUtility.GetDataTableFromSelect("SELECT * FROM dl_save ORDER BY Id"));
+                positioned.AutoSaveASAP = true;
+                positioned.Rows[0]["Name"] = "Annie";
+                Assert.Equal("Annie", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_save WHERE Id = 1"));
             }
             finally
             {
