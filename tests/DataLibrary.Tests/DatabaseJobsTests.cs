@@ -264,6 +264,8 @@ namespace DataLibrary.Tests
             {
                 SetUtility.SetData("INSERT INTO dl_values (Id, Name) VALUES (1, 'a'), (2, 'b'), (4, 'b')");
                 Assert.Equal(3, NextValueUtility.GetNextNumericValueNoHope("dl_values", "Id"));
+                Assert.Equal(3, Convert.ToInt32(NextValueUtility.GetNextValue("dl_values", "Id")));
+                Assert.Equal("C010", NextValueUtility.GetNextValue("C009"));
                 SetUtility.SetData("INSERT INTO dl_values (Id, Name) VALUES (3, 'c')");
                 Assert.Equal(5, Convert.ToInt32(NextValueUtility.GetNextValue("dl_values", "Id")));
                 Assert.Equal("b", ValueUtility.GetValueFromTable("Name", "dl_values", "Id = 2"));
