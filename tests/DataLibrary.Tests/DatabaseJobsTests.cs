@@ -327,12 +327,36 @@ namespace DataLibrary.Tests
                 Assert.Equal(6, ScalarUtility.GetScalar<int>("SELECT Qty FROM dl_merge WHERE Id = 2"));
 
                 SetUtility.SetData("INSERT INTO dl_mergesrc (Id, Name) VALUES (2, 'fromReader'), (4, 'four')");
-                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Id, Name FROM dl_mergesrc", CommandType.Text))
+                int updated = 0, inserted = 0;
+                DataReaderMergeHelper.RowUpdated = (sender, e) => updated++;
+                DataReaderMergeHelper.RowInserted = (sender, e) => inserted++;
+                try
                 {
-                    DataReaderMergeHelper.MergeFromDataReader(reader, "dl_merge", "dl_mergesrc", null, new[] { "Id" });
+                    using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Id, Name FROM dl_mergesrc", CommandType.Text))
+                    {
+                        DataReaderMergeHelper.MergeFromDataReader(reader, "dl_merge", "dl_mergesrc", null, new[] { "Id" });
+                    }
                 }
+                finally
+                {
+                    DataReaderMergeHelper.RowUpdated = null;
+                    DataReaderMergeHelper.RowInserted = null;
+                }
+                Assert.Equal(1, updated);
+                Assert.Equal(1, inserted);
                 Assert.Equal("fromReader", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
                 Assert.Equal(4L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_merge"));
+
+                // Both source rows exist now, so both are updated, each with the callback's change.
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT Id, Name FROM dl_mergesrc", CommandType.Text))
+                {
+                    DataReaderMergeHelper.MergeFromDataReader(reader, "dl_merge", "dl_mergesrc", (r, fieldValues, t, keys) =>
+                    {
+                        foreach (DbParameter p in fieldValues)
+                            if ("fromReader".Equals(p.Value)) p.Value = "callback";
+                    }, new[] { "Id" });
+                }
+                Assert.Equal("callback", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
             }
             finally
             {
