@@ -379,6 +379,13 @@ namespace DataLibrary.Tests
                 Assert.Equal(2, SaveUtility.SaveDataSet(set, "dl_resolve", true));
                 Assert.Equal("Anna", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_resolve WHERE Id = 1"));
                 Assert.Equal("Bob", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_resolve WHERE Id = 2"));
+
+                // Chosen rows are saved with their values.
+                set.Tables[0].Rows[0]["Name"] = "Ann B";
+                DataRow added = set.Tables[0].Rows.Add(3, "Cid");
+                Assert.Equal(2, SaveUtility.SaveDataRows(new[] { set.Tables[0].Rows[0], added }, true));
+                Assert.Equal("Ann B", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_resolve WHERE Id = 1"));
+                Assert.Equal("Cid", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_resolve WHERE Id = 3"));
             }
             finally
             {
