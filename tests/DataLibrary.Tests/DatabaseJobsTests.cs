@@ -498,6 +498,13 @@ namespace DataLibrary.Tests
             parameter.Value = 1;
             command.Parameters.Add(parameter);
             Assert.Contains("SELECT 1 FROM dual WHERE 1 = 1", CommandDescriber.GetCommandDescriptionReplacingParametersWithValues(command));
+            var positional = new System.Data.Odbc.OdbcCommand("SELECT ? + ?");
+            positional.Parameters.Add(new System.Data.Odbc.OdbcParameter("?", 10));
+            positional.Parameters.Add(new System.Data.Odbc.OdbcParameter("?", 2));
+            Assert.Contains("SELECT 10 + 2", CommandDescriber.GetCommandDescriptionReplacingParametersWithValues(positional));
+            command.Connection = new MySql.Data.MySqlClient.MySqlConnection(DatabaseFixture.MySqlConnectionString);
+            Assert.DoesNotContain("pwd=", CommandDescriber.GetCommandDescription(command).ToLower());
+            Assert.DoesNotContain("password=", CommandDescriber.GetCommandDescription(command).ToLower());
 
             var factory = new LoggerProviderFactory<MySql.Data.MySqlClient.MySqlClientFactory>();
             using (DbConnection connection = factory.CreateConnection())
