@@ -565,6 +565,8 @@ namespace DataLibrary.Tests
                 Assert.Equal("Ann", table["Name"]);
                 table.MoveNext();
                 Assert.Equal("Bob", table["Name"]);
+                table.SetDefaultValues(WritableTuplet<string, object>.Create("Id", (object)3), WritableTuplet<string, object>.Create("Name", (object)"none"));
+                Assert.Equal("none", table.Data.Columns["Name"].DefaultValue);
                 table["Name"] = "Bobby";
                 table.Append();
                 table["Name"] = "Cid";
