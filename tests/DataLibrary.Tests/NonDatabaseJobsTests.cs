@@ -375,6 +375,8 @@ namespace DataLibrary.Tests
             table.Rows.Add(2, "Bob");
 
             Assert.Equal("Id,Name\n1,Ann\n2,Bob\n", DataTableExporter.ExportDataTableToCsv(table));
+            table.Rows[1][1] = "Bob, \"B\"";
+            Assert.Equal("Id,Name\n1,Ann\n2,\"Bob, \"\"B\"\"\"\n", DataTableExporter.ExportDataTableToCsv(table));
         }
 
         [Fact]
