@@ -395,6 +395,14 @@ namespace DataLibrary.Tests
             Assert.Equal(3, flipped.Columns.Count);
             Assert.Equal("Name", flipped.Rows[1][0]);
             Assert.Equal("Bob", flipped.Rows[1][2]);
+
+            DataTable second = table.Copy();
+            second.TableName = "U";
+            dataSet.Tables.Add(second);
+            Assert.Equal(4, FlipperUtility.FlipDataSet(dataSet).Tables[0].Rows.Count);
+            DataTable byName = FlipperUtility.FlipDataTable(table, "Name");
+            Assert.Equal("2", byName.Rows[0]["Bob"]);
+            Assert.Equal("Bob", byName.Rows[1]["Bob"]);
         }
 
         [Fact]
