@@ -17,6 +17,9 @@ using DataLibrary.Collections;
 using DataLibrary.Crypt;
 using DataLibrary.DataAccess;
 using DataLibrary.DataAccess.FromXml.CodeGeneration;
+using DataLibrary.DataAccess.FromXml.TableMappings;
+using DataLibrary.DataAccess.SimpleDataAccess.Utility;
+using DataLibrary.DataAccess.SqlUtility;
 using DataLibrary.DataAccess.TableUtility;
 using DataLibrary.DataAccess.Utility;
 using DataLibrary.Enumerations;
@@ -420,6 +423,16 @@ namespace DataLibrary.Tests
                     CreateStatementHelper.CreateUpdateStatement("Customers", new[] { "Id" }, new[] { "Id", "Name" }));
                 Assert.Equal("([A] = {2} OR ([A] is null AND {2} is null) ) AND ([B] = {3} OR ([B] is null AND {3} is null) )",
                     WhereBuilder.MakePrimaryKeysWhere(new[] { "A", "B" }, 2));
+
+                var mappings = new TableMappingsType(null);
+                var orders = TableMapping.CreateAndAdd(mappings, typeof(object), "Orders", null);
+                mappings["Orders"] = orders;
+                orders.KeyValues.Add(WritableTuplet<string, object, List<WritableTuplet<string, object>>>.Create("A", 1, null));
+                orders.KeyValues.Add(WritableTuplet<string, object, List<WritableTuplet<string, object>>>.Create("B", 2, null));
+                var keyValues = new List<object> { 0 };
+                Assert.Equal("DELETE Orders WHERE A={1} AND B={2};", SqlCommandCreator.CreateScriptFromTableNames("DELETE {0}{1}", ";", mappings, keyValues,
+                    WritableTuplet<string, string[]>.Create("Orders", null)));
+                Assert.Equal(new object[] { 0, 1, 2 }, keyValues);
             }
             finally
             {
