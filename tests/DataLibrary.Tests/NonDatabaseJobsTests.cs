@@ -433,6 +433,11 @@ namespace DataLibrary.Tests
                 Assert.Equal("DELETE Orders WHERE A={1} AND B={2};", SqlCommandCreator.CreateScriptFromTableNames("DELETE {0}{1}", ";", mappings, keyValues,
                     WritableTuplet<string, string[]>.Create("Orders", null)));
                 Assert.Equal(new object[] { 0, 1, 2 }, keyValues);
+
+                string sql = null;
+                System.Data.Common.DbParameter[] parameters;
+                ParameterUtility.GetParameters(new System.Collections.Hashtable { { "Id", 1 } }, ref sql, out parameters, false, false);
+                Assert.Equal("@Id", parameters[0].ParameterName);
             }
             finally
             {
