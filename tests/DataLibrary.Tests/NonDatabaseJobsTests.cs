@@ -455,6 +455,13 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void StringTypeMapsToUnicodeDbTypes()
+        {
+            Assert.Equal(DbType.String, DbTypeMapper.ToDbType(typeof(string)));
+            Assert.Equal(SqlDbType.NVarChar, DbTypeMapper.ToSqlDbType(typeof(string)));
+        }
+
+        [Fact]
         public void AssociatedFieldGeneratesJoin()
         {
             AssociatedField field = AssociatedField.Create("CustId", "Customers", "Name", "Id");
