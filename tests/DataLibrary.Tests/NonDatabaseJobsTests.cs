@@ -462,6 +462,14 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void GuidParserRefusesMismatchedBrackets()
+        {
+            Guid result;
+            Assert.False(DataLibrary.DataAccess.Utility.GuidParser.TryParse("{12345678-1234-1234-1234-123456789abc)", out result));
+            Assert.Equal(Guid.Empty, result);
+        }
+
+        [Fact]
         public void AssociatedFieldGeneratesJoin()
         {
             AssociatedField field = AssociatedField.Create("CustId", "Customers", "Name", "Id");
