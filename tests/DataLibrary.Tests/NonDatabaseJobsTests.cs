@@ -470,6 +470,13 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void ConnectionStringWithoutUserIsReadBySqlClient()
+        {
+            var builder = new System.Data.SqlClient.SqlConnectionStringBuilder(ConnectionStringInitializer.BuildConnectionString("server", false));
+            Assert.True(builder.IntegratedSecurity);
+        }
+
+        [Fact]
         public void AssociatedFieldGeneratesJoin()
         {
             AssociatedField field = AssociatedField.Create("CustId", "Customers", "Name", "Id");
