@@ -477,6 +477,14 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void UpdateCommandWherePlaceholdersFollowTheSetPlaceholders()
+        {
+            var none = new DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, object>[0];
+            Assert.Equal("update t set A = {0}, B = {1} where  (A is null or A = {2}) AND (B is null or B = {3})",
+                DataAdapterCommandCreator.GetUpdateCommand("t", new[] { "A", "B" }, none, none));
+        }
+
+        [Fact]
         public void AssociatedFieldGeneratesJoin()
         {
             AssociatedField field = AssociatedField.Create("CustId", "Customers", "Name", "Id");
