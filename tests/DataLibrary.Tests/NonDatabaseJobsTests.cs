@@ -485,6 +485,15 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void GeneratedParameterAddPassesTheNameAsText()
+        {
+            CodeStatement statement = DataLibrary.DbGenerationUtility.Generator.ParameterAddToCommand("System.Data.SqlClient", "command", "Id", null);
+            var writer = new StringWriter();
+            new CSharpCodeProvider().GenerateCodeFromStatement(statement, writer, new CodeGeneratorOptions());
+            Assert.Contains("new System.Data.SqlClient.SqlParameter(\"@WId\")", writer.ToString());
+        }
+
+        [Fact]
         public void AssociatedFieldGeneratesJoin()
         {
             AssociatedField field = AssociatedField.Create("CustId", "Customers", "Name", "Id");
