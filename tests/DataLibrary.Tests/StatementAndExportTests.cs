@@ -1,7 +1,14 @@
+using System;
+using System.Collections.Generic;
+using System.Configuration;
+using System.Data;
 using System.Data.Common;
 using System.IO;
 using System.Linq;
+using DataLibrary.Collections;
+using DataLibrary.DataAccess;
 using DataLibrary.DataAccess.SimpleDataAccess.Utility;
+using DataLibrary.DataAccess.Utility;
 using DataLibrary.DataUtility;
 using DataLibrary.StatementBuilder;
 using Xunit;
@@ -34,6 +41,14 @@ namespace DataLibrary.Tests
             Assert.Equal("DELETE FROM `dl_stmt` WHERE (`Id` = {0} OR (`Id` is null AND {0} is null) )",
                 MergeCommandBuilder.MakeDeleteStatementFromValues(values, "dl_stmt", "dl_stmt", new[] { "Id" }, out parameters));
             Assert.Equal(1, parameters.Single().Value);
+        }
+
+        [Fact]
+        public void MarkerEndingTheCommandGetsItsParameter()
+        {
+            string commandText = "SELECT * FROM dl_stmt WHERE A = ?";
+            DbParameter[] parameters = ParameterManipulation.MakeCommandParameters(ref commandText, new List<Triplet> { new Triplet("A", DbType.Int32, 5) });
+            Assert.Equal(5, parameters.Single().Value);
         }
 
         [Fact]
