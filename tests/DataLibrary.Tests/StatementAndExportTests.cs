@@ -52,6 +52,12 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void WhereWithFewerParameterNamesThanKeysHasNoTrailingAnd()
+        {
+            Assert.Equal("(`A` = ?a OR (`A` is null AND ?a is null) )", WhereBuilder.MakePrimaryKeysWhere(new[] { "A", "B" }, new[] { "?a" }));
+        }
+
+        [Fact]
         public void ExcelExporterWritesSpreadsheetXmlFromQuery()
         {
             StringWriter writer = new StringWriter();
