@@ -58,6 +58,13 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void SelectListingColumnsGivesItsTableName()
+        {
+            bool isSelect, isInsert, isUpdate, isDelete;
+            Assert.Equal("dl_stmt", CommandTypeDiscoverer.DiscoverCommandType("SELECT Id, Name FROM dl_stmt WHERE Id = 1", CommandType.Text, out isSelect, out isInsert, out isUpdate, out isDelete));
+        }
+
+        [Fact]
         public void ExcelExporterWritesSpreadsheetXmlFromQuery()
         {
             StringWriter writer = new StringWriter();
