@@ -65,6 +65,20 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void SqlClientParameterNameWithTheDatabasePrefixHasOneAt()
+        {
+            DataBase.ConnectionString = new ConnectionStringSettings("ConnectionString", "", "System.Data.SqlClient");
+            try
+            {
+                Assert.Equal("@Id", ParameterNamesUtility.GetParameterName("Id", true));
+            }
+            finally
+            {
+                DatabaseFixture.UseMySql();
+            }
+        }
+
+        [Fact]
         public void ExcelExporterWritesSpreadsheetXmlFromQuery()
         {
             StringWriter writer = new StringWriter();
