@@ -79,6 +79,27 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void StringParameterEndingTheCommandIsInlined()
+        {
+            DbCommand command = DataBase.Factory.CreateCommand();
+            command.CommandText = "SELECT 1 FROM dual WHERE 'a' = ?p";
+            DbParameter parameter = command.CreateParameter();
+            parameter.ParameterName = "?p";
+            parameter.DbType = DbType.String;
+            parameter.Value = "a";
+            DataBase.ReplaceStringParametersWithValue = true;
+            try
+            {
+                DataBaseUtility.ArrangeCommandRemovingStringParameters(new[] { parameter }, command);
+                Assert.Equal("SELECT 1 FROM dual WHERE 'a' = 'a'", command.CommandText);
+            }
+            finally
+            {
+                DataBase.ReplaceStringParametersWithValue = false;
+            }
+        }
+
+        [Fact]
         public void ExcelExporterWritesSpreadsheetXmlFromQuery()
         {
             StringWriter writer = new StringWriter();
