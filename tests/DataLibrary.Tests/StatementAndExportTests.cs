@@ -113,5 +113,21 @@ namespace DataLibrary.Tests
             Assert.Contains("<Cell><Data ss:Type=\"String\">x</Data></Cell>", workbook);
             Assert.EndsWith("</Table></Worksheet></Workbook>", workbook.TrimEnd());
         }
+
+        [Fact]
+        public void ExcelExportOverALongerFileLeavesOnlyTheWorkbook()
+        {
+            string fileName = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllText(fileName, new string('x', 100000));
+                ExcelExporter.DoExportToFile("Sheet", fileName, "SELECT 1 AS A");
+                Assert.EndsWith("</Workbook>", File.ReadAllText(fileName).TrimEnd());
+            }
+            finally
+            {
+                File.Delete(fileName);
+            }
+        }
     }
 }
