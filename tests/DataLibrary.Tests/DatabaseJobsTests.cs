@@ -489,6 +489,24 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void PatchedConfiguredConnectionStringIsReturned()
+        {
+            bool patching = DataBase.IsPatchingConnectionString;
+            ConnectionStringPatcher.PatchConnectionString = value => value + "Pooling=false;";
+            DataBase.IsPatchingConnectionString = true;
+            try
+            {
+                Assert.EndsWith("Pooling=false;", ConnectionStringPatcher.ConnectionStrings["TesterConnectionString"].ConnectionString);
+                Assert.EndsWith("AllowPublicKeyRetrieval=true", System.Configuration.ConfigurationManager.ConnectionStrings["TesterConnectionString"].ConnectionString);
+            }
+            finally
+            {
+                ConnectionStringPatcher.PatchConnectionString = null;
+                DataBase.IsPatchingConnectionString = patching;
+            }
+        }
+
+        [Fact]
         public void CommandLogging_DescribesTheCommand()
         {
             DbCommand command = DataBase.Factory.CreateCommand();
