@@ -158,6 +158,22 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void DataAdapterIsBuiltForAGivenCommand()
+        {
+            CreateTable("dl_adapter", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                DbCommand command = DataBase.Factory.CreateCommand();
+                command.CommandText = "SELECT * FROM dl_adapter";
+                Assert.NotNull(DataAdapterBuilder.BuildDataAdapter("SELECT * FROM dl_adapter", "dl_adapter", ConflictOption.OverwriteChanges, ref command));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_adapter");
+            }
+        }
+
+        [Fact]
         public void AlterColumnSize_WidensTheColumn()
         {
             CreateTable("dl_alter", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(5) NULL");
