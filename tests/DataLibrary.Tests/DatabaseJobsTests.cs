@@ -174,6 +174,24 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void LoggingIsOnAgainAfterAFailedAuditInsert()
+        {
+            bool patching = DataBase.IsPatchingConnectionString;
+            DataBase.IsLoggingEnabled = true;
+            try
+            {
+                // MariaDB has no [Security].[WbL_WebLog] table, so the audit insert fails.
+                Assert.ThrowsAny<Exception>(() => SaveUtilityLogger.DoLogTable(new DataTable("dl_audit")));
+                Assert.True(DataBase.IsLoggingEnabled);
+            }
+            finally
+            {
+                DataBase.IsLoggingEnabled = false;
+                DataBase.IsPatchingConnectionString = patching;
+            }
+        }
+
+        [Fact]
         public void AlterColumnSize_WidensTheColumn()
         {
             CreateTable("dl_alter", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(5) NULL");
