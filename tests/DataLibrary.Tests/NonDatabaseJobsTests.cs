@@ -229,6 +229,22 @@ namespace DataLibrary.Tests
             Assert.Equal(typeof(TypeGetter), TypeGetter.GetType("datalibrary.reflection.typegetter"));
         }
 
+        public class Overloads
+        {
+            public static void Run(int value) { }
+            public void Run(string value) { }
+        }
+
+        [Fact]
+        public void ReflectionHelpersFindInstanceAndNestedMembers()
+        {
+            Assert.Equal(42, ReflectionExecuter.GetFieldValue((Type)null, new Sample(), "m_Secret", typeof(int)));
+            Assert.Contains(ReflectionHelper.GetAllMethods(typeof(Sample), true, false, false, false), m => m.Name == "Twice");
+            Assert.Contains(typeof(Sample), TypeGetter.GetNestedTypes(typeof(NonDatabaseJobsTests), true, false));
+            MethodInfo[] runs = typeof(Overloads).GetMethods().Where(m => m.Name == "Run").ToArray();
+            Assert.Equal(-MemberComparer.Compare(runs[0], runs[1]), MemberComparer.Compare(runs[1], runs[0]));
+        }
+
         [Fact]
         public void ProxyGeneratorWrapsType()
         {
