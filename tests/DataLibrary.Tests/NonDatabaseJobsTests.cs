@@ -246,6 +246,16 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void ProxyGeneratorKeepsPublicAccessAndWrapsEachTypeOnce()
+        {
+            CodeCompileUnit unit = ProxyGenerator.GenerateCode(new[] { typeof(Sample), typeof(IDisposable) }, "Proxies", false, true, false, false, false, 0);
+
+            string code = CodeCompiler.GenerateCodeAsString(new CSharpCodeProvider(), unit, true);
+            Assert.Contains("public virtual int Twice(int value)", code);
+            Assert.Single(unit.Namespaces[0].Types.Cast<CodeTypeDeclaration>(), t => t.Name == "SampleInheritedWrapper");
+        }
+
+        [Fact]
         public void ProxyGeneratorWrapsType()
         {
             CodeCompileUnit unit = ProxyGenerator.GenerateCode(typeof(Sample), "Proxies", true, true, true, false, false);
