@@ -472,6 +472,28 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void InsertStatementsCloseTheirListsAndDelimitOtherFields()
+        {
+            ConnectionStringSettings previous = DataBase.ConnectionString;
+            DataBase.ConnectionString = new ConnectionStringSettings("ConnectionString", "", "System.Data.SqlClient");
+            try
+            {
+                var columns = new[] { DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, object>.Create("Id", 1),
+                    DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, object>.Create("Name", "Ann") };
+                var others = new[] { DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, object>.Create("Note", "x") };
+                Assert.Equal("INSERT INTO [T]([Id], [Name], [Note]) values ({0}, {1}, {2})",
+                    CreateStatementHelper.CreateInsertStatement("T", ref columns, others, columns, false));
+                Assert.Equal("; IF (SELECT IDENT_CURRENT('T') )> 0 BEGIN SET IDENTITY_INSERT T ON END; INSERT INTO [T]([Id], [Name]) values ({0}, {1})"
+                    + "; IF (SELECT IDENT_CURRENT('T') )> 0 BEGIN SET IDENTITY_INSERT T OFF END; ",
+                    CreateStatementHelper.CreateInsertStatement("T", ref columns, null, columns, true));
+            }
+            finally
+            {
+                DataBase.ConnectionString = previous;
+            }
+        }
+
+        [Fact]
         public void TypeMappingAndConversion()
         {
             Assert.Equal(typeof(int), DbTypeMapper.Find(DbType.Int32).Type);
