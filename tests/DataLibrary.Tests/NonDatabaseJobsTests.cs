@@ -562,6 +562,23 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void StringHelpersHandleAttributesPrefixesAndEscapes()
+        {
+            Assert.Equal(new[] { "<img class=\"pic\" src=\"x.png\">" }, HtmlHelper.ExtractImagesValues("<img class=\"pic\" src=\"x.png\">"));
+            Assert.Equal("Cst_Name", NameSuggester.GetTableOrFieldName("Customer", "Cst_Name"));
+            Assert.Equal("x = §BeginDelimiter§0§EndDelimiter§; y = 1;", RegExReplacer.PreProcessForImpagination("x = \"a\\\"b\"; y = 1;", false));
+            RegExReplacer.RemoveAlsoXmlComments = true;
+            try
+            {
+                Assert.Equal("int a;\n", RegExReplacer.RemoveComments("/// doc\nint a;\n", false));
+            }
+            finally
+            {
+                RegExReplacer.RemoveAlsoXmlComments = false;
+            }
+        }
+
+        [Fact]
         public void CommandLineHelpersParseArguments()
         {
             string value;
