@@ -711,6 +711,40 @@ namespace DataLibrary.Tests
             }
         }
 
+        [Fact]
+        public void Security_RoleOfAnotherUserInAllApplicationsIsNotGiven()
+        {
+            string[] tables = { "UHS_UserHasRole", "Rls_Roles", "Apl_Applications", "Usr_Users" };
+            foreach (string table in tables)
+            {
+                SetUtility.SetData("DROP TABLE IF EXISTS " + table);
+            }
+            try
+            {
+                SetUtility.SetData("CREATE TABLE Usr_Users (Usr_Name VARCHAR(20) NOT NULL PRIMARY KEY, Usr_Password VARCHAR(20) NOT NULL)");
+                SetUtility.SetData("CREATE TABLE Rls_Roles (Rls_Id INT NOT NULL PRIMARY KEY, Rls_Name VARCHAR(20) NOT NULL)");
+                SetUtility.SetData("CREATE TABLE Apl_Applications (Apl_Id INT NOT NULL PRIMARY KEY, Apl_Name VARCHAR(20) NOT NULL)");
+                SetUtility.SetData("CREATE TABLE UHS_UserHasRole (Usr_Name VARCHAR(20) NOT NULL, Rls_Id INT NOT NULL, Apl_Id INT NOT NULL)");
+                SetUtility.SetData("INSERT INTO Usr_Users VALUES ('ann', 'secret'), ('bob', 'pw')");
+                SetUtility.SetData("INSERT INTO Rls_Roles VALUES (1, 'Admin')");
+                SetUtility.SetData("INSERT INTO Apl_Applications VALUES (1, 'App')");
+                // Apl_Id 0: ann is Admin in every application.
+                SetUtility.SetData("INSERT INTO UHS_UserHasRole VALUES ('ann', 1, 0)");
+
+                PermissionHelper.SecuritySchemaName = "";
+                Assert.True(PermissionHelper.IsUserInRole("ann", "Admin", "App"));
+                Assert.False(PermissionHelper.IsUserInRole("bob", "Admin", "App"));
+            }
+            finally
+            {
+                PermissionHelper.SecuritySchemaName = null;
+                foreach (string table in tables)
+                {
+                    SetUtility.SetData("DROP TABLE IF EXISTS " + table);
+                }
+            }
+        }
+
         public class DlPoint { public int m_X; public string m_Label; }
         public class DlOrder { public int Number; public string Customer; }
 
