@@ -745,6 +745,16 @@ namespace DataLibrary.Tests
             }
         }
 
+        public class DlShort { public double A; }
+
+        [Fact]
+        public void ClassSerializer_BuildsTableForOneLetterField()
+        {
+            ObjectSerializer.ResetSerialization();
+            string create = ClassSerializer.BuildCreateTable(typeof(DlShort), "Obj_Short", new List<string>(), true, null, "Obj_Short");
+            Assert.Contains("Obj_ADouble", create);
+        }
+
         public class DlPoint { public int m_X; public string m_Label; }
         public class DlOrder { public int Number; public string Customer; }
 
