@@ -745,6 +745,25 @@ namespace DataLibrary.Tests
             }
         }
 
+        [Fact]
+        public void Security_WhereClauseKeepsEachRoleRestrictionTogether()
+        {
+            CreateTable("dl_rights", "Usr_Name VARCHAR(20) NOT NULL, Tbl_Name VARCHAR(20) NOT NULL, Tbr_OtherTables VARCHAR(20) NULL, TbR_Where VARCHAR(80) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_rights VALUES ('ann', 'dl_orders', NULL, 'Owner=''ann'' OR Owner=''all''')");
+                PermissionHelper.CustomSecuritySelect = (userName, applicationName) => "SELECT * FROM dl_rights T";
+                string otherTables;
+                Assert.Equal("(Owner='ann' OR Owner='all')", PermissionHelper.WhereGetter("ann", "dl_orders", "App", out otherTables));
+            }
+            finally
+            {
+                PermissionHelper.CustomSecuritySelect = null;
+                DataLibrary.WebForms.PageValueUtility.SessionValue.Remove("Wheredl_orders");
+                SetUtility.SetData("DROP TABLE dl_rights");
+            }
+        }
+
         public class DlShort { public double A; }
 
         [Fact]
