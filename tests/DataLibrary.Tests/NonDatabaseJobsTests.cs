@@ -679,5 +679,12 @@ namespace DataLibrary.Tests
                 Microsoft.Win32.Registry.LocalMachine.DeleteSubKeyTree(uninstall + @"\" + keyName);
             }
         }
+
+        [Fact]
+        public void GetValueFromHtmlThrowsWhenPrefixIsMissing()
+        {
+            Assert.Equal("joe", GenericHelper.GetValueFromHtml("id=joe;", "id=", ";"));
+            Assert.Throws<ArgumentOutOfRangeException>(() => GenericHelper.GetValueFromHtml("name=joe;", "id=", ";"));
+        }
     }
 }
