@@ -686,5 +686,15 @@ namespace DataLibrary.Tests
             Assert.Equal("joe", GenericHelper.GetValueFromHtml("id=joe;", "id=", ";"));
             Assert.Throws<ArgumentOutOfRangeException>(() => GenericHelper.GetValueFromHtml("name=joe;", "id=", ";"));
         }
+
+        [Fact]
+        public void SetLengthResizesBothDimensionsOfATable()
+        {
+            double[,] table = { { 1, 2 }, { 3, 4 } };
+            GenericHelper.SetLength(ref table, 4, 4);
+            Assert.Equal(4, table.GetLength(0));
+            Assert.Equal(4, table.GetLength(1));
+            Assert.Equal(4, table[1, 1]);
+        }
     }
 }
