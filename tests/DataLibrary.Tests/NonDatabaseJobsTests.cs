@@ -696,5 +696,13 @@ namespace DataLibrary.Tests
             Assert.Equal(4, table.GetLength(1));
             Assert.Equal(4, table[1, 1]);
         }
+
+        [Fact]
+        public void GuidTryParseReturnsFalseForMismatchedBrackets()
+        {
+            Guid result;
+            Assert.False(DataLibrary.Utility.GuidParser.TryParse("{0f8fad5b-d9cb-469f-a165-70867728950e)", out result));
+            Assert.Equal(Guid.Empty, result);
+        }
     }
 }
