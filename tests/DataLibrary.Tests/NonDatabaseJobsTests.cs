@@ -704,5 +704,17 @@ namespace DataLibrary.Tests
             Assert.False(DataLibrary.Utility.GuidParser.TryParse("{0f8fad5b-d9cb-469f-a165-70867728950e)", out result));
             Assert.Equal(Guid.Empty, result);
         }
+
+        [Fact]
+        public void SaveStreamToFileWritesOnlyTheStreamContent()
+        {
+            string file = Path.Combine(m_Folder, "saved.bin");
+            using (MemoryStream stream = new MemoryStream())
+            {
+                stream.Write(new byte[] { 1, 2, 3 }, 0, 3);
+                DataLibrary.UtilityClasses.SaverHelper.SaveStreamToFile(stream, file, false);
+            }
+            Assert.Equal(new byte[] { 1, 2, 3 }, File.ReadAllBytes(file));
+        }
     }
 }
