@@ -716,5 +716,20 @@ namespace DataLibrary.Tests
             }
             Assert.Equal(new byte[] { 1, 2, 3 }, File.ReadAllBytes(file));
         }
+
+        private class NoSettings : ApplicationSettingsBase
+        {
+        }
+
+        [Fact]
+        public void SetupArgumentsKeepDrivePathAndEqualsInValue()
+        {
+            string arguments;
+            Dictionary<string, string> session = SetupUtility.GetArguments(
+                new[] { @"C:\pkg\setup.msi", "CONN=Server=db;Database=app" }, out arguments, typeof(NonDatabaseJobsTests), new NoSettings());
+
+            Assert.Equal(new[] { "CONN" }, session.Keys.ToArray());
+            Assert.Equal("Server=db;Database=app", session["CONN"]);
+        }
     }
 }
