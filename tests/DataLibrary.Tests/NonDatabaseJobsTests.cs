@@ -731,5 +731,21 @@ namespace DataLibrary.Tests
             Assert.Equal(new[] { "CONN" }, session.Keys.ToArray());
             Assert.Equal("Server=db;Database=app", session["CONN"]);
         }
+
+        [Fact]
+        public void MessageBoxHandsTheMessageToTheDelegate()
+        {
+            string shown = null;
+            DataLibrary.WindowsForms.MessageBoxRenderer.MessageBoxDelegate = (message, parameters) => shown = string.Format(message, parameters);
+            try
+            {
+                DataLibrary.WindowsForms.MessageBoxRenderer.MessageBox("Saved {0}", "x");
+            }
+            finally
+            {
+                DataLibrary.WindowsForms.MessageBoxRenderer.MessageBoxDelegate = null;
+            }
+            Assert.Equal("Saved x", shown);
+        }
     }
 }
