@@ -747,5 +747,11 @@ namespace DataLibrary.Tests
             }
             Assert.Equal("Saved x", shown);
         }
+
+        [Fact]
+        public void BoolSettingSetToFalseSwitchesTheFeatureOff()
+        {
+            Assert.False(ConfigurationManagerHelper.GetValueIfDefined("featureSwitchedOff", true));
+        }
     }
 }
