@@ -120,6 +120,20 @@ namespace RemoteShare.Tests
         }
 
         [Fact]
+        public void SaveReportsAShareThePcRefuses()
+        {
+            using (AnswerMessageBoxes())
+            using (var form = OpenForm())
+            {
+                CreateShare(form, "Docs", @"C:\Docs", "documents");
+                // The PC already has "Docs": names of shares are not case-sensitive there.
+                CreateShare(form, "docs", @"C:\Other", "again");
+                Assert.Contains("Return code: 22", Assert.Single(messages));
+                Assert.Equal(new[] { "Docs" }, Names(form));
+            }
+        }
+
+        [Fact]
         public void RemoveDeletesTheSelectedShare()
         {
             using (AnswerMessageBoxes())
