@@ -115,5 +115,12 @@ namespace WebBrowserLibrary.Tests
             Assert.Equal("MI", ProvinciaUtility.GetSiglaProvincia("MILANO"));
             Assert.Equal("XYZ", ProvinciaUtility.GetSiglaProvincia("xyz"));
         }
+
+        [Fact]
+        public void RavennaGivesRaAndEnnaGivesEn()
+        {
+            Assert.Equal("RA", ProvinciaUtility.GetSiglaProvincia("Ravenna"));
+            Assert.Equal("EN", ProvinciaUtility.GetSiglaProvincia("Enna"));
+        }
     }
 }
