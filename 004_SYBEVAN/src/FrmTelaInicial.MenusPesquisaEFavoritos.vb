@@ -52,17 +52,16 @@ ORDER BY grupos.titulo
                 ' entry. Each check opens its own connection.
                 If ExisteEquipamentos(tIDGrupo) = True Or ExisteSubGrupo(tIDGrupo) = True Or tTipoCGrupo = "editorsql" Then
 
-                    Dim itemp1 As New ToolStripMenuItem
-                    itemp1.Name = "Grupo" & tIDGrupo
-                    itemp1.Text = IIf(tNomeGrupoPrincipal = "", "", tNomeGrupoPrincipal & " > ") & tNomeGrupo & ""
-                    itemp1.Image = IIf(tTipoCGrupo = "editorsql", My.Resources.editorsql16x16, My.Resources.grupo16x16)
+                    Dim itemp As New ToolStripMenuItem
+                    itemp.Name = "Grupo" & tIDGrupo
+                    itemp.Text = IIf(tNomeGrupoPrincipal = "", "", tNomeGrupoPrincipal & " > ") & tNomeGrupo & ""
+                    itemp.Image = IIf(tTipoCGrupo = "editorsql", My.Resources.editorsql16x16, My.Resources.grupo16x16)
                     ' Tags use the form TYPE#id, which ExecutaMenuClick parses. CONEXOES# tags
                     ' only reset the search text when clicked, and editorsql tags are routed
                     ' before any # parsing.
-                    itemp1.Tag = IIf(tTipoCGrupo = "editorsql", "editorsql", "CONEXOES#" & tIDGrupo)
-                    Dim itemp As ToolStripMenuItem = itemp1
+                    itemp.Tag = IIf(tTipoCGrupo = "editorsql", "editorsql", "CONEXOES#" & tIDGrupo)
                     Me.MenusPesquisaRapida.Items.Add(itemp)
-                    AddHandler itemp1.Click, AddressOf ExecutaMenuClick
+                    AddHandler itemp.Click, AddressOf ExecutaMenuClick
 
                     SegundoComando = "SELECT * FROM (
                                SELECT id,grupo,titulo,tipo,imagem FROM equipamentos WHERE D_E_L_E_T_ = 'N'
@@ -79,16 +78,15 @@ ORDER BY grupos.titulo
                         Dim tImagemEquipamento As String = readerdispositivo.Item("imagem").ToString
                         Dim CodImagem As Integer = CodigoImagem(ListaImagens24x24, tImagemEquipamento)
 
-                        Dim itemf1 As New ToolStripMenuItem
-                        itemf1.Name = "Dispositivo" & tIDDEquipamento
-                        itemf1.Tag = tTipoDEquipamento.ToUpper & "#" & tIDDEquipamento
+                        Dim itemf As New ToolStripMenuItem
+                        itemf.Name = "Dispositivo" & tIDDEquipamento
+                        itemf.Tag = tTipoDEquipamento.ToUpper & "#" & tIDDEquipamento
                         ' ResourceManager.GetObject returns Nothing for an unknown name, so a
                         ' device whose imagem has no matching resource shows no icon.
-                        itemf1.Image = My.Resources.ResourceManager.GetObject(tImagemEquipamento)
-                        itemf1.Text = tNomeDEquipamento
-                        Dim itemf As ToolStripMenuItem = itemf1
+                        itemf.Image = My.Resources.ResourceManager.GetObject(tImagemEquipamento)
+                        itemf.Text = tNomeDEquipamento
                         itemp.DropDownItems.Add(itemf)
-                        AddHandler itemf1.Click, AddressOf ExecutaMenuClick
+                        AddHandler itemf.Click, AddressOf ExecutaMenuClick
                     End While
                     readerdispositivo.Close()
 
@@ -148,15 +146,13 @@ ORDER BY grupos.titulo
             itemz1.Image = My.Resources.favoritos_24x24
             itemz1.Tag = "FAVORITOS"
             itemz1.Enabled = False
-            Dim itemz1A As ToolStripMenuItem = itemz1
-            Me.MenusFavoritos.Items.Add(itemz1A)
+            Me.MenusFavoritos.Items.Add(itemz1)
 
             Dim itemshift As New ToolStripSeparator
             itemshift.Name = "-"
             itemshift.Text = "_"
             itemshift.Tag = "-"
-            Dim itemshiftA As ToolStripSeparator = itemshift
-            Me.MenusFavoritos.Items.Add(itemshiftA)
+            Me.MenusFavoritos.Items.Add(itemshift)
 
             While readergrupo.Read()
 
@@ -171,8 +167,7 @@ ORDER BY grupos.titulo
                 itemz1.Text = If(tNomeGrupo, "")
                 itemz1.Image = My.Resources.grupo16x16
                 itemz1.Tag = "CONEXOES#" & tIDGrupo
-                Dim itemz2 As ToolStripMenuItem = itemz1
-                Me.MenusFavoritos.Items.Add(itemz2)
+                Me.MenusFavoritos.Items.Add(itemz1)
 
                 SegundoComando = "SELECT * FROM (
                         SELECT equipamentos.id, equipamentos.grupo, favoritos.grupoprincipal, equipamentos.titulo, equipamentos.tipo, equipamentos.imagem
@@ -196,20 +191,19 @@ ORDER BY grupos.titulo
                     Dim tImagemEquipamento As String = readerdispositivo.Item("imagem").ToString
                     Dim CodImagem As Integer = CodigoImagem(ListaImagens24x24, tImagemEquipamento)
 
-                    Dim itemz11 As New ToolStripMenuItem
-                    itemz11.Name = "Dispositivo" & tIDDEquipamento
-                    itemz11.Tag = tTipoDEquipamento.ToUpper & "#" & tIDDEquipamento
-                    itemz11.Image = My.Resources.favoritos_24x24
-                    itemz11.Text = tNomeDEquipamento
-                    Dim itemz22 As ToolStripMenuItem = itemz11
-                    itemz2.DropDownItems.Add(itemz22)
-                    AddHandler itemz11.Click, AddressOf ExecutaMenuClick
+                    Dim itemz22 As New ToolStripMenuItem
+                    itemz22.Name = "Dispositivo" & tIDDEquipamento
+                    itemz22.Tag = tTipoDEquipamento.ToUpper & "#" & tIDDEquipamento
+                    itemz22.Image = My.Resources.favoritos_24x24
+                    itemz22.Text = tNomeDEquipamento
+                    itemz1.DropDownItems.Add(itemz22)
+                    AddHandler itemz22.Click, AddressOf ExecutaMenuClick
                 End While
                 readerdispositivo.Close()
 
                 ' Any non-empty Tabela switches the subgroup queries to this user's favourites.
                 ' Only the exact value "favoritos" switches the device icons.
-                ListaTodosSubDispositivos(IIDGrupo:=tIDGrupo, Menus:=itemz2, Tabela:="favoritos")
+                ListaTodosSubDispositivos(IIDGrupo:=tIDGrupo, Menus:=itemz1, Tabela:="favoritos")
 
             End While
             readergrupo.Close()
@@ -234,8 +228,7 @@ ORDER BY grupos.titulo
                 ' unchanged.
                 itemz1.Tag = "CLOUD#" & tNomeCloud
 
-                Dim itemz22 As ToolStripMenuItem = itemz1
-                Me.MenusFavoritos.Items.Add(itemz22)
+                Me.MenusFavoritos.Items.Add(itemz1)
                 AddHandler itemz1.Click, AddressOf ExecutaMenuClick
 
             End While
@@ -309,8 +302,7 @@ ORDER BY grupos.titulo
                 item4.Text = IIf(lNomeGrupoPrincipal = "", "", lNomeGrupoPrincipal & " > ") & tNomeGrupo & ""
                 item4.Image = My.Resources.grupo16x16
                 item4.Tag = "CONEXOES#" & tIDGrupo
-                Dim item5 As ToolStripMenuItem = item4
-                Menus.DropDownItems.Add(item5)
+                Menus.DropDownItems.Add(item4)
 
                 If Tabela = "" Then
                     SegundoComando = "SELECT * FROM (
@@ -341,18 +333,17 @@ ORDER BY grupos.titulo
                     Dim tImagemEquipamento As String = readerdispositivo.Item("imagem").ToString
                     Dim CodImagem As Integer = CodigoImagem(ListaImagens24x24, tImagemEquipamento)
 
-                    Dim item6 As New ToolStripMenuItem
-                    item6.Name = "Dispositivo" & tIDDEquipamento
-                    item6.Tag = tTipoDEquipamento.ToUpper & "#" & tIDDEquipamento
-                    item6.Text = tNomeDEquipamento
-                    Dim item7 As ToolStripMenuItem = item6
+                    Dim item7 As New ToolStripMenuItem
+                    item7.Name = "Dispositivo" & tIDDEquipamento
+                    item7.Tag = tTipoDEquipamento.ToUpper & "#" & tIDDEquipamento
+                    item7.Text = tNomeDEquipamento
                     If Tabela = "favoritos" Then
                         item7.Image = My.Resources.favoritos_24x24
                     Else
                         item7.Image = My.Resources.ResourceManager.GetObject(tImagemEquipamento)
                     End If
-                    item5.DropDownItems.Add(item7)
-                    AddHandler item6.Click, AddressOf ExecutaMenuClick
+                    item4.DropDownItems.Add(item7)
+                    AddHandler item7.Click, AddressOf ExecutaMenuClick
                 End While
                 readerdispositivo.Close()
 
@@ -507,15 +498,14 @@ ORDER BY grupos.titulo
             frmconsole.WindowState = FormWindowState.Maximized
             frmconsole.FormBorderStyle = Windows.Forms.FormBorderStyle.None
 
-            Dim PageConsole1 As New TabPage
-            PageConsole1.Text = "Console      "
-            PageConsole1.Tag = "Console#CC"
-            PageConsole1.BackColor = Color.White
+            Dim PageConsole As New TabPage
+            PageConsole.Text = "Console      "
+            PageConsole.Tag = "Console#CC"
+            PageConsole.BackColor = Color.White
             ' ImageKey and ImageIndex exclude each other and the last one set wins, so the tab
             ' uses index 22 of ImageList1. That list is attached to the TabControl below.
-            PageConsole1.ImageKey = 22
-            PageConsole1.ImageIndex = 22
-            Dim PageConsole As TabPage = PageConsole1
+            PageConsole.ImageKey = 22
+            PageConsole.ImageIndex = 22
 
             PageConsole.Controls.Add(frmconsole)
 
@@ -559,13 +549,12 @@ ORDER BY grupos.titulo
             frmhistorico.WindowState = FormWindowState.Maximized
             frmhistorico.FormBorderStyle = Windows.Forms.FormBorderStyle.None
 
-            Dim PageHistorico1 As New TabPage
-            PageHistorico1.Text = Idiomas._Historico & "      "
-            PageHistorico1.Tag = "Hitorico#HH"
-            PageHistorico1.BackColor = Color.White
-            PageHistorico1.ImageKey = 22
-            PageHistorico1.ImageIndex = 22
-            Dim PageHistorico As TabPage = PageHistorico1
+            Dim PageHistorico As New TabPage
+            PageHistorico.Text = Idiomas._Historico & "      "
+            PageHistorico.Tag = "Hitorico#HH"
+            PageHistorico.BackColor = Color.White
+            PageHistorico.ImageKey = 22
+            PageHistorico.ImageIndex = 22
 
             PageHistorico.Controls.Add(frmhistorico)
 
