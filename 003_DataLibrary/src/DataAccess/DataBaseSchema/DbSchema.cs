@@ -440,7 +440,7 @@ namespace DataLibrary.DataAccess.DataBaseSchema
         {
             try
             {
-                int num = tables.Count;
+                int tableCount = tables.Count;
                 int i = 0;
                 do
                 {
@@ -451,15 +451,15 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                         {
                             DataLibrary.DataAccess.SetUtility.SetData("DROP TABLE " + tabName);
                             tables.RemoveAt(i);
-                            // Stepping i and num back after RemoveAt makes the next element, now
-                            // at index i, still get checked.
+                            // Stepping i and tableCount back after RemoveAt makes the next element,
+                            // now at index i, still get checked.
                             i--;
-                            num--;
+                            tableCount--;
                         }
                         i++;
                     }
                 }
-                while (i < num);
+                while (i < tableCount);
             }
             catch (Exception ex)
             {
