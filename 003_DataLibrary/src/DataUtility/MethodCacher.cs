@@ -54,7 +54,7 @@ namespace DataLibrary.DataUtility
                 return false;
             }
 
-            var val = (object)null;
+            object val = null;
             returnValue = default(T);
 
             // A stored null counts as a miss, so a cached null result cannot be told apart from no
