@@ -83,12 +83,7 @@ namespace ConfigurationAdapters
         {
             var actualUriConfig = new UriConfig(_IsCaseSensitiveConfiguration) { CurrentUri = actualUri };
             string[] keys = actualUriConfig.InstanceDictionary.Keys.ToArray();
-            string[] removeKeys = keys.Where(key =>
-                {
-                    var value02 = key;
-                    return value02 == null || !uriConfig.InstanceDictionary.ContainsKey(value02);
-                }
-            ).ToArray();
+            string[] removeKeys = keys.Where(key => key == null || !uriConfig.InstanceDictionary.ContainsKey(key)).ToArray();
             foreach (string removeKey in removeKeys)
             {
                 uriConfig.InstanceDictionary.Remove(removeKey);
