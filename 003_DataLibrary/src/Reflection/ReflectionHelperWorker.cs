@@ -92,11 +92,9 @@ namespace DataLibrary.Reflection
                         MethodInfo mi = allThings[i].GetGetMethod() ?? allThings[i].GetGetMethod(true) ??
                                         allThings[i].GetSetMethod() ?? allThings[i].GetSetMethod(true);
 
-                        MethodInfo p1 = mi;
-
-                        if (!p1.IsPublic | getPublic &&
-                            !p1.IsFamily | getProtected &&
-                            !p1.IsPrivate | getPrivate)
+                        if (!mi.IsPublic | getPublic &&
+                            !mi.IsFamily | getProtected &&
+                            !mi.IsPrivate | getPrivate)
                         {
                             objectMembers.Add(allThings[i]);
                         }
@@ -582,9 +580,7 @@ namespace DataLibrary.Reflection
                         MethodInfo mi = ((PropertyInfo)allThings[i]).GetGetMethod() ?? ((PropertyInfo)allThings[i]).GetGetMethod(true) ??
                                         ((PropertyInfo)allThings[i]).GetSetMethod() ?? ((PropertyInfo)allThings[i]).GetSetMethod(true);
 
-                        MethodInfo p1 = mi;
-
-                        if (p1.IsPublic && !getPublic || p1.IsFamily && !getProtected || p1.IsPrivate && !getPrivate)
+                        if (mi.IsPublic && !getPublic || mi.IsFamily && !getProtected || mi.IsPrivate && !getPrivate)
                         {
                             continue;
                         }
