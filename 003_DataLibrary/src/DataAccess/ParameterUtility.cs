@@ -123,8 +123,7 @@ namespace DataLibrary.DataAccess
                             // conversion, so DbConvert never sees DBNull here.
                             if (parameters[i].Value == DBNull.Value)
                             {
-                                object obj3 = ExtractDefaultNullValue(parameters[i].DbType);
-                                parameters[i].Value = obj3;
+                                parameters[i].Value = ExtractDefaultNullValue(parameters[i].DbType);
                                 // Only the first matching field is used; the break stops a
                                 // duplicate field name from converting the value again.
                                 break;
