@@ -379,24 +379,24 @@ namespace DataLibrary.DataAccess
         /// </summary>
         public static T[] MakeParameter<T>(ArrayList parVBindData, DbType[] parameterTypes) where T: System.Data.Common.DbParameter
         {
-            int num = 0;
+            int index = 0;
             List<T> parameters = new List<T>();
-            while (num < parameterTypes.Length)
+            while (index < parameterTypes.Length)
             {
-                AddParameter<T>(parameters, parVBindData[num], parameterTypes[num], "par", num);
-                num++;
+                AddParameter<T>(parameters, parVBindData[index], parameterTypes[index], "par", index);
+                index++;
             }
             return parameters.ToArray();
         }
 
         public static T[] MakeParameter<T>(List<object> parVBindData, DbType[] parameterTypes) where T: System.Data.Common.DbParameter
         {
-            int num = 0;
+            int index = 0;
             List<T> parameters = new List<T>();
-            while (num < parameterTypes.Length)
+            while (index < parameterTypes.Length)
             {
-                AddParameter<T>(parameters, parVBindData[num], parameterTypes[num], "par", num);
-                num++;
+                AddParameter<T>(parameters, parVBindData[index], parameterTypes[index], "par", index);
+                index++;
             }
             return parameters.ToArray();
         }
