@@ -131,8 +131,8 @@ namespace DataLibrary.WebForms
             Assembly asam = SystemWeb;
             if (asam != null)
             {
-                Type type4 = asam.GetType("System.Web.HttpRuntime");
-                PropertyInfo info = type4.GetProperty("CacheInternal", BindingFlags.Static | BindingFlags.NonPublic);
+                Type httpRuntimeType = asam.GetType("System.Web.HttpRuntime");
+                PropertyInfo info = httpRuntimeType.GetProperty("CacheInternal", BindingFlags.Static | BindingFlags.NonPublic);
                 object cacheInternal = info.GetValue(null, null);
 
                 FieldInfo fieldInfo = cacheInternal.GetType().GetField("_caches", BindingFlags.Instance | BindingFlags.NonPublic);
