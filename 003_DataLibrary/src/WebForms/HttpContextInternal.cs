@@ -143,13 +143,13 @@ namespace DataLibrary.WebForms
                     Hashtable cache = (Hashtable)cacheList[i].GetType().GetField("_entries", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(cacheList[i]);
                     foreach (DictionaryEntry element in cache)
                     {
-                        object obj2 = element.Value.GetType().GetProperty("Value", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(element.Value, null);
+                        object cachedValue = element.Value.GetType().GetProperty("Value", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(element.Value, null);
                         // The type is matched by its full name as a string, so only in-process
                         // session state entries are taken and every other cached object is
                         // skipped.
-                        if (obj2.GetType().ToString() == "System.Web.SessionState.InProcSessionState")
+                        if (cachedValue.GetType().ToString() == "System.Web.SessionState.InProcSessionState")
                         {
-                            object inProcSessionState = obj2;
+                            object inProcSessionState = cachedValue;
 
                             object sessionItems = inProcSessionState.GetType().GetField("_sessionItems", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(inProcSessionState);
                             // Sessions whose item collection is null are skipped, so callers never
