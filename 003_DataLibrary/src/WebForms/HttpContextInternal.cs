@@ -359,14 +359,14 @@ namespace DataLibrary.WebForms
         {
             get
             {
-                object obj2 = m_HttpContext;
+                object context = m_HttpContext;
                 // DBNull.Value stored as the current context is reported as null, so callers need
                 // only a null check.
-                if (obj2 == DBNull.Value)
+                if (context == DBNull.Value)
                 {
                     return null;
                 }
-                return obj2;
+                return context;
             }
             set
             {
