@@ -739,11 +739,11 @@ namespace DataLibrary.WebForms
             if (assem != null) //For websites
             {
                 //We need to declare the SessionStateModule to use its events //start and end
-                Type type3 = assem.GetType("System.Web.SessionState.SessionStateModule");
+                Type sessionStateModuleType = assem.GetType("System.Web.SessionState.SessionStateModule");
                 object instance = null;
-                if (type3 != null)
+                if (sessionStateModuleType != null)
                 {
-                    ConstructorInfo cInfo = type3.GetConstructor(new Type[] { });
+                    ConstructorInfo cInfo = sessionStateModuleType.GetConstructor(new Type[] { });
                     if (cInfo != null)
                     {
                         instance = cInfo.Invoke(new object[] { });
@@ -758,11 +758,11 @@ namespace DataLibrary.WebForms
                     //Add handlers for SessionStateModule events
                     if (startEventHandler != null)
                     {
-                        type3.GetEvent("Start").AddEventHandler(instance, startEventHandler);
+                        sessionStateModuleType.GetEvent("Start").AddEventHandler(instance, startEventHandler);
                     }
                     if (endEventHandler != null)
                     {
-                        type3.GetEvent("End").AddEventHandler(instance, endEventHandler);
+                        sessionStateModuleType.GetEvent("End").AddEventHandler(instance, endEventHandler);
                     }
                 }
             }
