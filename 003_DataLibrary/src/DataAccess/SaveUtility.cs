@@ -48,12 +48,12 @@ namespace DataLibrary.DataAccess
         {
             get
             {
-                object obj2 = HttpContextInternal.Session["ConflictOption"];
-                if (obj2 == null)
+                object storedOption = HttpContextInternal.Session["ConflictOption"];
+                if (storedOption == null)
                 {
                     return ConflictOption.CompareAllSearchableValues;
                 }
-                return (ConflictOption)obj2;
+                return (ConflictOption)storedOption;
             }
             set
             {
