@@ -93,16 +93,16 @@ namespace DataLibrary.DataAccess
 
         private static int DoSaveInternal(DataTable dataTableToSave, DbDataAdapter dbDataAdapter)
         {
-            int num;
+            int rowsSaved;
             DataLibrary.DataAccess.Utility.SaveUtilityLogger.DoLogTable(dataTableToSave);
             DataLibrary.DataAccess.Utility.SaveUtilityLogger.DoTraceTableSave(dbDataAdapter, dataTableToSave);
             try
             {
-                num = dbDataAdapter.Update(dataTableToSave);
+                rowsSaved = dbDataAdapter.Update(dataTableToSave);
                 // AcceptChanges runs only after a successful Update, so a failed save leaves the
                 // rows' states as they were.
                 dataTableToSave.AcceptChanges();
-                return num;
+                return rowsSaved;
             }
             catch (Exception exception)
             {
@@ -145,7 +145,7 @@ namespace DataLibrary.DataAccess
 
         private static int DoSaveDataRows(DataRow[] dataRowsToSave, string tableName, bool doResolveConflicts)
         {
-            int num = 0;
+            int rowsSaved = 0;
             InternalDataBaseUtility.InitializeConnectionCommandInternal(out DbConnection connection, out DbCommand databaseCommand);
             // With no connection available nothing is saved and 0 is returned without an error.
             if (connection != null)
@@ -154,9 +154,9 @@ namespace DataLibrary.DataAccess
                 // The schema comes from the first row's table, so every row has to share that
                 // table's columns.
                 DbDataAdapter dbDataAdapter = DataAdapterBuilder.BuildDataAdapter(dataRowsToSave[0].Table, tableName, ConflictOption, databaseCommand);
-                num = DoSaveInternal(dataRowsToSave, dbDataAdapter, doResolveConflicts);
+                rowsSaved = DoSaveInternal(dataRowsToSave, dbDataAdapter, doResolveConflicts);
             }
-            return num;
+            return rowsSaved;
         }
 
         public static int SaveDataSet(DataSet dataSetToSave, string tableName, bool doResolveConflicts)
@@ -194,7 +194,7 @@ namespace DataLibrary.DataAccess
             {
                 return DataBase.DataSetConflictResolver.DoSave(true, tableName, dataTableToSave);
             }
-            int num = 0;
+            int rowsSaved = 0;
             InternalDataBaseUtility.InitializeConnectionCommandInternal(out DbConnection connection, out DbCommand databaseCommand);
             if (connection != null)
             {
@@ -206,9 +206,9 @@ namespace DataLibrary.DataAccess
                 dbDataAdapter.UpdateCommand.Connection = connection;
                 dbDataAdapter.InsertCommand.Connection = connection;
                 dbDataAdapter.DeleteCommand.Connection = connection;
-                num = DoSaveInternal(dataTableToSave, dbDataAdapter);
+                rowsSaved = DoSaveInternal(dataTableToSave, dbDataAdapter);
             }
-            return num;
+            return rowsSaved;
         }
     }
 }
