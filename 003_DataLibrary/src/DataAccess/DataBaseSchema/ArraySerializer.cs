@@ -183,60 +183,60 @@ namespace DataLibrary.DataAccess.DataBaseSchema
             string value = propertyValueAsker.Items_NonStatic[keyName, ""];
             for (int j = 0; j < objectsToSerialize.Count; j++)
             {
-                string text = objectsToSerialize[j];
+                string objectName = objectsToSerialize[j];
                 for (int i = 0; i < objectValues.Length; i++)
                 {
                     string name = objectValues[i].Item1;
                     // When a collection is given, the value is read from it by name; otherwise it
                     // comes from Item3.
-                    object obj=GetValue(objectValues, collectionToSaveIn, i, text, objectValues);
+                    object objectValue=GetValue(objectValues, collectionToSaveIn, i, objectName, objectValues);
                     if (objectValues[i].Item2 == typeof(string))
                     {
-                        propertyValueAsker.Items_NonStatic[name] = (string)obj;
+                        propertyValueAsker.Items_NonStatic[name] = (string)objectValue;
                     }
                     else
                     {
                         if (objectValues[i].Item2 != typeof(System.Type))
                         {
-                            propertyValueAsker.Items_NonStatic[name] = DataLibrary.DataAccess.Utility.DbConvert.ToString(obj);
+                            propertyValueAsker.Items_NonStatic[name] = DataLibrary.DataAccess.Utility.DbConvert.ToString(objectValue);
                         }
                         else
                         {
-                            propertyValueAsker.Items_NonStatic[name] = ((System.Type)obj).FullName;
+                            propertyValueAsker.Items_NonStatic[name] = ((System.Type)objectValue).FullName;
                         }
                     }
                 }
                 for (int i = 0; i < arrayValues.Length; i++)
                 {
-                    string name2 = arrayValues[i].Item1;
-                    object obj2=GetValue(arrayValues, collectionToSaveIn, i, text, arrayValues);
+                    string arrayName = arrayValues[i].Item1;
+                    object arrayValue=GetValue(arrayValues, collectionToSaveIn, i, objectName, arrayValues);
                     if (arrayValues[i].Item2 == typeof(string))
                     {
-                        propertyValueAsker.Items_NonStatic[name2] = ArraySerializer.SerializeStringArray((string[])obj2);
+                        propertyValueAsker.Items_NonStatic[arrayName] = ArraySerializer.SerializeStringArray((string[])arrayValue);
                     }
                     else
                     {
                         if (arrayValues[i].Item2 == typeof(System.Type))
                         {
-                            propertyValueAsker.Items_NonStatic[name2] = ArraySerializer.SerializeTypeArray((System.Type[])obj2);
+                            propertyValueAsker.Items_NonStatic[arrayName] = ArraySerializer.SerializeTypeArray((System.Type[])arrayValue);
                         }
                         else
                         {
                             // Any other element type is formatted element by element through
                             // DbConvert.
-                            propertyValueAsker.Items_NonStatic[name2] = ArraySerializer.SerializeArrayWithToString<System.Type>(arrayValues[i].Item2, (Array)obj2);
+                            propertyValueAsker.Items_NonStatic[arrayName] = ArraySerializer.SerializeArrayWithToString<System.Type>(arrayValues[i].Item2, (Array)arrayValue);
                         }
                     }
                 }
                 // Appending only names not already listed keeps each name in the list once.
-                if (ArraySerializer.KeyValueNotContainsName(ref value, text))
+                if (ArraySerializer.KeyValueNotContainsName(ref value, objectName))
                 {
                     // This prevents a leading separator when the list is empty.
                     if (value != "")
                     {
                         value += "|";
                     }
-                    value += text;
+                    value += objectName;
                 }
             }
             propertyValueAsker.Items_NonStatic[keyName] = value;
