@@ -553,14 +553,14 @@ namespace DataLibrary.DataAccess.FromXml
         private static void SetPropertyFieldValue(object value, MemberInfo[] fieldsOrProperties, int ip, Type type, object targetObject,
             string name)
         {
-            bool flag = false;
+            bool isProperty = false;
 
             if (fieldsOrProperties != null && fieldsOrProperties.GetType().GetElementType() == typeof(PropertyInfo))
             {
-                flag = true;
+                isProperty = true;
             }
 
-            if (flag)
+            if (isProperty)
             {
                 ReflectionExecuter.SetPropertyValue(targetObject, name, type, value, new Type[0],
                                                     new ParameterModifier[0], new object[0]);
