@@ -1418,7 +1418,7 @@ namespace DataLibrary.DataAccess.FromXml
                         break;
                     }
 
-                    bool flag = false;
+                    bool keyFound = false;
 
                     int index;
 
@@ -1429,7 +1429,7 @@ namespace DataLibrary.DataAccess.FromXml
                     {
                         if (fieldNames[index] == primaryKeys[i])
                         {
-                            flag = true;
+                            keyFound = true;
 
                             primaryKeyInserted.Add(index);
 
@@ -1460,7 +1460,7 @@ namespace DataLibrary.DataAccess.FromXml
 
                     // The check comes after the value has been added, so a key with no matching
                     // schema column still leaves a generated entry in values before the exception.
-                    if (!flag)
+                    if (!keyFound)
                     {
                         throw
                             ExceptionThrower.CreateException("Unable to Generate value for field " + primaryKeys[i] + "!");
