@@ -23,9 +23,9 @@ namespace DataLibrary.Tests
     /// SQL.
     /// </summary>
     [Collection("Database")]
-    public class MendedDataJobsTests
+    public class ScriptSchemaAndAdapterJobsTests
     {
-        public MendedDataJobsTests(DatabaseFixture fixture)
+        public ScriptSchemaAndAdapterJobsTests(DatabaseFixture fixture)
         {
             DatabaseFixture.UseMySql();
         }
