@@ -515,6 +515,8 @@ namespace DataLibrary.Tests
             Guid result;
             Assert.False(DataLibrary.DataAccess.Utility.GuidParser.TryParse("{12345678-1234-1234-1234-123456789abc)", out result));
             Assert.Equal(Guid.Empty, result);
+            Assert.False(DataLibrary.Utility.GuidParser.TryParse("{0f8fad5b-d9cb-469f-a165-70867728950e)", out result));
+            Assert.Equal(Guid.Empty, result);
         }
 
         [Fact]
@@ -695,14 +697,6 @@ namespace DataLibrary.Tests
             Assert.Equal(4, table.GetLength(0));
             Assert.Equal(4, table.GetLength(1));
             Assert.Equal(4, table[1, 1]);
-        }
-
-        [Fact]
-        public void GuidTryParseReturnsFalseForMismatchedBrackets()
-        {
-            Guid result;
-            Assert.False(DataLibrary.Utility.GuidParser.TryParse("{0f8fad5b-d9cb-469f-a165-70867728950e)", out result));
-            Assert.Equal(Guid.Empty, result);
         }
 
         [Fact]
