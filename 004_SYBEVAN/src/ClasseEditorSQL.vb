@@ -119,7 +119,7 @@ Public Class ClasseEditorSQL
         InserirConexao = False
         Try
 
-            Dim dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
+            Using dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
             Dim dbCommander As OleDbCommand
             dbCommander = New OleDbCommand
             dbCommander.Connection = dbConnection
@@ -154,6 +154,7 @@ Public Class ClasseEditorSQL
             dbCommander.ExecuteNonQuery()
             dbCommander = Nothing
             InserirConexao = True
+            End Using
         Catch ex As Exception
             Logerrors(ex)
 
@@ -168,7 +169,7 @@ Public Class ClasseEditorSQL
         ExcluirConexao = False
         Try
 
-            Dim dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
+            Using dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
             Dim dbCommander As OleDbCommand
             dbCommander = New OleDbCommand
             dbCommander.Connection = dbConnection
@@ -183,6 +184,7 @@ Public Class ClasseEditorSQL
             dbCommander.ExecuteNonQuery()
             dbCommander = Nothing
             ExcluirConexao = True
+            End Using
         Catch ex As Exception
             Logerrors(ex)
 
@@ -190,13 +192,13 @@ Public Class ClasseEditorSQL
         End Try
     End Function
     ''' <summary>
-    ''' Matches on id only, then reassigns U_S_E_R_ to the current user.
+    ''' Matches on id and the current user in U_S_E_R_.
     ''' </summary>
     Public Shared Function AlterarConexao(ByVal Tabela As ClasseEditorSQL) As Boolean
         AlterarConexao = False
         Try
 
-            Dim dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
+            Using dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
             Dim dbCommander As OleDbCommand
             dbCommander = New OleDbCommand
             dbCommander.Connection = dbConnection
@@ -216,7 +218,7 @@ Public Class ClasseEditorSQL
             porta = ?, 
             U_S_E_R_ = ? , 
             D_E_L_E_T_='N' 
-            WHERE id = ?"
+            WHERE id = ? AND U_S_E_R_ = ?"
             dbCommander.CommandText = strCommand
             ' This order differs from InserirConexao because servidor comes before autenticacao
             ' here. It must follow the SET list, not the INSERT.
@@ -230,9 +232,11 @@ Public Class ClasseEditorSQL
             dbCommander.Parameters.AddWithValue("?", Tabela.Porta)
             dbCommander.Parameters.AddWithValue("?", If(IdUsuarioLogado, ""))
             dbCommander.Parameters.AddWithValue("?", Tabela.ID)
+            dbCommander.Parameters.AddWithValue("?", If(IdUsuarioLogado, ""))
             dbCommander.ExecuteNonQuery()
             dbCommander = Nothing
             AlterarConexao = True
+            End Using
         Catch ex As Exception
             Logerrors(ex)
 
@@ -247,7 +251,7 @@ Public Class ClasseEditorSQL
     Public Shared Function ExisteConexao(ByVal Tabela As ClasseEditorSQL) As Boolean
         ExisteConexao = False
         Try
-            Dim dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
+            Using dbConnection As New OleDb.OleDbConnection(CONNECTION_STRING)
             Dim dbCommander As OleDbCommand
             dbCommander = New OleDbCommand
             dbCommander.Connection = dbConnection
@@ -284,11 +288,14 @@ Public Class ClasseEditorSQL
             Dim dbReader As OleDbDataReader
 
             dbReader = dbcommand.ExecuteReader()
+            Using dbReader
             ' Read() reads the record
             While dbReader.Read()
                 ExisteConexao = True
             End While
             dbReader.Close()
+            End Using
+            End Using
         Catch ex As Exception
             Logerrors(ex)
         End Try
