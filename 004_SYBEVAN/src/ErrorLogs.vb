@@ -15,9 +15,9 @@ Module ErrorLogs
             logstring += "Called from : " + [error].GetType().FullName + vbNewLine
             logstring += "InterFunctionCall : " + [error].Source + vbNewLine
             logstring += "Message : " + [error].Message + vbNewLine
-            ' An exception that was never thrown has no StackTrace. ChangeLog then throws, and the
-            ' outer Catch drops the whole entry.
-            logstring += "StackTrace : " + ChangeLog([error].StackTrace) + vbNewLine
+            ' An exception that was never thrown has no StackTrace, so an empty text is passed to
+            ' ChangeLog instead.
+            logstring += "StackTrace : " + ChangeLog(If([error].StackTrace, "")) + vbNewLine
             For Each item In [error].Data.Values
                 logstring += vbTab & item & vbNewLine
             Next
