@@ -10,17 +10,17 @@ Public Class FrmAlterarSenha
     Private Sub BtnSalvar_Click(sender As Object, e As EventArgs) Handles btnSalvar.Click
         If lblUsuario.Text = ("") Then
             PopupShow(Global.SYBEVAN.TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._InformeUsuario, "erro64x64")
-            End
+            Exit Sub
         End If
-        ' Unlike Valida, these checks don't trim, so a blank-only entry gets past them and is
-        ' saved as an empty string.
+        ' Apart from the new password, these checks don't trim, so a blank-only entry gets past
+        ' them and is saved as an empty string.
         If TxtSenhaAtual.Text = ("") Then
             PopupShow(Global.SYBEVAN.TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._InformeSenha, "erro64x64")
             TxtSenhaAtual.Focus()
             Exit Sub
         End If
 
-        If TxtNovaSenha.Text = "" Then
+        If TxtNovaSenha.Text.Trim = "" Then
             PopupShow(Global.SYBEVAN.TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._InformeSenha, "erro64x64")
             TxtNovaSenha.Focus()
             Exit Sub
