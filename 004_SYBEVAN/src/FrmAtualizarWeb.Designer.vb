@@ -453,7 +453,7 @@ Partial Class FrmAtualizarWeb
         Me.TxtUsuario.Name = "TxtUsuario"
         Me.TxtUsuario.Size = New System.Drawing.Size(178, 22)
         Me.TxtUsuario.TabIndex = 2
-        Me.TxtUsuario.UseSystemPasswordChar = True
+        Me.TxtUsuario.UseSystemPasswordChar = False
         '
         'Label4
         '
