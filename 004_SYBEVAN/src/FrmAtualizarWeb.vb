@@ -54,6 +54,7 @@ Public Class FrmAtualizarWeb
     Private Sub BtnImportar_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnImportar.Click
         If DataGridView1.Rows.Count = 0 Then
             Popup.PopupShow(Idiomas._OcorreuErro, "Não há algo para importar, verifique!", "erro64x64")
+            Exit Sub
         End If
 
         lblSalvando.Text = Idiomas._lendo
@@ -325,9 +326,10 @@ Public Class FrmAtualizarWeb
                     '---------- SE EXISTIR O ARQUIVO E  O CAMINHO ESTIVER PREENCHIDO ----------
                     If System.IO.File.Exists(strAquivoLog) Then
                         DataGridView1.DataSource = Nothing
-                        Dim myxmlreader As XmlReader = XmlReader.Create(strAquivoLog)
                         Dim ds As New DataSet()
-                        ds.ReadXml(myxmlreader)
+                        Using myxmlreader As XmlReader = XmlReader.Create(strAquivoLog)
+                            ds.ReadXml(myxmlreader)
+                        End Using
                         ' The grid binds only the first table that ReadXml infers. An XML file
                         ' with no rows yields no table, and Tables(0) throws.
                         DataGridView1.DataSource = ds.Tables(0)
@@ -376,9 +378,10 @@ Public Class FrmAtualizarWeb
 
                 If System.IO.File.Exists(ArquivoXML) Then
                     DataGridView1.DataSource = Nothing
-                    Dim myxmlreader As XmlReader = XmlReader.Create(ArquivoXML)
                     Dim ds As New DataSet()
-                    ds.ReadXml(myxmlreader)
+                    Using myxmlreader As XmlReader = XmlReader.Create(ArquivoXML)
+                        ds.ReadXml(myxmlreader)
+                    End Using
                     DataGridView1.DataSource = ds.Tables(0)
                     If DataGridView1.Rows.Count > 0 Then
                         btnImportar.Enabled = True
@@ -409,24 +412,29 @@ Public Class FrmAtualizarWeb
                     solicitarRequest.Credentials = credenciaisFtp
                     solicitarRequest.Method = WebRequestMethods.Ftp.DownloadFile
 
-                    Dim read As StreamReader = New StreamReader(solicitarRequest.GetResponse.GetResponseStream)
-                    Dim ConteudoRead As String = read.ReadToEnd()
                     Dim ArquivoXML As String = Path.GetTempPath & NomeArquivo
 
-                    ' The FTP content is rewritten as UTF-8 in append mode, using the same
-                    ' timestamp naming as the other sources.
-                    Dim writeArquivoXml As New System.IO.StreamWriter(ArquivoXML, True, System.Text.Encoding.UTF8)
+                    Using resposta As WebResponse = solicitarRequest.GetResponse
+                        Using read As StreamReader = New StreamReader(resposta.GetResponseStream)
+                            Dim ConteudoRead As String = read.ReadToEnd()
 
-                    writeArquivoXml.Write(ConteudoRead)
-                    writeArquivoXml.Close()
+                            ' The FTP content is rewritten as UTF-8 in append mode, using the same
+                            ' timestamp naming as the other sources.
+                            Dim writeArquivoXml As New System.IO.StreamWriter(ArquivoXML, True, System.Text.Encoding.UTF8)
 
-                    read.Close()
+                            writeArquivoXml.Write(ConteudoRead)
+                            writeArquivoXml.Close()
+
+                            read.Close()
+                        End Using
+                    End Using
 
                     If System.IO.File.Exists(ArquivoXML) Then
                         DataGridView1.DataSource = Nothing
-                        Dim myxmlreader As XmlReader = XmlReader.Create(ArquivoXML)
                         Dim ds As New DataSet()
-                        ds.ReadXml(myxmlreader)
+                        Using myxmlreader As XmlReader = XmlReader.Create(ArquivoXML)
+                            ds.ReadXml(myxmlreader)
+                        End Using
                         DataGridView1.DataSource = ds.Tables(0)
                         If DataGridView1.Rows.Count > 0 Then
                             btnImportar.Enabled = True
