@@ -316,6 +316,7 @@ Public Class FrmAutenticacao
             WriteIni(ArquivoINI, "Conexao Banco de Dados", "Previlegio2", "Standard")
             WriteIni(ArquivoINI, "Conexao Banco de Dados", "BancoDados", "")
             'Limpa também por ocasiões de limpar os dados(quando está tudo fechado)
+            TipoBancoSelecionado = ""
             ServidorSelecionado = ""
             AutenticacaoSelecionado = 0
             PrevilegioSelecionado = 0
@@ -430,6 +431,7 @@ Public Class FrmAutenticacao
 
             Dim ConSQL As OleDbConnection
             ConSQL = New OleDbConnection(CONNECTION_STRING)
+            Try
             BtnAbrirBanco.Enabled = True
             ConSQL.Open()
             ' Only rows that are not soft-deleted and that belong to the logged-in user match.
@@ -473,6 +475,9 @@ Public Class FrmAutenticacao
 
             Rdr.Close()
             ConSQL.Close()
+            Finally
+                ConSQL.Close()
+            End Try
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
         End Try
@@ -547,7 +552,8 @@ Public Class FrmAutenticacao
                 TxtPrevilegio.Text = Previlegio
             End If
         Catch ex As Exception
-
+            ErrorLogs.Logerrors(ex)
+            PopupShow("Conexão", "Erro para carregar a conexão", "erro64x64")
         End Try
 
     End Sub
