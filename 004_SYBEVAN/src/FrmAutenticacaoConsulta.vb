@@ -15,11 +15,12 @@ Public Class FrmAutenticacaoConsulta
     ''' </summary>
     ''' <param name="Lista">A lista de listview a ser usado de base</param>
     Private Sub PopularConexaoListViewServidor(ByVal Lista As ListView)
+        Dim objConnection As OleDbConnection = Nothing
+        Dim objDataReader As OleDbDataReader = Nothing
         Try
             ''Relação de usuarios
-            Dim objConnection As New OleDbConnection(CONNECTION_STRING)
+            objConnection = New OleDbConnection(CONNECTION_STRING)
             Dim listaid As New List(Of String)
-            Dim objDataReader As OleDbDataReader
             Dim objCommand As OleDbCommand
             Dim stAcesso As String
 
@@ -106,6 +107,9 @@ Public Class FrmAutenticacaoConsulta
             Logerrors(ex)
             PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _
                          _OcorreuErro + vbNewLine + ex.Message, "erro64x64")
+        Finally
+            If objDataReader IsNot Nothing Then objDataReader.Close()
+            If objConnection IsNot Nothing Then objConnection.Close()
         End Try
     End Sub
 
@@ -143,7 +147,7 @@ Public Class FrmAutenticacaoConsulta
                 .TxtAutenticacao.Text = autenticacao
                 .TxtServidor.Text = servidor
                 .TxtBancoDados.Text = bancodados
-                ' An empty port makes CDec throw, and the empty Catch then closes silently without
+                ' An empty port makes CDec throw, and the Catch then reports the error without
                 ' opening the form.
                 .TxtPorta.Value = CDec(porta)
                 .TxtPrevilegio.Text = previlegio
@@ -160,7 +164,9 @@ Public Class FrmAutenticacaoConsulta
                 Timer1.Enabled = True
             End If
         Catch ex As Exception
-
+            Logerrors(ex)
+            PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _
+                         _OcorreuErro + vbNewLine + ex.Message, "erro64x64")
         End Try
     End Sub
 
