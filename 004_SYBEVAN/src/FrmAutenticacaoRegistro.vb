@@ -37,6 +37,7 @@ Public Class FrmAutenticacaoRegistro
     End Sub
 
     Private Sub BntSalvar_Click(sender As Object, e As EventArgs) Handles BntSalvar.Click
+        Dim Salvo As Boolean = False
         Try
             Dim CodigoTipoBanco As Integer = TxtTipoBanco.SelectedIndex
             Dim TipoBanco As String = TxtTipoBanco.Text.Trim
@@ -51,9 +52,9 @@ Public Class FrmAutenticacaoRegistro
             Dim Previlegio As Integer = TxtPrevilegio.SelectedIndex
             Dim CodigoConexao As String = LblCodigoConexao.Text
 
-            ' Authentication index 0 is the blank first item. Index -1, left by
-            ' ValidaCamposConexao for the empty type, is not caught here.
-            If TipoBanco = "" OrElse CodigoAutenticacao = 0 OrElse Servidor = "" Then
+            ' Authentication index 0 is the blank first item, rejected only while the box is
+            ' enabled. Index -1, left by ValidaCamposConexao for the empty type, is not caught here.
+            If TipoBanco = "" OrElse (CodigoAutenticacao = 0 AndAlso TxtAutenticacao.Enabled) OrElse Servidor = "" Then
                 MsgBox("Digite ao menos o tipo de autenticação, tipo de banco e o servidor para poder salvar!", MsgBoxStyle.Critical, "Atenção")
                 Exit Sub
             End If
@@ -66,6 +67,7 @@ Public Class FrmAutenticacaoRegistro
                 If bancodedados.SalvarConexaoSQL(TipoBanco, Servidor, CodigoAutenticacao, Usuario, Senha, Banco,
                                              LblAcao.Text, CInt(CodigoConexao), Porta, Previlegio) = True Then
                     Popup.PopupShow("Salvar", "Sucesso!", "confirmar64x64")
+                    Salvo = True
                     System.Threading.Thread.Sleep(10)
                 Else
                     Popup.PopupShow("Salvar", "Erro para salvar", "erro64x64")
@@ -74,13 +76,13 @@ Public Class FrmAutenticacaoRegistro
             End If
 
         Catch ex As Exception
-
+            MsgBox("Erro para salvar: " & ex.Message, MsgBoxStyle.Critical, "Atenção")
         Finally
 
-            ' This Finally runs on every exit path, including a failed field check, a "No" answer
-            ' and a swallowed exception, so in "novo" mode the dialog always closes with OK
-            ' whether or not anything was saved.
-            If LblAcao.Text.ToLower = "novo" Then
+            ' This Finally runs on every exit path, but in "novo" mode the dialog closes with OK
+            ' only after a successful save; a failed field check, a "No" answer or an error
+            ' keep it open.
+            If Salvo AndAlso LblAcao.Text.ToLower = "novo" Then
                 Me.DialogResult = Windows.Forms.DialogResult.OK
                 Me.Close()
             Else
@@ -124,7 +126,7 @@ Public Class FrmAutenticacaoRegistro
             Dim resultado As MsgBoxResult = MsgBox("Tem certeza que deseja excluir esta conexão?", vbYesNo Or vbQuestion, "Atenção")
 
             If resultado = MsgBoxResult.Yes Then
-                ' If the delete fails or throws, the dialog stays open with no message.
+                ' If the delete fails, the dialog stays open with no message.
                 If bancodedados.ExcluirConexaoSQL(CInt(LblCodigoConexao.Text)) = True Then
 
                     System.Threading.Thread.Sleep(10)
@@ -135,6 +137,7 @@ Public Class FrmAutenticacaoRegistro
             End If
 
         Catch ex As Exception
+            MsgBox("Erro para excluir: " & ex.Message, MsgBoxStyle.Critical, "Atenção")
 
         Finally
 
