@@ -172,9 +172,12 @@ Public Class FrmCapturarTela
 
         ' Copying to (0,0) with r.Size maps the area one-to-one onto the bitmap.
         G.CopyFromScreen(r.X, r.Y, 0, 0, r.Size, CopyPixelOperation.SourceCopy)
+        G.Dispose()
         PictureBox1.Margin = New Padding(5)
         PictureBox1.Padding = New Padding(5)
+        Dim imagemAnterior As Image = PictureBox1.Image
         PictureBox1.Image = area
+        If imagemAnterior IsNot Nothing Then imagemAnterior.Dispose()
 
         ' Grows the window to 250 so the preview is visible.
         Me.Size = New Point(390, 250)
