@@ -85,6 +85,7 @@ Public Class FrmDispositivos
         Catch es As Exception
             ErrorLogs.Logerrors(es)
             Popup.PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _OcorreuErro, "erro64x64")
+            conn.Close()
         End Try
     End Sub
     Private Sub BtnSalvar_Click(sender As Object, e As EventArgs) Handles btnSalvar.Click
@@ -237,6 +238,7 @@ Public Class FrmDispositivos
         Dim Dme As New MemoryStream
         Dim pasta As String = Application.StartupPath & "\"
         If txtEndereco.Text.Trim = "" Or txtNome.Text.Trim = "" Or txtGrupo.Text.Trim = "" Or txtTipo.Text.Trim = "" Then
+            lblSalvando.Visible = False
             Popup.PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _OcorreuErro & vbNewLine & _CamposObrigatorios, "erro64x64") : txtEndereco.Focus()
         Else
             Dim endereco As String = txtEndereco.Text.Trim, nome As String = txtNome.Text.Trim
