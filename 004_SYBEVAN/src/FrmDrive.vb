@@ -592,7 +592,11 @@ Public Class FrmDrive
                     End If
                     FuncoesGoogle.Upload(service, Arquivos(i), Destino)
                 Next
-                FuncoesGoogle.ListarArquivos2(service, ListView1, lblPastaAtual.Tag, Me, lblAguarde, Icones_48x48)
+                If lblPastaAtual.Text = "Lixeira" Then
+                    FuncoesGoogle.Lixeira(service, ListView1, Me, lblAguarde, Icones_48x48)
+                Else
+                    FuncoesGoogle.ListarArquivos2(service, ListView1, lblPastaAtual.Tag, Me, lblAguarde, Icones_48x48)
+                End If
             End Using
         End If
         lblAguarde.Text = ""
@@ -925,7 +929,7 @@ Public Class FrmDrive
     End Sub
     Private MinhaPesquisa As New AutoCompleteStringCollection()
     Private Sub PesquisarArquivos()
-        If txtPesquisar.Text.Trim <> "" Then
+        If txtPesquisar.Text.Trim <> "" AndAlso txtPesquisar.Text <> "Pesquisar no Drive" Then
             ' Each search is added to the autocomplete source that FrmDrive_Load attached to
             ' txtPesquisar.
             MinhaPesquisa.Add(txtPesquisar.Text)
