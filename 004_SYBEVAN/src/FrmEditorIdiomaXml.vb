@@ -62,8 +62,11 @@ Public Class FrmEditorIdiomaXml
         'Carrega imagens se tiver
         Dim files As String() = Directory.GetFiles(PastaLocalIdiomas, "*.png")
         Dim fileInfo As FileInfo
+        ListaImagemFlags.Images.Clear()
         For Each file As String In files
-            ListaImagemFlags.Images.Add(Path.GetFileName(file), Image.FromFile(file))
+            Using Original As Image = Image.FromFile(file)
+                ListaImagemFlags.Images.Add(Path.GetFileName(file), New Bitmap(Original))
+            End Using
         Next
         Me.ListView1.Items.Clear()
         For Each fileInfo In diar1
@@ -108,7 +111,7 @@ Public Class FrmEditorIdiomaXml
                 Me.DataGridView1.DataSource = Nothing
                 Me.DataGridView1.Rows.Clear()
                 Me.DataGridView1.Refresh()
-                Dim TraducaoXML As XmlTextReader = New XmlTextReader(CaminhoArquivoXML)
+                Using TraducaoXML As XmlTextReader = New XmlTextReader(CaminhoArquivoXML)
                 ' With no resolver, external DTDs or entities referenced by the file are not
                 ' fetched while reading.
                 TraducaoXML.XmlResolver = Nothing
@@ -138,6 +141,7 @@ Public Class FrmEditorIdiomaXml
                 Loop
                 TraducaoXML.Close()
                 TraducaoXML.Dispose()
+                End Using
                 For Each RowDGV As DataGridViewRow In Me.DataGridView1.Rows
                     ' A row whose translation is empty stays editable (white) only when its tag
                     ' starts with "1"; every other such row becomes grey and read-only.
@@ -210,7 +214,8 @@ Public Class FrmEditorIdiomaXml
                 Config.NewLineOnAttributes = False
                 ' UTF8Encoding(False) writes the file without a byte order mark.
                 Config.Encoding = New System.Text.UTF8Encoding(False)
-                Dim Writer As XmlWriter = XmlWriter.Create(lblArquivo.Text, Config)
+                Dim Conteudo As New MemoryStream()
+                Using Writer As XmlWriter = XmlWriter.Create(Conteudo, Config)
                 Writer.WriteStartDocument()
                 Writer.WriteStartElement("controls")
                 Dim tags As String = ""
@@ -254,6 +259,8 @@ Public Class FrmEditorIdiomaXml
                 Writer.Flush()
                 Writer.Close()
                 Writer.Dispose()
+                End Using
+                File.WriteAllBytes(lblArquivo.Text, Conteudo.ToArray())
                 Me.BarraProgresso1.Visible = False
                 Me.lblSalvando.Visible = False
                 Me.ListView1.Enabled = True
@@ -261,6 +268,9 @@ Public Class FrmEditorIdiomaXml
                 FrmPrefrencias.PopularIdiomasCombo()
             Catch ex As Exception
                 ErrorLogs.Logerrors(ex)
+                Me.BarraProgresso1.Visible = False
+                Me.lblSalvando.Visible = False
+                Funcoes.TelaMensagem(Me, Idiomas._OcorreuErro, ex.Message, False, True, "Ok", My.Resources.erro64x64, 314, 133, "finalizar")
                 Me.ListView1.Enabled = True
                 Me.DataGridView1.Enabled = True
             End Try
@@ -338,7 +348,8 @@ Public Class FrmEditorIdiomaXml
                     Config.Indent = True
                     Config.NewLineOnAttributes = False
                     Config.Encoding = New System.Text.UTF8Encoding(False)
-                    Dim Writer As XmlWriter = XmlWriter.Create(Exportar.FileName, Config)
+                    Dim Conteudo As New MemoryStream()
+                    Using Writer As XmlWriter = XmlWriter.Create(Conteudo, Config)
                     Writer.WriteStartDocument()
                     Writer.WriteStartElement("controls")
                     Dim tags As String = ""
@@ -404,6 +415,8 @@ Public Class FrmEditorIdiomaXml
                     Writer.Flush()
                     Writer.Close()
                     Writer.Dispose()
+                    End Using
+                    File.WriteAllBytes(Exportar.FileName, Conteudo.ToArray())
                     Me.BarraProgresso1.Visible = False
                     Me.lblSalvando.Visible = False
                     ' Reloads the list so the new file appears, then refreshes the preferences
@@ -417,6 +430,9 @@ Public Class FrmEditorIdiomaXml
             Me.DataGridView1.Enabled = True
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            Me.BarraProgresso1.Visible = False
+            Me.lblSalvando.Visible = False
+            Funcoes.TelaMensagem(Me, Idiomas._OcorreuErro, ex.Message, False, True, "Ok", My.Resources.erro64x64, 314, 133, "finalizar")
             Me.ListView1.Enabled = True
             Me.DataGridView1.Enabled = True
 
@@ -473,10 +489,10 @@ Public Class FrmEditorIdiomaXml
             If frm.ShowDialog() = Windows.Forms.DialogResult.OK Then
                 DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex).Value = frm.lblFlag.Text
             End If
-        ElseIf e.ColumnIndex = 0 And Not lblArquivo.Text.ToLower.Contains("portugues-brasil.xml") Then
+        ElseIf e.ColumnIndex = 0 And e.RowIndex >= 0 And Not lblArquivo.Text.ToLower.Contains("portugues-brasil.xml") Then
             Dim Linha As Integer = 0
             For Each row As DataGridViewRow In Me.DataGridView1.Rows
-                Dim origem As String = IIf(row.Cells("origem").Value Is Nothing OrElse row.Cells("origem").Value.ToString.Trim = "", " ", DataGridView1.Rows(e.RowIndex).Cells(0).Value)
+                Dim origem As String = IIf(DataGridView1.Rows(e.RowIndex).Cells(0).Value Is Nothing OrElse DataGridView1.Rows(e.RowIndex).Cells(0).Value.ToString.Trim = "", " ", DataGridView1.Rows(e.RowIndex).Cells(0).Value)
                 ' A cell that was never assigned reads as "x" here and so does not count as a
                 ' group heading.
                 Dim Texto As String = IIf(IsNothing(DataGridView1.Rows(e.RowIndex).Cells(1).Value), "x", DataGridView1.Rows(e.RowIndex).Cells(1).Value)
@@ -562,13 +578,17 @@ Public Class FrmEditorIdiomaXml
                     ' empty and the replacements below use the prefix alone.
                     Dim TotalValor As Integer = IO.Directory.GetFiles(Application.StartupPath & "\idiomas\", Idiomas._Novo & "*.xml").Length
                     TotalValor += 1
+                    ' If that name is already taken, the number goes up until a free name is found.
+                    Do While IO.File.Exists(Application.StartupPath & "\idiomas\" & Idiomas._Novo & TotalValor.ToString & ".xml")
+                        TotalValor += 1
+                    Loop
                     TotaldeNovos = TotalValor.ToString
                     PastaLocalNovoNome = Application.StartupPath & "\idiomas\" & Idiomas._Novo & TotaldeNovos & ".xml"
                 End If
                 Dim Lertotal As String = My.Computer.FileSystem.ReadAllText(PastaLocalBamsaoIdioma).Replace("portugues-brasil.xml", Idiomas._Novo & TotaldeNovos & ".xml").Replace("Portugues BR", Idiomas._Novo & TotaldeNovos).Replace("PT-BR", "XX")
                 ' String.Replace is ordinal and ignores Option Compare Text. It replaces every
-                ' remaining "BR" in the copied text, not only language codes.
-                Dim replaceText As String = Lertotal.Replace("BR", "XX")
+                ' remaining "BR" that stands as a whole word; words containing it are kept.
+                Dim replaceText As String = System.Text.RegularExpressions.Regex.Replace(Lertotal, "\bBR\b", "XX")
                 ' The third argument is append = True, so text is added to the end if the target
                 ' file already exists.
                 My.Computer.FileSystem.WriteAllText(PastaLocalNovoNome, replaceText, True)
@@ -587,7 +607,7 @@ Public Class FrmEditorIdiomaXml
                 Dim TextoExcluir As String = Me.ListView1.Items(ListView1.FocusedItem.Index).SubItems(2).Text
                 If IO.File.Exists(TextoExcluir) Then
                     If IsFileInUse(TextoExcluir) Then
-                        Sucesso = True
+                        Sucesso = False
                     Else
                         ' Opening with FileShare.None throws if another process holds the file;
                         ' the Catch then logs it and nothing is deleted.
