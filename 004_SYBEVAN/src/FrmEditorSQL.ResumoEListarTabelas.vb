@@ -23,7 +23,7 @@ Partial Public Class FrmEditorSQL
         e.Text = e.Text & " (" & TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "editorsql", "10053") & ")"
 
         Try
-            Dim conn As New SQLite.SQLiteConnection()
+            Using conn As New SQLite.SQLiteConnection()
 
             Dim sql As String = ""
             ' Single quotes are doubled so the table name stays one SQL string literal: O'Brien
@@ -91,6 +91,7 @@ Partial Public Class FrmEditorSQL
             End Using
 
             conn.Close()
+            End Using
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -119,7 +120,7 @@ Partial Public Class FrmEditorSQL
                                         , DATA_TYPE 'TIPO'
                                         , CHARACTER_MAXIMUM_LENGTH 'TAMANHO'
                                         , CASE WHEN COLUMN_DEFAULT='' OR COLUMN_DEFAULT IS NULL  THEN '' ELSE CONCAT(' DEFAULT ','""', COLUMN_DEFAULT, '""') END 'PADRAO'
-                                        , CASE WHEN IS_NULLABLE='NO' THEN ' NULL ' ELSE ' NOT NULL ' END 'NULO'
+                                        , CASE WHEN IS_NULLABLE='NO' THEN ' NOT NULL ' ELSE ' NULL ' END 'NULO'
                                         , CASE WHEN COLUMN_KEY='PRI' THEN ' PK ' ELSE '' END 'PRIMARIA'
                                         , EXTRA
                                         FROM  
@@ -140,7 +141,7 @@ Partial Public Class FrmEditorSQL
                                         )  TABELA
                                         WHERE TABLE_NAME = @tabela  "
 
-            Dim conn2 As New MySql.Data.MySqlClient.MySqlConnection(CONNECTION_STRING_SQL)
+            Using conn2 As New MySql.Data.MySqlClient.MySqlConnection(CONNECTION_STRING_SQL)
             Dim cmd As MySqlCommand = conn2.CreateCommand()
             cmd.CommandText = sql
             cmd.Parameters.AddWithValue("@banco", BancoConexao)
@@ -149,7 +150,7 @@ Partial Public Class FrmEditorSQL
 
             lv.Items.Clear()
 
-            Dim reader As MySqlDataReader = cmd.ExecuteReader()
+            Using reader As MySqlDataReader = cmd.ExecuteReader()
             Do While reader.Read()
                 Dim objOrdem As String = ""
                 Dim objCampo As String = ""
@@ -194,8 +195,10 @@ Partial Public Class FrmEditorSQL
             ' Ajusta as colunas caso não haja valor para que represente no mínimo o tamanho do cabeçalho
             lv.AutoResizeColumns(ColumnHeaderAutoResizeStyle.HeaderSize)
             reader.Close()
+            End Using
             cmd = Nothing
             conn2.Close()
+            End Using
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -209,7 +212,7 @@ Partial Public Class FrmEditorSQL
         Dim nomeBackup As String = e.Text
 
         Try
-            Dim conn As New NpgsqlConnection
+            Using conn As New NpgsqlConnection
             Dim sql = New NpgsqlCommand
             Dim sqlAptr As NpgsqlDataAdapter
             Dim ds As New DataSet
@@ -259,8 +262,9 @@ Partial Public Class FrmEditorSQL
                     If Not IsDBNull(dr("ORDEM")) Then objOrdem = dr("ORDEM")
                     If Not IsDBNull(dr("CAMPO")) Then objCampo = dr("CAMPO")
                     If Not IsDBNull(dr("TIPO")) Then objTipo = dr("TIPO")
+                    If Not IsDBNull(dr("TAMANHO")) Then objTamanho = dr("TAMANHO").ToString
                     If Not IsDBNull(dr("PADRAO")) Then objPadrao = dr("PADRAO")
-                    If Not IsDBNull(dr("NULO")) Then objNulo = IIf(dr("NULO").ToString.ToUpper = "YES", "NUL", "NOT NULL")
+                    If Not IsDBNull(dr("NULO")) Then objNulo = IIf(dr("NULO").ToString.ToUpper = "YES", "NULL", "NOT NULL")
                     ' is_identity is "YES" only for identity columns.
                     If Not IsDBNull(dr("AUTO")) Then objAuto = IIf(dr("AUTO").ToString.ToUpper = "YES", "AUTO", "")
 
@@ -288,6 +292,7 @@ Partial Public Class FrmEditorSQL
             End If
 
             conn.Close()
+            End Using
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -307,7 +312,7 @@ Partial Public Class FrmEditorSQL
         Dim resultado As String = ""
 
         Try
-            Dim conn As New SQLite.SQLiteConnection()
+            Using conn As New SQLite.SQLiteConnection()
             Dim aItens As String() = {}
 
             Dim sql As String = ""
@@ -332,9 +337,9 @@ Partial Public Class FrmEditorSQL
 
                         If Not IsDBNull(rdr(0)) Then
                             objSQL = rdr(0).ToString
-                            ' The split happens on every comma. If several rows were read, the
-                            ' last one read replaces aItens.
-                            aItens = objSQL.Split(","c)
+                            ' The split happens on every comma outside the type parentheses. If
+                            ' several rows were read, the last one read replaces aItens.
+                            aItens = DividirColunas(objSQL)
                         End If
                     Loop
 
@@ -352,25 +357,25 @@ Partial Public Class FrmEditorSQL
                         ' t (id ...". "(" is at index 14, so Mid(...,16) gives "id INTEGER PRIMARY
                         ' KEY", and the name is "id".
                         Dim objCampoPrametro As String = Mid(objCampo, 2)
-                        Dim objDetalhe As String = Mid(objCampoPrametro, objCampoPrametro.IndexOf("(") + 2)
+                        Dim objDetalhe As String = Mid(objCampoPrametro, objCampoPrametro.IndexOf("(") + 2).Trim()
 
                         Dim objNomeCampoPrincipal As String = Mid(objDetalhe, 1, objDetalhe.IndexOf(" "))
 
                         ' Column names are compared without regard to case.
                         If objNomeCampoPrincipal.ToLower = Campo.ToLower Then
-                            resultado = objDetalhe.Replace("(", "").Replace(")", "")
+                            resultado = objDetalhe.Replace("(", "").Replace(")", "").Trim()
                             Exit For
                         End If
 
                     Else
-                        ' Later items start with the space that followed the comma, and Mid(...,2)
-                        ' drops it. " name TEXT)" becomes "name TEXT)", and the text up to the
+                        ' Later items start with the spaces or line break that followed the comma,
+                        ' and Trim drops them. " name TEXT)" becomes "name TEXT)", and the text up to the
                         ' first space, "name", is compared.
-                        Dim objCampoPrametro As String = Mid(objCampo, 2)
+                        Dim objCampoPrametro As String = objCampo.Trim()
                         Dim objNomeCampoPrincipal As String = Mid(objCampoPrametro, 1, objCampoPrametro.IndexOf(" "))
 
                         If objNomeCampoPrincipal.ToLower = Campo.ToLower Then
-                            resultado = objCampoPrametro.Replace("(", "").Replace(")", "")
+                            resultado = objCampoPrametro.Replace("(", "").Replace(")", "").Trim()
                             Exit For
                         End If
 
@@ -380,6 +385,7 @@ Partial Public Class FrmEditorSQL
             End If
 
             conn.Close()
+            End Using
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -388,6 +394,27 @@ Partial Public Class FrmEditorSQL
         End Try
 
         Return resultado
+    End Function
+
+    Private Shared Function DividirColunas(texto As String) As String()
+        Dim itens As New System.Collections.Generic.List(Of String)
+        Dim nivel As Integer = 0
+        Dim inicio As Integer = 0
+        For i As Integer = 0 To texto.Length - 1
+            Select Case texto(i)
+                Case "("c
+                    nivel += 1
+                Case ")"c
+                    nivel -= 1
+                Case ","c
+                    If nivel <= 1 Then
+                        itens.Add(texto.Substring(inicio, i - inicio))
+                        inicio = i + 1
+                    End If
+            End Select
+        Next
+        itens.Add(texto.Substring(inicio))
+        Return itens.ToArray()
     End Function
 
     ''' <summary>
