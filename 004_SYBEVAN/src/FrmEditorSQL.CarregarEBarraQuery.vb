@@ -157,7 +157,9 @@ Partial Public Class FrmEditorSQL
         Dim tb As TbInfo = TryCast((TryCast(sender, FastColoredTextBox)).Tag, TbInfo)
 
         If tb.bookmarksLineId.Contains(TryCast(sender, FastColoredTextBox)(e.LineIndex).UniqueId) Then
-            e.Graphics.FillEllipse(New LinearGradientBrush(New Rectangle(0, e.LineRect.Top, 15, 15), Color.White, Color.Red, 45.0F), 0, e.LineRect.Top, 15, 15)
+            Using brush As New LinearGradientBrush(New Rectangle(0, e.LineRect.Top, 15, 15), Color.White, Color.Red, 45.0F)
+                e.Graphics.FillEllipse(brush, 0, e.LineRect.Top, 15, 15)
+            End Using
             e.Graphics.DrawEllipse(Pens.PowderBlue, 0, e.LineRect.Top, 15, 15)
         End If
 
