@@ -181,8 +181,8 @@ Partial Public Class FrmEditorSQL
             ' A background thread does not keep the process alive, so a query still running does
             ' not block closing the application.
             trd.IsBackground = True
-            trd.Start()
             FuncoesSQL.lParaProcessamento = False
+            trd.Start()
             BtnParar.Enabled = True
         Catch ex As Exception
 
