@@ -177,8 +177,8 @@ Partial Public Class FrmEditorSQL
 
     Private Sub TvTabelas_AfterSelect(sender As Object, e As TreeViewEventArgs) Handles TvTabelas.AfterSelect
 
-        ' Column lists are filled only by NodeMouseClick. Selecting a table here, e.g. by
-        ' keyboard, updates the label text but leaves the lists as they were.
+        ' Selecting a table here, e.g. by keyboard, updates the label text and fills the column
+        ' lists for that table, as NodeMouseClick does.
         If TvTabelas.Nodes.Count > 0 Then
 
             If e.Node.Level = 1 Then
@@ -202,6 +202,11 @@ Partial Public Class FrmEditorSQL
                 End If
 
                 Detalhamento(e.Node.Level, e.Node.Tag)
+
+                FuncoesSQL.CAMPOS_TABELA = FuncoesSQL.GetChildNodes(e.Node)
+                FuncoesSQL.CAMPOS_CRIAR_TABELA = FuncoesSQL.GetChildNodesCriarTabela(e.Node)
+                FuncoesSQL.CAMPOS_VALORES_INSERIR = FuncoesSQL.GetChildNodesInserirTabela(e.Node)
+                FuncoesSQL.CAMPOS_VALORES_UPDATE = FuncoesSQL.GetChildNodesUpdateTabela(e.Node)
 
             ElseIf e.Node.Level = 0 Then
 
