@@ -203,10 +203,10 @@ Partial Public Class FrmEditorSQL
                     ' This StreamWriter overload overwrites an existing file and writes UTF-8.
                     Using sw As New StreamWriter(SalvarDialogo.FileName)
                         ' Escreva os cabeçalhos como a primeira linha
-                        sw.WriteLine(String.Join(";", headers))
+                        sw.WriteLine(String.Join(";", headers.Select(AddressOf CampoCsv)))
                         ' Escreva cada linha de dados como uma linha subsequente
                         For Each line In rows
-                            sw.WriteLine(String.Join(";", line))
+                            sw.WriteLine(String.Join(";", line.Select(AddressOf CampoCsv)))
                         Next
                     End Using
                     ' The file opens only after the writer is disposed, so its contents are
@@ -224,6 +224,13 @@ Partial Public Class FrmEditorSQL
     Private Sub XBtnResultadoSalvarClick(sender As Object, e As EventArgs)
         SalvarResultadoGrid()
     End Sub
+
+    Private Function CampoCsv(valor As String) As String
+        If valor IsNot Nothing AndAlso valor.IndexOfAny(New Char() {";"c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
+            Return """" & valor.Replace("""", """""") & """"
+        End If
+        Return valor
+    End Function
 
 
 End Class
