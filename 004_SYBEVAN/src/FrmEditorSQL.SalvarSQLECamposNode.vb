@@ -65,6 +65,7 @@ Partial Public Class FrmEditorSQL
                 End If
 
                 progressBar.Visible = True
+                barStatus.Visible = True
                 ' Maximum equals the row count, so one increment per row ends exactly at Maximum.
                 progressBar.Maximum = gridResultadoSQL.Rows.Count
 
@@ -204,7 +205,7 @@ Partial Public Class FrmEditorSQL
             Dim TextoAnterior As Integer = ResultFaster.SelectionStart
 
             ResultFaster.SelectionStart = ResultFaster.SelectionStart
-            ResultFaster.SelectionLength = 1
+            ResultFaster.SelectionLength = 0
 
             ' The name is padded with spaces so it does not merge with adjacent tokens.
             ResultFaster.SelectedText = " " & TextoSelecionado & " "
@@ -234,7 +235,7 @@ Partial Public Class FrmEditorSQL
         e.Text = NomeTabela & " (" & TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "editorsql", "10053") & ")"
 
         Try
-            Dim MySqlConnection As SqlConnection = New SqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+            Using MySqlConnection As SqlConnection = New SqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
 
             Dim commandMySQL As SqlCommand = MySqlConnection.CreateCommand()
 
@@ -255,7 +256,7 @@ Partial Public Class FrmEditorSQL
 
             MySqlConnection.Open()
 
-            Dim reader As SqlDataReader = commandMySQL.ExecuteReader()
+            Using reader As SqlDataReader = commandMySQL.ExecuteReader()
 
             Dim camposSelect As String = ""
             While reader.Read()
@@ -285,8 +286,10 @@ Partial Public Class FrmEditorSQL
             TabelaNode.Expand()
 
             reader.Close()
+            End Using
             commandMySQL = Nothing
             MySqlConnection.Close()
+            End Using
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
@@ -315,7 +318,7 @@ Partial Public Class FrmEditorSQL
         e.Text = NomeTabela & " (" & TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "editorsql", "10053") & ")"
 
         Try
-            Dim dbconn As OleDbConnection = New OleDbConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+            Using dbconn As OleDbConnection = New OleDbConnection(FuncoesSQL.CONNECTION_STRING_SQL)
             Dim camposSelect As String = ""
 
             dbconn.Open()
@@ -413,6 +416,7 @@ Partial Public Class FrmEditorSQL
 
             dbconn.Close()
             TabelaNode.Expand()
+            End Using
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
