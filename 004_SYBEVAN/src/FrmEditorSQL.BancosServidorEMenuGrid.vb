@@ -42,9 +42,9 @@ Partial Public Class FrmEditorSQL
         ' columns. If the query fails, the node stays empty.
         NoPai.Nodes.Clear()
 
+        Dim cn As New NpgsqlConnection
         Try
 
-            Dim cn As New NpgsqlConnection
             Dim cmd As New NpgsqlCommand
             Dim da As NpgsqlDataAdapter
             Dim ds As New DataSet
@@ -58,7 +58,7 @@ Partial Public Class FrmEditorSQL
             cmd.CommandType = CommandType.Text
             cmd.CommandText = "SELECT column_name as ""CAMPO""
 ,Case When character_maximum_length is null THEN data_type ELSE CONCAT(data_type,'(',character_maximum_length,')') END ""DETALHE""
-,Case When is_nullable = 'NO' THEN ' NULL ' ELSE ' NOT NULL ' END ""NULO""
+,Case When is_nullable = 'NO' THEN ' NOT NULL ' ELSE ' NULL ' END ""NULO""
 ,Case When column_default is null THEN '' ELSE CONCAT(' DEFAULT ',column_default) END ""PADRAO""
 FROM information_schema.columns WHERE table_catalog = @catalogo AND table_name = @tabela AND table_schema NOT IN ('pg_catalog', 'information_schema') ORDER BY ordinal_position;"
             ' Passes "" rather than Nothing so the parameter always carries a value. An empty
@@ -131,6 +131,8 @@ FROM information_schema.columns WHERE table_catalog = @catalogo AND table_name =
         Catch ex As Exception
             Logerrors(ex)
             PopupShow("Erro", ex.Message, "erro64x64")
+        Finally
+            cn.Dispose()
         End Try
     End Sub
 
@@ -320,6 +322,7 @@ FROM information_schema.columns WHERE table_catalog = @catalogo AND table_name =
                 FuncoesSQL.CONNECTION_STRING_SQLSERVER = "Server=" & ServidorSelecionado.Trim() & ";" & "Port=" & PortaSelecionada & ";" & "Database=postgres;" & "User Id=" & bancodedados.Encriptacao.DecryptData(FuncoesSQL.UsuarioSelecionado.Trim()) & ";" & "Password=" & bancodedados.Encriptacao.DecryptData(FuncoesSQL.SenhaSelecionada.Trim()) & ";"
 
                 Dim listItemBancos = FuncoesSQL.GetDatabaseNamesPostgres(FuncoesSQL.CONNECTION_STRING_SQLSERVER)
+                BancoConexao = ServidorSalvo
 
                 BtnBancos.Text = BancoConexao
                 BtnBancos.Tag = BancoConexao
