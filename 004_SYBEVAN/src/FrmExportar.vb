@@ -13,6 +13,7 @@ Imports System.IO
 Public Class FrmExportar
     Private storedx As Integer
     Private storedy As Integer
+    Private exportando As Boolean
 
     Public Enum ProgressBarColor As Integer
         Green = &H1
@@ -208,7 +209,7 @@ Public Class FrmExportar
     ''' </summary>
     Private Sub CkListaTabelas_ItemCheck(sender As Object, e As ItemCheckEventArgs) Handles ckListaTabelas.ItemCheck
         Dim itemSelected As String = CType(ckListaTabelas.SelectedItem, String)
-        If e.NewValue = CheckState.Checked Then
+        If e.NewValue = CheckState.Checked OrElse ckListaTabelas.CheckedItems.Count > 1 Then
             btnExportar.Enabled = True
         Else
             btnExportar.Enabled = False
@@ -233,6 +234,7 @@ Public Class FrmExportar
     End Sub
 
     Private Sub BtnExportar_Click(sender As Object, e As EventArgs) Handles btnExportar.Click
+        If exportando Then Return
         Dim ItensSelecionados As Integer = 0
         Dim Tamanho As Integer = ckListaTabelas.Items.Count - 1
         For i As Integer = 0 To Tamanho
@@ -286,9 +288,11 @@ Public Class FrmExportar
 
         lblSalvando.Visible = True
 
+        exportando = True
+        Try
         ' Option Compare Text makes these Tipo tests case-insensitive, so "Excel" matches "excel".
         If Tipo = "excel" Then
-            Dim DADOS = New OleDbConnection(CONNECTION_STRING)
+            Using DADOS As New OleDbConnection(CONNECTION_STRING)
             DADOS.Open()
             Me.UseWaitCursor = True
 
@@ -322,8 +326,9 @@ Public Class FrmExportar
                 Popup.PopupShow(_OcorreuErro, _NaoPossivelExportar, "erro64x64")
             End If
             DADOS.Close()
+            End Using
         ElseIf Tipo = "csv" Then
-            Dim DADOS = New OleDbConnection(CONNECTION_STRING)
+            Using DADOS As New OleDbConnection(CONNECTION_STRING)
             DADOS.Open()
             Me.UseWaitCursor = True
 
@@ -351,9 +356,10 @@ Public Class FrmExportar
                 Popup.PopupShow(_OcorreuErro, _NaoPossivelExportar, "erro64x64")
             End If
             DADOS.Close()
+            End Using
 
         ElseIf Tipo = "html" Then
-            Dim DADOS = New OleDbConnection(CONNECTION_STRING)
+            Using DADOS As New OleDbConnection(CONNECTION_STRING)
             DADOS.Open()
             Me.UseWaitCursor = True
 
@@ -381,9 +387,10 @@ Public Class FrmExportar
                 Popup.PopupShow(_OcorreuErro, _NaoPossivelExportar, "erro64x64")
             End If
             DADOS.Close()
+            End Using
 
         ElseIf Tipo = "xml" Then
-            Dim DADOS = New OleDbConnection(CONNECTION_STRING)
+            Using DADOS As New OleDbConnection(CONNECTION_STRING)
             DADOS.Open()
             Me.UseWaitCursor = True
 
@@ -411,9 +418,10 @@ Public Class FrmExportar
                 Popup.PopupShow(_OcorreuErro, _NaoPossivelExportar, "erro64x64")
             End If
             DADOS.Close()
+            End Using
         ElseIf Tipo = "web" Then
             Dim NomeDaTabela As String = ""
-            Dim DADOS = New OleDbConnection(CONNECTION_STRING)
+            Using DADOS As New OleDbConnection(CONNECTION_STRING)
             DADOS.Open()
             Me.UseWaitCursor = True
 
@@ -472,7 +480,12 @@ Public Class FrmExportar
                 Popup.PopupShow(_OcorreuErro, _NaoPossivelExportar, "erro64x64")
             End If
             DADOS.Close()
+            End Using
         End If
+        Finally
+            Me.UseWaitCursor = False
+            exportando = False
+        End Try
         lblSalvando.Visible = False
     End Sub
 
@@ -484,11 +497,11 @@ Public Class FrmExportar
 
     Private Function DatatableToExcel(ByVal dtTemp As DataTable, Titulo As String, Arquivo As String) As Boolean
         Dim Status As Boolean = False
-        Dim ExcelApp As Microsoft.Office.Interop.Excel.Application
-        Dim xlLivro As Microsoft.Office.Interop.Excel.Workbook
-        Dim xlPlan As Microsoft.Office.Interop.Excel.Worksheet
+        Dim ExcelApp As Microsoft.Office.Interop.Excel.Application = Nothing
+        Dim xlLivro As Microsoft.Office.Interop.Excel.Workbook = Nothing
+        Dim xlPlan As Microsoft.Office.Interop.Excel.Worksheet = Nothing
         Dim NumLinhas As Integer
-        Dim xlTab As Microsoft.Office.Interop.Excel.Worksheet
+        Dim xlTab As Microsoft.Office.Interop.Excel.Worksheet = Nothing
         Try
             lblTabela.Text = _LendoTabela & " " & Titulo & " ..."
             BarraProgresso1.Visible = True
@@ -543,7 +556,7 @@ Public Class FrmExportar
                     ExcelApp.Cells(NumLinha + 1, i) = dr(dc.ColumnName)
                 Next
             Next
-            xlPlan.Columns.AutoFit()
+            xlTab.Columns.AutoFit()
             ' Deleting first keeps SaveAs from meeting an existing file, since DisplayAlerts is
             ' not turned off on this instance.
             If File.Exists(Arquivo) Then File.Delete(Arquivo)
@@ -560,12 +573,29 @@ Public Class FrmExportar
             BarraProgresso1.Visible = False
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            Try
+                If ExcelApp IsNot Nothing Then
+                    ExcelApp.DisplayAlerts = False
+                    ExcelApp.Quit()
+                End If
+            Catch
+            End Try
             Status = False
             BarraProgresso1.Value = 0
             lblTabela.Text = ""
             lblSalvando.Visible = False
             BarraProgresso1.Visible = False
             Popup.PopupShow(_OcorreuErro, ex.Message, "erro64x64")
+        Finally
+            Try
+                If xlTab IsNot Nothing Then Marshal.ReleaseComObject(xlTab)
+                If xlPlan IsNot Nothing Then Marshal.ReleaseComObject(xlPlan)
+                If xlLivro IsNot Nothing Then Marshal.ReleaseComObject(xlLivro)
+                If ExcelApp IsNot Nothing Then Marshal.ReleaseComObject(ExcelApp)
+            Catch
+            End Try
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
         End Try
 
         Return Status
