@@ -44,6 +44,7 @@ Public Class FrmExternos
         txtPrograma.Text = ""
         txtParametros.Text = ""
         lblAcao.Text = "novo"
+        lblCodigo.Text = "0"
         CheckBox1.Checked = False
         ListView1.Items.Clear()
         txtTitulo.Focus()
@@ -95,18 +96,21 @@ Public Class FrmExternos
                 ' item.
                 lvi = New ListViewItem
             End While
+            oledbRead.Close()
 
         Catch ex As Exception
             Call ErrorLogs.Logerrors(ex)
             Popup.PopupShow(Idiomas._Atencao, ex.Message, "erro64x64")
+        Finally
+            oledbConn.Close()
         End Try
 
     End Sub
 
     'listar programas
     Public Sub ListarProgramas()
+        Dim oledbConn As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
         Try
-            Dim oledbConn As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
             Dim sql As String = ""
             oledbConn.Open()
             sql = "SELECT * FROM programas ORDER BY titulo"
@@ -151,6 +155,8 @@ Public Class FrmExternos
         Catch ex As Exception
             Call ErrorLogs.Logerrors(ex)
             Call Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbCrLf & ex.Message, "erro64x64")
+        Finally
+            oledbConn.Close()
         End Try
 
     End Sub
