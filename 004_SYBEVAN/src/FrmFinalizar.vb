@@ -62,14 +62,16 @@ ByVal lParam As Integer) As Integer
     Private Sub FrmFinalizar_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         Dim oMemory As New clsMemory
         oMemory = Nothing
-        Me.Dispose()
+        If Not Me.Modal Then Me.Dispose()
     End Sub
 
     Private Sub BtnSim_Paint(sender As Object, e As PaintEventArgs) Handles btnSim.Paint
         Dim formGraphics As Graphics = e.Graphics
-        ' Draw the shadow text to the screen.
-        formGraphics.DrawString("Kovan", New Font("Arial", 40), New SolidBrush(System.Drawing.Color.Gray), 55.0F, 55.0F)
-        ' Draw string to screen.
-        formGraphics.DrawString("Kovan", New Font("Arial", 40), New SolidBrush(System.Drawing.Color.Black), 50.0F, 50.0F)
+        Using fonte As New Font("Arial", 40), pincelSombra As New SolidBrush(System.Drawing.Color.Gray), pincelTexto As New SolidBrush(System.Drawing.Color.Black)
+            ' Draw the shadow text to the screen.
+            formGraphics.DrawString("Kovan", fonte, pincelSombra, 55.0F, 55.0F)
+            ' Draw string to screen.
+            formGraphics.DrawString("Kovan", fonte, pincelTexto, 50.0F, 50.0F)
+        End Using
     End Sub
 End Class
