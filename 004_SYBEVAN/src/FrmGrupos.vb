@@ -58,6 +58,7 @@ Public Class FrmGrupos
         funcoes.Enter_Para_Tab(e)
 
         If e.Control AndAlso e.KeyCode = Keys.S Then
+            e.SuppressKeyPress = True
             btnSalvar.PerformClick()
         ElseIf e.Control AndAlso e.KeyCode = Keys.Delete Then
             btnExcluir.PerformClick()
@@ -130,6 +131,8 @@ Public Class FrmGrupos
             ErrorLogs.Logerrors(ex)
             popup.PopupShow(TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _OcorreuErro & vbNewLine & ex.Message, "erro64x64")
 
+        Finally
+            Conn.Dispose()
         End Try
 
     End Sub
