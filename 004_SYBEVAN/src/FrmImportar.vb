@@ -104,9 +104,11 @@ Public Class FrmImportar
                                     Call ListarGrupos(FrmTelaInicial.TreeView1, FrmTelaInicial.ControleTab, "novo", "", True, 0, 1)
                                     FrmTelaInicial.AtualizarListagem("")
                                 Else
+                                    erros += 1
                                     warnings.Add("[" & Idiomas._Linha & ": " & numberID & "] " & Idiomas._grupo & " '" & titulo & "' " & Idiomas._JaExiste)
                                 End If
                             Else
+                                erros += 1
                                 warnings.Add("[" & Idiomas._Linha & ": " & numberID & "] " & Idiomas._grupo & " '" & titulo & "' " & Idiomas._JaExiste)
                             End If
                         End If
@@ -150,11 +152,11 @@ Public Class FrmImportar
                             BarraProgresso1.Value += 1
                             lblSalvando.Visible = True
 
-                            ' A blank or non-numeric id throws here, and the Catch below then ends
-                            ' the whole import. Rows saved before that point stay saved. The same
-                            ' goes for grupo at the next line and for any non-numeric altura,
-                            ' largura, autentica, audio or cor.
-                            Dim id As Integer = CInt(row.Cells("id").Value)
+                            ' With ChkID checked, a blank or non-numeric id throws here, and the
+                            ' Catch below then ends the whole import. Rows saved before that point
+                            ' stay saved. The same goes for grupo at the next line and for any
+                            ' non-numeric altura, largura, autentica, audio or cor.
+                            Dim id As Integer = If(ChkID.Checked, CInt(row.Cells("id").Value), 0)
                             Dim grupo_principal As Integer = CInt(row.Cells("grupo").Value)
                             Dim tipo As String = IIf(row.Cells("tipo").Value Is Nothing OrElse row.Cells("tipo").Value.ToString.Trim = "", "", row.Cells("tipo").Value)
                             Dim imagem As String = IIf(row.Cells("imagem").Value Is Nothing OrElse row.Cells("imagem").Value.ToString.Trim = "", "", row.Cells("imagem").Value)
@@ -353,8 +355,8 @@ Public Class FrmImportar
         BarraProgresso1.Visible = False
         lblTabela.Text = ""
         ' Only rows that raise erros open the warning list. In the groups branch, an existing or
-        ' unsaved group only adds a warning and leaves erros at 0, so such a run ends with the
-        ' success message. After a caught exception erros is 1 and the list may be empty; then
+        ' unsaved group also raises erros, so such a run opens the warning list. After a caught
+        ' exception erros is 1 and the list may be empty; then
         ' neither the list nor the success message is shown.
         If erros > 0 Then
             Dim mensagem As New FrmMensagemAviso
@@ -512,7 +514,7 @@ Public Class FrmImportar
 
                     ' StreamReader reads UTF-8 unless the file has a byte order mark, so accented
                     ' text saved in another code page is misread.
-                    Dim objReader As New StreamReader(txtOrigem.Text.Trim)
+                    Using objReader As New StreamReader(txtOrigem.Text.Trim)
                     Dim i As Integer = 1
                     Do While objReader.Peek() <> -1
                         line = objReader.ReadLine()
@@ -532,6 +534,7 @@ Public Class FrmImportar
                         End If
                         i = i + 1
                     Loop
+                    End Using
                     If DataGridView1.Rows.Count > 0 Then
                         btnImportar.Enabled = True
                     End If
@@ -547,7 +550,9 @@ Public Class FrmImportar
                     ' does not choose a table for XML.
                     xmlFile = XmlReader.Create(txtOrigem.Text.Trim, New XmlReaderSettings())
                     Dim dsInfo As New DataSet()
-                    dsInfo.ReadXml(xmlFile)
+                    Using xmlFile
+                        dsInfo.ReadXml(xmlFile)
+                    End Using
                     DataGridView1.DataSource = dsInfo.Tables(0)
                     If DataGridView1.Rows.Count > 0 Then
                         btnImportar.Enabled = True
