@@ -17,7 +17,7 @@ Public Class FrmImpressoras
 
         'pressionou CTRL+S
         If e.Control = True And e.KeyCode = Keys.S Then
-            SalvarRegistro()
+            btnSalvar.PerformClick()
 
             'pressionou CTRL+DELETE
         ElseIf e.Control = True And e.KeyCode = Keys.Delete Then
@@ -40,6 +40,7 @@ Public Class FrmImpressoras
                 Resposta.chkMostrar.Visible = False
 
                 Dim SeguirParaSaida As DialogResult = Resposta.ShowDialog(Me)
+                Resposta.Dispose()
                 If SeguirParaSaida = Windows.Forms.DialogResult.OK Then
                     Close()
                 End If
@@ -306,6 +307,9 @@ Public Class FrmImpressoras
 
                 'remove conexao do listbox
                 RemoverTab(My.Forms.FrmTelaInicial.ControleTab, "CONEXOES#" & txtGrupo.Text)
+
+                'abre novamente as conexoes do grupo
+                AbrirConexaoGrupo("CONEXOES#" & txtGrupo.Text, CStr(NomeGrupo(CInt(txtGrupo.Text))), My.Forms.FrmTelaInicial.cmbTextoConexao, My.Forms.FrmTelaInicial.ControleTab)
 
                 'aguardar
                 Thread.Sleep(1000)
