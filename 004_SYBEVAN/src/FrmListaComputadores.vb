@@ -57,6 +57,7 @@ Public Class FrmListaComputadores
                 subEntry.Dispose()
             Next
         End If
+        rootEntry.Dispose()
         Me.Cursor = Cursors.Arrow
         Me.UseWaitCursor = False
     End Sub
