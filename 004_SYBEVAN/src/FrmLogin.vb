@@ -143,6 +143,8 @@ Public Class FrmLogin
             Logerrors(ex)
             TelaMensagem(Me, "|ConectarAutomaticamente|" & _OcorreuErro, _OcorreuErro & vbCrLf & _AcessoNegado & vbCrLf & ex.Message, False, True, "Ok", My.Resources.erro, 314, 133, "finalizar")
             Return False
+        Finally
+            Con.Close()
         End Try
         Return False
     End Function
@@ -266,6 +268,8 @@ Public Class FrmLogin
             TelaMensagem(Me, "|Confirmar|" & _OcorreuErro, _OcorreuErro & vbCrLf & _AcessoNegado & vbCrLf & ex.Message, False, True, "Ok", My.Resources.erro, 314, 133, "finalizar")
             txtUsuario.Focus()
             Exit Sub
+        Finally
+            Con.Close()
         End Try
     End Sub
 End Class
