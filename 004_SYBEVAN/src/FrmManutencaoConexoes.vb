@@ -50,6 +50,7 @@ Public Class FrmManutencaoConexoes
         Dim BancoTemp As New OleDbConnection(CONNECTION_STRING)
 
         Dim SqlTemp As String = ""
+        Dim dr As OleDbDataReader = Nothing
 
         ' With CodigoGrupo 0 and an empty label, the other handlers treat the view as the group
         ' list.
@@ -84,7 +85,7 @@ Public Class FrmManutencaoConexoes
             SqlTemp = "SELECT * FROM grupos WHERE D_E_L_E_T_='N'  order by id, grupoprincipal"
 
             Dim cmd As New OleDbCommand(SqlTemp, BancoTemp)
-            Dim dr As OleDbDataReader = cmd.ExecuteReader
+            dr = cmd.ExecuteReader
 
             Dim ListaGrupos As New List(Of Dictionary(Of String, String))
             Dim SubGrupos As New List(Of Dictionary(Of String, String))
@@ -191,6 +192,8 @@ Public Class FrmManutencaoConexoes
             Me.UseWaitCursor = False
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), ex.Message, "erro64x64")
         Finally
+            If dr IsNot Nothing Then dr.Close()
+            BancoTemp.Close()
             Me.Cursor = Cursors.Default
             Me.UseWaitCursor = False
         End Try
@@ -207,6 +210,8 @@ Public Class FrmManutencaoConexoes
 
         Dim GrupoPrincipal = ""
         Dim Controles = 0
+        Dim BancoTemp As New OleDbConnection(CONNECTION_STRING)
+        Dim dr As OleDbDataReader = Nothing
 
         Try
 
@@ -236,7 +241,6 @@ Public Class FrmManutencaoConexoes
             DispositivosToolStripMenuItem.Enabled = True
 
 
-            Dim BancoTemp As New OleDbConnection(CONNECTION_STRING)
             'Atribuindo commands sqls
             Dim SqlTemp As String = ""
             Dim Tipo As String = ""
@@ -263,7 +267,7 @@ Public Class FrmManutencaoConexoes
 
             Dim cmd As New OleDbCommand(SqlTemp, BancoTemp)
 
-            Dim dr As OleDbDataReader = cmd.ExecuteReader
+            dr = cmd.ExecuteReader
 
             While dr.Read
 
@@ -348,6 +352,8 @@ Public Class FrmManutencaoConexoes
             Me.UseWaitCursor = False
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), ex.Message, "erro64x64")
         Finally
+            If dr IsNot Nothing Then dr.Close()
+            BancoTemp.Close()
 
             Me.Cursor = Cursors.Default
             Me.UseWaitCursor = False
@@ -371,7 +377,7 @@ Public Class FrmManutencaoConexoes
                 Dim GrupoPrincipal As String = ""
 
                 ' At group level the tag is the id string, so "7" gives 7.
-                GrupoSelecionado = Val(Itemselecionado)
+                If CodigoGrupo = 0 Then GrupoSelecionado = Val(Itemselecionado)
 
                 If CodigoGrupo = 0 Then ' Se o Codigo do Grupo for igual a zero
 
@@ -721,6 +727,7 @@ Public Class FrmManutencaoConexoes
 
         'Mostrar o grupo Principal
         Try
+            If CodigoGrupo <> 0 Then Exit Try
             Dim GrupoTemp As String = ""
             ' Errors here are only logged, without a popup.
             Dim GrupoExiste = BuscarGrupoPrincipal(e.Item.Tag)
@@ -729,7 +736,7 @@ Public Class FrmManutencaoConexoes
                 GrupoTemp = " (" & TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10008") & ": " & NomeGrupo(GrupoExiste) & ")"
                 LblNomeGrupo.ForeColor = Color.DarkRed
             End If
-            ' The label text is cleared on every selection change, in either view, so tests of
+            ' The label text is cleared on every selection change in the group list, so tests of
             ' LblNomeGrupo.Text = "" made after a selection see it empty.
             LblNomeGrupo.Text = ""
         Catch ex As Exception
@@ -833,6 +840,8 @@ Public Class FrmManutencaoConexoes
                                     ErrorLogs.Logerrors(ex)
                                     Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10009"), ex.Message, "erro64x64")
 
+                                Finally
+                                    Banco.Dispose()
                                 End Try
                             End With
                         End If
@@ -965,14 +974,18 @@ Public Class FrmManutencaoConexoes
             e.DrawDefault = True
         Else
             If e.Item.Selected Then
-                e.Graphics.FillRectangle(New SolidBrush(Color.DimGray), e.Bounds)
+                Using Pincel As New SolidBrush(Color.DimGray)
+                    e.Graphics.FillRectangle(Pincel, e.Bounds)
+                End Using
 
-                TextRenderer.DrawText(e.Graphics,
-                                     e.SubItem.Text,
-                                     New Font(Font, FontStyle.Regular),
-                                      New Point(e.Bounds.Left + 3, e.Bounds.Top + 2),
-                                      Color.White,
-                                      Color.DimGray)
+                Using Fonte As New Font(Font, FontStyle.Regular)
+                    TextRenderer.DrawText(e.Graphics,
+                                         e.SubItem.Text,
+                                         Fonte,
+                                          New Point(e.Bounds.Left + 3, e.Bounds.Top + 2),
+                                          Color.White,
+                                          Color.DimGray)
+                End Using
             Else
                 e.DrawDefault = True
             End If
