@@ -29,6 +29,7 @@ Public Class FrmMegaMover
         ' Tags hold the storage node id: the move button returns it and double-click looks the
         ' node up by it.
         noRaiz.Tag = NoPai.Id
+        noRaiz.Name = NoPai.Id
 
         Call DisplayNodesRecursive(nodes, NoPai, TreeView1.Nodes(0), 0)
 
@@ -155,6 +156,7 @@ Public Class FrmMegaMover
             ' below.
             NoPai = nodes.Single(Function(n) n.Id = e.Node.Tag)
 
+            childNodes(0).Nodes.Clear()
             Dim SubPasta = DisplayNodesRecursive(nodes, NoPai, childNodes(0), 0)
 
             ' Expanding only when folders were added keeps empty folders collapsed.
