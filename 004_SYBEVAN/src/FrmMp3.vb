@@ -152,6 +152,7 @@ Public Class FrmMp3
         Dim xmlRead As New XmlTextReader(Arquivo)
         ' With no resolver, external DTDs or entities referenced by the file are not fetched.
         xmlRead.XmlResolver = Nothing
+        Try
         While (xmlRead.Read())
             ' instanciando os dados de propriedades
             Select Case xmlRead.NodeType
@@ -198,9 +199,11 @@ Public Class FrmMp3
         ArquivoPlaylist = Arquivo
         UpdateRecentFiles(Arquivo)
         modINI.WriteIni(ArquivoIniMp3, "Configuração", "Playlist", Arquivo)
+        Finally
         ' Fechar arquivo XML
         xmlRead.Close()
         xmlRead.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -322,6 +325,7 @@ Public Class FrmMp3
         xArquivo = xmlPlaylist
 
         FilePls = System.Xml.XmlWriter.Create(Arquivo, xArquivo)
+        Try
 
         FilePls.WriteStartDocument()
         FilePls.WriteStartElement("controls")
@@ -346,7 +350,7 @@ Public Class FrmMp3
                 Dim Comentarios As String = TagMusica.Comment
                 Dim Arquivo2 As String = CType(.Items(j).Tag, String)
 
-                If System.IO.File.Exists(Arquivo) Then
+                If System.IO.File.Exists(Arquivo2) Then
                     FilePls.WriteStartElement("control")
                     FilePls.WriteAttributeString("musica", TituloMusica)
                     FilePls.WriteAttributeString("artista", Artista)
@@ -362,8 +366,10 @@ Public Class FrmMp3
 
         FilePls.WriteEndDocument()
         FilePls.Flush()
+        Finally
         FilePls.Close()
         FilePls.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -486,14 +492,15 @@ Public Class FrmMp3
 
     ''' <summary>
     ''' Shuffle and repeat are re-read from the INI on every press, so toggling them only affects
-    ''' the player at the next press. When lPlay is False, a new player playlist is built from every
-    ''' row in list order. Otherwise the current play state is toggled.
+    ''' the player at the next press. When lPlay is False and the player is not paused, a new
+    ''' player playlist is built from every row in list order. Otherwise the current play state is
+    ''' toggled.
     ''' </summary>
     Private Sub TocarPlaylist()
         Try
             lAleatorio = CType(modINI.ReadIni(ArquivoIniMp3, "Configuração", "Aleatorio", False), Boolean)
             lLoop = CType(modINI.ReadIni(ArquivoIniMp3, "Configuração", "Repetir", False), Boolean)
-            If lPlay = False Then
+            If lPlay = False AndAlso Wmp1.playState <> WMPPlayState.wmppsPaused Then
                 FuncoesMP3.LimparArquivoPlaylist()
                 Dim wmploy As WMPLib.IWMPPlaylist
                 wmploy = Wmp1.playlistCollection.newPlaylist("soundsToPlay")
