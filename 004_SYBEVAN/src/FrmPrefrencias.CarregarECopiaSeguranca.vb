@@ -36,6 +36,7 @@ Partial Public Class FrmPrefrencias
         Dim conn As OleDbConnection = New OleDbConnection(CONNECTION_STRING)
         Dim strSql As String = ""
 
+        Try
         conn.Open()
 
         strSql = "SELECT * FROM configuracoes WHERE ID = 1"
@@ -135,6 +136,7 @@ Partial Public Class FrmPrefrencias
             ' column is null. A null key falls back to the profile's SRKey.
             TxtCloudSYBEVANChave.Text = IIf(IsDBNull(dr2("chave")) = True, DecryptData(sRKey), DecryptData(dr2("chave").ToString))
         Loop
+        dr2.Close()
         cmd2 = Nothing
 
         strSql = "SELECT * FROM nuvem WHERE ID = 5"
@@ -149,7 +151,9 @@ Partial Public Class FrmPrefrencias
         cmd3 = Nothing
 
 
-        conn.Close()
+        Finally
+            conn.Close()
+        End Try
 
         ' If any of the three Mega fields is empty, the fields stay editable and the info button
         ' is off. The button's Tag holds the text key (10063 or 10061) that is looked up in the
