@@ -54,9 +54,9 @@ Partial Public Class FrmPrefrencias
     Private Function GetSybevanInformacao() As Boolean
         Dim pStatus = False
         Try
-            ' This stops only when both user and password are blank. Exit Function returns False
+            ' This stops when either user or password is blank. Exit Function returns False
             ' here, and the Finally block still resets the cursor.
-            If (TxtCloudSYBEVANUsuario.Text.Trim = "") And TxtCloudSYBEVANSenha.Text.Trim = "" Then
+            If (TxtCloudSYBEVANUsuario.Text.Trim = "") Or TxtCloudSYBEVANSenha.Text.Trim = "" Then
                 MsgBox(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10011"), MsgBoxStyle.Critical, TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"))
                 Exit Function
             End If
