@@ -31,16 +31,19 @@ Public Class FrmPropriedadeTreeView
             xmlsettings.Encoding = New System.Text.UTF8Encoding(False)
             ' Relative path, so the file lands in the current working directory and replaces any
             ' earlier one.
-            Dim writer As XmlWriter = XmlWriter.Create("listadispositivos.xml", xmlsettings)
+            Using writer As XmlWriter = XmlWriter.Create("listadispositivos.xml", xmlsettings)
             writer.WriteStartDocument()
             writer.WriteStartElement("controls")
-            ' A selected category sits directly under the root and a selected property one level
-            ' lower, so either branch reaches the root's list of categories.
-            If PropertyGrid1.SelectedGridItem.GridItemType = GridItemType.Category Then
-                categories = PropertyGrid1.SelectedGridItem.Parent.GridItems
-            Else
-                categories = PropertyGrid1.SelectedGridItem.Parent.Parent.GridItems
+            ' Categories exist only in a categorized view, and the root's list of categories is
+            ' reached by walking up from the selected item, whatever its depth.
+            If (PropertyGrid1.PropertySort And PropertySort.Categorized) = 0 Then
+                PropertyGrid1.PropertySort = PropertySort.CategorizedAlphabetical
             End If
+            Dim raiz As GridItem = PropertyGrid1.SelectedGridItem
+            Do While raiz.Parent IsNot Nothing
+                raiz = raiz.Parent
+            Loop
+            categories = raiz.GridItems
 
             For Each cat As Object In categories
                 If (CType(cat, GridItem).GridItemType = GridItemType.Category) Then
@@ -63,6 +66,7 @@ Public Class FrmPropriedadeTreeView
             writer.Flush()
             writer.Close()
             writer.Dispose()
+            End Using
             Me.DialogResult = DialogResult.OK
             Me.Close()
 
