@@ -40,7 +40,9 @@ Public Class FrmSelecionaFlags
         For Each file As String In files
 
             ' Only .png files are loaded, each keyed by its file name.
-            ListaImagemFlags.Images.Add(Path.GetFileName(file), Image.FromFile(file))
+            Using img As Image = Image.FromFile(file)
+                ListaImagemFlags.Images.Add(Path.GetFileName(file), New Bitmap(img))
+            End Using
 
         Next
 
