@@ -95,6 +95,7 @@ Public Class FrmSybevanMover
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            Throw
         Finally
             Processando(Me, LblMensagem, "", True)
         End Try
@@ -163,6 +164,7 @@ Public Class FrmSybevanMover
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            Throw
         Finally
             Processando(Me, LblMensagem, "", True)
         End Try
@@ -171,7 +173,7 @@ Public Class FrmSybevanMover
     End Sub
 
     Private Sub BtnMover_Click(sender As Object, e As EventArgs) Handles btnMover.Click
-        If TreeView1.Nodes.Count > 0 Then
+        If TreeView1.Nodes.Count > 0 AndAlso TreeView1.SelectedNode IsNot Nothing Then
 
             Dim Tag As String = TreeView1.SelectedNode.Tag
 
