@@ -17,12 +17,12 @@ Partial Public Class FrmTelaInicial
         ' When the configured telnet program is missing, nothing happens and no message is shown.
         If IO.File.Exists(bancodedados.ProgramaTelnet) Then
             Try
-                Dim connec As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
+                Using connec As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
                 Dim sSQL As String = ""
                 connec.Open()
                 sSQL = "SELECT * FROM equipamentos WHERE D_E_L_E_T_='N' AND id = " & id
                 Dim cmd As New OleDb.OleDbCommand(sSQL, connec)
-                Dim dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
+                Using dr As OleDb.OleDbDataReader = cmd.ExecuteReader()
                 ' One client starts per matching row, and none when the id matches nothing.
                 While dr.Read()
                     Dim endereco As String = dr("endereco").ToString
@@ -43,7 +43,9 @@ Partial Public Class FrmTelaInicial
                     Dim p As Process = Process.Start(Start)
                 End While
                 dr.Close()
+                End Using
                 connec.Close()
+                End Using
             Catch ex As Exception
                 Logerrors(ex)
                 TelaMensagem(Me, Idiomas._OcorreuErro, Idiomas._OcorreuErro & vbNewLine & ex.Message, 0, 1, "OK", My.Resources.erro64x64, 314, 133, "finalizar")
