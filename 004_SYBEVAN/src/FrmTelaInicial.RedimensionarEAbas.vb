@@ -124,15 +124,14 @@ Partial Public Class FrmTelaInicial
         If e.Location.X < 3 And e.Location.Y < 3 Then
             ResizeDir = ResizeDirection.TopLeft
         ElseIf e.Location.X < 3 And e.Location.Y > Me.Height - 3 Then
-            ' The bottom-left corner and the left edge return early, leaving ResizeDir at whatever
-            ' it held before.
-            Exit Sub
+            ' The bottom-left corner and the left edge set their own directions.
+            ResizeDir = ResizeDirection.BottomLeft
         ElseIf e.Location.X > Me.Width - 3 And e.Location.Y > Me.Height - 3 Then
             ResizeDir = ResizeDirection.BottomRight
         ElseIf e.Location.X > Me.Width - 3 And e.Location.Y < 3 Then
             ResizeDir = ResizeDirection.TopRight
         ElseIf e.Location.X < 3 Then
-            Exit Sub
+            ResizeDir = ResizeDirection.Left
         ElseIf e.Location.X > Me.Width - 3 Then
             ResizeDir = ResizeDirection.Right
         ElseIf e.Location.Y < 3 Then
@@ -258,9 +257,10 @@ Partial Public Class FrmTelaInicial
             Dim conteudo As String = lblBotaoClicado.Text
             Dim nome As String = Mid(conteudo, 1, InStr(conteudo, "#", CompareMethod.Text) - 1)
             Dim Codigo As Integer = Mid(conteudo, InStr(conteudo, "#", CompareMethod.Text) + 1, Len(conteudo))
-            ' Needs a selected node that has a parent. No is the parent's index, passed to the
-            ' edit form and to the list rebuild.
-            Dim No As Integer = TreeView1.SelectedNode.Parent.Index
+            ' No is the selected node's parent index, passed to the edit form and to the list
+            ' rebuild; 0 when no node or a top-level node is selected.
+            Dim No As Integer = If(TreeView1.SelectedNode Is Nothing OrElse TreeView1.SelectedNode.Parent Is Nothing, 0, TreeView1.SelectedNode.Parent.Index)
+            Dim Nivel As Integer = If(TreeView1.SelectedNode Is Nothing, 0, TreeView1.SelectedNode.Level)
 
             ' The group returned for this code, prefixed with "CONEXAO#", is the group tag passed
             ' to ListarGrupos after a save.
@@ -280,7 +280,7 @@ Partial Public Class FrmTelaInicial
                 End With
 
                 If fImp.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    dispositivos.ListarGrupos(TreeView1, ControleTab, "", ConteudoGrupo, True, No, TreeView1.SelectedNode.Level)
+                    dispositivos.ListarGrupos(TreeView1, ControleTab, "", ConteudoGrupo, True, No, Nivel)
                     ListaTodosDispositivos("")
                 End If
                 fImp = Nothing
@@ -295,7 +295,7 @@ Partial Public Class FrmTelaInicial
                     .Timer1.Enabled = True
                 End With
                 If frmd.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    dispositivos.ListarGrupos(TreeView1, ControleTab, "", ConteudoGrupo, True, No, TreeView1.SelectedNode.Level)
+                    dispositivos.ListarGrupos(TreeView1, ControleTab, "", ConteudoGrupo, True, No, Nivel)
                     ListaTodosDispositivos("")
                 End If
                 frmd = Nothing
@@ -310,7 +310,7 @@ Partial Public Class FrmTelaInicial
                     .Timer1.Enabled = True
                 End With
                 If frm.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    dispositivos.ListarGrupos(TreeView1, ControleTab, "", ConteudoGrupo, True, No, TreeView1.SelectedNode.Level)
+                    dispositivos.ListarGrupos(TreeView1, ControleTab, "", ConteudoGrupo, True, No, Nivel)
                     ListaTodosDispositivos("")
                 End If
                 frm = Nothing
