@@ -75,9 +75,8 @@ Partial Public Class FrmTelaInicial
                         e.Node.ContextMenuStrip = MenuGrupos
                     End If
                     selecao = e.Node.Tag
-                    ' The parent is fetched by its position among the root nodes, so it is the
-                    ' clicked node's own parent only when the clicked node sits at level 1.
-                    Dim tagPai As String = TreeView1.Nodes.Item(e.Node.Parent.Index).Tag 'pegando node pai
+                    ' The parent tag is read from the clicked node's own parent.
+                    Dim tagPai As String = e.Node.Parent.Tag 'pegando node pai
                     ' Takes the characters from position 6 up to the first "#". For "12345name#7",
                     ' InStr gives 10, the length is 4 and the result is "name". A "#" before
                     ' position 6 gives a negative length and Mid throws.
