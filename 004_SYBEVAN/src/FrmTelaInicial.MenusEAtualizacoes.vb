@@ -265,7 +265,7 @@ Partial Public Class FrmTelaInicial
             If cmbProgramas.Items.Count > 0 And cmbProgramas.SelectedIndex > 0 Then
                 Dim Comb As ComboTagLista = cmbProgramas.Items(cmbProgramas.SelectedIndex)
                 Dim Chave As String = Comb.ItemData
-                Dim Conn As OleDbConnection = New OleDbConnection(CONNECTION_STRING)
+                Using Conn As OleDbConnection = New OleDbConnection(CONNECTION_STRING)
                 Dim strsql As String = ""
                 Conn.Open()
                 strsql = "SELECT * FROM programas WHERE id = ?"
@@ -273,7 +273,7 @@ Partial Public Class FrmTelaInicial
                 Dim Cmd As OleDbCommand = New OleDbCommand(strsql, Conn)
                 ' A non-numeric ItemData throws here. The error is logged and shown by the Catch.
                 Cmd.Parameters.AddWithValue("?", CInt(Chave))
-                Dim myReader As OleDbDataReader = Cmd.ExecuteReader()
+                Using myReader As OleDbDataReader = Cmd.ExecuteReader()
 
                 While myReader.Read
                     Dim CaminhoPrograma As String = myReader("programa").ToString
@@ -293,6 +293,8 @@ Partial Public Class FrmTelaInicial
                     End If
                 End While
                 myReader.Close() : Conn.Close()
+                End Using
+                End Using
             End If
         Catch ex As Exception
             Call ErrorLogs.Logerrors(ex)
@@ -347,7 +349,7 @@ Partial Public Class FrmTelaInicial
                 Dim strCodigos As String = ""
                 For Each abas As Control In ControleTab.TabPages
                     'Verifica se .Sybevan Drive não está na listagem
-                    If abas.Tag.ToString.ToLower.Contains("clouddrive") = False Then strCodigos &= Mid(abas.Tag, CInt(abas.Tag.LastIndexOf("#") + 2), _SettingsSysMenuID) & ","
+                    If abas.Tag.ToString.ToLower.Contains("clouddrive") = False Then strCodigos &= Mid(abas.Tag, CInt(abas.Tag.IndexOf("#") + 2), _SettingsSysMenuID).Split("#"c)(0) & ","
                 Next
 
                 ' Drops the trailing comma: "12,15," becomes "12,15".
@@ -362,7 +364,7 @@ Partial Public Class FrmTelaInicial
                 strCodigos.ToLower.Contains("gcrdrive") Or
                 strCodigos.ToLower.Contains("dropbox") Then Exit Sub
 
-                Dim Conn As OleDbConnection = New OleDbConnection(CONNECTION_STRING)
+                Using Conn As OleDbConnection = New OleDbConnection(CONNECTION_STRING)
                 Dim strsql As String = ""
                 Dim Status As String = ""
                 Dim Codigos() As String = strCodigos.Split(","c)
@@ -376,7 +378,7 @@ Partial Public Class FrmTelaInicial
                     ' A non-numeric code throws here, and this handler has no Try.
                     Cmd.Parameters.AddWithValue("?", CInt(Codigo))
                 Next
-                Dim myReader As OleDbDataReader = Cmd.ExecuteReader()
+                Using myReader As OleDbDataReader = Cmd.ExecuteReader()
                 Do While myReader.Read
                     Dim Cod As String = myReader("ID").ToString
                     Dim Titulo As String = myReader("Titulo").ToString
@@ -410,10 +412,11 @@ Partial Public Class FrmTelaInicial
                     .ListView1.Items.Add(item1)
                 Loop
                 myReader.Close()
-                ' The dialog is modal. The connection stays open until it closes; the reader is
-                ' already closed.
-                .ShowDialog()
+                End Using
                 Conn.Close()
+                End Using
+                ' The dialog is modal. The reader and the connection are already closed.
+                .ShowDialog()
             End With
         End If
     End Sub
@@ -456,7 +459,7 @@ Partial Public Class FrmTelaInicial
     Private Sub BtnPesquisaRapida_MouseDown(sender As Object, e As MouseEventArgs) Handles btnPesquisaRapida.MouseDown
         If e.Button = MouseButtons.Left Then
             MenusPesquisaRapida.Hide()
-            Dim pointResult As Point = New Point(Control.MousePosition.X, Control.MousePosition.Y)
+            Dim pointResult As Point = btnMenu.PointToClient(New Point(Control.MousePosition.X, Control.MousePosition.Y))
             MenusPesquisaRapida.Show(btnMenu, pointResult)
         End If
     End Sub
@@ -490,9 +493,17 @@ Partial Public Class FrmTelaInicial
             Dim atualizacao05 As String = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "atualizacao", "10005")
             Dim atualizacao06 As String = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "atualizacao", "10006")
 
-            ' The versions are compared as text under Option Compare Text, not as numbers. A
-            ' server string that sorts at or before the installed version counts as up to date.
-            If textoVersao >= Text Then
+            ' The versions are compared part by part as numbers, a missing part counting as 0 and
+            ' the build text after "+" left out. A server version at or before the installed
+            ' version counts as up to date.
+            Dim partesInstalada() As String = textoVersao.Split("+"c)(0).Split("."c)
+            Dim partesServidor() As String = Text.Trim.Split("."c)
+            Dim comparacao As Integer = 0
+            For parte As Integer = 0 To Math.Max(partesInstalada.Length, partesServidor.Length) - 1
+                comparacao = Val(If(parte < partesInstalada.Length, partesInstalada(parte), "0")).CompareTo(Val(If(parte < partesServidor.Length, partesServidor(parte), "0")))
+                If comparacao <> 0 Then Exit For
+            Next
+            If comparacao >= 0 Then
                 Call TelaMensagem(Me, atualizacao01, atualizacao02 & vbNewLine & atualizacao03 & ": " & textoVersao & textgrid & vbNewLine & atualizacao04 & ": " & Text.ToString, False, True, "Ok", My.Resources.confirmar64x64, 314, 160, "finalizar")
             Else
                 Dim deseja As DialogResult = TelaMensagem(Me, atualizacao01, atualizacao06 & vbNewLine & atualizacao03 & ": " & textoVersao & textgrid & vbNewLine & atualizacao04 & ": " & Text.ToString & vbNewLine & vbNewLine & atualizacao05, True, True, "", My.Resources.ajuda64x64, 314, 160, "finalizar")
