@@ -329,6 +329,9 @@ Partial Public Class FrmTelaInicial
                 Catch ex As Exception
                     ErrorLogs.Logerrors(ex)
                     Popup.PopupShow(Idiomas._OcorreuErro, ex.Message, "erro64x64")
+                Finally
+                    cmd.Dispose()
+                    conn.Dispose()
                 End Try
             End If
 
@@ -620,7 +623,7 @@ Partial Public Class FrmTelaInicial
             sub_tc.SelectedTab.BorderStyle = BorderStyle.None
 
             'Remove borda TAB
-            sub_tc.Region = New Region(New System.Drawing.RectangleF(Me.Left, (Me.Top - HTLEFT), Me.Width, Me.Height))
+            sub_tc.Region = New Region(New System.Drawing.RectangleF(0, -HTLEFT, Me.Width, Me.Height))
             ' Only the first control whose name contains "painel", in any case, is hidden.
             For Each o As Control In sub_tc.TabPages.Item(0).Controls
                 If o.Name.ToLower.Contains("painel") Then
