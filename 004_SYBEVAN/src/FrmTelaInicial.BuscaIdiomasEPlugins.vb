@@ -240,7 +240,7 @@ Partial Public Class FrmTelaInicial
             ' Hiding the menu first makes a second click move it to the new position instead of
             ' leaving it open where it was.
             MenuIdiomas.Hide()
-            Dim newLocation As Point = New Point(Me.MenuIdiomas.Left, Me.MenuIdiomas.Top + (Me.MenuIdiomas.Height))
+            Dim newLocation As Point = New Point(0, Me.BtnIdioma.Height)
             MenuIdiomas.Show(BtnIdioma, newLocation)
         End If
     End Sub
@@ -462,7 +462,7 @@ Partial Public Class FrmTelaInicial
         Dim mId As String = sender.tag
         If (mId <> "") Then
             Try
-                Dim myConnOpened As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
+                Using myConnOpened As New OleDb.OleDbConnection(bancodedados.CONNECTION_STRING)
                 Dim myRsSelect As String = ""
                 myConnOpened.Open()
                 ' OleDb parameters are matched by position to "?", so the name "@id" has no
@@ -493,6 +493,7 @@ Partial Public Class FrmTelaInicial
                 Loop
                 myRs.Close()
                 myConnOpened.Close()
+                End Using
             Catch ex As Exception
                 ErrorLogs.Logerrors(ex)
                 Popup.PopupShow(Idiomas._OcorreuErro, ex.Message, "erro64x64")
@@ -535,7 +536,7 @@ Partial Public Class FrmTelaInicial
         FrmConexoesAbertas.Height = 300
         FrmConexoesAbertas.StartPosition = FormStartPosition.Manual
         Dim telaAtual As Screen = Screen.FromPoint(Cursor.Position)
-        FrmConexoesAbertas.Location = New Point(CInt((telaAtual.WorkingArea.Width - FrmConexoesAbertas.Width) / 2), telaAtual.WorkingArea.Bottom - FrmConexoesAbertas.Height - 26)
+        FrmConexoesAbertas.Location = New Point(telaAtual.WorkingArea.Left + CInt((telaAtual.WorkingArea.Width - FrmConexoesAbertas.Width) / 2), telaAtual.WorkingArea.Bottom - FrmConexoesAbertas.Height - 26)
         FrmConexoesAbertas.Show()
     End Sub
 
