@@ -37,6 +37,8 @@ Public Class FrmTips
         Dim cliente As New System.Net.WebClient
         Dim reader As New System.IO.StreamReader(cliente.OpenRead(url))
         TxtArquivoDicas.Text = reader.ReadToEnd
+        reader.Close()
+        cliente.Dispose()
         ' The downloaded list overwrites dicas.xml in the program folder on every open.
         Dim arq_dicas As String = Application.StartupPath & "\dicas.xml"
         Dim writer As New IO.StreamWriter(arq_dicas)
