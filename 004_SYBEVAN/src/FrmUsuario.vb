@@ -37,31 +37,37 @@ Public Class FrmUsuario
         If txtUsuario.Text = "" Then
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10045"), "erro64x64")
             txtUsuario.Focus()
+            Exit Sub
         End If
 
         If txtSenha.Text = "" Then
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10048"), "erro64x64")
             txtSenha.Focus()
+            Exit Sub
         End If
 
         If txtNome.Text = "" Then
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10047"), "erro64x64")
             txtNome.Focus()
+            Exit Sub
         End If
 
         If txtEmail.Text = "" Then
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10046"), "erro64x64")
             txtEmail.Focus()
+            Exit Sub
         End If
 
         If txtPergunta.Text = "" Then
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10049"), "erro64x64")
             txtPergunta.Focus()
+            Exit Sub
         End If
 
         If txtResposta.Text = "" Then
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10050"), "erro64x64")
             txtResposta.Focus()
+            Exit Sub
         End If
 
         Dim criarsenha As String = "N"
@@ -97,6 +103,7 @@ Public Class FrmUsuario
 
         Dim Sql As String = ""
         Dim bloqueado As String
+        Dim dr As OleDbDataReader = Nothing
 
         Timer1.Enabled = False
 
@@ -106,7 +113,6 @@ Public Class FrmUsuario
             Sql = "SELECT * FROM usuarios WHERE id = ?"
             Dim objcmd As New OleDbCommand(Sql, objConn)
             objcmd.Parameters.AddWithValue("@id", CInt(lblCodigo.Text))
-            Dim dr As OleDbDataReader
             dr = objcmd.ExecuteReader
 
             Dim i As Integer = 0
@@ -143,6 +149,9 @@ Public Class FrmUsuario
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(Idiomas._OcorreuErro, ex.Message, "erro64x64")
             Exit Sub
+        Finally
+            If dr IsNot Nothing AndAlso Not dr.IsClosed Then dr.Close()
+            objConn.Close()
         End Try
 
     End Sub
