@@ -131,11 +131,20 @@ Module Funcoes
         Dim PathRegistro As String = "HARDWARE\DESCRIPTION\System\CentralProcessor"
         ' OpenSubKey returns Nothing for a missing key, and the following member call then throws.
         ' Processor details come from entry 0 only.
-        Dim reg As Integer = Registry.LocalMachine.OpenSubKey(PathRegistro, False).SubKeyCount
-        Dim clockprocessa As String = Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0").GetValue("~mhz")
-        Dim Modelo As String = Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0").GetValue("ProcessorNameString")
-        Dim Fabricante As String = Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0").GetValue("VendorIdentifier")
-        Dim ID As String = Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0").GetValue("Identifier")
+        Dim reg As Integer
+        Dim clockprocessa As String = ""
+        Dim Modelo As String = ""
+        Dim Fabricante As String = ""
+        Dim ID As String = ""
+        Using chaveCpus As RegistryKey = Registry.LocalMachine.OpenSubKey(PathRegistro, False)
+            reg = chaveCpus.SubKeyCount
+        End Using
+        Using chaveCpu As RegistryKey = Registry.LocalMachine.OpenSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0")
+            clockprocessa = chaveCpu.GetValue("~mhz")
+            Modelo = chaveCpu.GetValue("ProcessorNameString")
+            Fabricante = chaveCpu.GetValue("VendorIdentifier")
+            ID = chaveCpu.GetValue("Identifier")
+        End Using
         Dim Ram As String = " - " & Idiomas._Memoria & " " & ShowTotalFileSize(My.Computer.Info.TotalPhysicalMemory)
         Return Modelo & " " & ID & Ram
 
@@ -214,7 +223,7 @@ Module Funcoes
 
         Dim de As New DirectoryEntry("LDAP://" & ldapServerName & "/ou=People,dc=" & Dominio1 & ",dc=" & Dominio2)
         Dim deSearch As New DirectorySearcher(de)
-        Dim results As SearchResultCollection
+        Dim results As SearchResultCollection = Nothing
         Dim result As SearchResult
         Dim emails As New Hashtable
 
@@ -229,15 +238,21 @@ Module Funcoes
             results = deSearch.FindAll
             For Each result In results
                 ' Entries are keyed by uid with cn as the value; entries with an empty cn are
-                ' skipped. A repeated uid makes Hashtable.Add throw, and the Catch then returns
-                ' only the entries gathered so far. A failed bind or search returns an empty
-                ' table.
+                ' skipped. A repeated uid keeps its first entry. A failed bind or search is
+                ' logged and returns an empty table.
                 If Not result.GetDirectoryEntry.Properties("cn").Value = "" Then
-                    emails.Add(result.GetDirectoryEntry.Properties("uid").Value, result.GetDirectoryEntry.Properties("cn").Value)
+                    If Not emails.ContainsKey(result.GetDirectoryEntry.Properties("uid").Value) Then
+                        emails.Add(result.GetDirectoryEntry.Properties("uid").Value, result.GetDirectoryEntry.Properties("cn").Value)
+                    End If
                 End If
             Next
         Catch ex As Exception
+            Logerrors(ex)
             Return emails
+        Finally
+            If results IsNot Nothing Then results.Dispose()
+            deSearch.Dispose()
+            de.Dispose()
         End Try
 
         Return emails
@@ -260,9 +275,16 @@ Module Funcoes
 
         lbADUsers.Items.Clear()
 
-        For Each searchResult As SearchResult In adSearch.FindAll
-            lbADUsers.Items.Add(searchResult.Properties("name")(0).ToString())
-        Next
+        Try
+            Using resultados As SearchResultCollection = adSearch.FindAll
+                For Each searchResult As SearchResult In resultados
+                    lbADUsers.Items.Add(searchResult.Properties("name")(0).ToString())
+                Next
+            End Using
+        Finally
+            adSearch.Dispose()
+            ldapPath.Dispose()
+        End Try
 
     End Sub
 
@@ -312,6 +334,18 @@ Module Funcoes
                     sb.Append("a")
                 Case comE.Contains(c)
                     sb.Append("e")
+                Case comU.Contains(c)
+                    sb.Append("u")
+                Case comO.Contains(c)
+                    sb.Append("o")
+                Case comY.Contains(c)
+                    sb.Append("y")
+                Case comI.Contains(c)
+                    sb.Append("i")
+                Case comAE.Contains(c)
+                    sb.Append("ae")
+                Case comNi.Contains(c)
+                    sb.Append("n")
                 Case Else
                     sb.Append(c)
             End Select
@@ -447,12 +481,12 @@ Module Funcoes
         Dim staFile As String = ""
 
         If File.Exists(arquivoxml) Then
-            Dim reader As System.IO.StreamReader
-            reader = New System.IO.StreamReader(arquivoxml, True)
+            Using reader As New System.IO.StreamReader(arquivoxml, True)
 
-            Do While reader.Peek <> -1
-                staFile = staFile & reader.ReadLine & vbNewLine
-            Loop
+                Do While reader.Peek <> -1
+                    staFile = staFile & reader.ReadLine & vbNewLine
+                Loop
+            End Using
 
             finalarq = staFile & vbNewLine
 
@@ -495,6 +529,9 @@ Module Funcoes
             End If
         Catch
             Return ""
+        Finally
+            If RegHandler IsNot Nothing Then RegHandler.Close()
+            If RegHandler2 IsNot Nothing Then RegHandler2.Close()
         End Try
 
     End Function
