@@ -127,6 +127,11 @@ Module FuncoesGoogle
         request.Q = "'" & Origem & "' in parents and trashed=false"
         Dim Usuario As String = request.QuotaUser
         Dim resultado As FileList = request.Execute
+        If Err.Number <> 0 Then
+            ErrorLogs.Logerrors(Err.GetException())
+            MsgBox(Err.Description, vbCritical + vbOKOnly, "Erro")
+            Err.Clear()
+        End If
         Dim resultados As IList(Of Google.Apis.Drive.v3.Data.File) = resultado.Files
         Dim ListaIcone_ = 6
         If resultados IsNot Nothing AndAlso resultados.Any Then
@@ -137,10 +142,12 @@ Module FuncoesGoogle
             Dim CountArquivos As Integer = 0
             For Each arquivo In resultados
 
-                ' Overwritten for every item, so the owner of the last listed item remains. The
-                ' settings are not saved here.
-                My.Settings.gNome = arquivo.Owners(0).DisplayName
-                My.Settings.gFoto = arquivo.Owners(0).PhotoLink
+                ' Updated only from items owned by the current user. The settings are not saved
+                ' here.
+                If arquivo.Owners(0).[Me] = True Then
+                    My.Settings.gNome = arquivo.Owners(0).DisplayName
+                    My.Settings.gFoto = arquivo.Owners(0).PhotoLink
+                End If
                 Aguarde.Text = "Lendo " & arquivo.Name & "..."
                 If arquivo.MimeType.Contains("folder") Then
                     CountPastas = CountPastas + 1
@@ -243,8 +250,10 @@ Module FuncoesGoogle
             Dim Extensao As String = ""
 
             For Each arquivo In resultados
-                My.Settings.gNome = arquivo.Owners(0).DisplayName
-                My.Settings.gFoto = arquivo.Owners(0).PhotoLink
+                If arquivo.Owners(0).[Me] = True Then
+                    My.Settings.gNome = arquivo.Owners(0).DisplayName
+                    My.Settings.gFoto = arquivo.Owners(0).PhotoLink
+                End If
                 Aguarde.Text = "Lendo " & arquivo.Name & "..."
                 If arquivo.MimeType.Contains("folder") Then
                     Dim grupo As ListViewGroup = Lista.Groups("Pastas")
@@ -448,6 +457,11 @@ Module FuncoesGoogle
         End If
         Dim Usuario As String = request.QuotaUser
         Dim resultado As FileList = request.Execute
+        If Err.Number <> 0 Then
+            ErrorLogs.Logerrors(Err.GetException())
+            MsgBox(Err.Description, vbCritical + vbOKOnly, "Erro")
+            Err.Clear()
+        End If
         Dim resultados As IList(Of Google.Apis.Drive.v3.Data.File) = resultado.Files
 
 
@@ -460,8 +474,10 @@ Module FuncoesGoogle
             Dim CountArquivos As Integer = 0
             For Each arquivo In resultados
 
-                My.Settings.gNome = arquivo.Owners(0).DisplayName
-                My.Settings.gFoto = arquivo.Owners(0).PhotoLink
+                If arquivo.Owners(0).[Me] = True Then
+                    My.Settings.gNome = arquivo.Owners(0).DisplayName
+                    My.Settings.gFoto = arquivo.Owners(0).PhotoLink
+                End If
                 Aguarde.Text = "Lendo " & arquivo.Name & "..."
                 If arquivo.MimeType.Contains("folder") Then
                     CountPastas = CountPastas + 1
@@ -796,7 +812,9 @@ Module FuncoesGoogle
                 Using response = request.GetResponse
                     Using imageStream As Stream = response.GetResponseStream
                         'create bitmap object
-                        imgResult = New Bitmap(Image.FromStream(imageStream))
+                        Using imgOrigem As Image = Image.FromStream(imageStream)
+                            imgResult = New Bitmap(imgOrigem)
+                        End Using
                     End Using
                 End Using
             End If
