@@ -39,11 +39,15 @@ Module FuncoesMP3
                              Duracao.Seconds.ToString.PadLeft(2, CChar("0")))
     End Function
     Function AnoMP3(ByVal Ano As String) As String
-        If IsNothing(Ano) = True Then
+        If IsNothing(Ano) = True OrElse Ano.Trim = "" Then
             Return ""
         End If
-        ' Ano must convert to a date or CType throws, since nothing here catches it. Nothing
-        ' returns an empty string above.
+        Dim AnoNumero As Integer
+        If Integer.TryParse(Ano.Trim, AnoNumero) Then
+            Return AnoNumero.ToString
+        End If
+        ' Ano must convert to a date or CType throws, since nothing here catches it. Nothing or
+        ' an empty string returns an empty string above, and a bare year number returns as is.
         Dim Yearz As DateTime = CType(Ano, DateTime)
         Return Year(CType(Ano, DateTime))
     End Function
