@@ -185,7 +185,7 @@ Module FuncoesSQL
 
         For Each tn As TreeNode In tnode.Nodes
             'Retorna o nome do campo
-            Dim Texto As String = tn.Text.Replace("[", ",").Replace("]", "")
+            Dim Texto As String = tn.Text.Replace("[", "").Replace("]", "")
             Dim Tipo As String = Mid(Texto, Texto.IndexOf(" ") + 1, Len(Texto))
             ' For "Codigo int" this adds ", <Codigo  int>". The name comes from the raw node text
             ' and the type from Texto, with its leading space kept as in GetChildNodesCriarTabela.
@@ -209,11 +209,11 @@ Module FuncoesSQL
 
         For Each tn As TreeNode In tnode.Nodes
             'Retorna o nome do campo
-            Dim Texto As String = tn.Text.Replace("[", ",").Replace("]", "")
+            Dim Texto As String = tn.Text.Replace("[", "").Replace("]", "")
             Dim Tipo As String = Mid(Texto, Texto.IndexOf(" ") + 1, Len(Texto))
             ' For "Codigo int" this adds ", [Codigo] =  <Codigo int>", using the whole cleaned
             ' node text as the placeholder.
-            SqlUpdate = SqlUpdate & vbNewLine & vbTab & ", [" & Mid(tn.Text, 1, tn.Text.IndexOf(" ")) & "] =  <" & Texto & ">"
+            SqlUpdate = SqlUpdate & vbNewLine & vbTab & ", [" & Mid(Texto, 1, Texto.IndexOf(" ")) & "] =  <" & Texto & ">"
             If tnode.Nodes.Count > 0 Then
                 GetChildNodesUpdateTabela(tn)
             End If
@@ -288,6 +288,7 @@ Module FuncoesSQL
     ''' <param name="Mensagem">Mensagem a nivel de usuario</param>
     Public Function ExportarParaExcel(ByVal DataGridView1 As DataGridView, ByVal BarraProgresso1 As ToolStripProgressBar, ByVal Mensagem As ToolStripLabel) As String
 
+        Dim objApp As Excel.Application = Nothing
         Try
             BarraProgresso1.Visible = True
             BarraProgresso1.Value = 0
@@ -296,7 +297,7 @@ Module FuncoesSQL
 
             ' Excel is started through COM, so it must be installed. The instance is made visible
             ' at the end and left open for the user.
-            Dim objApp As Excel.Application = New Excel.Application()
+            objApp = New Excel.Application()
             ' With alerts off, Excel does not raise its own prompts while the sheet is filled.
             objApp.Application.DisplayAlerts = False
             Dim objBook As Excel.Workbook = objApp.Workbooks.Add(System.Reflection.Missing.Value)
@@ -328,6 +329,10 @@ Module FuncoesSQL
             ExportarParaExcel = ""
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            If objApp IsNot Nothing Then
+                objApp.Quit()
+                ReleaseObject(objApp)
+            End If
             Return ex.Message
         Finally
             ' Runs on success and on failure, so the bar never stays visible.
