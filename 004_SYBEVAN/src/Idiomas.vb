@@ -110,8 +110,7 @@ Module Idiomas
 
         Dim idioma As String = IdiomaPadraoPerfil()
         Try
-            Dim conexao As OleDb.OleDbConnection
-            conexao = New OleDb.OleDbConnection(CONNECTION_STRING)
+            Using conexao As New OleDb.OleDbConnection(CONNECTION_STRING)
 
             Dim sql As String = ""
 
@@ -133,6 +132,7 @@ Module Idiomas
             sdr.Close()
 
             conexao.Close()
+            End Using
         Catch ex As Exception
             ' On failure the profile's choice stays in effect, and the method still goes on to
             ' read the XML file and set the culture.
@@ -146,7 +146,6 @@ Module Idiomas
         ' database.
         If idioma = "" Then
             idioma = IdiomaPadraoPerfil()
-            _Bandeira = "br"
         Else
             idioma = idioma
             ' The flag name comes from the "icon" entry of the selected XML file. AchaBandeira
@@ -543,7 +542,7 @@ Module Idiomas
 
                 .btnAjudaConteudo.Text = _Conteudo
                 .btnAjudaSobre.Text = _Sobre
-                .btnAjudaAtualizar.Text = _VerificandoAtualizacao
+                .btnAjudaAtualizar.Text = _VerificarPorAtualizacoes
 
                 .lblConexaoRapida.Text = _ConexaoRapida
                 .lblPesquisaRapida.Text = _Procurar
@@ -637,7 +636,9 @@ Module Idiomas
         ' Itera sobre todos os arquivos PNG encontrados
         For Each pngFile As String In pngFiles
             ' Adiciona a imagem à ImageList
-            ListaImagens.Images.Add(System.IO.Path.GetFileName(pngFile).Replace(".png", ""), System.Drawing.Image.FromFile(pngFile))
+            Using imagemArquivo As System.Drawing.Image = System.Drawing.Image.FromFile(pngFile)
+                ListaImagens.Images.Add(System.IO.Path.GetFileName(pngFile).Replace(".png", ""), New System.Drawing.Bitmap(imagemArquivo))
+            End Using
         Next
 
     End Sub
