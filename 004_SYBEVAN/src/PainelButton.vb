@@ -86,7 +86,7 @@ Public Class PainelButton
                 Exit Sub
             End If
 
-            Dim cConnection As New OleDbConnection(CONNECTION_STRING)
+            Using cConnection As New OleDbConnection(CONNECTION_STRING)
             Dim cSql As String = ""
 
             cConnection.Open()
@@ -120,6 +120,7 @@ Public Class PainelButton
             cConnection.Close()
 
                 ToolTip1.Show(infobotao & vbCrLf & vbCrLf & _MaisInformacoesBotao, Button1)
+            End Using
 
 
         Catch ex As Exception
