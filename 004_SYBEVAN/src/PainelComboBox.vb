@@ -166,10 +166,10 @@ Public Class PainelComboBox
             Return Me._selectedIndex
         End Get
         Set(ByVal value As Integer)
-            ' Only a non-zero value is pushed to the inner ComboBox. Setting 0 just records it and
-            ' leaves the current selection as it is.
+            ' The value is pushed to the inner ComboBox. Setting 0 on an empty list just records it
+            ' and leaves the current selection as it is.
             Me._selectedIndex = value
-            If value <> 0 Then
+            If value <> 0 OrElse Me.ComboBox1.Items.Count > 0 Then
                 Me.ComboBox1.SelectedIndex = value
             End If
         End Set
