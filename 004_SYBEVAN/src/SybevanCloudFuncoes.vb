@@ -68,6 +68,7 @@ Module SybevanCloudFuncoes
 
                 response.Close()
             End If
+            Throw
         Finally
             request = Nothing
         End Try
