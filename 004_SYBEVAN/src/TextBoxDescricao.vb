@@ -139,10 +139,13 @@ Public Class TextBoxDescricao
 
     Protected Overrides Sub OnPaint(ByVal e As System.Windows.Forms.PaintEventArgs)
         If bndTextoVasio Then
-            e.Graphics.DrawString(TextoVasioDescricao, New Font(Font, FontStyle.Italic),
-            New SolidBrush(TextoVasioColor), New Point(0, 0))
+            Using fonteItalico As New Font(Font, FontStyle.Italic), pincel As New SolidBrush(TextoVasioColor)
+                e.Graphics.DrawString(TextoVasioDescricao, fonteItalico, pincel, New Point(0, 0))
+            End Using
         Else
-            e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), New Point(0, 0))
+            Using pincel As New SolidBrush(ForeColor)
+                e.Graphics.DrawString(Text, Font, pincel, New Point(0, 0))
+            End Using
         End If
         MyBase.OnPaint(e)
     End Sub
