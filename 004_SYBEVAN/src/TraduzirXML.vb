@@ -63,7 +63,7 @@ Module TraduzirXML
                                         Dim btn As Button = CType(Painel.Controls.Item(Control.Name), Button)
                                     ElseIf Mid$(Control.Tag, 1, 1).ToUpper = "L" Then
                                         ' Controles Label
-                                        Dim lbl As Label = CType(Painel.Controls.Item(Control.Name), Label)
+                                        Dim lbl As Label = CType(Control, Label)
                                         toolTip1.SetToolTip(lbl, xNode.Attributes("text").Value)
                                     ElseIf Mid$(Control.Tag, 1, 1).ToUpper = "P" Then
                                         ' Controles Piture Button
@@ -120,7 +120,7 @@ Module TraduzirXML
                         If Control.Tag = xNode.Attributes("name").Value Then
                             If TypeOf (Control) Is Button Then
                                 ' Controles Text Button 
-                                Dim btn As Button = CType(Painel.Controls.Item(Control.Name), Button)
+                                Dim btn As Button = CType(Control, Button)
                                 toolTip1.SetToolTip(btn, xNode.Attributes("text").Value)
 
                             ElseIf TypeOf (Control) Is PictureBox Then
@@ -218,7 +218,7 @@ Module TraduzirXML
                                     Dim btn As Button = CType(Formulario.Controls.Item(Control.Name), Button)
                                 ElseIf Mid$(Control.Tag, 1, 1).ToUpper = "L" Then
                                     ' Controles Label
-                                    Dim lbl As Label = CType(Formulario.Controls.Item(Control.Name), Label)
+                                    Dim lbl As Label = CType(Control, Label)
                                     toolTip1.SetToolTip(lbl, xNode.Attributes("text").Value)
                                 ElseIf Mid$(Control.Tag, 1, 1).ToUpper = "P" Then
                                     ' Controles Piture Button
@@ -271,13 +271,13 @@ Module TraduzirXML
                             ' Controls whose name starts with "btn" are switched to AutoSize so
                             ' that a longer translated caption fits.
                             If Mid$(Control.Name.ToLower, 1, 3) = "btn" Then
-                                Dim btn As Button = CType(Painel.Controls.Item(Control.Name), Button)
+                                Dim btn As Button = CType(Control, Button)
                                 btn.AutoSize = True
+                            ElseIf Mid$(Control.Tag, 1, 1).ToUpper = "L" Then
+                                ' Controles Label
+                                Dim lbl As Label = CType(Control, Label)
+                                toolTip1.SetToolTip(lbl, xNode.Attributes("text").Value)
                             End If
-                        ElseIf Mid$(Control.Tag, 1, 1).ToUpper = "L" Then
-                            ' Controles Label
-                            Dim lbl As Label = CType(Painel.Controls.Item(Control.Name), Label)
-                            toolTip1.SetToolTip(lbl, xNode.Attributes("text").Value)
                         End If
                     Next
                 Next
