@@ -66,7 +66,7 @@ Module associar
     End Function
 
     Public Sub AssociarArquivos()
-        My.Computer.Registry.ClassesRoot.CreateSubKey(".sybevan").SetValue("", "Gerenciador de Conexão Remota", RegistryValueKind.String)
+        My.Computer.Registry.ClassesRoot.CreateSubKey(".sybevan").SetValue("", "GRC", RegistryValueKind.String)
         My.Computer.Registry.ClassesRoot.CreateSubKey("GRC\shell\open\command").SetValue("", Application.ExecutablePath & " ""%l"" ", RegistryValueKind.String)
     End Sub
 
@@ -125,7 +125,7 @@ Module associar
         Registry = Microsoft.Win32.Registry.ClassesRoot
 
         '//Sets the default action to perform on double-click
-        Key = Registry.OpenSubKey(FileType).OpenSubKey("Shell")
+        Key = Registry.OpenSubKey(FileType).OpenSubKey("Shell", True)
         Key.SetValue("", Verb)
     End Sub
 
@@ -136,8 +136,8 @@ Module associar
         Registry = Microsoft.Win32.Registry.ClassesRoot
 
         '//Sets the icon use for the FileType
-        Key = Registry.OpenSubKey(FileType)
-        Key.SetValue("DefaultIcon", Icon)
+        Key = Registry.OpenSubKey(FileType, True).CreateSubKey("DefaultIcon")
+        Key.SetValue("", Icon)
     End Sub
 
 End Module
