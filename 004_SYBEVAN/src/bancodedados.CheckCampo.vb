@@ -112,18 +112,18 @@ Partial Module bancodedados
             Dim db As New OleDbCommand(sql, con)
             con.Open()
             db.ExecuteNonQuery()
-            db.CommandText = "UPDATE equipamentos SET U_S_E_R_ = 'admin' WHERE (U_S_E_R_ = '' or U_S_E_R_ is null)"
+            db.CommandText = "UPDATE equipamentos SET U_S_E_R_ = 1 WHERE (U_S_E_R_ is null)"
             db.ExecuteNonQuery()
             con.Close()
             db.Dispose()
         End If
         If Not DoesFieldExist("equipamentos", "imagem", CONNECTION_STRING) Then
             Dim con As New OleDb.OleDbConnection(CONNECTION_STRING)
-            sql = "ALTER TABLE equipamentos ADD U_S_E_R_ INT"
+            sql = "ALTER TABLE equipamentos ADD imagem Varchar(255)"
             Dim db As New OleDbCommand(sql, con)
             con.Open()
             db.ExecuteNonQuery()
-            db.CommandText = "UPDATE equipamentos SET U_S_E_R_ = 'admin' WHERE (U_S_E_R_ = '' or U_S_E_R_ is null)"
+            db.CommandText = "UPDATE equipamentos SET U_S_E_R_ = 1 WHERE (U_S_E_R_ is null)"
             db.ExecuteNonQuery()
             con.Close()
             db.Dispose()
@@ -432,7 +432,7 @@ Partial Module bancodedados
             Dim db As New OleDbCommand(sql, con)
             con.Open()
             db.ExecuteNonQuery()
-            db.CommandText = "UPDATE grupos SET usuario = 1 WHERE (U_S_E_R_='' OR U_S_E_R_ is null)"
+            db.CommandText = "UPDATE grupos SET U_S_E_R_ = 1 WHERE (U_S_E_R_ is null)"
             db.ExecuteNonQuery()
             con.Close()
             db.Dispose()
