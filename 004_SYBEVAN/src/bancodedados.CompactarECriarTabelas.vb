@@ -176,6 +176,10 @@ Partial Module bancodedados
                         mycommand.Parameters.AddWithValue("@usuario", rd("usuario").ToString())
                         sqlin += " ?,"
                         mycommand.Parameters.AddWithValue("@senha", rd("senha").ToString())
+                        sqlin += " ?,"
+                        mycommand.Parameters.AddWithValue("@salvarsenha", rd("salvarsenha").ToString())
+                        sqlin += " ?,"
+                        mycommand.Parameters.AddWithValue("@autoconectar", rd("autoconectar").ToString())
                         sqlin += "  ?,"
                         mycommand.Parameters.AddWithValue("@altura", rd("altura"))
                         sqlin += "  ?,"
@@ -204,6 +208,7 @@ Partial Module bancodedados
 
                         mycommand.CommandText = sqlin
                         mycommand.ExecuteNonQuery()
+                        mycommand.Connection.Close()
 
                     End While
                     rd.Close()
@@ -244,6 +249,7 @@ Partial Module bancodedados
 
                         mycommand.CommandText = sqlin
                         mycommand.ExecuteNonQuery()
+                        mycommand.Connection.Close()
 
                     End While
                     rd1.Close()
@@ -352,15 +358,18 @@ Partial Module bancodedados
             Catch ex As Exception
                 ErrorLogs.Logerrors(ex)
                 TelaAviso(Idiomas._OcorreuErro, Idiomas._OcorreuErro & vbNewLine & ex.Message & vbNewLine & "Contacte o desenvolvedor!", False, True, "Ok", My.Resources.erro, 314, 133)
-                ' Dropping equipamentos removes the half-filled table, so a later CREATE TABLE
-                ' equipamentos does not fail on an existing table. End then terminates the
-                ' application.
-                CMD.CommandText = "DROP TABLE equipamentos"
-                CMD.ExecuteNonQuery()
+                ' While computadores still exists, dropping equipamentos removes the half-filled
+                ' table, so a later CREATE TABLE equipamentos does not fail on an existing table.
+                ' End then terminates the application.
+                If DoesTableExist("computadores", CONNECTION_STRING) Then
+                    CMD.CommandText = "DROP TABLE equipamentos"
+                    CMD.ExecuteNonQuery()
+                End If
                 End
             End Try
 
         End If
+        DB.Close()
     End Sub
 
     Public Sub CriarTabelaDispositivos()
@@ -403,11 +412,12 @@ Partial Module bancodedados
         Dim CMD As New OleDbCommand(Sql, DB)
         DB.Open()
         CMD.ExecuteNonQuery()
+        DB.Close()
 
         ' The table is already created when this block runs, so a failed seed leaves an empty
         ' usuarios table rather than no table.
+        Dim DBusuario As New OleDbConnection(CONNECTION_STRING)
         Try
-            Dim DBusuario As New OleDbConnection(CONNECTION_STRING)
             Dim CMDusuario As New OleDbCommand With {.Connection = DBusuario, .CommandType = CommandType.Text}
             DBusuario.Open()
 
@@ -423,6 +433,7 @@ Partial Module bancodedados
 
             DBusuario.Close()
         Catch ex As Exception
+            DBusuario.Close()
             ErrorLogs.Logerrors(ex)
             PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"),
                       Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")
