@@ -24,7 +24,11 @@ Partial Module bancodedados
         tabelafavcloud = tabelafavcloud + ")"
         Dim cmdtabelafaviscloud As New OleDb.OleDbCommand(tabelafavcloud, conn)
         conn.Open()
-        cmdtabelafaviscloud.ExecuteNonQuery()
+        Try
+            cmdtabelafaviscloud.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
     Public Sub CriarTabelaConexaoSQL()
         Dim conn As New OleDb.OleDbConnection(CONNECTION_STRING)
@@ -46,7 +50,11 @@ Partial Module bancodedados
         tabelasql = tabelasql + ")"
         Dim cmdtabelasql As New OleDb.OleDbCommand(tabelasql, conn)
         conn.Open()
-        cmdtabelasql.ExecuteNonQuery()
+        Try
+            cmdtabelasql.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' webdisk has exclusao but no alteracao column, unlike the other tables with a D_E_L_E_T_
@@ -71,7 +79,11 @@ Partial Module bancodedados
         tabelawebdisk = tabelawebdisk + ")"
         Dim cmdtabelawebdisk As New OleDb.OleDbCommand(tabelawebdisk, conn)
         conn.Open()
-        cmdtabelawebdisk.ExecuteNonQuery()
+        Try
+            cmdtabelawebdisk.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
     End Sub
     ''' <summary>
     ''' programas has no D_E_L_E_T_ or U_S_E_R_ column, so its rows cannot be flagged as deleted the
@@ -88,7 +100,11 @@ Partial Module bancodedados
         tabelaprogramas = tabelaprogramas + ")"
         Dim cmdtabelaprogramas As New System.Data.OleDb.OleDbCommand(tabelaprogramas, conn)
         conn.Open()
-        cmdtabelaprogramas.ExecuteNonQuery()
+        Try
+            cmdtabelaprogramas.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         ' Only this connection check is inside the Try. A failure of the CREATE above is not
         ' caught here.
         Try
@@ -116,7 +132,11 @@ Partial Module bancodedados
         tabelalogacessos = tabelalogacessos + ")"
         Dim cmdtabelaalogacessos As New OleDb.OleDbCommand(tabelalogacessos, conn)
         conn.Open()
-        cmdtabelaalogacessos.ExecuteNonQuery()
+        Try
+            cmdtabelaalogacessos.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         Try
             Dim conectarBD As New OleDb.OleDbConnection(CONNECTION_STRING)
             Dim cmdconectarBD As New OleDb.OleDbCommand
@@ -140,7 +160,11 @@ Partial Module bancodedados
         tabelaultimasconexoes = tabelaultimasconexoes + ")"
         Dim cmdtabelaultimasconexoes As New OleDb.OleDbCommand(tabelaultimasconexoes, conn)
         conn.Open()
-        cmdtabelaultimasconexoes.ExecuteNonQuery()
+        Try
+            cmdtabelaultimasconexoes.ExecuteNonQuery()
+        Finally
+            conn.Close()
+        End Try
         Try
             Dim conectarBD As New OleDb.OleDbConnection(CONNECTION_STRING)
             Dim cmdconectarBD As New OleDb.OleDbCommand
@@ -188,7 +212,13 @@ Partial Module bancodedados
         Dim schema As DataTable = New DataTable()
         Dim sql As String = "Select TOP 1 * from " & tblName
         Dim da As OleDb.OleDbDataAdapter = New OleDb.OleDbDataAdapter(sql, cnn)
-        da.Fill(schema)
+        Try
+            da.Fill(schema)
+        Catch
+            cnn.Close()
+            cnn.Dispose()
+            Throw
+        End Try
         Dim colIndex As Integer = schema.Columns.IndexOf(fldName)
         If colIndex = -1 Then
             result = False
@@ -295,6 +325,7 @@ Partial Module bancodedados
             Return True
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            conn.Close()
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")
             Return False
         End Try
@@ -445,6 +476,7 @@ Partial Module bancodedados
             Return True
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            conn.Close()
             Return False
         End Try
     End Function
@@ -520,6 +552,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Return False
+        Finally
+            conn.Close()
         End Try
     End Function
 End Module
