@@ -116,6 +116,9 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Return False
+        Finally
+            command.Dispose()
+            connection.Dispose()
         End Try
 
     End Function
@@ -186,6 +189,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Return False
+        Finally
+            connection.Close()
         End Try
 
     End Function
@@ -259,7 +264,7 @@ Partial Module bancodedados
                 command.ExecuteNonQuery()
                 Return True
             ElseIf Acao.ToLower = "excluir" Then
-                command.CommandText = "UPDATE webdisk SET D_E_L_E_T_='S', U_S_E_R_ = " & IdUsuarioLogado & ", exclusao = '" & Now() & "' WHERE grupo =" & ID
+                command.CommandText = "UPDATE webdisk SET D_E_L_E_T_='S', U_S_E_R_ = " & IdUsuarioLogado & ", exclusao = '" & Now() & "' WHERE id =" & ID
                 Mensagem = Idiomas._RegistroExcluidoSucesso
                 command.ExecuteNonQuery()
                 Return True
@@ -269,6 +274,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Return False
+        Finally
+            connection.Close()
         End Try
 
     End Function
@@ -328,6 +335,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Return False
+        Finally
+            connection.Close()
         End Try
 
     End Function
@@ -440,6 +449,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             ADD = False
+        Finally
+            connection.Close()
         End Try
         Return ADD
     End Function
@@ -493,6 +504,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             add = False
+        Finally
+            connection.Close()
         End Try
         Return add
     End Function
@@ -543,6 +556,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             add = False
+        Finally
+            connection.Close()
         End Try
         Return add
     End Function
