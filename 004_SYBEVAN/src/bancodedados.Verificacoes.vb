@@ -26,6 +26,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbCrLf & ex.Message, "erro64x64")
+        Finally
+            banco.Close()
         End Try
     End Sub
 
@@ -46,6 +48,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbCrLf & ex.Message, "erro64x64")
+        Finally
+            banco.Close()
         End Try
         Return retorno
     End Function
@@ -68,6 +72,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbCrLf & ex.Message, "erro64x64")
+        Finally
+            banco.Close()
         End Try
     End Sub
     Public Function NomeGrupo(ID As Integer)
@@ -469,6 +475,8 @@ Partial Module bancodedados
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             retorno = ""
+        Finally
+            banco.Close()
         End Try
         Return retorno
     End Function
