@@ -72,6 +72,8 @@ Partial Module bancodedados
             ErrorLogs.Logerrors(ex)
             VersaoIdioma = ""
             Exit Function
+        Finally
+            cnBanco.Close()
         End Try
 
     End Function
@@ -97,6 +99,7 @@ Partial Module bancodedados
         DadosUpdate.Parameters.AddWithValue("@id", codigoItem)
 
         DadosUpdate.ExecuteNonQuery()
+        cnBanco.Close()
     End Sub
 
     Sub TrocarSubGrupo(novoGrupo As String, codigoItem As String)
@@ -117,6 +120,7 @@ Partial Module bancodedados
         DadosUpdate.Parameters.AddWithValue("@id", codigoItem)
 
         DadosUpdate.ExecuteNonQuery()
+        cnBanco.Close()
     End Sub
 
     Sub AlterarLegenda(Legenda As String, codigoItem As String, Tabela As String, Optional CodigoGrupo As Integer = 0)
@@ -138,6 +142,7 @@ Partial Module bancodedados
         DadosUpdate.Parameters.AddWithValue("@titulo", If(Legenda, ""))
         DadosUpdate.Parameters.AddWithValue("@id", codigoItem)
         DadosUpdate.ExecuteNonQuery()
+        cnBanco.Close()
     End Sub
 
     ''' <summary>
@@ -146,9 +151,10 @@ Partial Module bancodedados
     ''' </summary>
     Sub ConsultarConfiguracoes()
         Dim Lista As String = ""
+        Dim cnBanco As OleDbConnection = Nothing
 
         Try
-            Dim cnBanco As New OleDbConnection(CONNECTION_STRING)
+            cnBanco = New OleDbConnection(CONNECTION_STRING)
             cnBanco.Open()
             Lista = "SELECT * FROM configuracoes WHERE ID = 1"
             Dim command As New OleDbCommand(Lista, cnBanco)
@@ -203,6 +209,7 @@ Partial Module bancodedados
             cnBanco.Close()
             command.Dispose()
         Catch ex As System.Exception
+            If cnBanco IsNot Nothing Then cnBanco.Close()
             ErrorLogs.Logerrors(ex)
             PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _OcorreuErro & vbNewLine & ex.Message, "erro64x64")
             Exit Sub
@@ -253,6 +260,7 @@ Partial Module bancodedados
             DadosUpdate.Parameters.AddWithValue("@endereco", Servidor)
             DadosUpdate.Parameters.AddWithValue("@id", ID)
             DadosUpdate.ExecuteNonQuery()
+            cnBanco.Close()
         End If
 
     End Sub
