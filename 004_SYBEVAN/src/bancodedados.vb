@@ -88,6 +88,8 @@ Partial Module bancodedados
     End Function
 
     Public Sub CheckBancoDados(NomeBancoDados As String)
+        cBancoDados = NomeBancoDados
+        CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & cBancoDados & ";Jet OLEDB:Database Password=" & SenhaBanco & ";Jet OLEDB:Engine Type=5"
         If Not File.Exists(NomeBancoDados) Then
             CriarBanco()
         End If
@@ -98,8 +100,6 @@ Partial Module bancodedados
             End If
         End If
 
-        cBancoDados = NomeBancoDados
-        CONNECTION_STRING = "Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & cBancoDados & ";Jet OLEDB:Database Password=" & SenhaBanco & ";Jet OLEDB:Engine Type=5"
         If Not DoesTableExist("usuarios", CONNECTION_STRING) Then
             CriarTabelaUsuarios()
         End If
@@ -156,7 +156,7 @@ Partial Module bancodedados
         Idiomas.Traduzir()
 
         If File.Exists(cBancoAntigo) Then
-            My.Computer.FileSystem.RenameFile(cBancoAntigo, cBancoDados)
+            File.Move(cBancoAntigo, cBancoDados)
         End If
 
         CreateAccessDatabase(cBancoDados)
@@ -165,7 +165,7 @@ Partial Module bancodedados
     Public Function CreateAccessDatabase(DatabaseFullPath As String) As Boolean
         Dim NewDB As New ADOX.Catalog
         Try
-            NewDB.Create(CONNECTION_STRING)
+            NewDB.Create("Provider=Microsoft.Jet.Oledb.4.0;Data Source=" & DatabaseFullPath & ";Jet OLEDB:Database Password=" & SenhaBanco & ";Jet OLEDB:Engine Type=5")
             Return True
         Catch ex As System.Runtime.InteropServices.COMException
             Return False
