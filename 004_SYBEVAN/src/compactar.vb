@@ -52,11 +52,11 @@ Module compactar
 
     Public Sub compactaArquivo(arquivoOrigem As String, arquivoDestino As String)
         Try
-            Dim fLeitura As FileStream = New FileStream(arquivoOrigem, FileMode.Open, FileAccess.Read)
-            Dim fGravacao As FileStream = New FileStream(arquivoDestino, FileMode.Create, FileAccess.Write)
+            Using fLeitura As FileStream = New FileStream(arquivoOrigem, FileMode.Open, FileAccess.Read)
+            Using fGravacao As FileStream = New FileStream(arquivoDestino, FileMode.Create, FileAccess.Write)
             ' leaveOpen is True, so closing compac flushes the gzip footer without closing
             ' fGravacao, which is closed after it.
-            Dim compac As New System.IO.Compression.GZipStream(fGravacao, IO.Compression.CompressionMode.Compress, True)
+            Using compac As New System.IO.Compression.GZipStream(fGravacao, IO.Compression.CompressionMode.Compress, True)
 
             ' A VB upper bound of 4096 gives 4097 bytes; each read fills at most the first 4096.
             Dim dadosBufferGrav(4096) As Byte
@@ -71,6 +71,9 @@ Module compactar
             fLeitura.Close()
             compac.Close()
             fGravacao.Close()
+            End Using
+            End Using
+            End Using
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Funcoes.TelaAviso(Idiomas._OcorreuErro, String.Concat(Idiomas._OcorreuErro, vbNewLine, ex.Message), False, True, "Ok", My.Resources.erro64x64, 314, 133)
@@ -79,10 +82,10 @@ Module compactar
 
     Public Sub descompactaArquivo(arquivoOrigem As String, arquivoDestino As String)
         Try
-            Dim fLeitura As FileStream = New FileStream(arquivoOrigem, FileMode.Open, FileAccess.Read)
-            Dim fGravacao As FileStream = New FileStream(arquivoDestino, FileMode.Create, FileAccess.Write)
+            Using fLeitura As FileStream = New FileStream(arquivoOrigem, FileMode.Open, FileAccess.Read)
+            Using fGravacao As FileStream = New FileStream(arquivoDestino, FileMode.Create, FileAccess.Write)
             ' leaveOpen is True, so fLeitura is closed separately.
-            Dim compac As New System.IO.Compression.GZipStream(fLeitura, IO.Compression.CompressionMode.Decompress, True)
+            Using compac As New System.IO.Compression.GZipStream(fLeitura, IO.Compression.CompressionMode.Decompress, True)
 
             Dim dadosBufferGrav(4096) As Byte
             Dim numBytes As Integer
@@ -95,6 +98,9 @@ Module compactar
             fLeitura.Close()
             compac.Close()
             fGravacao.Close()
+            End Using
+            End Using
+            End Using
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Funcoes.TelaAviso(Idiomas._OcorreuErro, String.Concat(Idiomas._OcorreuErro, vbNewLine, ex.Message), False, True, "Ok", My.Resources.erro64x64, 314, 133)
