@@ -297,12 +297,12 @@ Public Class FrmComputadores
         ' Disabled first so each enabling loads the record once. The id comes from lblCodigo,
         ' which must hold an integer or CInt throws into the Catch.
         Timer1.Enabled = False
+        Dim registro As OleDbDataReader = Nothing
         Try
             conn.Open()
             consulta = "SELECT * FROM equipamentos WHERE id = ?"
             Dim cmdSelect As OleDbCommand = New OleDbCommand(consulta, conn)
             cmdSelect.Parameters.AddWithValue("@id", CInt(lblCodigo.Text))
-            Dim registro As OleDbDataReader
             registro = cmdSelect.ExecuteReader()
             rbCustomizado.Checked = False
             rbTelaCheia.Checked = False
@@ -352,6 +352,7 @@ Public Class FrmComputadores
                 txtDescricao.Text = registro("descricao").ToString
 
                 If IsDBNull(registro("autentica")) = False Then
+                    cmbAutentica.SelectedIndex = CType(registro("autentica"), Integer)
                 End If
 
                 If IsDBNull(registro("audio")) = False Then
@@ -462,6 +463,9 @@ Public Class FrmComputadores
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), ex.Message, "erro64x64")
+        Finally
+            If registro IsNot Nothing Then registro.Close()
+            conn.Close()
         End Try
     End Sub
     Private Sub CmbAudio_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbAudio.SelectedIndexChanged
@@ -502,9 +506,8 @@ Public Class FrmComputadores
             btnExcluir.PerformClick()
         ElseIf e.KeyCode = Keys.Escape Then
             Dim confirmacao As DialogResult = Windows.Forms.DialogResult.None
-            ' And binds tighter than Or, so this reads (new record And server filled) Or display
-            ' filled. Any mode with a display name therefore gets the new-record prompt.
-            If lblAcao.Text = "novo" And txtServidor.Text.Trim <> "" Or txtDisplay.Text.Trim <> "" Then
+            ' A new record with the server or the display name filled gets the new-record prompt.
+            If lblAcao.Text = "novo" And (txtServidor.Text.Trim <> "" Or txtDisplay.Text.Trim <> "") Then
                 Idiomas.Traduzir()
                 Dim frmF = New FrmFinalizar
                 frmF.btnSim.Text = Idiomas._Sim
@@ -612,6 +615,8 @@ Public Class FrmComputadores
             Catch ex As Exception
                 ErrorLogs.Logerrors(ex)
                 Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")
+            Finally
+                conn.Close()
             End Try
             lblSalvando.Visible = False
         End If
