@@ -19,7 +19,7 @@ Public Class FrmHistorico
 
         Try
 
-            Dim conn As New OleDbConnection(SYBEVAN.bancodedados.CONNECTION_STRING)
+            Using conn As New OleDbConnection(SYBEVAN.bancodedados.CONNECTION_STRING)
             Dim select_sql As String = ""
 
             conn.Open()
@@ -62,6 +62,7 @@ Public Class FrmHistorico
             odr.Close()
 
             conn.Close()
+            End Using
 
         Catch ex As Exception
 
@@ -119,7 +120,7 @@ Public Class FrmHistorico
 
         Try
 
-            Dim conn As New OleDbConnection(SYBEVAN.bancodedados.CONNECTION_STRING)
+            Using conn As New OleDbConnection(SYBEVAN.bancodedados.CONNECTION_STRING)
             Dim cmd As New OleDbCommand
 
             cmd.Connection = conn
@@ -135,6 +136,7 @@ Public Class FrmHistorico
             ' The list is emptied only after the delete succeeded.
             ListView1.Items.Clear()
             result = True
+            End Using
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Call SYBEVAN.Funcoes.TelaAviso(Idiomas._OcorreuErro, Idiomas._OcorreuErro & vbNewLine & ex.Message, False, True, "Ok", My.Resources.erro64x64, 314, 133)
