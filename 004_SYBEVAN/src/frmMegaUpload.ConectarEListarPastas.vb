@@ -39,6 +39,7 @@ Partial Public Class frmMegaUpload
 
         reader.Close()
         cmd = Nothing
+        conn.Close()
 
         ' Both the user name and the password must be non-empty, otherwise the form closes before
         ' the timer is ever enabled.
