@@ -83,7 +83,7 @@ Partial Public Class frmMegaUpload
         ' Removes every button from the last one down to the clicked one, inclusive. Walking
         ' backwards keeps the lower indexes valid while items are removed.
         For i As Integer = IndexUltimoBtn To BtnIndex Step -1
-            If ToolStrip1.Items(i).Name <> "btnHome" Or ToolStrip1.Items(i).Name <> "btnTransferir" Then
+            If ToolStrip1.Items(i).Name <> "btnHome" And ToolStrip1.Items(i).Name <> "btnTransferir" Then
                 ToolStrip1.Items.RemoveAt(i)
             End If
         Next
@@ -116,6 +116,9 @@ Partial Public Class frmMegaUpload
             client.Logout()
         Catch ex As Exception
             Logerrors(ex)
+            If client.IsLoggedIn Then
+                client.Logout()
+            End If
         End Try
         Processando(Me, lblAguarde, "", True)
     End Sub
@@ -137,7 +140,7 @@ Partial Public Class frmMegaUpload
 
 
     Private Sub AbrirNoNavegadorPadrãoToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AbrirNoNavegadorPadrãoToolStripMenuItem.Click
-        If ListView1.Items.Count > 0 Then
+        If ListView1.Items.Count > 0 AndAlso ListView1.FocusedItem IsNot Nothing Then
             Dim url = ListView1.Items(ListView1.FocusedItem.Index).SubItems(4).Text
             ' An item with no URL in SubItems(4) is ignored.
             If url <> "" Then
@@ -264,6 +267,7 @@ Partial Public Class frmMegaUpload
         If ListView1.SelectedItems.Count <> 0 Then
             If MsgBox("Deseja excluir o(s) pasta(as) e/ou arquivo(s) selecionado(s) ?", vbQuestion + vbYesNo, TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", 10007)) = vbYes Then
                 Processando(Me, lblAguarde, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", 10015), False)
+                Try
                 client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
                 For i = 0 To ListView1.SelectedItems.Count - 1
                     Dim Item = ListView1.SelectedItems.Item(i)
@@ -279,6 +283,12 @@ Partial Public Class frmMegaUpload
                 ' Logout comes before the refresh below, which opens its own session and passes
                 ' False so no breadcrumb button is added.
                 client.Logout()
+                Catch ex As Exception
+                    Logerrors(ex)
+                    If client.IsLoggedIn Then
+                        client.Logout()
+                    End If
+                End Try
                 'Chamar pasta atual
                 AbrirPasta(lblPastaAtual.Tag, "folder", LblSoNomePasta.Text, NomeDeUsuarioMega, SenhaDeUsuarioMega, False)
                 Processando(Me, lblAguarde, "", True)
@@ -296,11 +306,18 @@ Partial Public Class frmMegaUpload
                 Dim NovoDiretorioNome = FrmCriarPasta.TxtNovaPasta.Text
                 Dim iID = CStr(lblPastaAtual.Tag)
                 Processando(Me, lblAguarde, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", 10015), False)
+                Try
                 client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
                 nodes = client.GetNodes
                 NoPai = nodes.Single(Function(n) n.Id = iID.Trim)
                 Dim myDir = client.CreateFolder(NovoDiretorioNome, NoPai)
                 client.Logout()
+                Catch ex As Exception
+                    Logerrors(ex)
+                    If client.IsLoggedIn Then
+                        client.Logout()
+                    End If
+                End Try
                 ' Refreshes the same folder without adding a breadcrumb button.
                 AbrirPasta(lblPastaAtual.Tag, "folder", LblSoNomePasta.Text, NomeDeUsuarioMega, SenhaDeUsuarioMega, False)
                 Processando(Me, lblAguarde, "", True)
@@ -320,6 +337,7 @@ Partial Public Class frmMegaUpload
                 If IO.Directory.Exists(Onde) = True Then
                     ListView1.Cursor = Cursors.WaitCursor
                     Dim NomeArquivo As String
+                    Try
                     client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
                     For i = 0 To ListView1.SelectedItems.Count - 1
                         Dim Item = ListView1.SelectedItems.Item(i)
@@ -340,7 +358,14 @@ Partial Public Class frmMegaUpload
                         End If
                     Next
                     client.Logout()
+                    Catch ex As Exception
+                        Logerrors(ex)
+                        If client.IsLoggedIn Then
+                            client.Logout()
+                        End If
+                    End Try
                     Processando(Me, lblAguarde, "", True)
+                    ListView1.Cursor = Cursors.Default
                 End If
             End If
         End If
