@@ -4,7 +4,7 @@ Partial Public Class frmMegaUpload
     Inherits System.Windows.Forms.Form
 
     Private Sub BtnRenomear_Click(sender As Object, e As EventArgs) Handles btnRenomear.Click
-        If ListView1.Items.Count > 0 Then
+        If ListView1.Items.Count > 0 AndAlso ListView1.FocusedItem IsNot Nothing Then
             Dim TagId As String = ListView1.Items(ListView1.FocusedItem.Index).Tag
             Dim oldTextoPesquisado As String = ListView1.Items(ListView1.FocusedItem.Index).Name
             Dim TextoPesquisado1 As String = ListView1.Items(ListView1.FocusedItem.Index).Text
@@ -17,6 +17,7 @@ Partial Public Class frmMegaUpload
                 If InputTextnovoarquivo <> "" Then
                     If MsgBox("Deseja renomear o arquivo '" & TextoPesquisado1 & "' para '" & InputTextnovoarquivo & "' ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10007")) = vbYes Then
                         Processando(Me, lblAguarde, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10015"), False)
+                        Try
                         client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
                         'para capturar a pasta pai
                         nodes = client.GetNodes()
@@ -30,6 +31,12 @@ Partial Public Class frmMegaUpload
                         ' Reloads the folder on show, using its Id in the Tag, so the new name
                         ' appears.
                         AbrirPasta(lblPastaAtual.Tag, "folder", LblSoNomePasta.Text, NomeDeUsuarioMega, SenhaDeUsuarioMega, False)
+                        Catch ex As Exception
+                            ErrorLogs.Logerrors(ex)
+                            If client.IsLoggedIn Then
+                                client.Logout()
+                            End If
+                        End Try
                         Processando(Me, lblAguarde, "", True)
                     Else
                     End If
@@ -47,6 +54,7 @@ Partial Public Class frmMegaUpload
         End If
 
         If OpenFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK Then
+            Try
             client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
             'para capturar a pasta pai
             nodes = client.GetNodes()
@@ -63,6 +71,13 @@ Partial Public Class frmMegaUpload
             client.Logout()
             'para atualizar a lista(listview) de arquivos/pastas conforme o diretório(pasta) atual...
             AbrirPasta(lblPastaAtual.Tag, "folder", LblSoNomePasta.Text, NomeDeUsuarioMega, SenhaDeUsuarioMega, False)
+            Catch ex As Exception
+                ErrorLogs.Logerrors(ex)
+                If client.IsLoggedIn Then
+                    client.Logout()
+                End If
+                Processando(Me, lblAguarde, "", True)
+            End Try
         End If
     End Sub
 
@@ -90,6 +105,9 @@ Partial Public Class frmMegaUpload
             End If
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
+            If client.IsLoggedIn Then
+                client.Logout()
+            End If
         End Try
         Processando(Me, lblAguarde, "", True)
     End Sub
@@ -100,7 +118,7 @@ Partial Public Class frmMegaUpload
             MsgBox("Esta versão só permite mover apenas um arquivo ou pasta por vez!", MsgBoxStyle.Information, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10007"))
         End If
 
-        If ListView1.Items.Count > 0 Then
+        If ListView1.Items.Count > 0 AndAlso ListView1.FocusedItem IsNot Nothing Then
             Dim TextoPesquisado1 As String = ListView1.Items(ListView1.FocusedItem.Index).Text
             Dim TagId As String = ListView1.Items(ListView1.FocusedItem.Index).Tag
 
@@ -115,6 +133,7 @@ Partial Public Class frmMegaUpload
                 ' The destination node Id comes back in the dialog's lblArquivo label.
                 Dim TagIdDestino As String = FormMover.lblArquivo.Text
                 If (TagId <> "") And (TagIdDestino <> "") Then
+                    Try
                     client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
 
                     nodes = client.GetNodes()
@@ -126,6 +145,12 @@ Partial Public Class frmMegaUpload
 
                     client.Logout()
                     AbrirPasta(lblPastaAtual.Tag, "folder", LblSoNomePasta.Text, NomeDeUsuarioMega, SenhaDeUsuarioMega, False)
+                    Catch ex As Exception
+                        ErrorLogs.Logerrors(ex)
+                        If client.IsLoggedIn Then
+                            client.Logout()
+                        End If
+                    End Try
                 End If
             End If
             ' Runs whether the dialog was confirmed or cancelled.
@@ -136,13 +161,14 @@ Partial Public Class frmMegaUpload
     Private Sub BtnLimparLixeira_Click(sender As Object, e As EventArgs) Handles btnLimparLixeira.Click
         Dim TagCloudItem As ListViewItem
         Dim Itens As Integer = 0
-        If ListView1.Items.Count > 0 Then
+        If ListView1.Items.Count > 0 AndAlso lblPastaAtual.Text.ToLower = "lixeira" Then
             If MsgBox("Deseja limpar a lixeira ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10007")) = vbYes Then
 
                 Processando(Me, lblAguarde, TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10015"), False)
 
+                Try
                 client.Login(NomeDeUsuarioMega, SenhaDeUsuarioMega)
-                ' Deletes every item currently in ListView1, whichever folder it is showing.
+                ' Deletes every item currently in ListView1, which is showing the trash.
                 Do While Itens <= ListView1.Items.Count - 1
                     TagCloudItem = ListView1.Items(Itens)
                     Dim TagId As String = TagCloudItem.Tag
@@ -159,6 +185,12 @@ Partial Public Class frmMegaUpload
                     Itens = Itens + 1
                 Loop
                 client.Logout()
+                Catch ex As Exception
+                    ErrorLogs.Logerrors(ex)
+                    If client.IsLoggedIn Then
+                        client.Logout()
+                    End If
+                End Try
                 Processando(Me, lblAguarde, "Atualizando lixeira...", False)
                 AbrirPasta(lblPastaAtual.Tag, "folder", LblSoNomePasta.Text, NomeDeUsuarioMega, SenhaDeUsuarioMega, False)
                 Processando(Me, lblAguarde, "", True)
@@ -192,7 +224,7 @@ Partial Public Class frmMegaUpload
             'Se nem um nó tiver o nome pesquisado, o aplicativo lançará um erro de exceção
 
             'para capturar a pasta com o nome pesquisado
-            NoPai = nodes.Single(Function(n) n.Name = Nome)
+            NoPai = nodes.First(Function(n) n.Name = Nome)
 
             LblRoot.Text = NoPai.Id
             lblPastaAtual.Text = TraduzirXML.LerArquivoXML(_IdiomaPadrao, "geral", "10030")
