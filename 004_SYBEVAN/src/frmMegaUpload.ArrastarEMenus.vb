@@ -41,6 +41,7 @@ Partial Public Class frmMegaUpload
 
         Catch ex As Exception
             Logerrors(ex)
+            If client.IsLoggedIn Then client.Logout()
             Popup.PopupShow("Erro", ex.Message, "erro64x64")
         Finally
             Processando(Me, lblAguarde, "", True)
