@@ -25,6 +25,7 @@ Public Class FrmMover
             Dim N As TreeNode = TreeView1.Nodes.Add(KeyText)
             ' Tag holds the folder identifier; "root" is the Drive alias for the top folder.
             N.Tag = KeyText
+            N.Name = KeyText
             FuncoesGoogle.ListarArvore(service, TreeView1.Nodes(0), "root", Me)
 
         End Using
@@ -40,15 +41,17 @@ Public Class FrmMover
 
             Using service = FuncoesGoogle.AbrirServico(Credenciais)
 
-                ' Find matches node Name at every level; with no match t(0) throws and the empty
-                ' Catch discards it.
+                ' Find matches node Name at every level; with no match t(0) throws and the
+                ' Catch shows the message.
                 Dim t() As TreeNode = TreeView1.Nodes.Find(e.Node.Tag, True)
                 lblArquivo.Text = e.Node.Tag
+                t(0).Nodes.Clear()
                 FuncoesGoogle.ListarArvore(service, t(0), e.Node.Tag, Me)
 
             End Using
 
-        Catch
+        Catch ex As Exception
+            MessageBox.Show(ex.Message)
         End Try
 
     End Sub
