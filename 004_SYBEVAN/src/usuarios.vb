@@ -4,13 +4,14 @@ Module Usuarios
     Public Sub ListarUsuarios(ByVal Formulario As Form, ByVal Lista As ListView)
         Dim Conexao As New OleDbConnection(bancodedados.CONNECTION_STRING)
         Dim SQL As String = ""
+        Dim leitor As OleDbDataReader = Nothing
 
         Try
             Conexao.Open()
 
             SQL = "SELECT * FROM usuarios ORDER BY id"
             Dim comando As OleDbCommand = New OleDbCommand(SQL, Conexao)
-            Dim leitor As OleDbDataReader = comando.ExecuteReader()
+            leitor = comando.ExecuteReader()
 
             ' Clearing happens only after the query runs, so a failed open or query leaves the
             ' previous rows shown.
@@ -36,6 +37,9 @@ Module Usuarios
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)
             Funcoes.TelaMensagem(Formulario, Idiomas._OcorreuErro, Idiomas._OcorreuErro & vbCrLf & ex.Message, False, True, "Ok", My.Resources.erro, 314, 133, "finalizar")
+        Finally
+            If leitor IsNot Nothing Then leitor.Close()
+            Conexao.Close()
         End Try
     End Sub
 
