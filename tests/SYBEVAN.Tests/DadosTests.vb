@@ -54,6 +54,19 @@ Public Class DadosTests
         End Using
     End Function
 
+    ''' <summary>Runs statements on the database file as they are (SQLite underneath the OleDb stand-in).</summary>
+    Private Shared Sub Executar(ParamArray Instrucoes() As String)
+        Using Conexao As New System.Data.SQLite.SQLiteConnection("Data Source=" & bancodedados.cBancoDados)
+            Conexao.Open()
+            For Each Instrucao In Instrucoes
+                Using Comando = Conexao.CreateCommand()
+                    Comando.CommandText = Instrucao
+                    Comando.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+    End Sub
+
     Private Shared Function Cripto(Texto As String) As String
         Return bancodedados.Encriptacao.EncryptData(Texto)
     End Function
@@ -154,6 +167,17 @@ Public Class DadosTests
 
         Assert.True(bancodedados.ResetSenhaAdmin(Cripto("admin")))
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("admin"), Cripto("admin")))
+    End Sub
+
+    ''' <summary>Job 1: a start on the database of an older version adds the columns it lacks and gives its devices and groups to the admin.</summary>
+    <Fact>
+    Public Sub InicioAtualizaBancoDeVersaoAnterior()
+        NovoBanco()
+        Assert.True(bancodedados.SalvarEquipamentos(1, "Computadores", "", "10.0.0.5", "3389", "PC1", "sala"))
+        Executar("ALTER TABLE equipamentos DROP COLUMN imagem", "ALTER TABLE equipamentos DROP COLUMN U_S_E_R_", "ALTER TABLE grupos DROP COLUMN U_S_E_R_")
+        bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE titulo = 'PC1' AND imagem IS NULL AND U_S_E_R_ = 1"))
+        Assert.Equal(0L, Contar("SELECT COUNT(*) FROM grupos WHERE U_S_E_R_ IS NOT 1"))
     End Sub
 
     ''' <summary>Job 2: the login screen lets the right password in, refuses a wrong one and a blocked user, has a new user set a password, and connects automatically next time when asked.</summary>
