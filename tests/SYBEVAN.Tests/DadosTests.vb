@@ -180,6 +180,23 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM grupos WHERE U_S_E_R_ IS NOT 1"))
     End Sub
 
+    ''' <summary>Job 1: the first start beside the old version's database (sybevan.mdb) takes it over as its own.</summary>
+    <Fact>
+    Public Sub InicioAssumeBancoDaVersaoAntiga()
+        NovoBanco()
+        Assert.True(bancodedados.SalvarGrupos(New Form(), "Antigo", "novo"))
+        Dim Antigo As String = bancodedados.cBancoAntigo
+        Try
+            bancodedados.cBancoAntigo = Path.Combine(Path.GetDirectoryName(bancodedados.cBancoDados), "sybevan.mdb")
+            File.Move(bancodedados.cBancoDados, bancodedados.cBancoAntigo)
+            bancodedados.CheckBancoDados(bancodedados.cBancoDados)
+            Assert.False(File.Exists(bancodedados.cBancoAntigo))
+        Finally
+            bancodedados.cBancoAntigo = Antigo
+        End Try
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM grupos WHERE titulo = 'Antigo'"))
+    End Sub
+
     ''' <summary>Job 2: the login screen lets the right password in, refuses a wrong one and a blocked user, has a new user set a password, and connects automatically next time when asked.</summary>
     <Fact>
     Public Sub LoginAceitaSenhaCertaERecusaErradaEBloqueado()
