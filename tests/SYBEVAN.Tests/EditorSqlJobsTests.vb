@@ -615,4 +615,105 @@ Public Class EditorSqlJobsTests
         Assert.Equal("Ln 1", rodape.Items("LblLinha" & aba.Tag).Text)
     End Sub
 
+    ''' <summary>Opens the details dialog (FrmEditorSQLCampos) of the clicked table and returns its rows' texts.</summary>
+    Private Shared Function Detalhes(form As FrmEditorSQL) As List(Of String())
+        Dim linhas As List(Of String()) = Nothing
+        ComDialogos(Sub(f)
+                        Dim campos = CType(f, FrmEditorSQLCampos)
+                        linhas = campos.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text.Trim()).ToArray()).ToList()
+                        campos.Close()
+                    End Sub,
+                    Sub() form.ToolStripMenuDetalhes.PerformClick())
+        Return linhas
+    End Function
+
+    ''' <summary>MariaDB table details: a column that forbids nulls shows NOT NULL, a nullable one NULL.</summary>
+    <Fact>
+    Public Sub DetalhesNuloMariaDB()
+        Using form As FrmEditorSQL = AbrirMariaDB()
+            Dim tabela As String = "nulos_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER NOT NULL, nome VARCHAR(20))")
+            Try
+                ClicarTabela(form, tabela)
+                Dim linhas = Detalhes(form)
+                Assert.Equal("NOT NULL", linhas(0)(4))
+                Assert.Equal("NULL", linhas(1)(4))
+            Finally
+                Executar(form, "DROP TABLE " & tabela)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' PostgreSQL columns: the tree labels a column that forbids nulls NOT NULL and a nullable one
+    ''' NULL; the details list shows a varchar's size and NULL for a nullable column.
+    ''' </summary>
+    <Fact>
+    Public Sub ColunasPostgreSQL()
+        Dim form As New FrmEditorSQL()
+        form.Show()
+        FuncoesSQL.TIPO_BANCO_SELECIONADO = "POSTGRES"
+        FuncoesSQL.BancoConexao = Env("SYBEVAN_PG_DATABASE", "sybevan_test")
+        FuncoesSQL.UsuarioSelecionado = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_PG_USER", "sybevan"))
+        FuncoesSQL.SenhaSelecionada = bancodedados.Encriptacao.EncryptData(Env("SYBEVAN_PG_PASSWORD", "sybevan"))
+        FuncoesSQL.PortaSelecionada = CInt(Env("SYBEVAN_PG_PORT", "5432"))
+        form.AbrirConexao(Env("SYBEVAN_PG_HOST", "127.0.0.1"))
+        Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
+        Using form
+            Dim tabela As String = "colunas_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER NOT NULL, nome VARCHAR(20))")
+            Try
+                Dim no As TreeNode = ClicarTabela(form, tabela)
+                Assert.Contains(" NOT NULL ", no.Nodes(0).Text)
+                Assert.DoesNotContain("NOT NULL", no.Nodes(1).Text)
+                Dim linhas = Detalhes(form)
+                Assert.Equal("20", linhas(1)(3))
+                Assert.Equal("NULL", linhas(1)(4))
+            Finally
+                Executar(form, "DROP TABLE " & tabela)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A table chosen with the keyboard (selected without a click) after another was clicked: the
+    ''' SELECT script names the chosen table's columns, not the clicked one's.
+    ''' </summary>
+    <Fact>
+    Public Sub TabelaEscolhidaPeloTecladoSQLite()
+        Using form As FrmEditorSQL = AbrirSQLite()
+            Executar(form, "CREATE TABLE primeira (a INTEGER); CREATE TABLE segunda (b INTEGER)")
+            ClicarTabela(form, "primeira")
+            form.TvTabelas.SelectedNode = form.TvTabelas.Nodes("Tabelas").Nodes("Table_segunda")
+            form.SELECTToolStripMenuItem.PerformClick()
+            Assert.Matches("^SELECT\s+b\s+FROM segunda", Editor(form).Text)
+        End Using
+    End Sub
+
+    ''' <summary>Double-clicking a column node inserts its name at the caret; the text after the caret stays.</summary>
+    <Fact>
+    Public Sub NomeDaColunaInseridoNoCursorSQLite()
+        Using form As FrmEditorSQL = AbrirSQLite()
+            Executar(form, "CREATE TABLE cor (nome VARCHAR(20))")
+            form.BtnQueryNovo.PerformClick()
+            Editor(form).Text = "SELECT FROM cor"
+            Editor(form).SelectionStart = 6
+            Dim coluna As TreeNode = form.TvTabelas.Nodes("Tabelas").Nodes("Table_cor").Nodes(0)
+            form.GetType().GetMethod("TvTabelas_NodeMouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
+                Invoke(form, {form.TvTabelas, New TreeNodeMouseClickEventArgs(coluna, MouseButtons.Left, 2, 0, 0)})
+            Assert.Equal("SELECT nome  FROM cor", Editor(form).Text)
+        End Using
+    End Sub
+
+    ''' <summary>A result value holding the separator is saved to CSV as one quoted field.</summary>
+    <Fact>
+    Public Sub ResultadoCsvComSeparadorSQLite()
+        Using form As FrmEditorSQL = AbrirSQLite()
+            Executar(form, "SELECT 'a;b' AS texto, 1 AS n")
+            Dim csv As String = Path.Combine(Pasta, "separador.csv")
+            ComDialogos(Sub(f) ResponderArquivo(f, csv), Sub() ItemNavegador(form, "BtnResultadoSalvar").PerformClick())
+            Assert.Equal({"texto;n", """a;b"";1"}, File.ReadAllLines(csv))
+        End Using
+    End Sub
+
 End Class
