@@ -695,6 +695,7 @@ Public Class EditorSqlJobsTests
     Public Sub NomeDaColunaInseridoNoCursorSQLite()
         Using form As FrmEditorSQL = AbrirSQLite()
             Executar(form, "CREATE TABLE cor (nome VARCHAR(20))")
+            ClicarTabela(form, "cor")
             form.BtnQueryNovo.PerformClick()
             Editor(form).Text = "SELECT FROM cor"
             Editor(form).SelectionStart = 6
