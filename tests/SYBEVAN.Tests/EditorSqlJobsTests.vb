@@ -644,12 +644,8 @@ Public Class EditorSqlJobsTests
         End Using
     End Sub
 
-    ''' <summary>
-    ''' PostgreSQL columns: the tree labels a column that forbids nulls NOT NULL and a nullable one
-    ''' NULL; the details list shows a varchar's size and NULL for a nullable column.
-    ''' </summary>
-    <Fact>
-    Public Sub ColunasPostgreSQL()
+    ''' <summary>Opens the PostgreSQL database the way FrmAutenticacao leaves the selection and creates a table of two columns.</summary>
+    Private Shared Function AbrirPostgreSQLComTabela(tabela As String) As FrmEditorSQL
         Dim form As New FrmEditorSQL()
         form.Show()
         FuncoesSQL.TIPO_BANCO_SELECIONADO = "POSTGRES"
@@ -659,13 +655,33 @@ Public Class EditorSqlJobsTests
         FuncoesSQL.PortaSelecionada = CInt(Env("SYBEVAN_PG_PORT", "5432"))
         form.AbrirConexao(Env("SYBEVAN_PG_HOST", "127.0.0.1"))
         Esperar(Function() form.LblNoClicado.Text = "" AndAlso form.TvTabelas.Nodes.ContainsKey("Tabelas"))
-        Using form
-            Dim tabela As String = "colunas_" & Guid.NewGuid().ToString("N").Substring(0, 8)
-            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER NOT NULL, nome VARCHAR(20))")
+        Executar(form, "CREATE TABLE " & tabela & " (id INTEGER NOT NULL, nome VARCHAR(20))")
+        Return form
+    End Function
+
+    ''' <summary>PostgreSQL tree: a column that forbids nulls is labelled NOT NULL, a nullable one NULL.</summary>
+    <Fact>
+    Public Sub ArvoreNuloPostgreSQL()
+        Dim tabela As String = "arvore_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Using form As FrmEditorSQL = AbrirPostgreSQLComTabela(tabela)
             Try
                 Dim no As TreeNode = ClicarTabela(form, tabela)
                 Assert.Contains(" NOT NULL ", no.Nodes(0).Text)
+                Assert.Contains(" NULL ", no.Nodes(1).Text)
                 Assert.DoesNotContain("NOT NULL", no.Nodes(1).Text)
+            Finally
+                Executar(form, "DROP TABLE " & tabela)
+            End Try
+        End Using
+    End Sub
+
+    ''' <summary>PostgreSQL table details: a varchar shows its size, and a nullable column NULL.</summary>
+    <Fact>
+    Public Sub DetalhesTamanhoPostgreSQL()
+        Dim tabela As String = "detalhes_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Using form As FrmEditorSQL = AbrirPostgreSQLComTabela(tabela)
+            Try
+                ClicarTabela(form, tabela)
                 Dim linhas = Detalhes(form)
                 Assert.Equal("20", linhas(1)(3))
                 Assert.Equal("NULL", linhas(1)(4))
