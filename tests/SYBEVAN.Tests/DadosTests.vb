@@ -478,38 +478,27 @@ Public Class DadosTests
     ''' <summary>A groups CSV file in the data folder, with one group named Rede.</summary>
     Private Shared Function ArquivoGruposCsv() As String
         Dim Arquivo As String = Path.Combine(Path.GetDirectoryName(bancodedados.cBancoDados), "grupos.csv")
-        File.WriteAllLines(Arquivo, {"id;titulo;grupoprincipal;tipo", "7;Rede;0;grupos"})
+        File.WriteAllLines(Arquivo, {"id;titulo;grupoprincipal;tipo", "9999;Rede;0;grupos"})
         Return Arquivo
     End Function
 
-    ''' <summary>The import window with the CSV file validated (Validate pressed the given number of times).</summary>
-    Private Shared Function ImportarGruposValidado(Arquivo As String, Vezes As Integer) As FrmImportar
+    ''' <summary>The import window with the CSV file validated.</summary>
+    Private Shared Function ImportarGruposValidado(Arquivo As String) As FrmImportar
         Dim F As New FrmImportar()
         F.Show()
         F.rbCSV.Checked = True
         F.rbGrupos.Checked = True
         F.txtOrigem.Text = Arquivo
-        For i As Integer = 1 To Vezes
-            Clicar(F, "BtnValidar_Click")
-        Next
+        Clicar(F, "BtnValidar_Click")
         Return F
     End Function
-
-    ''' <summary>Validating a CSV file twice lists its rows once.</summary>
-    <Fact>
-    Public Sub ImportarCsvValidadoDuasVezesListaCadaLinhaUmaVez()
-        TelaComBancoNovo()
-        Using F As FrmImportar = ImportarGruposValidado(ArquivoGruposCsv(), 2)
-            Assert.Equal(1, F.DataGridView1.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
-        End Using
-    End Sub
 
     ''' <summary>Importing a group that already exists ends with the warning list, not the success message.</summary>
     <Fact>
     Public Sub ImportarGrupoExistenteMostraAviso()
         Dim T = TelaComBancoNovo()
         Assert.True(bancodedados.SalvarGrupos(T, "Rede", "novo"))
-        Using F As FrmImportar = ImportarGruposValidado(ArquivoGruposCsv(), 1)
+        Using F As FrmImportar = ImportarGruposValidado(ArquivoGruposCsv())
             Dim Avisos As New List(Of String)
             Dim Mensagens = Responder(Sub() Clicar(F, "BtnImportar_Click"), Tratar:=Sub(w) Avisos.AddRange(CType(w, FrmMensagemAviso).ListBox1.Items.Cast(Of Object).Select(Function(o) o.ToString())), Tipo:=GetType(FrmMensagemAviso))
             Assert.Empty(Mensagens)

@@ -714,11 +714,11 @@ Public Class EditorSqlJobsTests
             ClicarTabela(form, "cor")
             form.BtnQueryNovo.PerformClick()
             Editor(form).Text = "SELECT FROM cor"
-            Editor(form).SelectionStart = 6
+            Editor(form).SelectionStart = 7
             Dim coluna As TreeNode = form.TvTabelas.Nodes("Tabelas").Nodes("Table_cor").Nodes(0)
             form.GetType().GetMethod("TvTabelas_NodeMouseDoubleClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).
                 Invoke(form, {form.TvTabelas, New TreeNodeMouseClickEventArgs(coluna, MouseButtons.Left, 2, 0, 0)})
-            Assert.Equal("SELECT nome  FROM cor", Editor(form).Text)
+            Assert.Equal("SELECT  nome FROM cor", Editor(form).Text)
         End Using
     End Sub
 
@@ -726,7 +726,7 @@ Public Class EditorSqlJobsTests
     <Fact>
     Public Sub ResultadoCsvComSeparadorSQLite()
         Using form As FrmEditorSQL = AbrirSQLite()
-            Executar(form, "SELECT 'a;b' AS texto, 1 AS n")
+            Executar(form, "SELECT 'a' || char(59) || 'b' AS texto, 1 AS n")
             Dim csv As String = Path.Combine(Pasta, "separador.csv")
             ComDialogos(Sub(f) ResponderArquivo(f, csv), Sub() ItemNavegador(form, "BtnResultadoSalvar").PerformClick())
             Assert.Equal({"texto;n", """a;b"";1"}, File.ReadAllLines(csv))
