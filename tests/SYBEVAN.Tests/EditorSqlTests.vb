@@ -169,7 +169,7 @@ Public Class EditorSqlTests
             form.SelectTop1000ToolStripMenuItem.PerformClick()
             Dim aba As String = form.BtnFecharAbaAtiva.Tag
             Dim editor As FastColoredTextBoxNS.FastColoredTextBox = FuncoesSQL.RecursiveFindControl(form.ControleTabSQL, "TxtQuery" & aba)
-            Assert.Equal("SELECT  *  FROM public." & tabela & " LIMIT 1000;", editor.Text)
+            Assert.Equal("SELECT " & vbCrLf & vbTab & "  id" & vbCrLf & vbTab & ", nome" & vbCrLf & " FROM public." & tabela & " LIMIT 1000;", editor.Text)
             Esperar(Function() Not form.BtnParar.Enabled)
             Assert.Equal(2, Grade(form, aba).Rows.Count)
             Excluir(form, tabela)
