@@ -475,10 +475,10 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM programas"))
     End Sub
 
-    ''' <summary>A groups CSV file in the data folder, with one group named Rede.</summary>
-    Private Shared Function ArquivoGruposCsv() As String
+    ''' <summary>A groups CSV file in the data folder, with one group named Rede under the given group.</summary>
+    Private Shared Function ArquivoGruposCsv(Pai As Long) As String
         Dim Arquivo As String = Path.Combine(Path.GetDirectoryName(bancodedados.cBancoDados), "grupos.csv")
-        File.WriteAllLines(Arquivo, {"id;titulo;grupoprincipal;tipo", "9999;Rede;0;grupos"})
+        File.WriteAllLines(Arquivo, {"id;titulo;grupoprincipal;tipo", "9999;Rede;" & Pai & ";grupos"})
         Return Arquivo
     End Function
 
@@ -497,8 +497,10 @@ Public Class DadosTests
     <Fact>
     Public Sub ImportarGrupoExistenteMostraAviso()
         Dim T = TelaComBancoNovo()
-        Assert.True(bancodedados.SalvarGrupos(T, "Rede", "novo"))
-        Using F As FrmImportar = ImportarGruposValidado(ArquivoGruposCsv())
+        Assert.True(bancodedados.SalvarGrupos(T, "Pai", "novo"))
+        Dim Pai As Long = Contar("SELECT id FROM grupos WHERE titulo = 'Pai'")
+        Assert.True(bancodedados.SalvarGrupos(T, "Rede", "novo", 0, CInt(Pai)))
+        Using F As FrmImportar = ImportarGruposValidado(ArquivoGruposCsv(Pai))
             Dim Avisos As New List(Of String)
             Dim Mensagens = Responder(Sub() Clicar(F, "BtnImportar_Click"), Tratar:=Sub(w) Avisos.AddRange(CType(w, FrmMensagemAviso).ListBox1.Items.Cast(Of Object).Select(Function(o) o.ToString())), Tipo:=GetType(FrmMensagemAviso))
             Assert.Empty(Mensagens)
