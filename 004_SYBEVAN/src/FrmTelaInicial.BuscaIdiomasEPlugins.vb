@@ -354,7 +354,7 @@ Partial Public Class FrmTelaInicial
     Private Sub BtnIdiomas_MouseDown(sender As Object, e As MouseEventArgs)
         If e.Button = Windows.Forms.MouseButtons.Left Then
             MenuIdiomas.Hide()
-            Dim newLocation As Point = New Point(MousePosition.X, MousePosition.Y)
+            Dim newLocation As Point = btnMenu.PointToClient(New Point(MousePosition.X, MousePosition.Y))
             MenuIdiomas.Show(btnMenu, newLocation)
         End If
     End Sub
@@ -365,7 +365,7 @@ Partial Public Class FrmTelaInicial
             ' current devices.
             ListaTodosDispositivos("")
             MenusPesquisaRapida.Hide()
-            Dim newLocation As Point = New Point(MousePosition.X, MousePosition.Y)
+            Dim newLocation As Point = btnMenu.PointToClient(New Point(MousePosition.X, MousePosition.Y))
             MenusPesquisaRapida.Show(btnMenu, newLocation)
         End If
     End Sub
@@ -519,7 +519,7 @@ Partial Public Class FrmTelaInicial
     Private Sub ToolStripStatusLabel1_MouseDown(sender As Object, e As MouseEventArgs) Handles ToolStripStatusLabel1.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             MenuBarraStatus.Hide()
-            Dim newLocation As Point = New Point(MousePosition.X, MousePosition.Y)
+            Dim newLocation As Point = btnMenu.PointToClient(New Point(MousePosition.X, MousePosition.Y))
             MenuBarraStatus.Show(btnMenu, newLocation)
         End If
     End Sub
