@@ -676,4 +676,42 @@ Public Class TelasDispositivosTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub AtualizacaoComparaAVersaoDoServidorComoNumero()
+        NovoBanco()
+        Dim Dados = Path.Combine(Pasta, "web-versao")
+        Directory.CreateDirectory(Path.Combine(Dados, "downloads", "sybevan"))
+        ' The server's version is the installed one with a further part 10, so it is newer.
+        File.WriteAllText(Path.Combine(Dados, "downloads", "sybevan", "versao_sybevan_c.inf"), Application.ProductVersion.Split("+"c)(0) & ".10")
+        Using New EstadoDoPrograma(ComIdiomas:=True)
+            Dim Servico = IniciarServicoWeb(Dados)
+            Try
+                SYBEVAN.Idiomas._IdiomaPadrao = Path.Combine(Application.StartupPath, "idiomas", "portugues-brasil.xml")
+                Dim Mensagens = Responder(Sub() Chamar(Tela, "VerificarPorAtualizacoes"), DialogResult.Cancel)
+                Assert.StartsWith(TraduzirXML.LerArquivoXML(SYBEVAN.Idiomas._IdiomaPadrao, "atualizacao", "10006"), Assert.Single(Mensagens))
+            Finally
+                Servico.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CliqueNumDispositivoDeUmSubgrupoMostraSuaAba()
+        ' A device in the second sub-group of the first group; its tab is named after that sub-group.
+        Tela.TreeView1.Nodes.Clear()
+        Tela.ControleTab.TabPages.Clear()
+        Dim Grupo = Tela.TreeView1.Nodes.Add("Grupo A")
+        Grupo.Tag = "CONEXOES#1"
+        Tela.TreeView1.Nodes.Add("Grupo B").Tag = "CONEXOES#2"
+        Grupo.Nodes.Add("Sub 3").Tag = "SUBCONEXOES#3"
+        Dim Subgrupo = Grupo.Nodes.Add("Sub 4")
+        Subgrupo.Tag = "SUBCONEXOES#4"
+        Dim Dispositivo = Subgrupo.Nodes.Add("Servidor")
+        Dispositivo.Tag = "computadores#7"
+        Tela.ControleTab.TabPages.Add(New TabPage("Outra") With {.Name = "impressoras#2#1", .Tag = "impressoras#2"})
+        Tela.ControleTab.TabPages.Add(New TabPage("Servidor") With {.Name = "computadores#7#4", .Tag = "computadores#7"})
+        Chamar(Tela, "TreeView1_NodeMouseClick", Tela.TreeView1, New TreeNodeMouseClickEventArgs(Dispositivo, MouseButtons.Left, 1, 0, 0))
+        Assert.Equal("computadores#7#4", Tela.ControleTab.SelectedTab.Name)
+    End Sub
+
 End Class
