@@ -714,4 +714,21 @@ Public Class TelasDispositivosTests
         Assert.Equal("computadores#7#4", Tela.ControleTab.SelectedTab.Name)
     End Sub
 
+    <Fact>
+    Public Sub FecharJanelasListaADispositivoDeAbaEmTelaCheia()
+        NovoBanco()
+        NovoEquipamento("computadores", "10.0.0.7")
+        ' The tab of a device opened in full screen carries the flag after a second "#".
+        Tela.ControleTab.TabPages.Clear()
+        Tela.ControleTab.TabPages.Add(New TabPage("Teste computadores") With {.Tag = "COMPUTADORES#7#true"})
+        Dim Itens As New List(Of String)
+        Atender(Of FrmListaConexoes)(Sub() Chamar(Tela, "FecharTodasAsJanelasToolStripMenuItem_Click", Tela, EventArgs.Empty),
+                                     Function(f) True,
+                                     Sub(f)
+                                         Itens.AddRange(f.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) CStr(i.Tag)))
+                                         f.DialogResult = DialogResult.Cancel
+                                     End Sub)
+        Assert.Equal({"computadores#7"}, Itens)
+    End Sub
+
 End Class
