@@ -248,6 +248,67 @@ Public Class CloudTests
     End Sub
 
     <Fact>
+    Public Sub MegaLimparLixeiraNumaPastaComumNaoApagaNada()
+        Assert.True(bancodedados.SalvarNuvem(New Form, "megadrive", "mega@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), "", "alterar", 5, ""))
+        ComDialogos(Confirmar("Documentos"),
+            Sub()
+                Dim mega = AbrirNuvem(Of frmMegaUpload)("mega")
+                Esperar(Function() mega.ToolStrip1.Enabled)
+                mega.btnCriarPasta.PerformClick()
+                Chamar(mega, "ListView1_DragDrop", mega.ListView1, Soltar(Arquivo("notas.txt", 100)))
+                Selecionar(mega.ListView1, "notas.txt")
+                Chamar(mega, "BtnRemover_Click", mega.BtnRemover, EventArgs.Empty)
+                mega.btnLixeira.PerformClick()
+                Assert.Equal({"notas.txt"}, Itens(mega.ListView1))
+
+                ' Back at the start folder, the clear-trash command is still enabled.
+                mega.BtnHome.PerformButtonClick()
+                Assert.True(mega.btnLimparLixeira.Enabled)
+                Chamar(mega, "BtnLimparLixeira_Click", mega.btnLimparLixeira, EventArgs.Empty)
+                mega.BtnHome.PerformButtonClick()
+                Assert.Equal({"Documentos"}, Itens(mega.ListView1))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub MegaEnvioQueFalhaNoMeioNaoDeixaASessaoAberta()
+        Assert.True(bancodedados.SalvarNuvem(New Form, "megadrive", "mega@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), "", "alterar", 5, ""))
+        ComDialogos(Confirmar(""),
+            Sub()
+                Dim mega = AbrirNuvem(Of frmMegaUpload)("mega")
+                Esperar(Function() mega.ToolStrip1.Enabled)
+                ' The second file is gone by the time it is sent.
+                Chamar(mega, "ListView1_DragDrop", mega.ListView1, Soltar(Arquivo("notas.txt", 100), Path.Combine(Pasta, "sumiu.txt")))
+                Assert.Equal({"notas.txt"}, Itens(mega.ListView1))
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SybevanCloudMoveParaAPastaEscolhida()
+        Dim chave = ServicoWeb("nuvem@teste.example", "segredo", 4000)
+        Assert.True(bancodedados.SalvarNuvem(New Form, "gcrdrive", "nuvem@teste.example", bancodedados.Encriptacao.EncryptData("segredo"), bancodedados.Encriptacao.EncryptData(chave), "alterar", 2, ""))
+        ComDialogos(Sub(f)
+                        If TypeOf f Is FrmSybevanMover Then
+                            Dim mover = DirectCast(f, FrmSybevanMover)
+                            mover.TreeView1.SelectedNode = mover.TreeView1.Nodes(0).Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = "Contratos")
+                            mover.btnMover.PerformClick()
+                        Else
+                            Confirmar("Contratos")(f)
+                        End If
+                    End Sub,
+            Sub()
+                Dim nuvem = AbrirNuvem(Of FrmSybevanCloud)("sybevan")
+                Esperar(Function() nuvem.ToolStrip1.Enabled)
+                nuvem.btnCriarPasta.PerformClick()
+                Chamar(nuvem, "ListView1_DragDrop", nuvem.ListView1, Soltar(Arquivo("pequeno.txt", 1000)))
+                Selecionar(nuvem.ListView1, "pequeno.txt")
+                Chamar(nuvem, "MoverToolStripMenuItem_Click", nuvem.MoverToolStripMenuItem, EventArgs.Empty)
+                Assert.Equal({"Contratos"}, Itens(nuvem.ListView1))
+                Assert.True(File.Exists(Path.Combine(Pasta, "web", "cloud", chave, "Contratos", "pequeno.txt")))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub GoogleDriveEntraMostraACotaCriaEnviaRenomeiaELevaALixeiraERestaura()
         ContaGoogle()
         ComDialogos(Confirmar("Fotos"),
