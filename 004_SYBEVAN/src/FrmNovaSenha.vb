@@ -99,17 +99,16 @@ Public Class FrmNovaSenha
         Dim Resultado As Boolean = False
         'Valida se os campos foram preenchidos
         If lblUsuario.Text = "" Then
-            ' The hidden label must already hold the user name before saving. Without it the whole
-            ' application ends here.
+            ' The hidden label must already hold the user name before saving.
             TelaMensagem(Me, Idiomas._OcorreuErro, Idiomas._InformeUsuario, False, True, "Ok", My.Resources.erro, 314, 133, "finalizar")
-            End
+            Exit Sub
         End If
         If txtSenhaAtual.Text = "" Then
             TelaMensagem(Me, Idiomas._OcorreuErro, Idiomas._InformeSenha, False, True, "Ok", My.Resources.erro, 314, 133, "finalizar")
             txtSenhaAtual.Focus()
             Exit Sub
         End If
-        If txtNovaSenha.Text = "" Then
+        If txtNovaSenha.Text.Trim = "" Then
             TelaMensagem(Me, Idiomas._OcorreuErro, Idiomas._InformeSenha, False, True, "Ok", My.Resources.erro, 314, 133, "finalizar")
             txtNovaSenha.Focus()
             Exit Sub
