@@ -111,4 +111,17 @@ Public Class AutenticacaoTests
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ? AND senha = ?", Cripto("bia"), Cripto("s123")))
     End Sub
 
+    ''' <summary>A new user with the answer to the security question left empty is not saved.</summary>
+    <Fact>
+    Public Sub UsuarioSemRespostaNaoESalvo()
+        Using f As New FrmUsuario()
+            f.lblAcao.Text = "novo" : f.lblCodigo.Text = "0"
+            f.Show()
+            f.txtUsuario.Text = "dora" : f.txtSenha.Text = "s1" : f.txtNome.Text = "Dora" : f.txtEmail.Text = "dora@x"
+            f.txtPergunta.Text = "Qual é a sua fruta favorita?"
+            Clicar(f, "BtnSalvar_Click")
+        End Using
+        Assert.Equal(0L, Contar("SELECT COUNT(*) FROM usuarios WHERE usuario = ?", bancodedados.Encriptacao.EncryptData("dora")))
+    End Sub
+
 End Class
