@@ -44,6 +44,7 @@ Public Class FrmDispositivos
                 info.lblMensagem.Text = _CancelaNovoDispositivo
                 info.chkMostrar.Visible = False
                 Dim result As DialogResult = info.ShowDialog(Me)
+                info.Dispose()
                 If (result = DialogResult.OK) Then Me.Close()
             End If
         End If

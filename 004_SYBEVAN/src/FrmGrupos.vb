@@ -74,6 +74,7 @@ Public Class FrmGrupos
                 frm.lblMensagem.Text = _CancelaNovoGrupo
                 frm.chkMostrar.Visible = False
                 Dim rst = frm.ShowDialog(Me)
+                frm.Dispose()
                 If rst = Windows.Forms.DialogResult.OK Then
                     Me.Close()
                 End If

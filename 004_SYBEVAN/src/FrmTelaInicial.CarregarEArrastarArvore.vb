@@ -287,6 +287,7 @@ Partial Public Class FrmTelaInicial
                 Dim Frm As New FrmFinalizar()
                 Frm.lblAcao.Text = "sair"
                 Dim result As DialogResult = Frm.ShowDialog(Me)
+                Frm.Dispose()
                 If result = DialogResult.OK Then
 
                     ' The proxy value is written back only when one was captured; an empty value

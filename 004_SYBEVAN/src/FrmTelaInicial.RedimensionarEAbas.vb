@@ -514,6 +514,7 @@ Partial Public Class FrmTelaInicial
                         End With
 
                         Dim img As DialogResult = frm.ShowDialog(Me)
+                        frm.Dispose()
                         If img = Windows.Forms.DialogResult.OK Then
                             ' Removing shifts every later tab down one index, so the loop must
                             ' stop here rather than go on with i pointing at a different tab.

@@ -426,6 +426,7 @@ Module Funcoes
         ' ControleXML and the caller's form name reach the dialog through LblControleXML and
         ' lblAcao.
         Dim r As DialogResult = frmfinalizar.ShowDialog(Formulario)
+        frmfinalizar.Dispose()
         Return r
 
 

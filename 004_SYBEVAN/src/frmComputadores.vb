@@ -516,6 +516,7 @@ Public Class FrmComputadores
                 frmF.lblMensagem.Text = Idiomas._CancelaNovoComputador
                 frmF.chkMostrar.Visible = False
                 confirmacao = frmF.ShowDialog(Me)
+                frmF.Dispose()
                 If confirmacao = Windows.Forms.DialogResult.OK Then
                     Me.Close()
                 End If
