@@ -28,7 +28,7 @@ Public Class FrmDispositivos
         ' KeyPreview is set on the form, so these shortcuts fire whichever text box has focus.
         Enter_Para_Tab(e)
         If e.Control = True AndAlso e.KeyCode = Keys.S Then 'Salvar
-            SalvarRegistro()
+            btnSalvar.PerformClick()
         ElseIf e.Control = True AndAlso e.KeyCode = Keys.Delete Then
             btnExcluir.PerformClick()
         ElseIf e.KeyCode = Keys.Escape Then 'Fechar
@@ -252,8 +252,9 @@ Public Class FrmDispositivos
                 ' already exists".
                 If bancodedados.SalvarDispositivos(CInt(grupo), endereco, nome, local, descricao, tipo, imagem, lblAcao.Text.ToLower, CInt(lblCodigo.Text)) Then
                     Popup.PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _Sucesso, "confirmar64x64")
-                    ' Unlike deletion, only the group's tab is removed here. It is not reopened.
+                    ' As on deletion, the group's tab is removed and reopened.
                     RemoverTab(FrmTelaInicial.ControleTab, "CONEXOES#" & txtGrupo.Text)
+                    AbrirConexaoGrupo("CONEXOES#" & txtGrupo.Text, bancodedados.NomeGrupo(txtGrupo.Text), FrmTelaInicial.cmbTextoConexao, FrmTelaInicial.ControleTab)
                     System.Threading.Thread.Sleep(1000) : Me.DialogResult = DialogResult.OK : Me.Close()
                 Else
                     PicValidacao.Image = My.Resources.erro : lblErro.Text = _Endereco & " " & _JaExiste
