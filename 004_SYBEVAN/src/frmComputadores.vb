@@ -501,7 +501,7 @@ Public Class FrmComputadores
     Private Sub FrmComputadores_KeyDown(sender As Object, e As KeyEventArgs) Handles MyBase.KeyDown
         Funcoes.Enter_Para_Tab(e)
         If e.Control And e.KeyCode = Keys.S Then
-            SalvarRegistro()
+            btnSalvar.PerformClick()
         ElseIf e.Control And e.KeyCode = Keys.Delete Then
             btnExcluir.PerformClick()
         ElseIf e.KeyCode = Keys.Escape Then
@@ -683,6 +683,7 @@ Public Class FrmComputadores
         ' txtGrupo lies outside the visible area, so it is only filled from code. Saving stops
         ' here without it.
         If txtServidor.Text.Trim = "" Or txtDisplay.Text.Trim = "" Or txtGrupo.Text.Trim = "" Then
+            lblSalvando.Visible = False
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & Idiomas._CamposObrigatorios, "erro64x64")
             Return
         End If
