@@ -508,4 +508,96 @@ Public Class DadosTests
         End Using
     End Sub
 
+    ''' <summary>A computer stored with no authentication keeps it when it is opened and saved again.</summary>
+    <Fact>
+    Public Sub ComputadorSalvoDeNovoGuardaSuaAutenticacao()
+        TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarGrupos(Tela, "Rede", "novo"))
+        Dim Grupo As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Rede'")
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "10.0.0.5", "3389", "PC1", "sala", autentica:=0))
+        Dim Pc As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'PC1'")
+        Assert.Equal(DialogResult.OK, Dialogo(New FrmComputadores(), Sub(f)
+                                                                         f.lblAcao.Text = "alterar" : f.lblCodigo.Text = Pc
+                                                                         Clicar(f, "Timer1_Tick")
+                                                                         Clicar(f, "BtnSalvar_Click")
+                                                                     End Sub))
+        Assert.Equal(0L, Contar("SELECT autentica FROM equipamentos WHERE id = ?", Pc))
+    End Sub
+
+    ''' <summary>Ctrl+S on a printer opened for deletion deletes nothing.</summary>
+    <Fact>
+    Public Sub ImpressoraAbertaParaExcluirNaoSaiComCtrlS()
+        TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarDispositivos(1, "10.0.0.9", "HP", "sala", "", "Impressoras", "impressora224x24", "novo"))
+        Dim Id As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'HP'")
+        Dialogo(New FrmImpressoras(), Sub(f)
+                                          f.lblAcao.Text = "excluir" : f.lblCodigo.Text = Id
+                                          Clicar(f, "Timer1_Tick")
+                                          GetType(FrmImpressoras).GetMethod("FrmImpressoras_KeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, {f, New KeyEventArgs(Keys.Control Or Keys.S)})
+                                      End Sub)
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND D_E_L_E_T_ = 'N'", Id))
+    End Sub
+
+    ''' <summary>Saving a printer keeps its group's tab open in the main window.</summary>
+    <Fact>
+    Public Sub ImpressoraSalvaMantemAAbaDoGrupo()
+        Dim T = TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarGrupos(T, "Rede", "novo"))
+        Dim Grupo As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Rede'")
+        Assert.True(bancodedados.SalvarDispositivos(Grupo, "10.0.0.9", "HP", "sala", "", "Impressoras", "impressora224x24", "novo"))
+        Dim Id As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'HP'")
+        dispositivos.AbrirConexaoGrupo("CONEXOES#" & Grupo, "Rede", T.cmbTextoConexao, T.ControleTab)
+        Assert.Equal(DialogResult.OK, Dialogo(New FrmImpressoras(), Sub(f)
+                                                                        f.lblAcao.Text = "alterar" : f.lblCodigo.Text = Id
+                                                                        Clicar(f, "Timer1_Tick")
+                                                                        f.txtNome.Text = "HP Sala"
+                                                                        Clicar(f, "BtnSalvar_Click")
+                                                                    End Sub))
+        Assert.Contains(T.ControleTab.TabPages.Cast(Of TabPage), Function(a) CStr(a.Tag) = "CONEXOES#" & Grupo)
+    End Sub
+
+    ''' <summary>In the maintenance window, after a device of the open group is double-clicked, Delete removes the checked devices.</summary>
+    <Fact>
+    Public Sub ManutencaoExcluiOsMarcadosDepoisDeAbrirUmDispositivo()
+        TelaComBancoNovo()
+        Assert.True(bancodedados.SalvarGrupos(Tela, "Rede", "novo"))
+        Dim Grupo As Integer = Contar("SELECT id FROM grupos WHERE titulo = 'Rede'")
+        Assert.True(bancodedados.SalvarEquipamentos(Grupo, "computadores", "", "10.0.0.5", "3389", "PC1", "sala"))
+        Dim Pc As Integer = Contar("SELECT id FROM equipamentos WHERE titulo = 'PC1'")
+        Using Manutencao As New FrmManutencaoConexoes()
+            Manutencao.Show()
+            Dim Abrir = Sub(Alvo As ListViewItem)
+                            Alvo.Selected = True
+                            Alvo.Focused = True
+                            GetType(FrmManutencaoConexoes).GetMethod("ListView1_MouseDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Manutencao, {Manutencao, New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0)})
+                        End Sub
+            Abrir(Manutencao.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.Text.EndsWith(" - Rede")))
+            Dim Item = Manutencao.ListView1.Items.Cast(Of ListViewItem).Single()
+            Abrir(Item)
+            Item.Checked = True
+            Responder(Sub() Clicar(Manutencao, "BtnExcluir_Click"), Tratar:=Sub(f) f.DialogResult = DialogResult.Cancel, Tipo:=GetType(FrmGrupos))
+        End Using
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND D_E_L_E_T_ = 'S'", Pc))
+    End Sub
+
+    ''' <summary>Delete on the blank form that New gives after an entry was loaded deletes nothing.</summary>
+    <Fact>
+    Public Sub ProgramaExternoNaoExcluidoPeloFormularioNovo()
+        Dim T = TelaComBancoNovo()
+        Responder(Sub() Clicar(T, "BtnViewExterno_Click"), Tratar:=Sub(Janela)
+                                                                       Dim f = CType(Janela, FrmExternos)
+                                                                       f.txtTitulo.Text = "Editor" : f.txtPrograma.Text = "/bin/true"
+                                                                       Clicar(f, "BtnSalvar_Click")
+                                                                       f.Close()
+                                                                   End Sub, Tipo:=GetType(FrmExternos))
+        Dim Id As Integer = Contar("SELECT id FROM programas WHERE titulo = 'Editor'")
+        Dialogo(New FrmExternos(), Sub(f)
+                                       f.lblAcao.Text = "alterar" : f.lblCodigo.Text = Id
+                                       Clicar(f, "BtnNovo_Click")
+                                       Clicar(f, "BtnExcluir_Click")
+                                       f.Close()
+                                   End Sub)
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM programas WHERE id = ?", Id))
+    End Sub
+
 End Class
