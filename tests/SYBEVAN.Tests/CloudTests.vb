@@ -309,6 +309,22 @@ Public Class CloudTests
     End Sub
 
     <Fact>
+    Public Sub GoogleDriveOrdenaPeloTamanho()
+        ContaGoogle()
+        Using drive As New FrmDrive
+            Dim janela = drive.ListView1.Handle
+            ' As FuncoesGoogle lists files: the size, written by FormataSize, in column 3.
+            For Each linha In {("grande", 2 * 1024.0 ^ 3), ("medio", 500 * 1024.0 ^ 2), ("pequeno", 3 * 1024.0), ("minimo", 512.0)}
+                drive.ListView1.Items.Add(linha.Item1).SubItems.AddRange({"TXT", "", FuncoesGoogle.FormataSize(linha.Item2), ""})
+            Next
+            Chamar(drive, "ListView1_ColumnClick", drive.ListView1, New ColumnClickEventArgs(3))
+            Assert.Equal({"minimo", "pequeno", "medio", "grande"}, Itens(drive.ListView1))
+            Chamar(drive, "ListView1_ColumnClick", drive.ListView1, New ColumnClickEventArgs(3))
+            Assert.Equal({"grande", "medio", "pequeno", "minimo"}, Itens(drive.ListView1))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub GoogleDriveEntraMostraACotaCriaEnviaRenomeiaELevaALixeiraERestaura()
         ContaGoogle()
         ComDialogos(Confirmar("Fotos"),

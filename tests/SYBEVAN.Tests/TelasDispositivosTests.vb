@@ -340,6 +340,28 @@ Public Class TelasDispositivosTests
     End Sub
 
     <Fact>
+    Public Sub TocadorMp3RetomaAMusicaPausada()
+        NovoBanco()
+        FuncoesMP3.ArquivoIniMp3 = Path.Combine(Pasta, "mp3.ini")
+        FuncoesMP3.ArquivoPlaylist = ""
+        Dim Musica1 = NovoMp3("um.mp3", "Primeira", "banda", "disco")
+        Dim Musica2 = NovoMp3("dois.mp3", "Segunda", "banda", "disco")
+        Using Tocador As New FrmMp3
+            Tocador.Show()
+            Chamar(Tocador, "RecentFileMenuItems_Click", New ToolStripMenuItem(Musica1), EventArgs.Empty)
+            Chamar(Tocador, "RecentFileMenuItems_Click", New ToolStripMenuItem(Musica2), EventArgs.Empty)
+            Tocador.BtnPlay.PerformClick()
+            Tocador.Wmp1.Ctlcontrols.next()
+            Tocador.BtnPlay.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPaused, Tocador.Wmp1.playState)
+            ' Play again goes on with the paused song.
+            Tocador.BtnPlay.PerformClick()
+            Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, Tocador.Wmp1.playState)
+            Assert.Equal(Musica2, Tocador.Wmp1.URL)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ArquivosRecentesDoMp3FicamParaOProximoInicio()
         Directory.CreateDirectory(Pasta)
         FuncoesMP3.ArquivoIniMp3 = Path.Combine(Pasta, "mp3.ini")
@@ -506,6 +528,27 @@ Public Class TelasDispositivosTests
                 Editor.ListView1.Items.Cast(Of ListViewItem).Single(Function(i) i.SubItems(2).Text = Novo).Focused = True
                 Responder(Sub() Chamar(Editor, "BtnExcluir_Click", Editor, EventArgs.Empty))
                 Assert.False(File.Exists(Novo))
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NovoIdiomaComNumeroJaUsadoNaoEstragaOArquivo()
+        NovoBanco()
+        Dim PastaIdiomas = Path.Combine(Application.StartupPath, "idiomas")
+        Using Pastas As New EstadoDoPrograma(ComIdiomas:=True)
+            Idiomas.Traduzir()
+            Using Editor As New FrmEditorIdiomaXml
+                Editor.Show()
+                ' The new languages 1 and 3 are left after language 2 was deleted.
+                Dim Base = Path.Combine(PastaIdiomas, "portugues-brasil.xml")
+                Dim Terceiro = Path.Combine(PastaIdiomas, Idiomas._Novo & "3.xml")
+                File.Copy(Base, Path.Combine(PastaIdiomas, Idiomas._Novo & ".xml"))
+                File.Copy(Base, Terceiro)
+                Dim Antes = File.ReadAllBytes(Terceiro)
+                Responder(Sub() Chamar(Editor, "BtnNovo_Click", Editor, EventArgs.Empty))
+                Assert.Equal(Antes, File.ReadAllBytes(Terceiro))
+                Assert.Equal(Idiomas._Novo & "4", TraduzirXML.LerArquivoXML(Path.Combine(PastaIdiomas, Idiomas._Novo & "4.xml"), "idioma", "title"))
             End Using
         End Using
     End Sub
