@@ -143,10 +143,12 @@ Partial Public Class FrmPrefrencias
         Dim f As String()
         f = Directory.GetFiles(folderIdiomas, "*.png")
 
-        ' Flag images are keyed by file name including the extension. Image.FromFile keeps each
-        ' file open while the image exists.
+        ' Flag images are keyed by file name including the extension. Each is copied, so the
+        ' file is not kept open.
         For Each arquivo In f
-            ListaImagemFlags.Images.Add(Path.GetFileName(arquivo), Image.FromFile(arquivo))
+            Using img As Image = Image.FromFile(arquivo)
+                ListaImagemFlags.Images.Add(Path.GetFileName(arquivo), New Bitmap(img))
+            End Using
         Next
 
     End Sub
