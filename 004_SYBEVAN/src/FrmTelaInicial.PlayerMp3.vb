@@ -333,7 +333,7 @@ Partial Public Class FrmTelaInicial
     Private Sub BtnPlayerMp3_MouseDown(sender As Object, e As MouseEventArgs) Handles BtnPlayerMp3.MouseDown
         If e.Button = Windows.Forms.MouseButtons.Left Then
             Me.MenuPlayList.Hide()
-            Dim xy As New Point(MousePosition.X, MousePosition.Y)
+            Dim xy As Point = btnMenu.PointToClient(New Point(MousePosition.X, MousePosition.Y))
             Me.MenuPlayList.Show(btnMenu, xy)
         End If
 
