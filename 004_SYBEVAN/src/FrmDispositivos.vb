@@ -278,8 +278,8 @@ Public Class FrmDispositivos
         txtNome.Text = BancodeDados.FormatarTexto(txtNome.Text, FormatoLetra)
     End Sub
     Private Sub BtnFavoritos_Click(sender As Object, e As EventArgs) Handles BtnFavoritos.Click
-        ' On success the button is hidden, so the same device cannot be added twice from this
-        ' form.
+        ' SalvarFavoritos takes a marked device out of the favourites; on success the button is
+        ' hidden.
         Dim resp = bancodedados.SalvarFavoritos(lblCodigo.Text, txtGrupo.Text, bancodedados.BuscarGrupoPrincipal(lblCodigo.Text))
         If resp = True Then Popup.PopupShow(LerArquivoXML(_IdiomaPadrao, "geral", "10007"), _Sucesso, "confirmar64x64") : BtnFavoritos.Visible = False
     End Sub

@@ -450,8 +450,8 @@ Public Class FrmComputadores
                         Panel3.Enabled = True
                     End If
                 End If
-                ' The favourite button only appears for records not yet marked. BtnFavoritos_Click
-                ' hides it again after saving.
+                ' The favourite button only appears for records already marked: SalvarFavoritos takes
+                ' a marked record out of the favourites, and BtnFavoritos_Click then hides the button.
                 If bancodedados.EhFavorito(CInt(lblCodigo.Text)) = True Then BtnFavoritos.Visible = True Else BtnFavoritos.Visible = False
 
             End While
