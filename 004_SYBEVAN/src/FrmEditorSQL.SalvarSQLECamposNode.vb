@@ -235,14 +235,14 @@ Partial Public Class FrmEditorSQL
         e.Text = NomeTabela & " (" & TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "editorsql", "10053") & ")"
 
         Try
-            Using MySqlConnection As SqlConnection = New SqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
+            Using sqlServerConnection As SqlConnection = New SqlConnection(FuncoesSQL.CONNECTION_STRING_SQL)
 
-            Dim commandMySQL As SqlCommand = MySqlConnection.CreateCommand()
+            Dim commandSqlServer As SqlCommand = sqlServerConnection.CreateCommand()
 
             ' Each column is rendered as " [TYPE(len) NULL DEFAULT x ]". A nullable varchar(50)
             ' with default ('a') gives " [VARCHAR(50) NULL  DEFAULT 'a' ]". REPLACE strips every
             ' parenthesis from defaults, so ((0)) shows as 0.
-            commandMySQL.CommandText = "SELECT COLUMN_NAME,' [' + UPPER(DATA_TYPE) + TAMANHO + NULO + PADRAO +' ]'
+            commandSqlServer.CommandText = "SELECT COLUMN_NAME,' [' + UPPER(DATA_TYPE) + TAMANHO + NULO + PADRAO +' ]'
                 FROM (
                 SELECT COLUMN_NAME,DATA_TYPE
                 ,CASE WHEN CHARACTER_MAXIMUM_LENGTH IS NULL THEN '' ELSE '(' + CAST(CHARACTER_MAXIMUM_LENGTH as varchar(10)) + ')' END 'TAMANHO'
@@ -252,11 +252,11 @@ Partial Public Class FrmEditorSQL
                 ) TABELAS
                 ORDER BY ORDINAL_POSITION"
             ' The table name is bound as a parameter rather than concatenated into the query.
-            commandMySQL.Parameters.AddWithValue("@TabelaNome", NomeTabela)
+            commandSqlServer.Parameters.AddWithValue("@TabelaNome", NomeTabela)
 
-            MySqlConnection.Open()
+            sqlServerConnection.Open()
 
-            Using reader As SqlDataReader = commandMySQL.ExecuteReader()
+            Using reader As SqlDataReader = commandSqlServer.ExecuteReader()
 
             Dim camposSelect As String = ""
             While reader.Read()
@@ -287,8 +287,8 @@ Partial Public Class FrmEditorSQL
 
             reader.Close()
             End Using
-            commandMySQL = Nothing
-            MySqlConnection.Close()
+            commandSqlServer = Nothing
+            sqlServerConnection.Close()
             End Using
 
         Catch ex As Exception
