@@ -420,21 +420,23 @@ Public Class EditorSqlJobsTests
     End Sub
 
     ''' <summary>
-    ''' Tables tree on MariaDB: the details dialog (FrmEditorSQLCampos) lists the table's columns and
-    ''' finds one by name; the tree search marks the matching table.
+    ''' Tables tree on MariaDB: the details dialog (FrmEditorSQLCampos) lists the table's columns with
+    ''' their nullability and finds one by name; the tree search marks the matching table.
     ''' </summary>
     <Fact>
     Public Sub DetalhesEPesquisaNaArvoreMariaDB()
         Using form As FrmEditorSQL = AbrirMariaDB()
             Dim tabela As String = "campos_" & Guid.NewGuid().ToString("N").Substring(0, 8)
-            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER, nome VARCHAR(20))")
+            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER NOT NULL, nome VARCHAR(20))")
             Try
                 ClicarTabela(form, tabela)
                 Dim colunas As Integer = 0
+                Dim nulos As String() = Nothing
                 Dim achado As Integer = -1
                 ComDialogos(Sub(f)
                                 Dim campos = CType(f, FrmEditorSQLCampos)
                                 colunas = campos.ListView1.Items.Count
+                                nulos = campos.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(4).Text.Trim()).ToArray()
                                 campos.TxtCampo.Text = "nome"
                                 Clicar(campos, "BtnProcurar_Click")
                                 achado = campos.ListView1.SelectedItems(0).Index
@@ -442,6 +444,7 @@ Public Class EditorSqlJobsTests
                             End Sub,
                             Sub() form.ToolStripMenuDetalhes.PerformClick())
                 Assert.Equal(2, colunas)
+                Assert.Equal({"NOT NULL", "NULL"}, nulos)
                 Assert.Equal(1, achado)
 
                 form.TxtProcurarTabela.Text = tabela
@@ -626,23 +629,6 @@ Public Class EditorSqlJobsTests
                     Sub() form.ToolStripMenuDetalhes.PerformClick())
         Return linhas
     End Function
-
-    ''' <summary>MariaDB table details: a column that forbids nulls shows NOT NULL, a nullable one NULL.</summary>
-    <Fact>
-    Public Sub DetalhesNuloMariaDB()
-        Using form As FrmEditorSQL = AbrirMariaDB()
-            Dim tabela As String = "nulos_" & Guid.NewGuid().ToString("N").Substring(0, 8)
-            Executar(form, "CREATE TABLE " & tabela & " (id INTEGER NOT NULL, nome VARCHAR(20))")
-            Try
-                ClicarTabela(form, tabela)
-                Dim linhas = Detalhes(form)
-                Assert.Equal("NOT NULL", linhas(0)(4))
-                Assert.Equal("NULL", linhas(1)(4))
-            Finally
-                Executar(form, "DROP TABLE " & tabela)
-            End Try
-        End Using
-    End Sub
 
     ''' <summary>Opens the PostgreSQL database the way FrmAutenticacao leaves the selection and creates a table of two columns.</summary>
     Private Shared Function AbrirPostgreSQLComTabela(tabela As String) As FrmEditorSQL
