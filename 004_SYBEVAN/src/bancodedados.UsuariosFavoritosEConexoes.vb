@@ -821,10 +821,12 @@ Partial Module bancodedados
             End While
             dr.Close()
 
-            strSQL = "UPDATE conexaosql SET D_E_L_E_T_='S' WHERE id = " & ID
-            ComandoConexao.CommandText = strSQL
-            ComandoConexao.ExecuteNonQuery()
-            RetornoDef = True
+            If encontrou Then
+                strSQL = "UPDATE conexaosql SET D_E_L_E_T_='S' WHERE id = " & ID
+                ComandoConexao.CommandText = strSQL
+                ComandoConexao.ExecuteNonQuery()
+                RetornoDef = True
+            End If
 
         Catch ex As Exception
             ErrorLogs.Logerrors(ex)

@@ -95,6 +95,20 @@ Public Class AutenticacaoTests
         f.Dispose()
     End Sub
 
+    ''' <summary>A profile of another user is not deleted: the deletion reports failure and the row stays.</summary>
+    <Fact>
+    Public Sub PerfilDeOutroUsuarioNaoEExcluido()
+        bancodedados.IdUsuarioLogado = "1"
+        Assert.True(bancodedados.SalvarConexaoSQL("SQLITE", Path.Combine(Pasta, "dados.db"), 0, "", ""))
+        Dim Id = CInt(Contar("SELECT id FROM conexaosql"))
+        bancodedados.IdUsuarioLogado = "2"
+        Assert.False(bancodedados.ExcluirConexaoSQL(Id))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM conexaosql WHERE D_E_L_E_T_ = 'N'"))
+        bancodedados.IdUsuarioLogado = "1"
+        Assert.True(bancodedados.ExcluirConexaoSQL(Id))
+        Assert.Equal(0L, Contar("SELECT COUNT(*) FROM conexaosql WHERE D_E_L_E_T_ = 'N'"))
+    End Sub
+
     ''' <summary>A new password of blanks only is refused; the current password stays.</summary>
     <Fact>
     Public Sub NovaSenhaEmBrancoNaoESalva()
