@@ -509,10 +509,11 @@ Partial Module bancodedados
             Dim banco As New OleDbConnection(CONNECTION_STRING)
             Dim sql As String = ""
             banco.Open()
-            sql = "SELECT * FROM usuarios WHERE usuario = ? AND email = ? AND lcase(resposta) = ? "
+            sql = "SELECT * FROM usuarios WHERE usuario = ? AND email = ? AND pergunta = ? AND lcase(resposta) = ? "
             Dim comando As New OleDbCommand(sql, banco)
             comando.Parameters.AddWithValue("@usuario", If(Encriptacao.EncryptData(Usuario.ToLower), ""))
             comando.Parameters.AddWithValue("@email", If(Encriptacao.EncryptData(Email.ToLower), ""))
+            comando.Parameters.AddWithValue("@pergunta", Pergunta)
             comando.Parameters.AddWithValue("@resposta", Resposta.ToLower)
             Dim leitor As OleDbDataReader = comando.ExecuteReader
             While leitor.Read

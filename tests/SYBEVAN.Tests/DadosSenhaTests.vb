@@ -58,7 +58,7 @@ Public Class DadosSenhaTests
         Return Ajuda("TelaComBancoNovo", Type.EmptyTypes)
     End Function
 
-    ''' <summary>Job 2: the login's "forgot password" shows the password for the right user, e-mail and answer, and refuses a wrong answer.</summary>
+    ''' <summary>Job 2: the login's "forgot password" shows the password for the right user, e-mail, question and answer, and refuses a wrong answer or question.</summary>
     <Fact>
     Public Sub EsqueciSenhaMostraSenhaComRespostaCerta()
         Ajuda("NovoBanco", Type.EmptyTypes)
@@ -68,22 +68,24 @@ Public Class DadosSenhaTests
         Login.Show()
         Login.txtUsuario.Text = "bia"
         Dim Liberado As Boolean = False
-        Dim Pedir = Function(Resposta As String) Responder(Sub() Clicar(Login, "LklEsqueciSenha_LinkClicked", New LinkLabelLinkClickedEventArgs(Login.lklEsqueciSenha.Links(0))),
+        Dim Pedir = Function(Resposta As String, Pergunta As Integer) Responder(Sub() Clicar(Login, "LklEsqueciSenha_LinkClicked", New LinkLabelLinkClickedEventArgs(Login.lklEsqueciSenha.Links(0))),
                                                            Tratar:=Sub(Janela)
                                                                        Dim f = CType(Janela, FrmEsqueciSenha)
-                                                                       f.txtEmail.Text = "bia@x" : f.txtPergunta.SelectedIndex = 2 : f.txtResposta.Text = Resposta
+                                                                       f.txtEmail.Text = "bia@x" : f.txtPergunta.SelectedIndex = Pergunta : f.txtResposta.Text = Resposta
                                                                        Clicar(f, "TxtResposta_LostFocus")
                                                                        Liberado = f.BtnSalvar.Enabled
                                                                        Clicar(f, "BtnSalvar_Click_1")
                                                                        f.Close()
                                                                    End Sub, Tipo:=GetType(FrmEsqueciSenha))
-        Dim Certa = Pedir("Uva")
+        Dim Certa = Pedir("Uva", 2)
         Assert.True(Liberado)
         Assert.Equal(1, Certa.Count)
         Assert.Contains("s123", Certa(0))
-        Dim Errada = Pedir("pera")
+        Dim Errada = Pedir("pera", 2)
         Assert.Equal(1, Errada.Count)
         Assert.DoesNotContain("s123", Errada(0))
+        ' The right answer to another question shows no password either.
+        Assert.DoesNotContain("s123", Pedir("Uva", 1)(0))
         Login.Dispose()
     End Sub
 
