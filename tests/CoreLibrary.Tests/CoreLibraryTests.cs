@@ -184,6 +184,20 @@ namespace CoreLibrary.Tests
     }
 
     [Fact]
+    public void SettingAPassedPropertyToTheValueItHoldsReturns()
+    {
+      ThreadProperty.Instance["team"] = "red";
+      ManualResetEvent done = new ManualResetEvent(false);
+      object seen = null;
+      ThreadPassingProperties thread = new ThreadPassingProperties("again", () => { done.WaitOne(); seen = ThreadProperty.Instance["team"]; }, "team");
+      Assert.True(thread.Start());
+      ThreadProperty.Instance["team"] = "red";
+      done.Set();
+      thread.Join();
+      Assert.Equal("red", seen);
+    }
+
+    [Fact]
     public void ProducerConsumerHandsEveryProducedItemToTheConsumer()
     {
       List<string> consumed = new List<string>();

@@ -120,7 +120,7 @@ namespace CoreLibrary.Threads.Utility
         object oldValue;
         oldValue = threadLocalData.ContainsKey(slotName) ? threadLocalData[slotName] : null;
         threadLocalData[slotName] = value;
-        if (oldValue != null)
+        if (oldValue != null && oldValue != value)
           foreach (BaseCreatorPassingProperties creatorPassingProperties in BaseCreatorPassingProperties.CreatedCreatorsPassingProperties)
             if (GetThreadProperty<object>(slotName, creatorPassingProperties.Thread, false) == oldValue)
               SetThreadProperty(slotName, value, creatorPassingProperties.Thread);
