@@ -151,6 +151,7 @@ namespace CoreLibrary.Tests
       Assert.Equal("red", ThreadProperty.Instance.GetThreadProperty<string>("color"));
       Assert.Null(otherColor);
       Assert.Equal(42, otherShared);
+      Assert.Equal(0, ThreadProperty.Instance.GetGlobalThreadProperty<int>("unset"));
     }
 
     [Fact]

@@ -107,7 +107,7 @@ namespace CoreLibrary.Threads.Utility
         return default(T);
       T result;
       lock (threadLocalData)
-        result = (T)(threadLocalData.ContainsKey(slotName) ? threadLocalData[slotName] : null);
+        result = (T)((threadLocalData.ContainsKey(slotName) ? threadLocalData[slotName] : null) ?? default(T));
       return result;
     }
 
