@@ -329,10 +329,10 @@ namespace DataLibrary.StatementBuilder
                   identityInsertText += ") values (";
           }
 
-          for (int i = 0; i < columnNames.Length; i++)
+          for (int i = 0; i < sourceDataReader.FieldCount; i++)
           {
               identityInsertText += columnNames[i];
-              if (i != (columnNames.Length - 1) || otherFieldValues.Length != 0)
+              if (i != (sourceDataReader.FieldCount - 1) || otherFieldValues.Length != 0)
                   identityInsertText += ", ";
               else
                   identityInsertText += ")";
@@ -341,7 +341,8 @@ namespace DataLibrary.StatementBuilder
           for (int i = 0; i < otherFieldValues.Length; i++)
           {
 
-              identityInsertText += otherFieldValues[i].Item2 == null ? "" : otherFieldValues[i].Item2.ToString();
+              // columnNames holds the parameter names, the other fields' ones after the reader's.
+              identityInsertText += columnNames[sourceDataReader.FieldCount + i];
               if (i != (otherFieldValues.Length - 1))
                   identityInsertText += ", ";
               else
