@@ -257,7 +257,8 @@ namespace DataLibrary.StatementBuilder
             // remaining pairs are left at their default.
             var columnValues = new WritableTuplet<string, object>[dataRowColumnCount];
             for (int i = 0, loopTo = whereColumns.Length - 1; i <= loopTo; i++)
-                columnValues[i] = WritableTuplet<string, object>.Create(whereColumns[i], sourceDataRow[whereColumns[i]]);
+                // A row marked Deleted keeps its values only in the Original version.
+                columnValues[i] = WritableTuplet<string, object>.Create(whereColumns[i], sourceDataRow[whereColumns[i], sourceDataRow.RowState == DataRowState.Deleted ? DataRowVersion.Original : DataRowVersion.Default]);
             return MakeDeleteParametersInternal(columnValues, columnsUsedInWhere);
         }
 

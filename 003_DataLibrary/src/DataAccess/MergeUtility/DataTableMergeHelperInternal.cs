@@ -351,7 +351,7 @@ namespace DataLibrary.DataAccess.MergeUtility
             var sourceRows = CollectionWrapper<DataRow>.Create(sourceDataTable.Rows);
             var sourceColumns = CollectionWrapper<DataColumn>.Create(sourceDataTable.Columns);
             //deletions
-            var sourceDataRows = CollectionWrapper<DataRow>.Create(sourceDataTable.GetChanges(DataRowState.Deleted));
+            var sourceDataRows = CollectionWrapper<DataRow>.Create(sourceDataTable.GetChanges(DataRowState.Deleted)?.Rows);
 
             int acceptedRows = 0;
 
@@ -384,6 +384,8 @@ namespace DataLibrary.DataAccess.MergeUtility
             // first use and then reused for the remaining rows.
             for (int rowIndex = 0; rowIndex < rowsCount; rowIndex++)
             {
+                // Rows marked Deleted have no current values; the deletion pass below handles them.
+                if (sourceRows[rowIndex].RowState == DataRowState.Deleted) continue;
                 int primaryKeyValueIndex = 0;
                 // A key value given in otherFieldValues takes priority over the row's own value.
                 // primaryKeyValueIndex moves forward only when the row's value is used, so after a
