@@ -108,10 +108,11 @@ namespace DataLibrary.DataAccess
             {
                 databaseConnection.Open();
             }
-            // Any open reader from this session is released before the new one is created.
+            // Any open reader from this session is released before the new one is created; the
+            // connection just opened for the new one stays open.
             if ((m_DbDataReader != null) && !m_DbDataReader.IsClosed)
             {
-                InternalDataBaseUtility.CloseOrDisposeConnectionAndDataReader(m_DbDataReader, databaseConnection);
+                m_DbDataReader.Close();
             }
             try
             {
