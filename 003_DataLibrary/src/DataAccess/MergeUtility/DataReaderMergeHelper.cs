@@ -89,7 +89,7 @@ namespace DataLibrary.DataAccess.MergeUtility
 				throw new ArgumentNullException("primaryKeys");
 			}
 
-			return DataReaderMergeHelperInternal.DeleteFromDataReaderInternal(sourceDataReader, tableName, sourceTableName, processRowBeforeSave, out primaryKeys);
+			return DataReaderMergeHelperInternal.DeleteFromDataReaderInternal(sourceDataReader, tableName, sourceTableName, processRowBeforeSave, ref primaryKeys);
 		}
 
 		/// <summary>

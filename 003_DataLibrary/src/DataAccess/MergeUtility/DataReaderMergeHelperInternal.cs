@@ -26,7 +26,7 @@ namespace DataLibrary.DataAccess.MergeUtility
         /// least one row. A row that matches nothing is written to the dump file and the loop goes
         /// on; a validation failure throws and ends the loop with the reader still open.
         /// </summary>
-        internal static int DeleteFromDataReaderInternal(DbDataReader sourceDataReader, string tableName, string sourceTableName, ProcessRowBeforeSaveHandler processRowBeforeSave, out string[] primaryKeys)
+        internal static int DeleteFromDataReaderInternal(DbDataReader sourceDataReader, string tableName, string sourceTableName, ProcessRowBeforeSaveHandler processRowBeforeSave, ref string[] primaryKeys)
         {
             int rowsDeleted = 0;
 
@@ -37,8 +37,12 @@ namespace DataLibrary.DataAccess.MergeUtility
             bool[] isPrimaryKeyColumn;
             bool[] columnIsNotNullable;
 
-            SchemaUtility.GetSchema(tableName, out columnNames, out columnTypes, out primaryKeys, out columnSizes, out columnNamesInPKOrder,
+            SchemaUtility.GetSchema(tableName, out columnNames, out columnTypes, out string[] schemaKeys, out columnSizes, out columnNamesInPKOrder,
                 out isPrimaryKeyColumn, out columnIsNotNullable);
+
+            // The caller's keys are used; an empty list is replaced with the table's schema keys,
+            // as in MergeFromDataReaderInternal.
+            if (primaryKeys.Length == 0) primaryKeys = schemaKeys;
 
             // An empty key list from the schema becomes null, so the per-row delete gets null for
             // the columns it uses in its WHERE clause.
