@@ -197,9 +197,7 @@ namespace DataLibrary.DataAccess.MergeUtility
         /// <returns>Restituisce il numero delle righe aggiornate.</returns>
         public static int UpdateFromDataTable(DataTable sourceDataTable, string tableName, string sourceTableName, string[] primaryKeys, string targetTableName, ProcessDataRowBeforeSaveHandler processRowBeforeSave)
         {
-            // processRowBeforeSave is accepted but not passed on, so this overload behaves the
-            // same as the one without it.
-            return DataTableMergeHelperInternal.UpdateFromDataTableInternal(sourceDataTable, tableName, sourceTableName, ref primaryKeys, targetTableName);
+            return DataTableMergeHelperInternal.UpdateFromDataTableInternal(sourceDataTable, tableName, sourceTableName, ref primaryKeys, targetTableName, processRowBeforeSave);
         }
 
         #endregion

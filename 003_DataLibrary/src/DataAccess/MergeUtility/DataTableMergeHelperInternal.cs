@@ -554,7 +554,7 @@ namespace DataLibrary.DataAccess.MergeUtility
         /// without being counted. tableName supplies the schema and is the table written to, while
         /// targetTableName is the table that is read.
         /// </summary>
-        internal static int UpdateFromDataTableInternal(System.Data.DataTable sourceDataTable, string tableName, string sourceTableName, ref string[] primaryKeys, string targetTableName)
+        internal static int UpdateFromDataTableInternal(System.Data.DataTable sourceDataTable, string tableName, string sourceTableName, ref string[] primaryKeys, string targetTableName, ProcessDataRowBeforeSaveHandler processRowBeforeSave)
         {
             int acceptedRows = 0;
 
@@ -583,7 +583,7 @@ namespace DataLibrary.DataAccess.MergeUtility
                 var currentLikeSelect = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(sqlWhere, true, null);
                 if (currentLikeSelect.Rows.Count > 0)//if the record in the target table exists we need to update it based on primary keys in the production table
                 {
-                    if (DataTableMergeHelper.UpdateFromDataRow(sourceDataTable.Rows[i], currentLikeSelect.Rows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql))
+                    if (DataTableMergeHelper.UpdateFromDataRow(sourceDataTable.Rows[i], currentLikeSelect.Rows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql, processRowBeforeSave))
                     {
                         acceptedRows++;
                     }
