@@ -101,12 +101,9 @@ namespace DataLibrary.DataAccess.MergeUtility
         {
             return UpdateFromValues(tableValues, tableName, sourceTableName, primaryKeys, targetTableName, null);
         }
-        /// <summary>
-        /// The processRowBeforeSave argument is accepted but never passed on to the internal call.
-        /// </summary>
         public static int UpdateFromValues(DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, object>[][] tableValues, string tableName, string sourceTableName, string[] primaryKeys, string targetTableName, ProcessValuesBeforeSaveHandler processRowBeforeSave)
         {
-            return ValuesMergeHelperInternal.UpdateFromValuesInternal(tableValues, tableName, sourceTableName, ref primaryKeys, targetTableName);
+            return ValuesMergeHelperInternal.UpdateFromValuesInternal(tableValues, tableName, sourceTableName, ref primaryKeys, targetTableName, processRowBeforeSave);
         }
 
     }

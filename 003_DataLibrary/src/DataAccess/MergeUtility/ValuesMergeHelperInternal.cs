@@ -419,7 +419,7 @@ namespace DataLibrary.DataAccess.MergeUtility
 		/// how many updates succeeded. Rows with no stored record are skipped without logging.
 		/// Failed updates are always logged to disk.
 		/// </summary>
-		internal static int UpdateFromValuesInternal(WritableTuplet<string, object>[][] tableValues, string tableName, string sourceTableName, ref string[] primaryKeys, string targetTableName)
+		internal static int UpdateFromValuesInternal(WritableTuplet<string, object>[][] tableValues, string tableName, string sourceTableName, ref string[] primaryKeys, string targetTableName, ProcessValuesBeforeSaveHandler processValuesBeforeSave)
 		{
 			int count = 0;
 			string updateSql = null;
@@ -452,7 +452,7 @@ namespace DataLibrary.DataAccess.MergeUtility
 
 				if (sourceRows.Length != 0)
 				{
-					if (ValuesMergeHelper.UpdateFromValues(values, sourceRows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql))
+					if (ValuesMergeHelper.UpdateFromValues(values, sourceRows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql, processValuesBeforeSave))
 						count++;
 					else
 					{
