@@ -444,15 +444,21 @@ namespace DataLibrary.DataAccess.MergeUtility
 
 			foreach (WritableTuplet<string, object>[] values in tableValues)
 			{
-				string selectSql = "SELECT * FROM " + targetTableName + " WHERE " + WhereBuilder.MakePrimaryKeysWhere(primaryKeys, null);
+				// The row's key values (names matched without regard to case) are the WHERE
+				// parameters, so each row reads its own record.
+				DbParameter[] keyParameters = new DbParameter[primaryKeys.Length];
+				foreach (string key in primaryKeys)
+					keyParameters[Array.IndexOf(primaryKeys, key)] = ParameterUtility.GetParameter<DbParameter>(key, DbType.AnsiString, Array.Find(values, v => v.Item1.ToLower() == key.ToLower()).Item2);
 
-				ParameterUtility.ArrangeParameters<DbParameter>(null, columnNames, columnTypes);
+				string selectSql = "SELECT * FROM " + targetTableName + " WHERE " + WhereBuilder.MakePrimaryKeysWhere(primaryKeys, keyParameters, 0);
 
-				WritableTuplet<string, object>[][] sourceRows = ValueUtility.GetValuesFromSelect(selectSql, true, null);
+				ParameterUtility.ArrangeParameters<DbParameter>(keyParameters, columnNames, columnTypes);
+
+				WritableTuplet<string, object>[][] sourceRows = ValueUtility.GetValuesFromSelect(selectSql, true, keyParameters);
 
 				if (sourceRows.Length != 0)
 				{
-					if (ValuesMergeHelper.UpdateFromValues(values, sourceRows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql, processValuesBeforeSave))
+					if (ValuesMergeHelper.UpdateFromValues(values, sourceRows[0], tableName, sourceTableName, primaryKeys, WritableTuplet<string, object>.CreateFirstTypeArrayFromDuetArray(values), ref updateSql, processValuesBeforeSave))
 						count++;
 					else
 					{
