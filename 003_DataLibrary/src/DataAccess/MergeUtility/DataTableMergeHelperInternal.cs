@@ -575,12 +575,13 @@ namespace DataLibrary.DataAccess.MergeUtility
 
             for (int i = 0; i < sourceDataTable.Rows.Count; i++)
             {
-                // No parameters are passed, so the WHERE clause does not depend on the current
-                // row. The same query runs for every row, and each row is compared against its
-                // first result.
-                string sqlWhere = "SELECT * FROM " + targetTableName + " WHERE " + DataLibrary.DataAccess.Utility.WhereBuilder.MakePrimaryKeysWhere(primaryKeys, (System.Data.Common.DbParameter[])null, 0);
-                ParameterUtility.ArrangeParameters<System.Data.Common.DbParameter>(null, columnNamesInTable, columnTypesInTable);
-                var currentLikeSelect = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(sqlWhere, true, null);
+                // The row's key values are the WHERE parameters, so each row reads its own record.
+                var keyParameters = new System.Data.Common.DbParameter[primaryKeys.Length];
+                for (int k = 0; k < primaryKeys.Length; k++)
+                    keyParameters[k] = ParameterUtility.GetParameter<System.Data.Common.DbParameter>(primaryKeys[k], System.Data.DbType.AnsiString, sourceDataTable.Rows[i][primaryKeys[k]]);
+                string sqlWhere = "SELECT * FROM " + targetTableName + " WHERE " + DataLibrary.DataAccess.Utility.WhereBuilder.MakePrimaryKeysWhere(primaryKeys, keyParameters, 0);
+                ParameterUtility.ArrangeParameters<System.Data.Common.DbParameter>(keyParameters, columnNamesInTable, columnTypesInTable);
+                var currentLikeSelect = DataTableUtility.GetDataTableFromSelectWithDbParametersAndFilter(sqlWhere, true, keyParameters);
                 if (currentLikeSelect.Rows.Count > 0)//if the record in the target table exists we need to update it based on primary keys in the production table
                 {
                     if (DataTableMergeHelper.UpdateFromDataRow(sourceDataTable.Rows[i], currentLikeSelect.Rows[0], tableName, sourceTableName, primaryKeys, primaryKeys, ref updateSql, processRowBeforeSave))
