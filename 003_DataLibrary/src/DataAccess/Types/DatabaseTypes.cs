@@ -129,8 +129,7 @@ namespace DataLibrary.DataAccess.Types
         }
 
         /// <summary>
-        /// For SqlClient, "double" maps to Real and "single" maps to Float. This is the reverse of
-        /// the ODBC and OLE DB mappings.
+        /// For SqlClient, "double" maps to the 8-byte Float, as "single" does.
         /// </summary>
         public static Enum DoubleType
         {
@@ -139,7 +138,7 @@ namespace DataLibrary.DataAccess.Types
                 switch (DataBase.ProviderName)
                 {
                     case "System.Data.SqlClient":
-                        return SqlDataType.Real;
+                        return SqlDataType.Float;
                     case "System.Data.Odbc":
                         return System.Data.Odbc.OdbcType.Double;
                     case "System.Data.OleDb":
