@@ -126,6 +126,16 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void GetDataSet_WhileAReaderOfTheSessionIsStillOpen()
+        {
+            using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT 1", CommandType.Text))
+            {
+                DataLibrary.WebForms.HttpContext.Session["dbDataReader"] = reader;
+                Assert.Equal(2, Convert.ToInt32(DataSetUtility.GetDataSet("SELECT 2").Tables[0].Rows[0][0]));
+            }
+        }
+
+        [Fact]
         public void SaveDataTable_InsertsUpdatesAndDeletes()
         {
             CreateTable("dl_save", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(50) NULL");
@@ -398,6 +408,62 @@ namespace DataLibrary.Tests
                 SetUtility.SetData("DROP TABLE dl_mergesrc");
             }
         }
+        [Fact]
+        public void ReaderInsertAndDelete_OtherFieldsAsParametersAndTheGivenKeys()
+        {
+            CreateTable("dl_merge", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT 1 AS Id", CommandType.Text))
+                    DataReaderMergeHelper.InsertFromDataReader(reader, "dl_merge", "dl_merge", (string[])null, WritableTuplet<string, object>.Create("Name", (object)"O'Hara"));
+                Assert.Equal("O'Hara", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
+
+                // Found by the given key Name, though the reader's Id differs.
+                using (DbDataReader reader = DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT 5 AS Id, 'O''Hara' AS Name", CommandType.Text))
+                    Assert.Equal(1, DataReaderMergeHelper.DeleteFromDataReader(reader, "dl_merge", "dl_merge", new[] { "Name" }));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_merge");
+            }
+        }
+
+        [Fact]
+        public void TableMerges_DeletedRowsAndTableWideUpdatesWithCallback()
+        {
+            CreateTable("dl_merge", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_merge (Id, Name) VALUES (1, 'a'), (2, 'b'), (3, 'c')");
+                var source = new DataTable("dl_merge");
+                source.Columns.Add("Id", typeof(int));
+                source.Columns.Add("Name", typeof(string));
+                source.Rows.Add(3, "c");
+                source.AcceptChanges();
+                source.Rows[0].Delete();
+                DataTableMergeHelper.MergeFromDataTable(source, "dl_merge", "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
+                Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_merge"));
+
+                source.Rows.Add(2, "new");
+                DataTableMergeHelper.UpdateFromDataTable(source.GetChanges(DataRowState.Added), "dl_merge", "dl_merge", new[] { "Id" }, "dl_merge", (r, p, t, k) =>
+                {
+                    foreach (DbParameter q in p) if ("new".Equals(q.Value)) q.Value = "table";
+                });
+                Assert.Equal("table", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 2"));
+
+                var values = new[] { new[] { WritableTuplet<string, object>.Create("Id", (object)1), WritableTuplet<string, object>.Create("Name", (object)"new") } };
+                ValuesMergeHelper.UpdateFromValues(values, "dl_merge", "dl_merge", new[] { "Id" }, "dl_merge", (r, p, t, k) =>
+                {
+                    foreach (DbParameter q in p) if ("new".Equals(q.Value)) q.Value = "values";
+                });
+                Assert.Equal("values", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_merge");
+            }
+        }
+
         [Fact]
         public void SaveDataSet_ThroughTheConflictResolver()
         {

@@ -503,6 +503,21 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void SqlClientDoubleTypeHoldsEightBytes()
+        {
+            ConnectionStringSettings previous = DataBase.ConnectionString;
+            DataBase.ConnectionString = new ConnectionStringSettings("ConnectionString", "", "System.Data.SqlClient");
+            try
+            {
+                Assert.Equal(DataLibrary.DataAccess.Types.DatabaseTypes.SqlDataType.Float, DataLibrary.DataAccess.Types.DatabaseTypes.DoubleType);
+            }
+            finally
+            {
+                DataBase.ConnectionString = previous;
+            }
+        }
+
+        [Fact]
         public void StringTypeMapsToUnicodeDbTypes()
         {
             Assert.Equal(DbType.String, DbTypeMapper.ToDbType(typeof(string)));
