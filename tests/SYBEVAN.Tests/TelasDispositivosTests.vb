@@ -247,7 +247,9 @@ Public Class TelasDispositivosTests
             Assert.True(File.Exists("/proc/" & Gui.Id & "/cwd/explorer.exe"))
         Finally
             If Not Entrega.IsCompleted Then File.ReadAllText(Lista)
-            If Gui IsNot Nothing Then Gui.Kill()
+            ' RemoteShareGUI's window leaves the display before the next click reads the pointer: Mono's
+            ' pointer lookup never returns when a window under the pointer is destroyed meanwhile.
+            If Gui IsNot Nothing Then Gui.Kill() : Gui.WaitForExit() : Threading.Thread.Sleep(500)
             Environment.SetEnvironmentVariable("XDG_DATA_HOME", Dados)
             Copiados.ForEach(Sub(n) File.Delete(Path.Combine(Application.StartupPath, n)))
         End Try
