@@ -408,6 +408,7 @@ namespace DataLibrary.Tests
                 SetUtility.SetData("DROP TABLE dl_mergesrc");
             }
         }
+
         [Fact]
         public void ReaderInsertAndDelete_OtherFieldsAsParametersAndTheGivenKeys()
         {
