@@ -216,6 +216,29 @@ namespace CoreLibrary.Tests
     }
 
     [Fact]
+    public void ProducerConsumerReturnsWhenFinishedWithAnEmptyQueue()
+    {
+      List<string> consumed = new List<string>();
+      ProducerConsumer<string> idle = new ProducerConsumer<string>((message, value) => { });
+      Thread idleConsumer = new Thread(() => idle.Consume()) { IsBackground = true };
+      idleConsumer.Start();
+      Thread.Sleep(200);
+      idle.Finished = true;
+      Assert.True(idleConsumer.Join(10000));
+
+      ProducerConsumer<string> drained = new ProducerConsumer<string>((message, value) => { lock (consumed) consumed.Add(value); });
+      Thread drainedConsumer = new Thread(() => drained.Consume()) { IsBackground = true };
+      drainedConsumer.Start();
+      drained.Produce("only");
+      for (int wait = 0; wait < 100 && consumed.Count == 0; wait++)
+        Thread.Sleep(50);
+      Thread.Sleep(200);
+      drained.Finished = true;
+      Assert.True(drainedConsumer.Join(10000));
+      Assert.Equal(new[] { "only" }, consumed);
+    }
+
+    [Fact]
     public void SerializerAndDeserializerRoundTrip()
     {
       Dictionary<string, int> original = new Dictionary<string, int> { { "a", 1 }, { "b", 2 } };

@@ -35,7 +35,20 @@ namespace CoreLibrary.Threads.Utility
       }
     }
 
-    public bool Finished { get; set; }
+    private bool _Finished;
+
+    public bool Finished
+    {
+      get { return _Finished; }
+      set
+      {
+        lock (_LockObject)
+        {
+          _Finished = value;
+          Monitor.PulseAll(_LockObject);
+        }
+      }
+    }
 
     public void Consume(bool logAsynchronously = false)
     {
@@ -47,10 +60,10 @@ namespace CoreLibrary.Threads.Utility
         bool listNotEmpty;
         lock (_LockObject)
           listNotEmpty = Queue_.Any();
-        while (!listNotEmpty)
+        while (!listNotEmpty && !Finished)
           lock (_LockObject)
           {
-            if (!Queue_.Any())
+            if (!Queue_.Any() && !Finished)
               Monitor.Wait(_LockObject);
             listNotEmpty = Queue_.Any();
           }
