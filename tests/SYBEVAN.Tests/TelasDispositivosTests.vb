@@ -185,6 +185,11 @@ Public Class TelasDispositivosTests
         Assert.True(Esperar(Function() File.Exists(SaidaExplorer)))
         ' Mono splits the command line as a shell does, so the backslashes of \\files01\admin$\Temp are lost here.
         Assert.Equal("\files01admin$Temp", File.ReadAllText(SaidaExplorer))
+        ' Deleting the second web disk (group 1) marks that entry only.
+        Assert.True(bancodedados.SalvarWebdisk(New Form, "Copias", "admin", "segredo", "files02", "", "smb", 445, 1, "novo"))
+        Assert.True(bancodedados.SalvarWebdisk(New Form, "Copias", "admin", "segredo", "files02", "", "smb", 445, 1, "excluir", 2))
+        Assert.True(bancodedados.ExisteWebDisk("1"))
+        Assert.False(bancodedados.ExisteWebDisk("2"))
 
         ' Save as .rdp: the file dialog is answered with the proposed name (in the current folder).
         Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
