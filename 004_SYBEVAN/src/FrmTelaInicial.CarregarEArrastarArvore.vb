@@ -409,7 +409,12 @@ Partial Public Class FrmTelaInicial
             Exit Sub
         End If
     End Sub
+    ' The hover target last checked by TreeView1_DragOver in this drag, and the effect its check gave.
+    Private NoArrastoVerificado As TreeNode
+    Private EfeitoArrastoVerificado As DragDropEffects
     Private Sub TreeView1_DragEnter(sender As Object, e As DragEventArgs) Handles TreeView1.DragEnter
+        ' A drag entering the tree checks its first hover target again.
+        NoArrastoVerificado = Nothing
         ' Only dragged tree nodes are accepted; any other data shows no drop effect.
         If e.Data.GetDataPresent("System.Windows.Forms.TreeNode", True) = True Then
             Dim arvore As TreeView = CType(sender, TreeView)
@@ -425,15 +430,18 @@ Partial Public Class FrmTelaInicial
         Dim pt As Point = CType(sender, TreeView).PointToClient(New Point(e.X, e.Y))
         Dim node As TreeNode = arvore.GetNodeAt(pt)
 
-        ' If the hover target is unchanged, keep Move and skip walking its ancestors again.
-        If arvore.SelectedNode Is node Then
-            e.Effect = DragDropEffects.Move
+        ' If the hover target is unchanged and already checked in this drag, keep the effect its
+        ' check gave and skip walking its ancestors again.
+        If arvore.SelectedNode Is node AndAlso NoArrastoVerificado Is node Then
+            e.Effect = EfeitoArrastoVerificado
             Exit Sub
         End If
         ' The node under the cursor becomes the selection here, and the drop handler later reads
         ' that selection as its destination, so the drop target is the last node hovered, not the
         ' node at the drop point.
         arvore.SelectedNode = node 'selecionar o node sobre o qual o mouse posicionar
+        NoArrastoVerificado = node
+        EfeitoArrastoVerificado = DragDropEffects.None
 
         '-----------não permitir arrastar o treenode abaixo de outros node
         Dim nodearrastado As TreeNode = e.Data.GetData("System.Windows.Forms.TreeNode")
@@ -465,6 +473,7 @@ Partial Public Class FrmTelaInicial
             End If
             node = node.Parent
         End While
+        EfeitoArrastoVerificado = DragDropEffects.Move
     End Sub
     Private Sub TreeView1_DragDrop(sender As Object, e As DragEventArgs) Handles TreeView1.DragDrop
         'se for permitido arrastar os nodes

@@ -170,6 +170,15 @@ Public Class DadosSenhaTests
         T.AtualizarListagem("")
 
         Dim Arvore = T.TreeView1
+        ' Held over itself for several drag-over events, the dragged node still refuses the drop.
+        Dim Proprio = No(Arvore.Nodes, "PC1")
+        Proprio.EnsureVisible()
+        Dim Sobre = Arvore.PointToScreen(New Drawing.Point(Proprio.Bounds.X + 2, Proprio.Bounds.Y + 2))
+        For Vez As Integer = 1 To 2
+            Dim Parado As New DragEventArgs(New DataObject(Proprio), 0, Sobre.X, Sobre.Y, DragDropEffects.Move, DragDropEffects.Move)
+            Clicar(T, "TreeView1_DragOver", Parado, Arvore)
+            Assert.Equal(DragDropEffects.None, Parado.Effect)
+        Next
         Dim Alvo = No(Arvore.Nodes, "Destino")
         Dim Ponto = Arvore.PointToScreen(New Drawing.Point(Alvo.Bounds.X + 2, Alvo.Bounds.Y + 2))
         Dim Arrasto As New DragEventArgs(New DataObject(No(Arvore.Nodes, "PC1")), 0, Ponto.X, Ponto.Y, DragDropEffects.Move, DragDropEffects.Move)
