@@ -583,10 +583,12 @@ ORDER BY grupos.titulo
 
 
         Dim FrmAT As New FrmAreaTela
-        ' The overlay is sized to the client area of the selected tab, so a tab must be selected
-        ' when this runs.
-        FrmAT.Width = ControleTab.TabPages(ControleTab.SelectedTab.Name).ClientSize.Width
-        FrmAT.Height = ControleTab.TabPages(ControleTab.SelectedTab.Name).ClientSize.Height
+        ' The overlay is sized to the client area of the selected tab; with no tab selected it
+        ' keeps its own size.
+        If ControleTab.SelectedTab IsNot Nothing Then
+            FrmAT.Width = ControleTab.SelectedTab.ClientSize.Width
+            FrmAT.Height = ControleTab.SelectedTab.ClientSize.Height
+        End If
         FrmAT.Show()
     End Sub
 

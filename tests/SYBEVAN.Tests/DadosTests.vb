@@ -415,6 +415,20 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM logacessos"))
     End Sub
 
+    ''' <summary>The screen capture sizes its frame to the History tab, which has no name, and opens with no tab at all.</summary>
+    <Fact>
+    Public Sub CapturaDeTelaNaAbaHistoricoESemAba()
+        Dim T = TelaComBancoNovo()
+        T.GetType().GetMethod("BtnViewHistorico_LinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(T, {T, Nothing})
+        Dim Aba = T.ControleTab.SelectedTab
+        Assert.Equal("Hitorico#HH", CStr(Aba.Tag))
+        Clicar(T, "CapturarTelaAtivaToolStripMenuItem_Click")
+        Assert.Equal(Aba.ClientSize.Width, Application.OpenForms.OfType(Of FrmAreaTela).Single().Width)
+        T.ControleTab.TabPages.Clear()
+        Clicar(T, "CapturarTelaAtivaToolStripMenuItem_Click")
+        Assert.Equal(2, Application.OpenForms.OfType(Of FrmAreaTela).Count())
+    End Sub
+
     ''' <summary>Job 6: a device connected is listed in the last connections and opens again from there.</summary>
     <Fact>
     Public Sub UltimasConexoesListamEReabremODispositivo()
