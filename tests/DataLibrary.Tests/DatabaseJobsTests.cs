@@ -202,6 +202,34 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void LoggedCommandWritesItsAuditRow()
+        {
+            CreateTable("dl_weblog", "WbL_Date DATETIME NULL, WbL_UserName VARCHAR(80) NULL, WbL_Action TEXT NULL, WbL_RemoteIp VARCHAR(80) NULL, WbL_TableName VARCHAR(80) NULL");
+            CreateTable("dl_logged", "Id INT NOT NULL PRIMARY KEY");
+            // The filter hook points the audit table's SQL Server name at the MariaDB table.
+            DataBase.AddWhereToCommandText = (text, isSelect, isInsert, isUpdate, isDelete) =>
+                text.Replace("[Security].[WbL_WebLog]", "dl_weblog").Replace("[", "`").Replace("]", "`");
+            var processAction = DataBase.ProcessActionIfNeeded;
+            DataBase.ProcessActionIfNeeded = (action, table) => { };
+            DataBase.LoggedTables.Add(WritableTuplet<string, bool, bool, bool>.Create("dl_logged", true, true, true));
+            DataBase.IsLoggingEnabled = true;
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_logged (Id) VALUES (1)");
+                Assert.Equal("dl_logged", ScalarUtility.GetScalar<string>("SELECT WbL_TableName FROM dl_weblog"));
+            }
+            finally
+            {
+                DataBase.IsLoggingEnabled = false;
+                DataBase.LoggedTables.Clear();
+                DataBase.ProcessActionIfNeeded = processAction;
+                DataBase.AddWhereToCommandText = null;
+                SetUtility.SetData("DROP TABLE dl_logged");
+                SetUtility.SetData("DROP TABLE dl_weblog");
+            }
+        }
+
+        [Fact]
         public void AlterColumnSize_WidensTheColumn()
         {
             CreateTable("dl_alter", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(5) NULL");

@@ -137,7 +137,7 @@ namespace DataLibrary.DataAccess.Utility
                         {
 
                             SetUtility.SetData(
-                               "INSERT INTO [Security].[WbL_WebLog] ([WbL_Date] ,[WbL_UserName] ,[WbL_Action] ,[WbL_RemoteIp]) VALUES ({0},{1}, {2}, {3}, {4})",
+                               "INSERT INTO [Security].[WbL_WebLog] ([WbL_Date] ,[WbL_UserName] ,[WbL_Action] ,[WbL_RemoteIp] ,[WbL_TableName]) VALUES ({0},{1}, {2}, {3}, {4})",
                                DateTime.Now, HttpContextInternal.UserName, sb.ToString(), HttpContextInternal.RemoteIp, tableName);
                         }
                         catch (Exception ex)
