@@ -763,6 +763,13 @@ namespace DataLibrary.Tests
                 Assert.Equal("e", page());
                 view.MovePrevious();
                 Assert.Equal("cd", page());
+
+                // The reader handed out for the page loads its rows into the data set.
+                DbDataReader reader;
+                DataSet set = view.GetDataSet(null, out reader);
+                string sorts;
+                view.GetDataSet(view.SqlSelect, reader, ref set, out sorts);
+                Assert.Equal("cd", string.Concat(set.Tables[0].Rows.Cast<DataRow>().Select(r => (string)r["Name"])));
             }
             finally
             {

@@ -367,11 +367,6 @@ namespace DataLibrary.DataTableViewEdit
 
             var ds = PagingHelper.DataSet;
 
-            if (dataReader?.IsClosed == false)
-            {
-                dataReader.Close();
-            }
-
             return ds;
         }
 
