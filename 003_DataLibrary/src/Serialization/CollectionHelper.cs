@@ -27,7 +27,10 @@ namespace DataLibrary.Serialization {
                 //create table
                 bool requiresSerialize;
                 TableField[] tf = BuildHelper.BuildDatabaseCollection(tableName, "Value", typeof(string), out requiresSerialize);
-                SetUtility.SetData(DdlUtility.BuildCreateStatement(tableName, tf));
+                // MakeConstraints creates the table itself.
+                if(ObjectSerializer.SerializedTypes.Contains(tableName)) {
+                    SetUtility.SetData(DdlUtility.BuildCreateStatement(tableName, tf));
+                }
                 if(!ObjectSerializer.SerializedTypes.Contains(tableName)) {
                     ObjectSerializer.MakeConstraints(tableName, parentTable, tableType, parentTableType, parentTable.Substring(0, 4) + "Id", tf, false, new[] { 0, 1 });
                 }
