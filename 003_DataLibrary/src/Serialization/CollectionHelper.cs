@@ -32,7 +32,7 @@ namespace DataLibrary.Serialization {
                     SetUtility.SetData(DdlUtility.BuildCreateStatement(tableName, tf));
                 }
                 if(!ObjectSerializer.SerializedTypes.Contains(tableName)) {
-                    ObjectSerializer.MakeConstraints(tableName, parentTable, tableType, parentTableType, parentTable.Substring(0, 4) + "Id", tf, false, new[] { 0, 1 });
+                    ObjectSerializer.MakeConstraints(tableName, parentTable, parentTable.Substring(0, 4) + "Id", tableType, parentTableType, tf, false, new[] { 0, 1 });
                 }
 
                 serializedTypes.Add("List<string>");
