@@ -742,6 +742,12 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void ChannelToAnUnknownHostIsNotOpen()
+        {
+            Assert.False(new RemotingTester().IsChannelOpen("dl-no-such-host.invalid", 80, 200));
+        }
+
+        [Fact]
         public void MessageBoxHandsTheMessageToTheDelegate()
         {
             string shown = null;

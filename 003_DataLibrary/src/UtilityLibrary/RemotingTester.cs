@@ -19,33 +19,33 @@ namespace DataLibrary.UtilityLibrary
 
         public bool IsChannelOpen(string ipAddress, int port, int timeout)
         {
-            IPAddress remoteMachine = null;
-            if (!IPAddress.TryParse(ipAddress, out remoteMachine))
-            {
-                var addresses = Dns.GetHostAddresses(ipAddress);
-                var index = -1;
-
-                // Takes the first resolved address whose text has no colon, i.e. the first IPv4
-                // address; IPv6 results are skipped.
-                for (var i = 0; i < addresses.Length; i++)
-                {
-                    if (addresses[i].ToString().Contains(":"))
-                        continue;
-                    index = i;
-                    break;
-                }
-
-                if (index >= 0)
-                {
-                    remoteMachine = addresses[index];
-                }
-            }
-
-            var remoteEP = new IPEndPoint(remoteMachine, port);
-
             RemotingTesterHandler handler = null;
             try
             {
+                IPAddress remoteMachine = null;
+                if (!IPAddress.TryParse(ipAddress, out remoteMachine))
+                {
+                    var addresses = Dns.GetHostAddresses(ipAddress);
+                    var index = -1;
+
+                    // Takes the first resolved address whose text has no colon, i.e. the first IPv4
+                    // address; IPv6 results are skipped.
+                    for (var i = 0; i < addresses.Length; i++)
+                    {
+                        if (addresses[i].ToString().Contains(":"))
+                            continue;
+                        index = i;
+                        break;
+                    }
+
+                    if (index >= 0)
+                    {
+                        remoteMachine = addresses[index];
+                    }
+                }
+
+                var remoteEP = new IPEndPoint(remoteMachine, port);
+
                 using (var socket = new Socket(remoteEP.AddressFamily, SocketType.Stream, ProtocolType.Tcp)) 
                 {
                     var data = new SocketTestData { Socket = socket, ConnectDone = new ManualResetEvent(false) };
