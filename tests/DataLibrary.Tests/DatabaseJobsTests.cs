@@ -876,6 +876,22 @@ namespace DataLibrary.Tests
             Assert.Contains("Obj_ADouble", create);
         }
 
+        [Fact]
+        public void StringCollectionTable_IsCreatedWithItsTwoColumnKeyAndRefersToItsParentsId()
+        {
+            SetUtility.SetData("DROP TABLE IF EXISTS DlStrings");
+            try
+            {
+                ObjectSerializer.ResetSerialization();
+                Assert.True(CollectionHelper.EnsureStringCollection(new List<string>(), "DlStrings", "DlParent", "C", "RCM"));
+                Assert.Contains(ObjectSerializer.ForeignKeyConstraints, fk => fk.Contains("DlPaId"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE IF EXISTS DlStrings");
+            }
+        }
+
         public class DlPoint { public int m_X; public string m_Label; }
         public class DlOrder { public int Number; public string Customer; }
 

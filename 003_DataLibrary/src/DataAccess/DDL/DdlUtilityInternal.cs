@@ -72,8 +72,7 @@ namespace DataLibrary.DataAccess.DDL
       DataBase.PatchIdentifier(ref tableName1);
       string constraintName = "PK_" + RemoveNamePrefix(tableName);
       DataBase.PatchIdentifier(ref constraintName , 3);
-      string primaryKeyColumn1 = RemoveNamePrefix(primaryKeyColumn);
-      DataBase.PatchIdentifier(ref primaryKeyColumn1);
+      string primaryKeyColumn1 = string.Join(", ", primaryKeyColumn.Split(',').Select(c => Batch.BatchDataBaseUtility.GetPatchedIdentifier(RemoveNamePrefix(c.Trim()))));
       string Statement = "ALTER TABLE " + tableName1 + " ADD CONSTRAINT "+constraintName+" PRIMARY KEY (" + primaryKeyColumn1 + ")";
       return Statement;
       }
