@@ -438,6 +438,29 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void Merges_CompositeKeyWithItsFirstColumnFromOtherFieldValues()
+        {
+            CreateTable("dl_mergeck", "Site INT NOT NULL, Id INT NOT NULL, Name VARCHAR(20) NULL, PRIMARY KEY (Site, Id)");
+            try
+            {
+                SetUtility.SetData("INSERT INTO dl_mergeck (Site, Id, Name) VALUES (7, 1, 'old'), (7, 2, 'two')");
+                var site = new[] { WritableTuplet<string, object>.Create("Site", (object)7) };
+                var source = new DataTable("dl_mergeck");
+                source.Columns.Add("Site", typeof(int));
+                source.Columns.Add("Id", typeof(int));
+                source.Columns.Add("Name", typeof(string));
+                source.Rows.Add(7, 1, "table");
+                Assert.Equal(1, DataTableMergeHelper.MergeFromDataTable(source, "dl_mergeck", "dl_mergeck", new[] { "Site", "Id" }, site, false));
+                Assert.Equal("table", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_mergeck WHERE Site = 7 AND Id = 1"));
+                Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_mergeck"));
+            }
+            finally
+            {
+                SetUtility.SetData("DROP TABLE dl_mergeck");
+            }
+        }
+
+        [Fact]
         public void ReaderInsertAndDelete_OtherFieldsAsParametersAndTheGivenKeys()
         {
             CreateTable("dl_merge", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(20) NULL");

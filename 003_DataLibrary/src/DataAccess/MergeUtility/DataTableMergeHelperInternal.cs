@@ -388,8 +388,6 @@ namespace DataLibrary.DataAccess.MergeUtility
                 if (sourceRows[rowIndex].RowState == DataRowState.Deleted) continue;
                 int primaryKeyValueIndex = 0;
                 // A key value given in otherFieldValues takes priority over the row's own value.
-                // primaryKeyValueIndex moves forward only when the row's value is used, so after a
-                // match from otherFieldValues the next slot reads the same key name again.
                 for (int i = 0; i < primaryKeys.Length; i++)
                 {
                     bool found = false;
@@ -405,8 +403,8 @@ namespace DataLibrary.DataAccess.MergeUtility
                     if (!found)
                     {
                         toSearchRowParameters[i] = ParameterUtility.GetParameter<System.Data.Common.DbParameter>(primaryKeys[primaryKeyValueIndex], System.Data.DbType.AnsiString, sourceRows[rowIndex][primaryKeys[primaryKeyValueIndex]]);
-                        ++primaryKeyValueIndex;
                     }
+                    ++primaryKeyValueIndex;
                 }
                 // The table name is concatenated straight into the SQL text. Only the key values
                 // go through parameters.
