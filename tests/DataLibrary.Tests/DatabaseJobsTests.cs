@@ -452,6 +452,11 @@ namespace DataLibrary.Tests
                 source.Rows.Add(7, 1, "table");
                 Assert.Equal(1, DataTableMergeHelper.MergeFromDataTable(source, "dl_mergeck", "dl_mergeck", new[] { "Site", "Id" }, site, false));
                 Assert.Equal("table", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_mergeck WHERE Site = 7 AND Id = 1"));
+
+                var values = new[] { new[] { WritableTuplet<string, object>.Create("Site", (object)7), WritableTuplet<string, object>.Create("Id", (object)2),
+                    WritableTuplet<string, object>.Create("Name", (object)"values") } };
+                Assert.Equal(1, ValuesMergeHelper.MergeFromValues(new[] { typeof(int), typeof(int), typeof(string) }, values, "dl_mergeck", new WritableTuplet<string, object>[0][], "dl_mergeck", new[] { "Site", "Id" }, site, false));
+                Assert.Equal("values", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_mergeck WHERE Site = 7 AND Id = 2"));
                 Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_mergeck"));
             }
             finally

@@ -229,7 +229,11 @@ namespace DataLibrary.DataAccess.MergeUtility
 						}
 
 					if (finded)
+					{
+						index++;
+
 						continue;
+					}
 
 					#endregion
 
