@@ -966,6 +966,17 @@ namespace DataLibrary.Tests
 
                 Assert.Equal(1, new DataSetConflictResolver().DoSave(true, table));
                 Assert.Equal(new object[] { 1, "Anna", "other" }, DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict").Rows[0].ItemArray);
+
+                // Without a copy, and when the retry meets yet another change, the save is not
+                // resolved and reports -1.
+                table = DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict");
+                table.TableName = "dl_conflict";
+                SetUtility.SetData("UPDATE dl_conflict SET Note = 'second' WHERE Id = 1");
+                table.Rows[0]["Name"] = "Anne";
+                Assert.Equal(-1, new DataSetConflictResolver().DoSave(false, table));
+                var resolver = new DataSetConflictResolver { ShowChangesAndSaveEventually = t => SetUtility.SetData("UPDATE dl_conflict SET Note = 'third' WHERE Id = 1") > 0 };
+                Assert.Equal(-1, resolver.DoSave(true, table));
+                Assert.Equal(new object[] { 1, "Anna", "third" }, DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict").Rows[0].ItemArray);
             }
             finally
             {

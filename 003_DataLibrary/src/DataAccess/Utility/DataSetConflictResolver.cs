@@ -70,7 +70,9 @@ namespace DataLibrary.DataAccess.Utility
         /// <summary>
         /// Saves the table; on failure, for each changed row it copies the columns changed on the
         /// client into the row from the database when that row still holds the original value, puts
-        /// that row in the table, then asks whether to retry. Returns -1 when no retry happens.
+        /// that row in the table, then asks whether to retry. Without a copy (doCopy false, as in
+        /// the retry) there is no base to compare with, so a failed save is not resolved. Returns -1
+        /// when no retry happens.
         /// </summary>
         public int DoSave(bool doCopy, string tableName, DataTable dataTable, string commandText)
         {
@@ -106,7 +108,7 @@ namespace DataLibrary.DataAccess.Utility
                 string filter = GetFilterSort(dcs, out tableSort, out filterNoPrefix);
                 string sqlSelect = BuildSelectcommand(dataTable, tableName, filterNoPrefix);
                 DataTable changesInTable = dataTable.GetChanges();
-                for (int i = 0; changesInTable != null && i < changesInTable.Rows.Count; i++)
+                for (int i = 0; origTable != null && changesInTable != null && i < changesInTable.Rows.Count; i++)
                 {
                     DataRow changedRow = changesInTable.Rows[i];
 
