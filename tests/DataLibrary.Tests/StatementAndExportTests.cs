@@ -58,6 +58,23 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void RowSelectAndUpdateAreBuiltFromFieldValues()
+        {
+            var oldValues = new System.Collections.Hashtable { { "Id", 1 }, { "Name", "Ann" } };
+            var newValues = new System.Collections.Hashtable { { "Id", 1 }, { "Name", "Anna" } };
+            var shown = new Dictionary<string, bool> { { "Id", true }, { "Name", true } };
+            DbParameter[] parameters = new DbParameter[0];
+            string sql;
+            CommandTextBuilder.GetSqlRowSelect("dl_stmt", newValues, oldValues, out sql, ref parameters, new Dictionary<string, bool> { { "Id", true }, { "Name", false } }, null);
+            Assert.Equal("select * from dl_stmt WHERE Id = ?Id ", sql);
+
+            CommandTextBuilder.GetSqlRowSelect("dl_stmt", newValues, oldValues, out sql, ref parameters, shown, null);
+            CommandTextBuilder.GetSqlRowUpdate("dl_stmt", newValues, oldValues, false, out sql, ref parameters, new[] { "Id" }, shown, null, new Dictionary<string, bool> { { "Id", false }, { "Name", false } });
+            Assert.Equal("UPDATE dl_stmt SET Name = ?NewName WHERE Id = ?Id ", sql);
+            Assert.Equal(new object[] { "Anna", 1 }, parameters.Select(p => p.Value).ToArray());
+        }
+
+        [Fact]
         public void SelectListingColumnsGivesItsTableName()
         {
             bool isSelect, isInsert, isUpdate, isDelete;

@@ -276,7 +276,7 @@ namespace DataLibrary.DataAccess.Utility
     internal static void GetSqlRowSelectInternal(string tableName, Hashtable oldFieldValues, out string sql, ref DbParameter[] parameters, Dictionary<string, bool> visualizations, Dictionary<string, string> decodes)
     {
       sql = "select * from " + tableName + " WHERE ";
-      DbParameter[] parNewParan = null;
+      DbParameter[] parNewParan = new DbParameter[0];
 
       CommandTextBuilderInternal.GetWhereInternal(oldFieldValues, ref sql, ref parNewParan, visualizations, decodes);
 
@@ -316,7 +316,7 @@ namespace DataLibrary.DataAccess.Utility
 
       CommandTextBuilderInternal.GetUpdateSetInternal(modifiedFields, ref sql, out setParams, primaryKeys, decodes, visualizations, isCounterField);
 
-      DbParameter[] whereParams = null;
+      DbParameter[] whereParams = new DbParameter[0];
       // Each WHERE parameter is unprefixed, while each SET parameter carries "New", so a column
       // can appear in both without a name clash.
       CommandTextBuilderInternal.GetWhereInternal(usedFields, ref sql, ref whereParams, visualizations, decodes);
