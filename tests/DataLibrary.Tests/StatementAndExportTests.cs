@@ -58,7 +58,7 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
-        public void RowSelectAndUpdateAreBuiltFromFieldValues()
+        public void RowSelectUpdateAndDeleteAreBuiltFromFieldValues()
         {
             var oldValues = new System.Collections.Hashtable { { "Id", 1 }, { "Name", "Ann" } };
             var newValues = new System.Collections.Hashtable { { "Id", 1 }, { "Name", "Anna" } };
@@ -72,6 +72,11 @@ namespace DataLibrary.Tests
             CommandTextBuilder.GetSqlRowUpdate("dl_stmt", newValues, oldValues, false, out sql, ref parameters, new[] { "Id" }, shown, null, new Dictionary<string, bool> { { "Id", false }, { "Name", false } });
             Assert.Equal("UPDATE dl_stmt SET Name = ?NewName WHERE Id = ?Id ", sql);
             Assert.Equal(new object[] { "Anna", 1 }, parameters.Select(p => p.Value).ToArray());
+
+            // With no field for the WHERE there is no row to name.
+            Assert.ThrowsAny<Exception>(() => CommandTextBuilder.GetSqlRowSelect("dl_stmt", newValues, oldValues, out sql, ref parameters, new Dictionary<string, bool> { { "Id", false }, { "Name", false } }, null));
+            sql = "";
+            Assert.ThrowsAny<Exception>(() => CommandTextBuilder.GetSqlRowDelete("dl_stmt", oldValues, false, new[] { "Id" }, ref sql, ref parameters, null, null));
         }
 
         [Fact]

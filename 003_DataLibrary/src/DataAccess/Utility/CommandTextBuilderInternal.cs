@@ -503,8 +503,10 @@ namespace DataLibrary.DataAccess.Utility
         }
       }
       parameters = newParams;
-      // This removes the last "AND ", leaving a trailing space. With no conditions, it cuts into
-      // "WHERE ".
+      // With no conditions there is no row to name, and the WHERE would be left empty.
+      if (!sql.EndsWith(" AND "))
+        throw ExceptionThrower.CreateException(DataLibrary.Utility.StringResource.GetString("Nessun campo per la condizione."));
+      // This removes the last "AND ", leaving a trailing space.
       sql = sql.Substring(0, sql.Length - 4);
     }
 
