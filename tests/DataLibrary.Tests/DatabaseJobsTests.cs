@@ -977,6 +977,14 @@ namespace DataLibrary.Tests
                 var resolver = new DataSetConflictResolver { ShowChangesAndSaveEventually = t => SetUtility.SetData("UPDATE dl_conflict SET Note = 'third' WHERE Id = 1") > 0 };
                 Assert.Equal(-1, resolver.DoSave(true, table));
                 Assert.Equal(new object[] { 1, "Anna", "third" }, DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict").Rows[0].ItemArray);
+
+                // A deleted row changed meanwhile by another save is not resolved either.
+                table = DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict");
+                table.TableName = "dl_conflict";
+                SetUtility.SetData("UPDATE dl_conflict SET Note = 'fourth' WHERE Id = 1");
+                table.Rows[0].Delete();
+                Assert.Equal(-1, new DataSetConflictResolver().DoSave(true, table));
+                Assert.Equal(1L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_conflict"));
             }
             finally
             {

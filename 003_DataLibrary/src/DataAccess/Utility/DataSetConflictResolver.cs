@@ -68,7 +68,7 @@ namespace DataLibrary.DataAccess.Utility
             return DoSave(doCopy, tableName, dataTable, strSelect);
         }
         /// <summary>
-        /// Saves the table; on failure, for each changed row it copies the columns changed on the
+        /// Saves the table; on failure, for each modified row it copies the columns changed on the
         /// client into the row from the database when that row still holds the original value, puts
         /// that row in the table, then asks whether to retry. Without a copy (doCopy false, as in
         /// the retry) there is no base to compare with, so a failed save is not resolved. Returns -1
@@ -111,6 +111,9 @@ namespace DataLibrary.DataAccess.Utility
                 for (int i = 0; origTable != null && changesInTable != null && i < changesInTable.Rows.Count; i++)
                 {
                     DataRow changedRow = changesInTable.Rows[i];
+                    // Only a modified row has both sides to merge; an added or deleted row is not
+                    // resolved.
+                    if (changedRow.RowState != DataRowState.Modified) continue;
 
                     object[] values = new object[dcs.Length];
                     for (int j = 0; j < dcs.Length; j++)
