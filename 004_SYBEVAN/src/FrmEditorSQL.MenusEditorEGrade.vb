@@ -69,7 +69,8 @@ Partial Public Class FrmEditorSQL
                 TxtQuery.Text = "DROP TABLE IF EXISTS " + _NomeTabNova + ";--Limpar a tabela caso exista" + vbNewLine + " CREATE TABLE IF NOT EXISTS " & _NomeTabNova & " SELECT * FROM " & _NomeTab & ";--Criar uma nova tabela na mesma estrutura da tabela origem"
             Case "ORACLE"
             Case "POSTGRES"
-                TxtQuery.Text = "DROP TABLE IF EXISTS " + _NomeTabNova + ";--Limpar a tabela caso exista" + vbNewLine + "CREATE TABLE " + _NomeTabNova + " AS SELECT * FROM " + _NomeTab + ";--Criar uma nova tabela na mesma estrutura da tabela origem" + vbNewLine + "INSERT INTO " + _NomeTabNova + " SELECT * FROM " + _NomeTab + ";--Inserir dados"
+                ' As for SQLite, WHERE false copies only the columns and the INSERT copies the rows.
+                TxtQuery.Text = "DROP TABLE IF EXISTS " + _NomeTabNova + ";--Limpar a tabela caso exista" + vbNewLine + "CREATE TABLE " + _NomeTabNova + " AS SELECT * FROM " + _NomeTab + " WHERE false;--Criar uma nova tabela na mesma estrutura da tabela origem" + vbNewLine + "INSERT INTO " + _NomeTabNova + " SELECT * FROM " + _NomeTab + ";--Inserir dados"
         End Select
 
         TxtQuery.SelectionStart = 0

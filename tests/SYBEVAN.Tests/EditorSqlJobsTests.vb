@@ -677,6 +677,26 @@ Public Class EditorSqlJobsTests
         End Using
     End Sub
 
+    ''' <summary>PostgreSQL copy ("Backup") of a table of one row: the copy holds that row once.</summary>
+    <Fact>
+    Public Sub CopiaDaTabelaPostgreSQL()
+        Dim tabela As String = "copia_" & Guid.NewGuid().ToString("N").Substring(0, 8)
+        Using form As FrmEditorSQL = AbrirPostgreSQLComTabela(tabela)
+            Dim copia As String = ""
+            Try
+                Executar(form, "INSERT INTO " & tabela & " VALUES (1, 'ana')")
+                ClicarTabela(form, tabela)
+                form.BackupToolStripMenuItem1.PerformClick()
+                copia = Text.RegularExpressions.Regex.Match(Editor(form).Text, "INSERT INTO (\S+)").Groups(1).Value
+                Executar(form)
+                Executar(form, "SELECT * FROM " & copia)
+                Assert.Equal(1, Grade(form).Rows.Count)
+            Finally
+                Executar(form, "DROP TABLE " & tabela & "; DROP TABLE IF EXISTS " & copia)
+            End Try
+        End Using
+    End Sub
+
     ''' <summary>
     ''' A table chosen with the keyboard (selected without a click) after another was clicked: the
     ''' SELECT script names the chosen table's columns, not the clicked one's.
