@@ -67,13 +67,12 @@ Partial Public Class FrmEditorSQL
             DtgResultadosSQL.Refresh()
 
             Dim intResultado As Integer
-            ' The statement is sent here once, before its kind is known, so DDL and DML take
-            ' effect at this point. In the query branch below, Fill sends the same text a second
-            ' time to fetch the rows.
-            intResultado = cb.DataAdapter.SelectCommand.ExecuteNonQuery
+            ' Each statement is sent once: DDL and DML here, a query by Fill in the branch below.
+            If {"CREATE TABLE", "DROP TABLE", "ALTER TABLE", "DELETE FROM", "INSERT ", "UPDATE "}.Any(Function(c) strBuffer.ToUpper.Contains(c)) Then intResultado = cb.DataAdapter.SelectCommand.ExecuteNonQuery
 
             ' The number is shown 1-based, so with lExecLinha = 0 the status reads "#1". It is set
-            ' after ExecuteNonQuery returns, so it appears only once the statement has finished.
+            ' after any ExecuteNonQuery returns, so for DDL and DML it appears only once the statement
+            ' has finished.
             TsslMsgsXmlSQL.Text = "Aguarde, processando #" & (lExecLinha + 1).ToString & "..."
 
             ' The kind is judged from the upper-cased strBuffer, not from strSQLFromFor, and the
@@ -199,8 +198,8 @@ Partial Public Class FrmEditorSQL
             DtgResultadosSQL.Refresh()
 
             Dim intResultado As Integer
-            ' As with Access, the statement runs here, and for queries it runs again in Fill.
-            intResultado = cb.DataAdapter.SelectCommand.ExecuteNonQuery
+            ' As with Access, a query runs only in Fill and any other statement only here.
+            If {"CREATE TABLE", "DROP TABLE", "ALTER TABLE", "DELETE FROM", "INSERT ", "UPDATE "}.Any(Function(c) strBuffer.ToUpper.Contains(c)) Then intResultado = cb.DataAdapter.SelectCommand.ExecuteNonQuery
 
             ' The prefix text comes from the language file instead of a literal.
             TsslMsgsXmlSQL.Text = TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10051") & " #" & (lExecLinha + 1).ToString & "..."
@@ -338,7 +337,7 @@ Partial Public Class FrmEditorSQL
             ' statement runs.
             TsslMsgsXmlSQL.Text = "Aguarde, processando #" & (lExecLinha + 1).ToString & "..."
 
-            intResultado = da.SelectCommand.ExecuteNonQuery
+            If {"CREATE TABLE", "DROP TABLE", "ALTER TABLE", "DELETE FROM", "INSERT ", "UPDATE "}.Any(Function(c) strBuffer.ToUpper.Contains(c)) Then intResultado = da.SelectCommand.ExecuteNonQuery
 
             If strBuffer.ToUpper.Contains("CREATE TABLE") Then
                 strMensagem = "Tabela criada com sucesso!"
@@ -469,7 +468,7 @@ Partial Public Class FrmEditorSQL
             DtgResultadosSQL.Refresh()
 
             Dim intResultado As Integer
-            intResultado = da.SelectCommand.ExecuteNonQuery
+            If {"CREATE TABLE", "DROP TABLE", "ALTER TABLE", "DELETE FROM", "INSERT ", "UPDATE "}.Any(Function(c) strBuffer.ToUpper.Contains(c)) Then intResultado = da.SelectCommand.ExecuteNonQuery
 
             TsslMsgsXmlSQL.Text = "Aguarde, processando #" & (lExecLinha + 1).ToString & "..."
 
