@@ -350,7 +350,7 @@ Public Class FrmWizard
                 End Try
             End If
         ElseIf rbConexao3.Checked = True Then
-            If ListView1.Items.Count = 0 Then
+            If ListView1.Items.Count = 0 OrElse ListView1.FocusedItem Is Nothing Then
                 Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & Idiomas._InformeUmServidor, "erro64x64")
             Else
                 Me.Close()

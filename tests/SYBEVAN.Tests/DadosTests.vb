@@ -380,6 +380,19 @@ Public Class DadosTests
         End Using
     End Sub
 
+    ''' <summary>Job 5: advancing with the domain's computers listed but none chosen keeps the wizard open, asking for one.</summary>
+    <Fact>
+    Public Sub WizardSemComputadorEscolhidoPedeUm()
+        NovoBanco()
+        Using Wizard As New FrmWizard()
+            Wizard.Show()
+            Wizard.rbConexao3.Checked = True
+            Wizard.ListView1.Items.Add("PC1").SubItems.Add("dominio")
+            Clicar(Wizard, "BtnAvancar2_Click")
+            Assert.True(Wizard.Visible)
+        End Using
+    End Sub
+
     ''' <summary>Job 6: favourites and the quick search list the device's group; the access history lists and clears.</summary>
     <Fact>
     Public Sub FavoritosPesquisaRapidaEHistorico()
