@@ -128,66 +128,71 @@ Public Class FrmWizard
     Private Sub ListaComputadores(ByVal Dominio As String, ByVal Texto As String)
         Me.UseWaitCursor = True
         Me.Cursor = Cursors.WaitCursor
-        Dim Child As DirectoryServices.DirectoryEntry
-        Dim objRoot As DirectoryServices.DirectoryEntry
-        'Montar a estrutura do Listview
-        ListView1.Items.Clear()
-        ListView1.Columns.Clear()
-        ListView1.Columns.Add(Idiomas._Nome, 120, HorizontalAlignment.Left)
-        ListView1.Columns.Add(Idiomas._Dominio, 120, HorizontalAlignment.Left)
-
-        ' With no domain, the WinNT root is enumerated, and its children, the domains, go to
-        ' ListBox1 instead of the computer list.
-        If Dominio = "" Then
-            Dim myDomain As New DirectoryServices.DirectoryEntry("WinNT:")
-            For Each Child In myDomain.Children
-                ListBox1.Items.Add(Child.Name)
-            Next
-            If ListBox1.Items.Count > 0 Then
-                TextBox3.Enabled = True
-                picProcurar.Enabled = True
-                TextBox3.Focus()
-            End If
-        Else
-            'Inserir os Items
-            objRoot = New DirectoryServices.DirectoryEntry
-            objRoot.Path = "WinNT://" & Dominio
+        Try
+            Dim Child As DirectoryServices.DirectoryEntry
+            Dim objRoot As DirectoryServices.DirectoryEntry
+            'Montar a estrutura do Listview
             ListView1.Items.Clear()
-            ' The search box stays disabled unless at least one computer is listed below.
-            TextBox3.Enabled = False
-            If Not Texto.Trim = "" Then
-                For Each Child In objRoot.Children
-                    ' Only children whose schema class contains either word are listed; all other
-                    ' entries are skipped.
-                    If (Child.SchemaClassName.ToLower.Contains("computer")) Or (Child.SchemaClassName.ToLower.Contains("computador")) Then
-                        If Child.Name.ToLower.Contains(Texto.ToLower) Then
+            ListView1.Columns.Clear()
+            ListView1.Columns.Add(Idiomas._Nome, 120, HorizontalAlignment.Left)
+            ListView1.Columns.Add(Idiomas._Dominio, 120, HorizontalAlignment.Left)
+
+            ' With no domain, the WinNT root is enumerated, and its children, the domains, go to
+            ' ListBox1 instead of the computer list.
+            If Dominio = "" Then
+                Dim myDomain As New DirectoryServices.DirectoryEntry("WinNT:")
+                For Each Child In myDomain.Children
+                    ListBox1.Items.Add(Child.Name)
+                Next
+                If ListBox1.Items.Count > 0 Then
+                    TextBox3.Enabled = True
+                    picProcurar.Enabled = True
+                    TextBox3.Focus()
+                End If
+            Else
+                'Inserir os Items
+                objRoot = New DirectoryServices.DirectoryEntry
+                objRoot.Path = "WinNT://" & Dominio
+                ListView1.Items.Clear()
+                ' The search box stays disabled unless at least one computer is listed below.
+                TextBox3.Enabled = False
+                If Not Texto.Trim = "" Then
+                    For Each Child In objRoot.Children
+                        ' Only children whose schema class contains either word are listed; all other
+                        ' entries are skipped.
+                        If (Child.SchemaClassName.ToLower.Contains("computer")) Or (Child.SchemaClassName.ToLower.Contains("computador")) Then
+                            If Child.Name.ToLower.Contains(Texto.ToLower) Then
+                                Dim myItem As ListViewItem = ListView1.Items.Add(Child.Name.ToString, 0)
+                                myItem.SubItems.Add(Dominio.ToLower)
+                                TextBox3.Enabled = True
+                                picProcurar.Enabled = True
+                            End If
+                        End If
+                        ' Each enumerated entry is disposed once read, whether it was listed or not.
+                        Child.Dispose()
+                    Next
+                    If TextBox3.Enabled Then
+                        TextBox3.Focus()
+                    End If
+                Else
+                    For Each Child In objRoot.Children
+                        If (Child.SchemaClassName.ToLower.Contains("computer")) Or (Child.SchemaClassName.ToLower.Contains("computador")) Then
                             Dim myItem As ListViewItem = ListView1.Items.Add(Child.Name.ToString, 0)
                             myItem.SubItems.Add(Dominio.ToLower)
                             TextBox3.Enabled = True
                             picProcurar.Enabled = True
                         End If
+                        Child.Dispose()
+                    Next
+                    If TextBox3.Enabled Then
+                        TextBox3.Focus()
                     End If
-                    ' Each enumerated entry is disposed once read, whether it was listed or not.
-                    Child.Dispose()
-                Next
-                If TextBox3.Enabled Then
-                    TextBox3.Focus()
-                End If
-            Else
-                For Each Child In objRoot.Children
-                    If (Child.SchemaClassName.ToLower.Contains("computer")) Or (Child.SchemaClassName.ToLower.Contains("computador")) Then
-                        Dim myItem As ListViewItem = ListView1.Items.Add(Child.Name.ToString, 0)
-                        myItem.SubItems.Add(Dominio.ToLower)
-                        TextBox3.Enabled = True
-                        picProcurar.Enabled = True
-                    End If
-                    Child.Dispose()
-                Next
-                If TextBox3.Enabled Then
-                    TextBox3.Focus()
                 End If
             End If
-        End If
+        Catch ex As Exception
+            ErrorLogs.Logerrors(ex)
+            Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")
+        End Try
         Me.Cursor = Cursors.Arrow
         Me.UseWaitCursor = False
     End Sub
@@ -229,6 +234,8 @@ Public Class FrmWizard
             Me.Cursor = Cursors.Arrow
             Me.UseWaitCursor = False
         Catch ex As Exception
+            Me.Cursor = Cursors.Arrow
+            Me.UseWaitCursor = False
             ErrorLogs.Logerrors(ex)
             Popup.PopupShow(TraduzirXML.LerArquivoXML(Idiomas._IdiomaPadrao, "geral", "10007"), Idiomas._OcorreuErro & vbNewLine & ex.Message, "erro64x64")
         End Try

@@ -380,6 +380,21 @@ Public Class DadosTests
         End Using
     End Sub
 
+    ''' <summary>Job 5: a domain the wizard cannot read, typed or chosen from the list, shows an error and gives the cursor back.</summary>
+    <Fact>
+    Public Sub WizardComDominioInacessivelMostraErro()
+        NovoBanco()
+        Using Wizard As New FrmWizard()
+            Wizard.Show()
+            Wizard.TextBox2.Text = "nenhum.invalid"
+            Clicar(Wizard, "BtnListaComputadores_Click")
+            Assert.False(Wizard.UseWaitCursor)
+            Wizard.ListBox1.Items.Add("nenhum.invalid")
+            Wizard.ListBox1.SelectedIndex = 0
+            Assert.False(Wizard.UseWaitCursor)
+        End Using
+    End Sub
+
     ''' <summary>Job 5: advancing with the domain's computers listed but none chosen keeps the wizard open, asking for one.</summary>
     <Fact>
     Public Sub WizardSemComputadorEscolhidoPedeUm()
