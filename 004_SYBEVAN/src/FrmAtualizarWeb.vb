@@ -18,8 +18,8 @@ Public Class FrmAtualizarWeb
     ''' </summary>
     Dim Credenciais = FuncoesGoogle.Autenticar()
     ''' <summary>
-    ''' This stays empty until a download button is used. Saving before that writes an empty
-    ''' DestinoXmlWeb and none of the URL settings.
+    ''' Load sets this to the stored DestinoXmlWeb, and each download button then sets it to its own
+    ''' source. Saving before any download keeps the stored source and saves its URL boxes.
     ''' </summary>
     Dim NomeDestinoXml As String = ""
 
@@ -478,6 +478,7 @@ Public Class FrmAtualizarWeb
     ''' </summary>
     Private Sub FrmAtualizarWeb_Load(sender As Object, e As EventArgs) Handles Me.Load
         ConsultarConfiguracoes()
+        NomeDestinoXml = DestinoXmlWeb.ToLower
 
         TxtUrlGrupos.Text = ""
         TxtUrlEquipamentos.Text = ""
@@ -514,8 +515,8 @@ Public Class FrmAtualizarWeb
 
     Private Sub BtnSalvar_Click(sender As Object, e As EventArgs) Handles BtnSalvar.Click
 
-        ' The stored source is the one from the last download attempt, not the tab currently
-        ' shown. DownloadXmlWeb is "1" only for the web source with ChkWeb checked.
+        ' The stored source is the one from the last download attempt (else the one loaded), not
+        ' the tab currently shown. DownloadXmlWeb is "1" only for the web source with ChkWeb checked.
         bancodedados.SalvarConfiguracoesCampos("DestinoXmlWeb", NomeDestinoXml, 0, 1)
 
         If NomeDestinoXml.ToLower = "web" Then

@@ -448,4 +448,19 @@ Public Class CloudTests
         Assert.Equal("Servidores Web", bancodedados.NomeGrupo(id))
     End Sub
 
+    ''' <summary>URLs edited in the web versioning window and saved before any download are saved, under the stored source.</summary>
+    <Fact>
+    Public Sub AtualizarWebSalvaUrlsEditadasSemBaixarAntes()
+        ContaGoogle()
+        Dim web As New FrmAtualizarWeb
+        Carregar(web)
+        web.TxtUrlGrupos.Text = "http://127.0.0.1/GRUPOS.xml"
+        web.TxtUrlEquipamentos.Text = "http://127.0.0.1/EQUIPAMENTOS.xml"
+        Chamar(web, "BtnSalvar_Click", web.BtnSalvar, EventArgs.Empty)
+        bancodedados.ConsultarConfiguracoes()
+        Assert.Equal("web", bancodedados.DestinoXmlWeb)
+        Assert.Equal("http://127.0.0.1/GRUPOS.xml", bancodedados.UrlXmlGrupos)
+        Assert.Equal("http://127.0.0.1/EQUIPAMENTOS.xml", bancodedados.UrlXmlEquipamentos)
+    End Sub
+
 End Class
