@@ -490,9 +490,9 @@ Partial Public Class FrmTelaInicial
 
             nodedestino = arvore.SelectedNode
             ' The destination tag's prefix, SUB or CONEX in any case, decides whether the drop
-            ' does anything. Any other destination ignores the drop without a message.
-            Dim IsSub As Boolean = IIf(Mid(nodedestino.Tag, 1, 3).ToUpper = "SUB", True, False)
-            Dim IsConnect As Boolean = IIf(Mid(nodedestino.Tag, 1, 5).ToUpper = "CONEX", True, False)
+            ' does anything. Any other destination, or none, ignores the drop without a message.
+            Dim IsSub As Boolean = IIf(Mid(nodedestino?.Tag, 1, 3).ToUpper = "SUB", True, False)
+            Dim IsConnect As Boolean = IIf(Mid(nodedestino?.Tag, 1, 5).ToUpper = "CONEX", True, False)
             Dim nivel As Integer = nodearrastado.Level
 
             If IsConnect Or IsSub Then

@@ -179,6 +179,16 @@ Public Class DadosSenhaTests
             Clicar(T, "TreeView1_DragOver", Parado, Arvore)
             Assert.Equal(DragDropEffects.None, Parado.Effect)
         Next
+        ' Dropped with the cursor last over the tree's empty area, the device stays where it is, without an error.
+        Dim Vazio = Arvore.PointToScreen(New Drawing.Point(5, Arvore.ClientSize.Height - 5))
+        Dim Fora As New DragEventArgs(New DataObject(Proprio), 0, Vazio.X, Vazio.Y, DragDropEffects.Move, DragDropEffects.Move)
+        Dim Avisos = Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "PopupWindow").ToList()
+        Dim Antes = Avisos()
+        Clicar(T, "TreeView1_DragOver", Fora, Arvore)
+        Assert.Null(Arvore.SelectedNode)
+        Clicar(T, "TreeView1_DragDrop", Fora, Arvore)
+        Assert.Empty(Avisos().Except(Antes))
+        Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND grupo = ?", Pc, Origem))
         Dim Alvo = No(Arvore.Nodes, "Destino")
         Dim Ponto = Arvore.PointToScreen(New Drawing.Point(Alvo.Bounds.X + 2, Alvo.Bounds.Y + 2))
         Dim Arrasto As New DragEventArgs(New DataObject(No(Arvore.Nodes, "PC1")), 0, Ponto.X, Ponto.Y, DragDropEffects.Move, DragDropEffects.Move)
