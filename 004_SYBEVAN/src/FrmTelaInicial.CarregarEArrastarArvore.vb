@@ -560,7 +560,7 @@ Partial Public Class FrmTelaInicial
     Private Sub TreeView1_ItemDrag(sender As Object, e As ItemDragEventArgs) Handles TreeView1.ItemDrag
         Try
             Dim arvore As TreeView = CType(sender, TreeView)
-            Dim Tag1 As String = arvore.SelectedNode.Tag.ToString.ToUpper
+            Dim Tag1 As String = CType(e.Item, TreeNode).Tag.ToString.ToUpper
             ' Protected nodes never start a drag, and any failure here is only logged.
             If Tag1.ToLower.Contains("clouddriveapp") = False Then
                 If Tag1.ToLower.Contains("editorsql") = False Then

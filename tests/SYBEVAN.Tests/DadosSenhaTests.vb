@@ -189,6 +189,12 @@ Public Class DadosSenhaTests
         Clicar(T, "TreeView1_DragDrop", Fora, Arvore)
         Assert.Empty(Avisos().Except(Antes))
         Assert.Equal(1L, Contar("SELECT COUNT(*) FROM equipamentos WHERE id = ? AND grupo = ?", Pc, Origem))
+        ' The protected node dragged while no node is selected is checked itself: no drag, no error logged.
+        Dim Registro As String = Application.StartupPath & "\console.log"
+        Dim Tamanho = Function() If(IO.File.Exists(Registro), New IO.FileInfo(Registro).Length, 0L)
+        Dim Registrado = Tamanho()
+        Clicar(T, "TreeView1_ItemDrag", New ItemDragEventArgs(MouseButtons.Left, No(Arvore.Nodes, "Cloud Drive App")), Arvore)
+        Assert.Equal(Registrado, Tamanho())
         Dim Alvo = No(Arvore.Nodes, "Destino")
         Dim Ponto = Arvore.PointToScreen(New Drawing.Point(Alvo.Bounds.X + 2, Alvo.Bounds.Y + 2))
         Dim Arrasto As New DragEventArgs(New DataObject(No(Arvore.Nodes, "PC1")), 0, Ponto.X, Ponto.Y, DragDropEffects.Move, DragDropEffects.Move)
