@@ -78,11 +78,14 @@ Public Class FrmAtualizarWeb
                 Next
 
                 BarraProgresso1.Minimum = 0
-                ' Maximum equals the number of rows, and Value rises by one per row. For example,
-                ' 40 rows give Maximum 40 and end at Value 40 without exceeding it.
+                ' Maximum equals the number of grid rows, the empty new row included, and Value
+                ' rises by one per file row. For example, 40 rows give Maximum 41 and end at Value
+                ' 40 without exceeding it.
                 BarraProgresso1.Maximum = contGrid
 
                 For Each rw As DataGridViewRow In DataGridView1.Rows
+                    ' The grid's empty new row is no line of the file.
+                    If rw.IsNewRow Then Continue For
                     cont += 1
                     '############################################
                     BarraProgresso1.Visible = True
@@ -164,10 +167,10 @@ Public Class FrmAtualizarWeb
                 BarraProgresso1.Maximum = contGrid
 
                 For Each rww As DataGridViewRow In DataGridView1.Rows
-                    ' Rows with a DBNull grupo are skipped entirely. They add no progress, no
-                    ' error and no count, so the line numbers in messages count only processed
-                    ' rows, not grid positions.
-                    If Not IsDBNull(rww.Cells("grupo").Value) Then
+                    ' The grid's empty new row and rows with a DBNull grupo are skipped entirely.
+                    ' They add no progress, no error and no count, so the line numbers in messages
+                    ' count only processed rows, not grid positions.
+                    If Not rww.IsNewRow AndAlso Not IsDBNull(rww.Cells("grupo").Value) Then
 
                         cont += 1
                         '############################################

@@ -434,7 +434,11 @@ Public Class CloudTests
         End Using
         envio.GetResponse().Close()
 
-        ComDialogos(Confirmar(""),
+        Dim avisos As New List(Of Form)
+        ComDialogos(Sub(f)
+                        avisos.Add(f)
+                        Confirmar("")(f)
+                    End Sub,
             Sub()
                 Dim web As New FrmAtualizarWeb
                 Carregar(web)
@@ -446,6 +450,8 @@ Public Class CloudTests
                 Chamar(web, "BtnImportar_Click", web.btnImportar, EventArgs.Empty)
             End Sub)
         Assert.Equal("Servidores Web", bancodedados.NomeGrupo(id))
+        ' The grid's empty new row brings no error list.
+        Assert.DoesNotContain(avisos, Function(f) TypeOf f Is FrmMensagemAviso)
     End Sub
 
     ''' <summary>URLs edited in the web versioning window and saved before any download are saved, under the stored source.</summary>
