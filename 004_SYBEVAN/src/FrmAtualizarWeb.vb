@@ -348,49 +348,52 @@ Public Class FrmAtualizarWeb
 
             '-------------------------------- GOOGLE DRIVE --------------------------------
         ElseIf Tipo.ToLower = "google" Then
-            ' This branch has no Try, so errors from the Drive service, the ID parsing or ReadXml
-            ' leave the click handler unhandled. The web and FTP branches show them in a MsgBox
-            ' instead.
-            Using service = FuncoesGoogle.AbrirServico(Credenciais)
+            ' Errors from the Drive service, the ID parsing or ReadXml are shown in a MsgBox, as in
+            ' the web and FTP branches.
+            Try
+                Using service = FuncoesGoogle.AbrirServico(Credenciais)
 
-                ' This extracts the Drive file ID from the link. For a link ending in
-                ' ".../file/d/ABC/view", pos is the 0-based index of "A". Mid is 1-based, so pos +
-                ' 1 starts at "A" and gives "ABC/view". In that text "/" is at index 3, so
-                ' Mid(..., 1, 3) gives "ABC". A "/" must follow the ID; otherwise IndexOf returns
-                ' -1 and Mid throws on the negative length.
-                Dim pos As Integer = UrlArquivo.IndexOf("/d/") + 3
+                    ' This extracts the Drive file ID from the link. For a link ending in
+                    ' ".../file/d/ABC/view", pos is the 0-based index of "A". Mid is 1-based, so pos +
+                    ' 1 starts at "A" and gives "ABC/view". In that text "/" is at index 3, so
+                    ' Mid(..., 1, 3) gives "ABC". A "/" must follow the ID; otherwise IndexOf returns
+                    ' -1, Mid throws on the negative length and the Catch shows the message.
+                    Dim pos As Integer = UrlArquivo.IndexOf("/d/") + 3
 
-                Dim ArquivoIDGD As String = Mid(UrlArquivo, pos + 1)
+                    Dim ArquivoIDGD As String = Mid(UrlArquivo, pos + 1)
 
-                Dim RemoverNomeArquivoIDGD As Integer = ArquivoIDGD.IndexOf("/")
+                    Dim RemoverNomeArquivoIDGD As Integer = ArquivoIDGD.IndexOf("/")
 
-                Dim IdGoogleDrive As String = Mid(ArquivoIDGD, 1, RemoverNomeArquivoIDGD)
-                Dim NomeArquivo As String = ""
+                    Dim IdGoogleDrive As String = Mid(ArquivoIDGD, 1, RemoverNomeArquivoIDGD)
+                    Dim NomeArquivo As String = ""
 
-                If rbEquipamentosGoogle.Checked Then
-                    NomeArquivo = String.Format("EQUIPAMENTOS{0}{1}.xml", DateTime.Now.ToString("ddMMyyyy"), DateTime.Now.ToString("HHmmss"))
-                Else
-                    NomeArquivo = String.Format("GRUPOS{0}{1}.xml", DateTime.Now.ToString("ddMMyyyy"), DateTime.Now.ToString("HHmmss"))
-                End If
-
-                ' The grid is loaded only if a file exists at GetTempPath followed by NomeArquivo
-                ' after the transfer.
-                FuncoesGoogle.Transferencia(service, IdGoogleDrive, NomeArquivo, Path.GetTempPath)
-
-                Dim ArquivoXML As String = Path.GetTempPath & NomeArquivo
-
-                If System.IO.File.Exists(ArquivoXML) Then
-                    DataGridView1.DataSource = Nothing
-                    Dim ds As New DataSet()
-                    Using myxmlreader As XmlReader = XmlReader.Create(ArquivoXML)
-                        ds.ReadXml(myxmlreader)
-                    End Using
-                    DataGridView1.DataSource = ds.Tables(0)
-                    If DataGridView1.Rows.Count > 0 Then
-                        btnImportar.Enabled = True
+                    If rbEquipamentosGoogle.Checked Then
+                        NomeArquivo = String.Format("EQUIPAMENTOS{0}{1}.xml", DateTime.Now.ToString("ddMMyyyy"), DateTime.Now.ToString("HHmmss"))
+                    Else
+                        NomeArquivo = String.Format("GRUPOS{0}{1}.xml", DateTime.Now.ToString("ddMMyyyy"), DateTime.Now.ToString("HHmmss"))
                     End If
-                End If
-            End Using
+
+                    ' The grid is loaded only if a file exists at GetTempPath followed by NomeArquivo
+                    ' after the transfer.
+                    FuncoesGoogle.Transferencia(service, IdGoogleDrive, NomeArquivo, Path.GetTempPath)
+
+                    Dim ArquivoXML As String = Path.GetTempPath & NomeArquivo
+
+                    If System.IO.File.Exists(ArquivoXML) Then
+                        DataGridView1.DataSource = Nothing
+                        Dim ds As New DataSet()
+                        Using myxmlreader As XmlReader = XmlReader.Create(ArquivoXML)
+                            ds.ReadXml(myxmlreader)
+                        End Using
+                        DataGridView1.DataSource = ds.Tables(0)
+                        If DataGridView1.Rows.Count > 0 Then
+                            btnImportar.Enabled = True
+                        End If
+                    End If
+                End Using
+            Catch ex As Exception
+                MsgBox(ex.Message)
+            End Try
 
 
         Else

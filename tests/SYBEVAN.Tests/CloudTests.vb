@@ -469,4 +469,22 @@ Public Class CloudTests
         Assert.Equal("http://127.0.0.1/EQUIPAMENTOS.xml", bancodedados.UrlXmlEquipamentos)
     End Sub
 
+    ''' <summary>A Drive link with nothing after the file ID shows its error in a message, as a bad web or FTP link does.</summary>
+    <Fact>
+    Public Sub AtualizarWebComLinkDoDriveSemBarraMostraOErro()
+        ContaGoogle()
+        Dim mensagens As New List(Of Form)
+        ComDialogos(Sub(f)
+                        mensagens.Add(f)
+                        Confirmar("")(f)
+                    End Sub,
+            Sub()
+                Dim web As New FrmAtualizarWeb
+                Carregar(web)
+                web.TxtUrlGruposGoogle.Text = "https://drive.google.com/file/d/ABC"
+                Chamar(web, "BtnImportarGrupoGoogle_Click", web.BtnImportarGrupoGoogle, EventArgs.Empty)
+            End Sub)
+        Assert.Contains(mensagens, Function(f) f.GetType().Name = "MessageBoxForm")
+    End Sub
+
 End Class
