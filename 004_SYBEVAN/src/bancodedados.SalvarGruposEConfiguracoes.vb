@@ -195,7 +195,7 @@ Partial Module bancodedados
 
     End Function
     ''' <summary>
-    ''' Titulo, Usuario and Dominio together are checked against every other row. Porta and Grupo
+    ''' Titulo, Usuario and Dominio together are checked against every other live row. Porta and Grupo
     ''' are Integers written into the text, so only the six text fields take "?" parameters.
     ''' </summary>
     Public Function SalvarWebdisk(Formulario As Form, Titulo As String, Usuario As String, Senha As String, Dominio As String, Diretorio As String, Protocolo As String, Porta As Integer, Grupo As Integer, Acao As String, Optional ID As Integer = 0) As Boolean
@@ -214,10 +214,10 @@ Partial Module bancodedados
             connection.Open()
 
             'Query para verificar para não permitir deixar campos em brancos e nem criar usuarios já existentes
-            Dim selectSQL = "SELECT * FROM webdisk WHERE titulo = ? and usuario = ?  and dominio = ? and id <> " & ID
+            Dim selectSQL = "SELECT * FROM webdisk WHERE D_E_L_E_T_='N' AND titulo = ? and usuario = ?  and dominio = ? and id <> " & ID
             Dim checkCommand As New OleDbCommand(selectSQL, connection)
             AdicionarParametroTexto(checkCommand, Titulo)
-            AdicionarParametroTexto(checkCommand, Usuario)
+            AdicionarParametroTexto(checkCommand, Encriptacao.EncryptData(Usuario))
             AdicionarParametroTexto(checkCommand, Dominio)
             Dim checkReader As OleDbDataReader = checkCommand.ExecuteReader()
             While checkReader.Read()

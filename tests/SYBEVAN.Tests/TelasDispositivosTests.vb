@@ -175,6 +175,8 @@ Public Class TelasDispositivosTests
         Dim SaidaExplorer = Path.Combine(Pasta, "explorer.txt")
         Dim Explorer = Programa("explorer.exe", SaidaExplorer)
         Assert.True(bancodedados.SalvarWebdisk(New Form, "Arquivos", "admin", "segredo", "files01", "", "smb", 445, 1, "novo"))
+        ' The same title, user and domain again is refused.
+        Assert.False(bancodedados.SalvarWebdisk(New Form, "Arquivos", "admin", "segredo", "files01", "", "smb", 445, 1, "novo"))
         Dim Anterior = Environment.CurrentDirectory
         Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
         Try
@@ -190,6 +192,8 @@ Public Class TelasDispositivosTests
         Assert.True(bancodedados.SalvarWebdisk(New Form, "Copias", "admin", "segredo", "files02", "", "smb", 445, 1, "excluir", 2))
         Assert.True(bancodedados.ExisteWebDisk("1"))
         Assert.False(bancodedados.ExisteWebDisk("2"))
+        ' A deleted entry does not hold its title, user and domain.
+        Assert.True(bancodedados.SalvarWebdisk(New Form, "Copias", "admin", "segredo", "files02", "", "smb", 445, 1, "novo"))
 
         ' Save as .rdp: the file dialog is answered with the proposed name (in the current folder).
         Environment.CurrentDirectory = Path.GetDirectoryName(Explorer)
