@@ -441,8 +441,8 @@ Partial Module bancodedados
             Dim DataAtual As DateTime = DateTime.Now
 
             ' This acts as a toggle. If none of the listed ids is a live favourite for this user,
-            ' one row is inserted per id. If any of them is, all listed ids are soft-deleted
-            ' together.
+            ' one row is inserted per id. If any of them is, all listed ids of this user are
+            ' soft-deleted together.
             If Not encontrou Then
                 ' Each entry is converted to Integer here, so a non-numeric entry throws before
                 ' any further insert runs. Rows inserted before that point stay.
@@ -458,9 +458,10 @@ Partial Module bancodedados
                     RetornoDef = True
                 Next
             Else
-                strSQL = "UPDATE favoritos SET alteracao = '" & DataAtual.ToString("dd/MM/yyyy") & "', U_S_E_R_ = ? , D_E_L_E_T_='S' WHERE idEquipamentos IN (" & marcadores & ")"
+                strSQL = "UPDATE favoritos SET alteracao = '" & DataAtual.ToString("dd/MM/yyyy") & "', U_S_E_R_ = ? , D_E_L_E_T_='S' WHERE U_S_E_R_ = ? AND idEquipamentos IN (" & marcadores & ")"
 
                 ComandoConexao.CommandText = strSQL
+                AdicionarParametro(ComandoConexao, IdUsuarioLogado)
                 AdicionarParametro(ComandoConexao, IdUsuarioLogado)
                 For Each item As String In lista
                     ComandoConexao.Parameters.AddWithValue("?", CInt(item))

@@ -443,6 +443,25 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM logacessos"))
     End Sub
 
+    ''' <summary>A user who takes a device out of the favourites takes it out of their own only.</summary>
+    <Fact>
+    Public Sub FavoritoDeOutroUsuarioFica()
+        NovoBanco()
+        Dim Anterior = bancodedados.IdUsuarioLogado
+        Try
+            For Each Usuario In {"1", "2"}
+                bancodedados.IdUsuarioLogado = Usuario
+                Assert.True(bancodedados.SalvarFavoritos("7", 1, 0))
+            Next
+            Assert.True(bancodedados.SalvarFavoritos("7", 1, 0))
+            Assert.False(bancodedados.EhFavorito(7))
+            bancodedados.IdUsuarioLogado = "1"
+            Assert.True(bancodedados.EhFavorito(7))
+        Finally
+            bancodedados.IdUsuarioLogado = Anterior
+        End Try
+    End Sub
+
     ''' <summary>The screen capture sizes its frame to the History tab, which has no name, and opens with no tab at all.</summary>
     <Fact>
     Public Sub CapturaDeTelaNaAbaHistoricoESemAba()
