@@ -520,7 +520,8 @@ Partial Module bancodedados
                 ' Option Compare Text makes this comparison case-insensitive, so "Excluir" also
                 ' matches.
                 If Acao = "excluir" Then
-                    strSQL = "UPDATE favoritoscloud SET exclusao = '" & DataAtual.ToString("dd/MM/yyyy") & "', U_S_E_R_ = ? , D_E_L_E_T_='S' WHERE nome = ?"
+                    strSQL = "UPDATE favoritoscloud SET exclusao = '" & DataAtual.ToString("dd/MM/yyyy") & "', U_S_E_R_ = ? , D_E_L_E_T_='S' WHERE U_S_E_R_ = ? AND nome = ?"
+                    AdicionarParametro(ComandoConexao, IdUsuarioLogado)
                     AdicionarParametro(ComandoConexao, IdUsuarioLogado)
                     AdicionarParametro(ComandoConexao, Nome)
 

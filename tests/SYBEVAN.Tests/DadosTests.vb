@@ -443,7 +443,7 @@ Public Class DadosTests
         Assert.Equal(0L, Contar("SELECT COUNT(*) FROM logacessos"))
     End Sub
 
-    ''' <summary>A user who takes a device out of the favourites takes it out of their own only.</summary>
+    ''' <summary>A user who takes a device or a cloud drive out of the favourites takes it out of their own only.</summary>
     <Fact>
     Public Sub FavoritoDeOutroUsuarioFica()
         NovoBanco()
@@ -452,11 +452,15 @@ Public Class DadosTests
             For Each Usuario In {"1", "2"}
                 bancodedados.IdUsuarioLogado = Usuario
                 Assert.True(bancodedados.SalvarFavoritos("7", 1, 0))
+                Assert.True(bancodedados.SalvarFavoritosCloud("mega", "Mega"))
             Next
             Assert.True(bancodedados.SalvarFavoritos("7", 1, 0))
+            Assert.True(bancodedados.SalvarFavoritosCloud("mega", "", "excluir"))
             Assert.False(bancodedados.EhFavorito(7))
+            Assert.False(bancodedados.EhFavoritoCloud("mega"))
             bancodedados.IdUsuarioLogado = "1"
             Assert.True(bancodedados.EhFavorito(7))
+            Assert.True(bancodedados.EhFavoritoCloud("mega"))
         Finally
             bancodedados.IdUsuarioLogado = Anterior
         End Try
