@@ -46,6 +46,8 @@ Module dispositivos
         Catch ex As Exception
             Logerrors(ex)
             nGrupos = 0
+        Finally
+            nConexao.Close()
         End Try
         Return nGrupos
     End Function
