@@ -545,7 +545,7 @@ namespace DataLibrary.Tests
         public void UpdateCommandWherePlaceholdersFollowTheSetPlaceholders()
         {
             var none = new DataLibrary.DataAccess.SimpleDataAccess.Utility.WritableTuplet<string, object>[0];
-            Assert.Equal("update t set A = {0}, B = {1} where  (A is null or A = {2}) AND (B is null or B = {3})",
+            Assert.Equal("update t set A = {0}, B = {1} where  ((A is null and {2} is null) or A = {2}) AND ((B is null and {3} is null) or B = {3})",
                 DataAdapterCommandCreator.GetUpdateCommand("t", new[] { "A", "B" }, none, none));
         }
 

@@ -33,7 +33,8 @@ namespace DataLibrary.DataAccess.Utility
         {
           where = where + " AND";
         }
-        where = where + " (" + fieldNames[i] + " is null or " + fieldNames[i] + " = " + DataAdapterCommandCreatorInternal.ReplaceFieldNameWithValue(fieldNames, originalFieldsToReplace, i, ref replaced) + ")";
+        string original = DataAdapterCommandCreatorInternal.ReplaceFieldNameWithValue(fieldNames, originalFieldsToReplace, i, ref replaced);
+        where = where + " ((" + fieldNames[i] + " is null and " + original + " is null) or " + fieldNames[i] + " = " + original + ")";
       }
       return where;
     }
