@@ -199,6 +199,25 @@ namespace CoreLibrary.Tests
     }
 
     [Fact]
+    public void FinishedCreatorsLeaveTheCreatedList()
+    {
+      ThreadProperty.Instance["shift"] = "day";
+      ThreadPassingProperties finishedThread = new ThreadPassingProperties("done", () => { }, true, "shift");
+      finishedThread.Join();
+      TaskPassingProperties finishedTask = new TaskPassingProperties("done", () => { }, true, "shift");
+      finishedTask.Wait();
+      ManualResetEvent changed = new ManualResetEvent(false);
+      object seen = null;
+      ThreadPassingProperties running = new ThreadPassingProperties("running", () => { changed.WaitOne(); seen = ThreadProperty.Instance["shift"]; }, true, "shift");
+      Assert.DoesNotContain(finishedThread, BaseCreatorPassingProperties.CreatedCreatorsPassingProperties);
+      Assert.DoesNotContain(finishedTask, BaseCreatorPassingProperties.CreatedCreatorsPassingProperties);
+      ThreadProperty.Instance["shift"] = "night";
+      changed.Set();
+      running.Join();
+      Assert.Equal("night", seen);
+    }
+
+    [Fact]
     public void ProducerConsumerHandsEveryProducedItemToTheConsumer()
     {
       List<string> consumed = new List<string>();

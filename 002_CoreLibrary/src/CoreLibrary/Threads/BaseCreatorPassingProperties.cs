@@ -21,6 +21,7 @@ namespace CoreLibrary.Threads
       this.Name = name;
       this.Properties = new Dictionary<string, object>();
 
+      CreatedCreatorsPassingProperties.RemoveAll(o => o is TaskPassingProperties task ? task.Task?.IsCompleted != false : o.Thread == null || (o.Thread.ThreadState & ThreadState.Stopped) != 0);
       CreatedCreatorsPassingProperties.Add(this);
     }
 
