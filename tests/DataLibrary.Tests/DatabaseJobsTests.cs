@@ -136,6 +136,49 @@ namespace DataLibrary.Tests
         }
 
         [Fact]
+        public void ClosingTheConnectionOfAReader_DropsOnlyItsOwnEntry()
+        {
+            DbDataReader first = DataReaderUtility.GetDataReader("SELECT 1");
+            DbDataReader second = DataReaderUtility.GetDataReader("SELECT 2");
+            DataBase.CloseConnectionAssociatedWithDataReader(first);
+            Assert.DoesNotContain(DataBase.AllocatedConnections, t => t.Item2 == first);
+            Assert.Contains(DataBase.AllocatedConnections, t => t.Item2 == second);
+            DataBase.CloseConnectionAssociatedWithDataReader(second);
+            Assert.DoesNotContain(DataBase.AllocatedConnections, t => t.Item2 == second);
+        }
+
+        [Fact]
+        public void CloseSavedConnections_ClosesEveryOpenConnectionOfTheSession()
+        {
+            DataReaderUtility.GetDataReader("SELECT 1");
+            DataReaderUtility.GetDataReader("SELECT 2");
+            var connections = DataBase.AllocatedConnections.Select(t => t.Item1).ToList();
+            DataBase.CloseSavedConnections();
+            Assert.All(connections, c => Assert.NotEqual(ConnectionState.Open, c.State));
+        }
+
+        [Fact]
+        public void SurplusConnections_LeaveNoOpenConnectionOutOfTheList()
+        {
+            DataBase.CloseSavedConnections();
+            DataReaderUtility.GetDataReader("SELECT 1");
+            var idle = new[] { "SELECT 2", "SELECT 3", "SELECT 4" }.Select(sql => DataReaderUtility.GetDataReader(sql)).ToList();
+            idle.ForEach(r => r.Close());
+            var connections = DataBase.AllocatedConnections.Select(t => t.Item1).ToList();
+            DataBase.DesiredOpenConnectionNumber = 0;
+            try
+            {
+                DataReaderUtility.GetDataReaderWithNewConnectionAndDbParameters("SELECT 5", CommandType.Text);
+                Assert.All(connections, c => Assert.True(c.State != ConnectionState.Open || DataBase.AllocatedConnections.Any(t => t.Item1 == c)));
+            }
+            finally
+            {
+                DataBase.DesiredOpenConnectionNumber = 4;
+                DataBase.CloseSavedConnections();
+            }
+        }
+
+        [Fact]
         public void SaveDataTable_InsertsUpdatesAndDeletes()
         {
             CreateTable("dl_save", "Id INT NOT NULL PRIMARY KEY, Name VARCHAR(50) NULL");

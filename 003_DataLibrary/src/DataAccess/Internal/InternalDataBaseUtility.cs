@@ -108,11 +108,14 @@ namespace DataLibrary.DataAccess.Internal
                 // ReSharper disable once ArrangeStaticMemberQualifier
                 if (DataBase.DesiredOpenConnectionNumber < numberOpenCloseSurplusConnections)
                 {
-                    CloseOrDisposeConnectionInternal(localAllocatedConnectionsCloseSurplusConnections[loopAllocatedConnectionsCloseSurplusConnections].Item1);
+                    DbConnection surplusConnection = localAllocatedConnectionsCloseSurplusConnections[loopAllocatedConnectionsCloseSurplusConnections].Item1;
                     // After RemoveAt the later entries shift down one place, so the index is
                     // stepped back to revisit the same slot; this also shifts the position that
-                    // connectionToLeave refers to.
+                    // connectionToLeave refers to. The entry is removed before the connection is
+                    // disposed, because disposing removes an entry of that connection from this
+                    // same list.
                     localAllocatedConnectionsCloseSurplusConnections.RemoveAt(loopAllocatedConnectionsCloseSurplusConnections);
+                    CloseOrDisposeConnectionInternal(surplusConnection);
                     numberClosedCloseSurplusConnections++;
                     loopAllocatedConnectionsCloseSurplusConnections--;
                 }
@@ -253,13 +256,15 @@ namespace DataLibrary.DataAccess.Internal
                     DbConnection currentConnection = allocatedConnections[loopCloseConnections].Item1;
                     if (currentConnection != null && loopCloseConnections != connectionToLeave)
                     {
+                        // The entry is removed whether or not its connection was open, and
+                        // before the connection is disposed, because disposing removes an entry
+                        // of that connection from the session's list; the index is stepped back
+                        // so that the shifted next entry is not skipped.
+                        allocatedConnections.RemoveAt(loopCloseConnections);
                         if (currentConnection.State == ConnectionState.Open)
                         {
                             CloseOrDisposeConnectionInternal(currentConnection);
                         }
-                        // The entry is removed whether or not its connection was open; the index
-                        // is stepped back so that the shifted next entry is not skipped.
-                        allocatedConnections.RemoveAt(loopCloseConnections);
                         loopCloseConnections--;
                     }
                 }
@@ -775,8 +780,10 @@ namespace DataLibrary.DataAccess.Internal
                     // ReSharper disable once InvertIf
                     if (tempConnectionCloseConnectionsAssociatedWithReader != null && (localAllocatedConnectionsCloseConnectionsAssociatedWithReader[loopAllocatedConnectionsCloseConnectionsAssociatedWithReader].Item2 == dataReader))
                     {
-                        CloseOrDisposeConnectionInternal(tempConnectionCloseConnectionsAssociatedWithReader);
+                        // The entry is removed before the connection is disposed, because
+                        // disposing removes an entry of that connection from this same list.
                         localAllocatedConnectionsCloseConnectionsAssociatedWithReader.RemoveAt(loopAllocatedConnectionsCloseConnectionsAssociatedWithReader);
+                        CloseOrDisposeConnectionInternal(tempConnectionCloseConnectionsAssociatedWithReader);
                         return;
                     }
                 }
