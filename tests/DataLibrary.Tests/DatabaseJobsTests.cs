@@ -995,6 +995,20 @@ namespace DataLibrary.Tests
             }
         }
 
+        public class DlFkParent { public int Id; public string Name; }
+        public class DlFkKind { public int Id; public string Label; }
+        [DataAccess.Attributes.ForeignKey("ParentId", typeof(DlFkParent), "Id", TypeHavingArray = typeof(DlFkParent))]
+        [DataAccess.Attributes.ForeignKey("KindId", typeof(DlFkKind), "Id", TypeHavingArray = typeof(DlFkParent))]
+        public class DlFkChild { public int Id; public int ParentId; public int KindId; }
+
+        [Fact]
+        public void ForeignKeyAttributes_TwoHeldByTheSameTypeAreBothMapped()
+        {
+            var merger = ImportExportUtility.CreateMergeTableFromObject(null, false, false, false);
+            merger.BuildStatementsForDatabase(null, typeof(DlFkChild), false);
+            Assert.Equal(2, merger.TableMappings["DlFkChild"].ForeignKeys.Count);
+        }
+
         [Fact]
         public void ConflictResolver_KeepsTheOtherSavesChangeAndThisOne()
         {

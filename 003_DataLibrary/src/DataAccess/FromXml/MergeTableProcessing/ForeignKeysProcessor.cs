@@ -140,8 +140,9 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
             string foreignKeyTableType = foreignKeyAttribute.TypeHavingArray.Name;
             TableMapping m = tablesMappings[targetTableType.Name];
             // Registers the array property on the type that holds the array, keyed by the source
-            // type name. A second registration for the same source type throws.
-            tablesMappings[foreignKeyTableType].ArrayProperties.Add(sourceType.Name, WritableTuplet<string, TableMapping, List<Dictionary<string, object>>>.Create(arrayTypePropertyName, m, null));
+            // type name. A later attribute for the same source type keeps the first registration.
+            if (!tablesMappings[foreignKeyTableType].ArrayProperties.ContainsKey(sourceType.Name))
+                tablesMappings[foreignKeyTableType].ArrayProperties.Add(sourceType.Name, WritableTuplet<string, TableMapping, List<Dictionary<string, object>>>.Create(arrayTypePropertyName, m, null));
             if (!isArray)
                 MergeTableFromObjectInternal.AddForeignKeyDefinition(tablesMappings, WritableTuplet<string, string, Type, string, Type>.Create(explicitTargetTableName, explicitSourceTablePropertyName, foreignKeyAttribute.TargetTableType, explicitTargetTableTypePropertyName, null), tablesMappings[sourceTableName]);
             else
