@@ -1001,6 +1001,17 @@ namespace DataLibrary.Tests
         [DataAccess.Attributes.ForeignKey("KindId", typeof(DlFkKind), "Id", TypeHavingArray = typeof(DlFkParent))]
         public class DlFkChild { public int Id; public int ParentId; public int KindId; }
 
+        [DataAccess.Attributes.ForeignKey("ParentId", typeof(DlFkParent), "Id")]
+        public class DlFkPlainChild { public int Id; public int ParentId; }
+
+        [Fact]
+        public void ForeignKeyAttribute_WithoutAnArrayHolderIsMapped()
+        {
+            var merger = ImportExportUtility.CreateMergeTableFromObject(null, false, false, false);
+            merger.BuildStatementsForDatabase(null, typeof(DlFkPlainChild), false);
+            Assert.Single(merger.TableMappings["DlFkPlainChild"].ForeignKeys);
+        }
+
         [Fact]
         public void ForeignKeyAttributes_TwoHeldByTheSameTypeAreBothMapped()
         {

@@ -137,11 +137,12 @@ namespace DataLibrary.DataAccess.FromXml.MergeTableProcessing
             }
             else//Assigning the eventual necessayr corrections in target tables Types
                 explicitTargetTableTypePropertyName = foreignKeyAttribute.TargetTableTypePropertyName ?? helpError;
-            string foreignKeyTableType = foreignKeyAttribute.TypeHavingArray.Name;
+            string foreignKeyTableType = foreignKeyAttribute.TypeHavingArray?.Name;
             TableMapping m = tablesMappings[targetTableType.Name];
             // Registers the array property on the type that holds the array, keyed by the source
-            // type name. A later attribute for the same source type keeps the first registration.
-            if (!tablesMappings[foreignKeyTableType].ArrayProperties.ContainsKey(sourceType.Name))
+            // type name. A later attribute for the same source type keeps the first registration,
+            // and a reference that no type holds in an array registers nothing.
+            if (foreignKeyTableType != null && !tablesMappings[foreignKeyTableType].ArrayProperties.ContainsKey(sourceType.Name))
                 tablesMappings[foreignKeyTableType].ArrayProperties.Add(sourceType.Name, WritableTuplet<string, TableMapping, List<Dictionary<string, object>>>.Create(arrayTypePropertyName, m, null));
             if (!isArray)
                 MergeTableFromObjectInternal.AddForeignKeyDefinition(tablesMappings, WritableTuplet<string, string, Type, string, Type>.Create(explicitTargetTableName, explicitSourceTablePropertyName, foreignKeyAttribute.TargetTableType, explicitTargetTableTypePropertyName, null), tablesMappings[sourceTableName]);
