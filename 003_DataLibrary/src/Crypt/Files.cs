@@ -234,7 +234,9 @@ namespace DataLibrary.Crypt
         /// <param name="disposing">true when called from Dispose, false when called from the destructor.</param>
         protected virtual void Dispose(bool disposing)
         {
-            if (m_OpenHandle != null && !m_OpenHandle.Equals(IntPtr.Zero))
+            // The finalizer leaves the handle alone: a stream still in use shares it, and the
+            // handle releases itself once unreachable.
+            if (disposing && m_OpenHandle != null && !m_OpenHandle.Equals(IntPtr.Zero))
             {
                 m_OpenHandle.Close();
                 m_OpenHandle = null;
