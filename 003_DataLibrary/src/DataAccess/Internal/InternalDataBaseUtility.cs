@@ -908,7 +908,7 @@ namespace DataLibrary.DataAccess.Internal
                 string toCharStartString;
                 string toCharEndString;
                 // ReSharper disable once PossibleNullReferenceException
-                DataBase.AddedProviders[DataBase.ProviderName].CustomValue.GetToChar(tempValuetype, value != null && (value is DateTime && ((DateTime)value).Hour != 0 && ((DateTime)value).Minute != 0 && ((DateTime)value).Second != 0), out toCharStartString, out toCharEndString);
+                DataBase.AddedProviders[DataBase.ProviderName].CustomValue.GetToChar(tempValuetype, value != null && (value is DateTime && (((DateTime)value).Hour != 0 || ((DateTime)value).Minute != 0 || ((DateTime)value).Second != 0)), out toCharStartString, out toCharEndString);
                 // ReSharper disable once PossibleNullReferenceException
                 charStringToReturn = toCharStartString + Convert.ToString(value, DataBase.m_DateCulture) + toCharEndString;
                 return charStringToReturn;
