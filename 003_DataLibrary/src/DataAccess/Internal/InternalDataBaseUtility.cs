@@ -945,7 +945,7 @@ namespace DataLibrary.DataAccess.Internal
                 string toDateStartString;
                 string toDateEndString;
                 // ReSharper disable once PossibleNullReferenceException
-                DataBase.AddedProviders[DataBase.ProviderName].CustomValue.GetToDate(tempValuetype, value != null && (value is DateTime && ((DateTime)value).Hour != 0 && ((DateTime)value).Minute != 0 && ((DateTime)value).Second != 0), out toDateStartString, out toDateEndString);
+                DataBase.AddedProviders[DataBase.ProviderName].CustomValue.GetToDate(tempValuetype, value != null && (value is DateTime && (((DateTime)value).Hour != 0 || ((DateTime)value).Minute != 0 || ((DateTime)value).Second != 0)), out toDateStartString, out toDateEndString);
                 // ReSharper disable once UseStringInterpolation
                 dateStringToReturn = toDateStartString + Convert.ToString(value, DataBase.m_DateCulture) + toDateEndString;
                 return dateStringToReturn;
