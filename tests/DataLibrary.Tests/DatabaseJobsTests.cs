@@ -557,6 +557,13 @@ namespace DataLibrary.Tests
                     foreach (DbParameter q in p) if ("new".Equals(q.Value)) q.Value = "values";
                 });
                 Assert.Equal("values", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
+
+                // The diff holds changed row 1, removed row 2 and new row 4, each once.
+                DataTable old = source.Clone(), actual = source.Clone();
+                old.Rows.Add(1, "a"); old.Rows.Add(2, "b"); actual.Rows.Add(1, "z"); actual.Rows.Add(4, "d");
+                DataTable diff = DataTableMergeHelper.GetDiffsTable(actual, old, new[] { "Id" });
+                Assert.Equal(3, diff.Rows.Count);
+                Assert.Equal(4, diff.Rows[2]["Id"]);
             }
             finally
             {

@@ -114,9 +114,6 @@ namespace DataLibrary.DataAccess.MergeUtility
                 DataRelation r = new DataRelation("CatchEquals", actualtablecolumns, oldtablecolumns, false);
 
                 CreateMergeTable(actualTable, mergedTable, ds, r);
-                //for updated rows we need both relationships because join is successful only he have the same data in both tables
-                //Esta relacion es utilizada para obtener los registros que estan modificados
-                int updatedRows = LoadUpdatedRows(mergedTable, ds, r);
 
                 //for deleted rows there is just a relation in case of full rows submitted (same number of columns in new dataset and old dataset) or primary keys compared or all key fields in new dataset to see in the old dataset 
                 //this relation is used for the rows to be deleted
@@ -128,6 +125,10 @@ namespace DataLibrary.DataAccess.MergeUtility
                 DataRelation r2 = new DataRelation("CatchDeleted", oldTablePrimaryKeyColumns, actualTablePrimaryKeyColumns, false);
 
                 ds.Relations.Add(r2);
+
+                //for updated rows we need both relationships because join is successful only he have the same data in both tables
+                //Esta relacion es utilizada para obtener los registros que estan modificados
+                int updatedRows = LoadUpdatedRows(mergedTable, ds, r, r2);
 
                 // The counters keep running, so each loader knows where its rows start in
                 // mergedTable. For example, with 2 updated rows and 1 deleted row, the deleted row
@@ -303,10 +304,10 @@ namespace DataLibrary.DataAccess.MergeUtility
             return insertedRows;
         }
         /// <summary>
-        /// Appends actual rows that have no exact match on all columns. These are either changed
-        /// rows or new rows that share no full match.
+        /// Appends actual rows that have no exact match on all columns but an old row with their key
+        /// (r2), that is the changed rows. New rows are left to LoadInsertedRows.
         /// </summary>
-        internal static int LoadUpdatedRows(DataTable mergedTable, DataSet ds, DataRelation r)
+        internal static int LoadUpdatedRows(DataTable mergedTable, DataSet ds, DataRelation r, DataRelation r2)
         {
             int updatedRows = 0;
             mergedTable.BeginLoadData();
@@ -315,7 +316,7 @@ namespace DataLibrary.DataAccess.MergeUtility
             {
                 DataRow dRow = ds.Tables[0].Rows[i];
                 DataRow[] childs = dRow.GetChildRows(r);
-                if (childs.Length == 0)
+                if (childs.Length == 0 && dRow.GetParentRows(r2).Length != 0)
                 {
                     updatedRows++;
                     mergedTable.LoadDataRow(dRow.ItemArray, true);
