@@ -542,6 +542,7 @@ namespace DataLibrary.Tests
                 source.AcceptChanges();
                 source.Rows[0].Delete();
                 DataTableMergeHelper.MergeFromDataTable(source, "dl_merge", "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false);
+                Assert.Null(DataBase.DbError);
                 Assert.Equal(2L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_merge"));
 
                 source.Rows.Add(2, "new");
@@ -557,6 +558,11 @@ namespace DataLibrary.Tests
                     foreach (DbParameter q in p) if ("new".Equals(q.Value)) q.Value = "values";
                 });
                 Assert.Equal("values", ScalarUtility.GetScalar<string>("SELECT Name FROM dl_merge WHERE Id = 1"));
+
+                // Row 1 is updated and row 2 deleted: both saved, and no error recorded.
+                var gone = new[] { new[] { WritableTuplet<string, object>.Create("Id", (object)2) } };
+                Assert.Equal(2, ValuesMergeHelper.MergeFromValues(new[] { typeof(int), typeof(string) }, values, "dl_merge", gone, "dl_merge", new[] { "Id" }, new WritableTuplet<string, object>[0], false));
+                Assert.Null(DataBase.DbError);
 
                 // The diff holds changed row 1, removed row 2 and new row 4, each once.
                 DataTable old = source.Clone(), actual = source.Clone();

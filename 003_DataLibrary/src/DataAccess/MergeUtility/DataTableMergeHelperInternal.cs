@@ -463,15 +463,14 @@ namespace DataLibrary.DataAccess.MergeUtility
                         DataLibrary.Logger.Dumper.WriteToDisk(System.Environment.CurrentDirectory);
                     }
                 }
-                // index counts processed current rows only. Deletions add to acceptedRows but not
-                // to index, so the two can differ even when every save succeeds.
+                // index counts processed rows; the deletion loop below adds each deletion to it.
                 index++;
 
             }
 
             // The loop guard allows a null table of deletions, which GetChanges returns when no
             // row is in the Deleted state.
-            for (int i = 0; sourceDataRows != null && i < sourceDataRows.Count; i++)
+            for (int i = 0; sourceDataRows != null && i < sourceDataRows.Count; i++, index++)
             {
                 // primaryKeys is passed both as the where columns and as the keys given to the
                 // hook.

@@ -321,9 +321,9 @@ namespace DataLibrary.DataAccess.MergeUtility
 				totalRowsProcessed++;
 			}
 
-			// Deletes run after all updates and inserts. Each successful delete also adds to
-			// totalRowsSaved.
-			for (int i = 0; deleted != null && i < deleted.Length; i++)
+			// Deletes run after all updates and inserts. Each delete adds to totalRowsProcessed,
+			// and a successful one also to totalRowsSaved.
+			for (int i = 0; deleted != null && i < deleted.Length; i++, totalRowsProcessed++)
 				if (ValuesMergeHelper.DeleteFromValues(deleted[i], targetTableName, sourceTableName, primaryKeys, ref deleteSql, processValuesBeforeSave, primaryKeys))
 				{
 					if (ValuesMergeHelper.DataRowDeleted != null)
