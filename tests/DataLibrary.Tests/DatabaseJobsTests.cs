@@ -407,6 +407,9 @@ namespace DataLibrary.Tests
                 Assert.Equal(3, lines.Length);
                 Assert.Contains("Name", lines[0]);
                 Assert.Contains("Bob", lines[2]);
+                // A query that fails is reported, with either kind of parameters.
+                Assert.ThrowsAny<Exception>(() => CsvExporter.DoExportToStream(new StringWriter(), "SELECT Nope FROM dl_csv", new DbParameter[0]));
+                Assert.ThrowsAny<Exception>(() => CsvExporter.DoExportToStream(new StringWriter(), "SELECT Nope FROM dl_csv", 1));
             }
             finally
             {

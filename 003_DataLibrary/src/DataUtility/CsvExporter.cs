@@ -128,8 +128,7 @@ namespace DataLibrary.DataUtility
             }
         }
         /// <summary>
-        /// Any failure is caught and the writer is closed, so the caller gets no exception and may
-        /// be left with partial or empty output.
+        /// On any failure the writer is closed and the error is thrown, as in ConvertExcelToCSV.
         /// </summary>
         internal static void DoExportToStreamInternal(bool putColumnNames, bool putColumnSeparators, int[] columnLengths, TextWriter outputFileStream, string sqlSelect, DbParameter[] parameters)
         {
@@ -138,13 +137,14 @@ namespace DataLibrary.DataUtility
                 DbDataReader dataReader = DataReaderUtility.GetDataReader(sqlSelect, parameters);
                 DoExportToStreamInternal(putColumnNames, putColumnSeparators, columnLengths, outputFileStream, dataReader);
             }
-            catch (Exception)
+            catch (Exception ex)
             {
                 if (outputFileStream != null)
                 {
                     try { outputFileStream.Close(); }
                     catch { }
                 }
+                throw ExceptionThrower.CreateException("Error in Export To Csv", ex);
             }
         }
         internal static void DoExportToStreamInternal(bool putColumnNames, bool putColumnSeparators, int[] columnLengths, TextWriter outputFileStream, string sqlSelect, object[] parameters)
@@ -154,11 +154,12 @@ namespace DataLibrary.DataUtility
                 DbDataReader dataReader = DataReaderUtility.GetDataReader(sqlSelect, parameters);
                 DoExportToStreamInternal(putColumnNames, putColumnSeparators, columnLengths, outputFileStream, dataReader);
             }
-            catch (Exception)
+            catch (Exception ex)
             {
                 // An exception thrown by Close here is not caught, unlike in the DbParameter
                 // overload.
                 if (outputFileStream != null) outputFileStream.Close();
+                throw ExceptionThrower.CreateException("Error in Export To Csv", ex);
             }
         }
         /// <summary>
