@@ -625,6 +625,7 @@ namespace DataLibrary.Tests
                 var saved = new DataSet();
                 saved.ReadXml(file, XmlReadMode.ReadSchema);
                 Assert.Equal("Ann", saved.Tables["dl_backup"].Rows[0]["Name"]);
+                Assert.Equal(2, DbSchema.BuildInsertCommand(saved.Tables["dl_backup"], "dl_backup").Parameters.Count);
             }
             finally
             {

@@ -332,12 +332,14 @@ namespace DataLibrary.DataAccess.DataBaseSchema
                 for (i = 0; i <= table.Columns.Count - 1; ++i)
                 {
                     DbType dbType = DbType.Object;
-                    // The column type comes from the schema; DbType.Object is used when the table
-                    // or column is not found there.
+                    // For a column the schema lists, dbType is mapped from the table column's .NET
+                    // type (the schema's DATA_TYPE is a provider type name or code); otherwise it
+                    // stays DbType.Object. It goes in as the parameter's first value, replaced by
+                    // DBNull below; the parameter type is AnsiString.
                     DataRow[] schemaColumns = tabSchema.Select("TABLE_NAME='" + tableName + "' AND COLUMN_NAME='" + table.Columns[i].ColumnName + "'");
                     if (schemaColumns.Length > 0)
                     {
-                        dbType = (DbType)schemaColumns[0]["DATA_TYPE"];
+                        dbType = DbTypeMapper.Find(table.Columns[i].DataType)?.DbType ?? dbType;
                     }
 
                     cmd.Parameters.Add(ParameterUtility.GetParameter<DbParameter>(table.Columns[i].ColumnName, DbType.AnsiString, dbType));
