@@ -954,6 +954,23 @@ namespace DataLibrary.Tests
             }
         }
 
+        [Fact]
+        public void Security_TriggerReachedWithoutActionProcessorIsSkipped()
+        {
+            // The hook answers the SQL Server trigger queries: one trigger of threshold 1, one log row.
+            DataBase.AddWhereToCommandText = (text, isSelect, isInsert, isUpdate, isDelete) => text.Contains("WLT_WebLogTriggers")
+                ? "SELECT 1000 AS WLT_Milliseconds, 'x' AS WLT_ActionToCall, 1 AS WLT_Number" : text.Contains("WbL_WebLog") ? "SELECT 1" : text;
+            try
+            {
+                PermissionHelper.TriggerActionProcessor = null;
+                DataBase.ProcessActionIfNeeded("insert", "dl_orders");
+            }
+            finally
+            {
+                DataBase.AddWhereToCommandText = null;
+            }
+        }
+
         public class DlShort { public double A; }
 
         [Fact]

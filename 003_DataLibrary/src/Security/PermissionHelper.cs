@@ -481,7 +481,7 @@ namespace DataLibrary.Security
             reader.Close();
             if (table != null && count <= table.Rows.Count)
             {
-                TriggerActionProcessor.ProcessActionTrigger(action, tableName, table);
+                TriggerActionProcessor?.ProcessActionTrigger(action, tableName, table);
             }
         }
 
