@@ -573,6 +573,7 @@ namespace DataLibrary.Tests
             Assert.Equal("<p>x</p>", HtmlHelper.ExtractBodyFromSource("<html><body class='a'><p>x</p></body></html>"));
             Assert.Equal("int a = 1; ", RegExReplacer.RemoveCsComment("int a = 1; // one\n"));
             Assert.Equal("Customer Order", StringHelper.DivideCamelCase("CustomerOrder"));
+            Assert.Equal("Caf\u00e9", StringHelper.GetStringFromByteArray(Encoding.UTF8.GetBytes("Caf\u00e9")));
             Assert.Equal("VeryCustomerHere", NameSuggester.SuggestName("Very Long Customer Name Here", 3));
             Assert.Matches(new Wildcard("data*.t?t"), "data2024.txt");
             Assert.DoesNotMatch(new Wildcard("data*.t?t"), "other.txt");

@@ -181,8 +181,7 @@ namespace DataLibrary.StringHelpers
       string sourceCode = null;
       if (response != null)
       {
-        // ASCII decoding turns bytes above 127 into '?'.
-        sourceCode = Encoding.ASCII.GetString(response);
+        sourceCode = Encoding.UTF8.GetString(response);
       }
       return sourceCode;
     }
