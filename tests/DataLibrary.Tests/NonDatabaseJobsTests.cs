@@ -583,6 +583,7 @@ namespace DataLibrary.Tests
         public void StringHelpersHandleAttributesPrefixesAndEscapes()
         {
             Assert.Equal(new[] { "<img class=\"pic\" src=\"x.png\">" }, HtmlHelper.ExtractImagesValues("<img class=\"pic\" src=\"x.png\">"));
+            Assert.Equal("Red", HtmlHelper.GetOptionValue("<option selected>Red</option>"));
             Assert.Equal("Cst_Name", NameSuggester.GetTableOrFieldName("Customer", "Cst_Name"));
             Assert.Equal("x = §BeginDelimiter§0§EndDelimiter§; y = 1;", RegExReplacer.PreProcessForImpagination("x = \"a\\\"b\"; y = 1;", false));
             RegExReplacer.RemoveAlsoXmlComments = true;

@@ -7,11 +7,13 @@ namespace DataLibrary.StringHelpers
   {
     /// <summary>
     /// Takes the value after the first "value=": quoted with ' or ", or unquoted up to a space or
-    /// '&gt;'.
+    /// '&gt;'. Without "value=" the value is the option's text, up to the next '&lt;'.
     /// </summary>
     public static string GetOptionValue(string outerHtml)
     {
       string optionValue;
+      if (outerHtml.IndexOf("value=") < 0)
+        return outerHtml.Substring(outerHtml.IndexOf('>') + 1).Split('<')[0].Trim();
       // Adding 6 skips the length of "value=".
       string valueContaining = outerHtml.Substring(outerHtml.IndexOf("value=") + 6).Trim();
 
