@@ -104,7 +104,7 @@ namespace DataLibrary.UtilityLibrary
             if (workingPath != null)
             {
                 startInfo.WorkingDirectory = workingPath;
-                startInfo.UseShellExecute = false;
+                startInfo.UseShellExecute = true;
                 startInfo.WindowStyle = ProcessWindowStyle.Hidden;
             }
 
