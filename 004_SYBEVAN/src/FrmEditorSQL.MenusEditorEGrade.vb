@@ -121,7 +121,7 @@ Partial Public Class FrmEditorSQL
                 _PosInicial = InStr(TxtQuery.Text, "[")
                 _PosFinal = InStr(TxtQuery.Text, "]")
             Case "ORACLE"
-                TxtQuery.Text = "RENAME TABLE " & _TreeViewAtivo.Tag & " TO [nome_da_nova_tabela]"
+                TxtQuery.Text = "ALTER TABLE " & _TreeViewAtivo.Tag & " RENAME TO [nome_da_nova_tabela]"
                 _PosInicial = InStr(TxtQuery.Text, "[")
                 _PosFinal = InStr(TxtQuery.Text, "]")
             Case "POSTGRES"

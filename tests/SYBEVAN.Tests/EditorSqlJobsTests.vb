@@ -223,8 +223,14 @@ Public Class EditorSqlJobsTests
             Assert.True(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_nova"))
             Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_like"))
 
-            ' Delete.
+            ' On an Oracle connection the rename script takes that database's syntax.
             ClicarTabela(form, "pessoa_nova")
+            FuncoesSQL.TIPO_BANCO_SELECIONADO = "ORACLE"
+            form.BtnRenomearTabela.PerformClick()
+            FuncoesSQL.TIPO_BANCO_SELECIONADO = "SQLITE"
+            Assert.Equal("ALTER TABLE pessoa_nova RENAME TO [nome_da_nova_tabela]", Editor(form).Text)
+
+            ' Delete.
             form.BtnExcluirTabela.PerformClick()
             Executar(form)
             Assert.False(form.TvTabelas.Nodes("Tabelas").Nodes.ContainsKey("Table_pessoa_nova"))
