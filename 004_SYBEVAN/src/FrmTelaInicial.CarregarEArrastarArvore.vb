@@ -24,154 +24,160 @@ Partial Public Class FrmTelaInicial
             Dim StatusPanel As OleDbConnection
             StatusPanel = New OleDbConnection(CONNECTION_STRING)
             Dim SQL As String = ""
-            StatusPanel.Open()
-            Dim Sql1 As OleDbCommand
-            Sql1 = New OleDbCommand(SQL, StatusPanel)
-            ' Only rows marked 'N' in D_E_L_E_T_ are shown.
-            SQL = "Select * FROM equipamentos WHERE D_E_L_E_T_='N' AND id = " & IDNOME
-            Dim USQL As OleDbCommand
-            USQL = New OleDbCommand(SQL, StatusPanel)
-            Dim Reader As OleDbDataReader
-            Reader = USQL.ExecuteReader
-            ' Each row clears the panel and rebuilds it, so only the last matching row stays
-            ' visible. With no matching row, the panel and its visibility stay as they were.
-            Do While Reader.Read
-                Dim ID1 As String = Reader("ID").ToString
-                Dim descricaoequi As String = Reader("Titulo").ToString
-                Dim enderecoequipa As String = Reader("endereco").ToString
-                Dim localizaEquip As String = Reader("localizacao").ToString
-                Dim Dominio As String = Reader("dominio").ToString
-                Dim Usuario As String = Reader("usuario").ToString
-                Dim TipoEquip As String = Reader("tipo").ToString
-                Dim ImagemEquip As Integer = dispositivos.ImagemBotao(CStr(Reader("imagem")))
+            Try
+                StatusPanel.Open()
+                Dim Sql1 As OleDbCommand
+                Sql1 = New OleDbCommand(SQL, StatusPanel)
+                ' Only rows marked 'N' in D_E_L_E_T_ are shown.
+                SQL = "Select * FROM equipamentos WHERE D_E_L_E_T_='N' AND id = " & IDNOME
+                Dim USQL As OleDbCommand
+                USQL = New OleDbCommand(SQL, StatusPanel)
+                Dim Reader As OleDbDataReader
+                Reader = USQL.ExecuteReader
+                ' Each row clears the panel and rebuilds it, so only the last matching row stays
+                ' visible. With no matching row, the panel and its visibility stay as they were.
+                Do While Reader.Read
+                    Dim ID1 As String = Reader("ID").ToString
+                    Dim descricaoequi As String = Reader("Titulo").ToString
+                    Dim enderecoequipa As String = Reader("endereco").ToString
+                    Dim localizaEquip As String = Reader("localizacao").ToString
+                    Dim Dominio As String = Reader("dominio").ToString
+                    Dim Usuario As String = Reader("usuario").ToString
+                    Dim TipoEquip As String = Reader("tipo").ToString
+                    Dim ImagemEquip As Integer = dispositivos.ImagemBotao(Reader("imagem").ToString)
 
-                Dim Titulo As New MetroSuite.MetroLabelHeader            'texto do botao selecionado
-                With Titulo
-                    .Text = G.Text                               'imprime o texto do botão de onde foi clicado 
-                    .TextAlign = ContentAlignment.MiddleLeft
-                    .Dock = DockStyle.Top
-                    .Font = New Font("Segoe UI Light", 13, FontStyle.Bold Or FontStyle.Underline)
-                    .ForeColor = Color.SteelBlue
-                    .Height = 25
-                End With
+                    Dim Titulo As New MetroSuite.MetroLabelHeader            'texto do botao selecionado
+                    With Titulo
+                        .Text = G.Text                               'imprime o texto do botão de onde foi clicado 
+                        .TextAlign = ContentAlignment.MiddleLeft
+                        .Dock = DockStyle.Top
+                        .Font = New Font("Segoe UI Light", 13, FontStyle.Bold Or FontStyle.Underline)
+                        .ForeColor = Color.SteelBlue
+                        .Height = 25
+                    End With
 
-                Dim nomedescricao As New TextBox                            'caixa de descrição do Dispositivo selecionado
-                With nomedescricao
-                    .Name = "Texto" & ID1
-                    ' The user line appears only when a domain is set.
-                    .Text = "Nome: " & descricaoequi & vbCrLf & "Servidor: " & enderecoequipa & vbCrLf & "Localização: " & localizaEquip & vbCrLf & IIf(Dominio = "", "", "Usuário: " & Dominio & "\" & Usuario)
-                    .Multiline = True
-                    .Dock = DockStyle.Top
-                    .Size = New Size(200, 100)
-                    .ReadOnly = True
-                    .BorderStyle = BorderStyle.None
-                    .BackColor = Color.White
-                    .Font = New System.Drawing.Font("Segoe UI", 9, FontStyle.Regular)
-                    .Tag = G.Tag
-                End With
+                    Dim nomedescricao As New TextBox                            'caixa de descrição do Dispositivo selecionado
+                    With nomedescricao
+                        .Name = "Texto" & ID1
+                        ' The user line appears only when a domain is set.
+                        .Text = "Nome: " & descricaoequi & vbCrLf & "Servidor: " & enderecoequipa & vbCrLf & "Localização: " & localizaEquip & vbCrLf & IIf(Dominio = "", "", "Usuário: " & Dominio & "\" & Usuario)
+                        .Multiline = True
+                        .Dock = DockStyle.Top
+                        .Size = New Size(200, 100)
+                        .ReadOnly = True
+                        .BorderStyle = BorderStyle.None
+                        .BackColor = Color.White
+                        .Font = New System.Drawing.Font("Segoe UI", 9, FontStyle.Regular)
+                        .Tag = G.Tag
+                    End With
 
 
-                Dim btnEditar As New BorderlessFlatButton           'botao editar
-                With btnEditar
-                    .Name = "btnEditar#" & ID1                      'de acordo com o tipo, acao#id do PC
-                    .Text = "       Propriedades"
-                    .TextAlign = ContentAlignment.MiddleLeft
-                    .Image = My.Resources.computador_alterar
-                    .ImageAlign = ContentAlignment.MiddleLeft
-                    .Height = 25
-                    .Dock = DockStyle.Top
-                    .FlatStyle = FlatStyle.Flat
-                    .FlatAppearance.BorderSize = 0
-                    .Cursor = Cursors.Hand
-                    .Tag = G.Tag
-                End With
+                    Dim btnEditar As New BorderlessFlatButton           'botao editar
+                    With btnEditar
+                        .Name = "btnEditar#" & ID1                      'de acordo com o tipo, acao#id do PC
+                        .Text = "       Propriedades"
+                        .TextAlign = ContentAlignment.MiddleLeft
+                        .Image = My.Resources.computador_alterar
+                        .ImageAlign = ContentAlignment.MiddleLeft
+                        .Height = 25
+                        .Dock = DockStyle.Top
+                        .FlatStyle = FlatStyle.Flat
+                        .FlatAppearance.BorderSize = 0
+                        .Cursor = Cursors.Hand
+                        .Tag = G.Tag
+                    End With
 
-                Dim btnExcluir As New BorderlessFlatButton           'botao excluir
-                With btnExcluir
-                    .Name = "btnExcluir#" & ID1
-                    .Text = "       Excluir"
-                    .TextAlign = ContentAlignment.MiddleLeft
-                    .Image = My.Resources.computador_excluir
-                    .ImageAlign = ContentAlignment.MiddleLeft
-                    .Height = 25
-                    .Dock = DockStyle.Top
-                    .FlatStyle = FlatStyle.Flat
-                    .FlatAppearance.BorderSize = 0
-                    .Cursor = Cursors.Hand
-                    .Tag = G.Tag
-                End With
+                    Dim btnExcluir As New BorderlessFlatButton           'botao excluir
+                    With btnExcluir
+                        .Name = "btnExcluir#" & ID1
+                        .Text = "       Excluir"
+                        .TextAlign = ContentAlignment.MiddleLeft
+                        .Image = My.Resources.computador_excluir
+                        .ImageAlign = ContentAlignment.MiddleLeft
+                        .Height = 25
+                        .Dock = DockStyle.Top
+                        .FlatStyle = FlatStyle.Flat
+                        .FlatAppearance.BorderSize = 0
+                        .Cursor = Cursors.Hand
+                        .Tag = G.Tag
+                    End With
 
-                Dim BtnTelaCheia As New BorderlessFlatButton           'botao tela cheia
-                With BtnTelaCheia
-                    .Name = "btnTelaCheia#" & ID1
-                    .Text = "       Tela cheia"
-                    .TextAlign = ContentAlignment.MiddleLeft
-                    .Image = My.Resources.fullscreen
-                    .ImageAlign = ContentAlignment.MiddleLeft
-                    .Height = 25
-                    .Dock = DockStyle.Top
-                    .FlatStyle = FlatStyle.Flat
-                    .FlatAppearance.BorderSize = 0
-                    .Cursor = Cursors.Hand
-                    .Tag = G.Tag
-                End With
+                    Dim BtnTelaCheia As New BorderlessFlatButton           'botao tela cheia
+                    With BtnTelaCheia
+                        .Name = "btnTelaCheia#" & ID1
+                        .Text = "       Tela cheia"
+                        .TextAlign = ContentAlignment.MiddleLeft
+                        .Image = My.Resources.fullscreen
+                        .ImageAlign = ContentAlignment.MiddleLeft
+                        .Height = 25
+                        .Dock = DockStyle.Top
+                        .FlatStyle = FlatStyle.Flat
+                        .FlatAppearance.BorderSize = 0
+                        .Cursor = Cursors.Hand
+                        .Tag = G.Tag
+                    End With
 
-                Dim botaoremoteDesktop As New BorderlessFlatButton           'botao remotedesktop
-                With botaoremoteDesktop
-                    .Name = "btnRemoteDesktop#" & ID1
-                    .Text = "       Exportar para Remote Desktop"
-                    .TextAlign = ContentAlignment.MiddleLeft
-                    .Image = My.Resources.rdp
-                    .ImageAlign = ContentAlignment.MiddleLeft
-                    .Height = 25
-                    .Dock = DockStyle.Top
-                    .FlatStyle = FlatStyle.Flat
-                    .FlatAppearance.BorderSize = 0
-                    .Cursor = Cursors.Hand
-                    .Tag = G.Tag
-                End With
+                    Dim botaoremoteDesktop As New BorderlessFlatButton           'botao remotedesktop
+                    With botaoremoteDesktop
+                        .Name = "btnRemoteDesktop#" & ID1
+                        .Text = "       Exportar para Remote Desktop"
+                        .TextAlign = ContentAlignment.MiddleLeft
+                        .Image = My.Resources.rdp
+                        .ImageAlign = ContentAlignment.MiddleLeft
+                        .Height = 25
+                        .Dock = DockStyle.Top
+                        .FlatStyle = FlatStyle.Flat
+                        .FlatAppearance.BorderSize = 0
+                        .Cursor = Cursors.Hand
+                        .Tag = G.Tag
+                    End With
 
-                Dim botaoiniciarcon As New BorderlessFlatButton           'botao iniciar o dispositivo
-                With botaoiniciarcon
-                    .Name = "btnConectar#" & ID1
-                    .Text = "       Conectar"
-                    .TextAlign = ContentAlignment.MiddleLeft
-                    .Image = My.Resources.computador_iniciar
-                    .ImageAlign = ContentAlignment.MiddleLeft
-                    .Height = 25
-                    .Dock = DockStyle.Top
-                    .FlatStyle = FlatStyle.Flat
-                    .FlatAppearance.BorderSize = 0
-                    .Cursor = Cursors.Hand
-                    .Tag = G.Tag
-                End With
+                    Dim botaoiniciarcon As New BorderlessFlatButton           'botao iniciar o dispositivo
+                    With botaoiniciarcon
+                        .Name = "btnConectar#" & ID1
+                        .Text = "       Conectar"
+                        .TextAlign = ContentAlignment.MiddleLeft
+                        .Image = My.Resources.computador_iniciar
+                        .ImageAlign = ContentAlignment.MiddleLeft
+                        .Height = 25
+                        .Dock = DockStyle.Top
+                        .FlatStyle = FlatStyle.Flat
+                        .FlatAppearance.BorderSize = 0
+                        .Cursor = Cursors.Hand
+                        .Tag = G.Tag
+                    End With
 
-                Dim Separador As New MetroSuite.MetroSeparator
-                With Separador
-                    .Width = 185
-                    .Dock = DockStyle.Top
-                End With
+                    Dim Separador As New MetroSuite.MetroSeparator
+                    With Separador
+                        .Width = 185
+                        .Dock = DockStyle.Top
+                    End With
 
-                Propriedades.Visible = True 'torna o menu de propriedades visível
-                PainelPropriedades.Controls.Clear()
+                    Propriedades.Visible = True 'torna o menu de propriedades visível
+                    PainelPropriedades.Controls.Clear()
 
-                ' All of these controls dock Top, so a control added later sits above one added
-                ' earlier. The panel shows, from top to bottom: title, Conectar, Propriedades,
-                ' Excluir, Tela cheia, Remote Desktop, separator, description.
-                PainelPropriedades.Controls.Add(nomedescricao)
-                PainelPropriedades.Controls.Add(Separador)
+                    ' All of these controls dock Top, so a control added later sits above one added
+                    ' earlier. The panel shows, from top to bottom: title, Conectar, Propriedades,
+                    ' Excluir, Tela cheia, Remote Desktop, separator, description.
+                    PainelPropriedades.Controls.Add(nomedescricao)
+                    PainelPropriedades.Controls.Add(Separador)
 
-                PainelPropriedades.Controls.Add(botaoremoteDesktop)
-                PainelPropriedades.Controls.Add(BtnTelaCheia)
+                    PainelPropriedades.Controls.Add(botaoremoteDesktop)
+                    PainelPropriedades.Controls.Add(BtnTelaCheia)
 
-                PainelPropriedades.Controls.Add(btnExcluir)
-                PainelPropriedades.Controls.Add(btnEditar)
-                PainelPropriedades.Controls.Add(botaoiniciarcon)
-                PainelPropriedades.Controls.Add(Titulo)
+                    PainelPropriedades.Controls.Add(btnExcluir)
+                    PainelPropriedades.Controls.Add(btnEditar)
+                    PainelPropriedades.Controls.Add(botaoiniciarcon)
+                    PainelPropriedades.Controls.Add(Titulo)
 
-            Loop
-            Reader.Close()
-            StatusPanel.Close()
+                Loop
+                Reader.Close()
+            Catch ex As Exception
+                Logerrors(ex)
+                PopupShow(Idiomas._OcorreuErro, ex.Message, "erro64x64")
+            Finally
+                StatusPanel.Close()
+            End Try
         ElseIf e.Button = MouseButtons.Right Then
             ' Each right click adds another page, even if one already exists for the same button.
             Dim Page As New TabPage

@@ -768,6 +768,20 @@ Public Class TelasDispositivosTests
         Assert.Equal("computadores#7#4", Tela.ControleTab.SelectedTab.Name)
     End Sub
 
+    ''' <summary>A left click on the button of a device with no image (as an older version's database leaves it) fills the properties panel.</summary>
+    <Fact>
+    Public Sub CliqueNumDispositivoSemImagemMostraSuasPropriedades()
+        NovoBanco()
+        NovoEquipamento("computadores", "10.0.0.7")
+        Using Conexao As New System.Data.SQLite.SQLiteConnection("Data Source=" & bancodedados.cBancoDados), Comando As New System.Data.SQLite.SQLiteCommand("UPDATE equipamentos SET imagem = NULL", Conexao)
+            Conexao.Open()
+            Comando.ExecuteNonQuery()
+        End Using
+        Tela.PainelPropriedades.Controls.Clear()
+        Chamar(Tela, "BotaoClick", New Button With {.Tag = "computadores#7"}, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Assert.Contains(Tela.PainelPropriedades.Controls.Cast(Of Control), Function(c) c.Name = "btnConectar#7")
+    End Sub
+
     <Fact>
     Public Sub FecharJanelasListaADispositivoDeAbaEmTelaCheia()
         NovoBanco()
