@@ -1087,6 +1087,13 @@ namespace DataLibrary.Tests
                 table.Rows[0].Delete();
                 Assert.Equal(-1, new DataSetConflictResolver().DoSave(true, table));
                 Assert.Equal(1L, ScalarUtility.GetScalar<long>("SELECT COUNT(*) FROM dl_conflict"));
+
+                // Nor is a changed row that another save deleted.
+                table = DataTableUtility.GetDataTableFromSelect("SELECT Id, Name, Note FROM dl_conflict");
+                table.TableName = "dl_conflict";
+                SetUtility.SetData("DELETE FROM dl_conflict WHERE Id = 1");
+                table.Rows[0]["Name"] = "Annie";
+                Assert.Equal(-1, new DataSetConflictResolver().DoSave(true, table));
             }
             finally
             {

@@ -131,6 +131,8 @@ namespace DataLibrary.DataAccess.Utility
 
                     DataRow[] drClientOldChanged = dataTable.Select(filterStr, tableSort, DataViewRowState.CurrentRows);
                     DataRowCollection dataRowsInDatabase = DataSetUtility.GetDataSet(sqlSelect, values).Tables[0].Rows;
+                    // A row that another save deleted has nothing left to merge with.
+                    if (dataRowsInDatabase.Count == 0) continue;
                     object[] valuesInDatabase = dataRowsInDatabase[0].ItemArray;
                     for (int j = 0; j < dataTable.Columns.Count; j++)
                     {
